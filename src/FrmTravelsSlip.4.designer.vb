@@ -1,0 +1,57 @@
+Partial Class FrmTravelsSlip
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DtpStartDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents TxtTime As System.Windows.Forms.TextBox
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents TxtKM As System.Windows.Forms.TextBox
+    Friend WithEvents DtpTranDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents LstAddress As System.Windows.Forms.ListView
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents TxtRateKM As System.Windows.Forms.TextBox
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents TxtPassengers As System.Windows.Forms.TextBox
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents CboCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents CboProduct As System.Windows.Forms.ComboBox
+    Public WithEvents CboPCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtVehCode As System.Windows.Forms.TextBox
+    Friend WithEvents CboAcNonAc As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents LblSo As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents lblSubcode As System.Windows.Forms.Label
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents Label25 As System.Windows.Forms.Label
+    Public WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents DtpStartTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpEndTime As System.Windows.Forms.DateTimePicker
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents LblAdvance As System.Windows.Forms.Label
+    Friend WithEvents LinkLblClear As System.Windows.Forms.Label
+    Friend WithEvents LblExit As System.Windows.Forms.Label
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents LblView As System.Windows.Forms.Label
+    Friend WithEvents LblDelete As System.Windows.Forms.Label
+    Friend WithEvents LblAdd As System.Windows.Forms.Label
+    Friend WithEvents LblSave As System.Windows.Forms.Label
+    Friend WithEvents LblEdit As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmVehicleTrans
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataView As System.Windows.Forms.DataGridView
+    Friend WithEvents CboSubPit As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpFr1Date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ChkOpening As System.Windows.Forms.CheckBox
+    Public WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdSMS As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Msf1 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents lblSubcode As System.Windows.Forms.Label
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents TxtRemark2 As System.Windows.Forms.TextBox
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Public WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Public WithEvents TxtRemark1 As System.Windows.Forms.TextBox
+    Public WithEvents CboManager As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Public WithEvents CboRoadMaintainer As System.Windows.Forms.ComboBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Public WithEvents CboHelper As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Public WithEvents CboSuperVisor As System.Windows.Forms.ComboBox
+    Public WithEvents TxtTrips As System.Windows.Forms.TextBox
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents TxtVehAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TXTEMAIL As System.Windows.Forms.TextBox
+    Public WithEvents TxtVehRate As System.Windows.Forms.TextBox
+    Public WithEvents TxtMacAmt As System.Windows.Forms.TextBox
+    Public WithEvents TxtMacRate As System.Windows.Forms.TextBox
+    Friend WithEvents CboMeterial As System.Windows.Forms.ComboBox
+    Public WithEvents TxtBillNo As System.Windows.Forms.TextBox
+    Public WithEvents TxtTotal As System.Windows.Forms.TextBox
+    Public WithEvents Label21 As System.Windows.Forms.Label
+    Public WithEvents TxtEndHrs As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,50 @@
+Partial Class FrmVoucher
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents cboVoucher As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtQty As System.Windows.Forms.TextBox
+    Friend WithEvents DtpFrDateV As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpFrdate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TxtFrAmtV As System.Windows.Forms.TextBox
+    Friend WithEvents TxtToAmtV As System.Windows.Forms.TextBox
+    Friend WithEvents CboProjectV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents cboProject As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpTranDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents CboVoucherNameV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents DtpToDateV As System.Windows.Forms.DateTimePicker
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents CboBranchV As System.Windows.Forms.ComboBox
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Friend WithEvents CboType As System.Windows.Forms.ComboBox
+End Class
