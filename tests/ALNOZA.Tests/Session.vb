@@ -1,0 +1,115 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+
+''' <summary>
+''' Starts the SQL Server stand-in on a free local port with a fresh copy of db/, lays out the program folder,
+''' and sets the session that a licensed login leaves, so that tests begin behind the licence check.
+''' </summary>
+Public Module Session
+    Private Server As Process
+    Public Port As Integer
+    Public Folder As String
+
+    Public Function Repo() As String
+        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.Directory.Exists(Path.Combine(dir.FullName, "db"))
+            dir = dir.Parent
+        End While
+        Return dir.FullName
+    End Function
+
+    ''' <summary>The stand-in server and the program folder, once a test run.</summary>
+    Public Sub StartServer()
+        If Server IsNot Nothing Then Return
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Folder = Path.Combine(Path.GetTempPath(), "alnoza-" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Path.Combine(Folder, "data"))
+        For Each f As String In IO.Directory.GetFiles(Path.Combine(Repo(), "src", "Files"))
+            IO.File.Copy(f, Path.Combine(Folder, Path.GetFileName(f)))
+        Next
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        Dim ini As String = Path.Combine(Folder, "ALNOZA.ini")
+        IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("127.0.0.1,14330", "127.0.0.1," & Port))
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "SqlServer.exe") & """ " & Port & " """ & Path.Combine(Folder, "data") & """ """ & Path.Combine(Repo(), "db") & """")
+        info.UseShellExecute = False : info.RedirectStandardOutput = True
+        Server = Process.Start(info)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not Server.HasExited Then Server.Kill()
+        Dim line As String = Server.StandardOutput.ReadLine()
+        If line Is Nothing OrElse Not line.StartsWith("READY") Then Throw New Exception("SQL Server stand-in did not start: " & line)
+    End Sub
+
+    ''' <summary>The program folder and settings that the start sets before the login form loads.</summary>
+    Public Sub Start()
+        StartServer()
+        SKCurDir = Folder
+        compcode = Setting("COMPCODE") : Node_Id = Setting("NODEID")
+        consett()
+        Dialogs.Watch()
+    End Sub
+
+    ''' <summary>What a licensed login of the seeded operator leaves behind.</summary>
+    Public Sub Login()
+        Start()
+        UserCode = 1 : UserName = "ADMIN" : upstaff = "1"
+        DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "ParamLong"))
+        company(compcode)
+        MainForm.DtpToDate.Value = ToDate
+        MainForm.DtpFrDate.Value = ServerDate
+        MenuVisible(UserCode)
+    End Sub
+
+    ''' <summary>A row count or value straight from the stand-in.</summary>
+    Public Function Scalar(ByVal db As String, ByVal sql As String) As Object
+        Using con As New SqlConnection("Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=sa")
+            con.Open()
+            Return New SqlCommand(sql, con).ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>Keys pressed on a control, as the keyboard raises them.</summary>
+    Public Sub Press(ByVal ctl As Control, ByVal ParamArray keys() As Keys)
+        Dim m As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each k As Keys In keys
+            m.Invoke(ctl, New Object() {New KeyEventArgs(k)})
+        Next
+    End Sub
+
+    ''' <summary>A click on a control, as the mouse raises it.</summary>
+    Public Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+End Module
+
+''' <summary>
+''' Answers the program's message boxes (MsgBox and FrmMsgBox) as a user would: it reads the box and clicks the
+''' button whose caption the test queued (the first button when none is queued).
+''' </summary>
+Public Module Dialogs
+    Public Seen As New List(Of String)
+    Public Answers As New Queue(Of String)
+    Private WithEvents Clock As Timer
+
+    Public Sub Watch()
+        Seen.Clear() : Answers.Clear()
+        If Clock IsNot Nothing Then Return
+        Clock = New Timer With {.Interval = 50}
+        Clock.Start()
+    End Sub
+
+    Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not (f.Visible And f.Modal) Then Continue For
+            Dim field As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Seen.Add(If(TypeOf f Is FrmMsgBox, MsgMessage, If(field Is Nothing, f.Text, field.GetValue(f) & "")))
+            Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
+            Dim buttons As List(Of Button) = f.Controls.OfType(Of Button).Where(Function(b) b.Visible).ToList
+            If TypeOf f Is FrmMsgBox And answer <> "" And MsgShow = "3" Then CType(f, FrmMsgBox).TxtInput.Text = answer : answer = ""
+            Dim button As Button = buttons.FirstOrDefault(Function(b) String.Equals(b.Text.Replace("&", ""), answer, StringComparison.OrdinalIgnoreCase))
+            If button Is Nothing Then button = If(TypeOf f Is FrmMsgBox, CType(f, FrmMsgBox).CmdYes, buttons.FirstOrDefault)
+            If button IsNot Nothing Then button.PerformClick() Else f.Close()
+            Exit For
+        Next
+    End Sub
+End Module
