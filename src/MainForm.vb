@@ -5,7 +5,15 @@ Public Class MainForm
     Public RSS As System.Data.SqlClient.SqlDataReader
     Public StrSql, StrSqlT As System.Data.SqlClient.SqlCommand
     Public rs As DataTable
-    Private NoFlag As Boolean
+
+    ''' <summary>The flag of a form that keeps none of its own: always False.</summary>
+    Private Property NoFlag As Boolean
+        Get
+            Return False
+        End Get
+        Set(ByVal value As Boolean)
+        End Set
+    End Property
 
     ''' <summary>Opens a form as the forms' own VFrm flags do: shown once, brought back to Normal after.</summary>
     Private Sub OpenForm(ByVal frm As Form, ByRef flag As Boolean)
