@@ -30,7 +30,7 @@ Partial Public Class frmSKSUNMAIN
         MainForm.MnuTransaction.Visible = False
         MainForm.MnuReport.Visible = False
         MainForm.MnuAddress.Visible = False
-        PictureBox4.Load(SKCurDir & "\Logo.jpg")
+        PictureBox4.Load(IO.Path.Combine(SKCurDir, "Logo.jpg"))
         PictureBox4.Refresh()
         If UCase(Trim(compcode)) = "LANVALIO80" Or UCase(Trim(compcode)) = "LANVALIO81" Or UCase(Trim(compcode)) = "LANVALIO82" Or UCase(Trim(compcode)) = "SRRAP" Then
             Label10.Text = "GALNOVEL  BLUE METALS"

@@ -55,8 +55,8 @@ Public Module Session
         UserCode = 1 : UserName = "ADMIN" : upstaff = "1"
         DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "ParamLong"))
         company(compcode)
-        MainForm.DtpToDate.Value = ToDate
-        MainForm.DtpFrDate.Value = ServerDate
+        Forms.MainForm.DtpToDate.Value = ToDate
+        Forms.MainForm.DtpFrDate.Value = ServerDate
         MenuVisible(UserCode)
     End Sub
 
