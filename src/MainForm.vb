@@ -172,45 +172,45 @@ Public Class MainForm
     '    OpenForm(FrmVoucher, VFrmVoucher)
     'End Sub
 
-    'Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
-    '    OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
-    'End Sub
+    Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
+        OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
+    End Sub
 
     'Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
     '    OpenForm(FrmAuthentication, VFrmAuthentication)
     'End Sub
 
-    'Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
-    '    OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
-    'End Sub
+    Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
+        OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
+    End Sub
 
     'Public Sub MnuVehicleRemainder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRemainder.Click
     '    OpenForm(FrmVehicleRemainder, VFrmVehicleRemainder)
     'End Sub
 
-    'Public Sub MnuDaySummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDaySummary.Click
-    '    OpenForm(FrmDaySummary, VFrmDaySummary)
-    'End Sub
+    Public Sub MnuDaySummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDaySummary.Click
+        OpenForm(FrmDaySummary, VFrmDaySummary)
+    End Sub
 
-    'Public Sub MnuDayReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDayReport.Click
-    '    OpenForm(FrmDayRep, VFrmDayRep)
-    'End Sub
+    Public Sub MnuDayReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDayReport.Click
+        OpenForm(FrmDayRep, VFrmDayRep)
+    End Sub
 
-    'Public Sub MnuMonthlyReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyReport.Click
-    '    OpenForm(FrmMonthlyReport, VFrmMonthlyReport)
-    'End Sub
+    Public Sub MnuMonthlyReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyReport.Click
+        OpenForm(FrmMonthlyReport, VFrmMonthlyReport)
+    End Sub
 
-    'Public Sub MnuMonthlyRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyRegister.Click
-    '    OpenForm(FrmMonthlyRegister, VFrmMonthlyRegister)
-    'End Sub
+    Public Sub MnuMonthlyRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyRegister.Click
+        OpenForm(FrmMonthlyRegister, VFrmMonthlyRegister)
+    End Sub
 
-    'Public Sub MnuSalesRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesRegister.Click
-    '    OpenForm(FrmSalesRegisterQ, VFrmSalesRegister)
-    'End Sub
+    Public Sub MnuSalesRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesRegister.Click
+        OpenForm(FrmSalesRegisterQ, VFrmSalesRegister)
+    End Sub
 
-    'Public Sub MnuSalesCompareReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesCompareReport.Click
-    '    OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
-    'End Sub
+    Public Sub MnuSalesCompareReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesCompareReport.Click
+        OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
+    End Sub
 
     'Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
     '    OpenForm(FrmStatement, VFrmStatement)
@@ -268,7 +268,7 @@ Public Class MainForm
     '    OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
     'End Sub
 
-    'Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
-    '    OpenForm(FrmCellActivationReport, NoFlag)
-    'End Sub
+    Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
+        OpenForm(FrmCellActivationReport, NoFlag)
+    End Sub
 End Class
