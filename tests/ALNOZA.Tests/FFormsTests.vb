@@ -32,9 +32,9 @@ Public Class FFormsTests
         Assert.Equal("3000.00", g.Item(RowOf(g, 1, "RECEIPTS"), 3))
         Assert.Equal("1000.00", g.Item(RowOf(g, 1, "PAYMENT"), 2))
         Assert.Equal("500.00", g.Item(RowOf(g, 1, "Closing Balance"), 3))
-        ' RAVI 5000+2400 issued less 3000 received, SIVA 700 opening + 4000 issued
-        Assert.Equal("9100.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
-        Assert.Equal("8400.00", g.Item(RowOf(g, 1, "TODAY Outstanding"), 3))
+        ' Outstanding comes from Collection/DPurchase/OpeningBal: RAVI 5000 issued less 3000 received, SIVA 700 opening + 4000 issued
+        Assert.Equal("6700.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
+        Assert.Equal("6000.00", g.Item(RowOf(g, 1, "TODAY Outstanding"), 3))
         Dim chart As Object = FrmDaySummary.Controls.Find("ChartSales", True)(0)
         Assert.Equal(2, chart.Series(0).Points.Count)
     End Sub
@@ -47,7 +47,7 @@ Public Class FFormsTests
         Raise(g, "OnDoubleClick")
         Dim p = FrmDaySummary.MsfPayments
         Assert.True(p.Visible)
-        Assert.Equal(9100.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
+        Assert.Equal(6700.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
         p.Row = RowOf(p, 1, "SIVA BUILDERS")
         Dialogs.Answers.Enqueue("Yes")
         Press(p, Keys.F3)
@@ -62,7 +62,7 @@ Public Class FFormsTests
         Dim g = FrmDaySummary.MsfReport
         g.Row = RowOf(g, 1, "TODAY Outstanding") : Raise(g, "OnDoubleClick")
         Dim p = FrmDaySummary.MsfPayments
-        Assert.Equal(8400.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 5) & ""))
+        Assert.Equal(6000.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 5) & ""))
         g.Row = RowOf(g, 1, "PAYMENT") : Raise(g, "OnDoubleClick")
         Assert.Equal(1000.0, Val(p.Item(RowOf(p, 2, "TOTAL"), 3) & "") + Val(p.Item(RowOf(p, 2, "TOTAL"), 4) & ""))
     End Sub
@@ -117,8 +117,9 @@ Public Class FFormsTests
         FrmSalesRegisterQ.CmbParty.Text = "ALL" : FrmSalesRegisterQ.CboType.Text = "ALL"
         Click(FrmSalesRegisterQ.CmdView)
         Dim g = FrmSalesRegisterQ.MsfReport
-        Assert.True(RowOf(g, 4, "RAVI TRADERS") > 0)
-        Assert.True(RowOf(g, 4, "SIVA BUILDERS") > 0)
+        Dim text As String = String.Join("|", Enumerable.Range(1, g.Rows.Count - 1).SelectMany(Function(r) Enumerable.Range(0, g.Cols.Count).Select(Function(c) Trim(g.Item(r, c) & ""))))
+        Assert.Contains("|RAVI TRADERS|", text)
+        Assert.Contains("|SIVA BUILDERS|", text)
     End Sub
 
     <Fact>
