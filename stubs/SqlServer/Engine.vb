@@ -1,0 +1,1112 @@
+' SQL Server stand-in: one Engine per client connection. It holds a SQLite connection (Mono.Data.Sqlite)
+' to the current database's file (<datafolder>/<db>.db) with the other databases ATTACHed under their
+' names, splits a T-SQL batch into statements, handles the statement forms (USE, IF/ELSE, BEGIN/COMMIT/
+' ROLLBACK, CREATE DATABASE/TABLE/VIEW/RULE, sp_bindrule/sp_unbindrule, ALTER TABLE ADD, SELECT INTO,
+' UPDATE ... FROM, TRUNCATE ...) and runs the rest through Rewriter on SQLite.
+Imports Mono.Data.Sqlite
+
+Public Class Engine
+    Private Shared ddlVersion As Integer = 0
+    Private Shared ReadOnly SchemaLock As New Object
+
+    Private ReadOnly folder As String
+    Private conn As SqliteConnection
+    Public CurrentDb As String = ""
+    Private ReadOnly attached As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Public InTran As Boolean
+    Private tranDepth As Integer
+    Private rw As Rewriter
+    Private pars As Dictionary(Of String, Object)
+    Private fmtOnly As Boolean
+    Private keyInfo As Boolean
+    Private seenDdl As Integer = -1
+    Private ReadOnly tableCache As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+
+    Public Shared Sub Init()
+        SqliteFunction.RegisterFunction(GetType(TsqlFunction))
+    End Sub
+
+    Public Sub New(dataFolder As String)
+        folder = dataFolder
+        rw = New Rewriter(Me)
+    End Sub
+
+    Private Function DbFile(db As String) As String
+        For Each f In Directory.GetFiles(folder, "*.db")
+            If Path.GetFileNameWithoutExtension(f).Equals(db, StringComparison.OrdinalIgnoreCase) Then Return f
+        Next
+        Return Nothing
+    End Function
+
+    Private Function DbName(file As String) As String
+        Return Path.GetFileNameWithoutExtension(file)
+    End Function
+
+    Public Sub OpenDatabase(db As String)
+        Dim f = DbFile(db)
+        If f Is Nothing Then
+            If db.Equals("master", StringComparison.OrdinalIgnoreCase) Then
+                f = Path.Combine(folder, "master.db")
+                CreateDbFile(f)
+            Else
+                Throw New SqlError(911, "Database '" & db & "' does not exist. Make sure that the name is entered correctly.")
+            End If
+        End If
+        If InTran Then RollbackTran()
+        Close()
+        conn = New SqliteConnection("Data Source=" & f & ";Version=3;")
+        conn.Open()
+        CurrentDb = DbName(f)
+        attached.Clear()
+        Run("PRAGMA busy_timeout=15000")
+        For Each other In Directory.GetFiles(folder, "*.db")
+            If other <> f AndAlso attached.Count < 9 Then Attach(other)
+        Next
+        Dim tv = New List(Of String())
+        Try
+            Using c As New SqliteCommand("SELECT name, sql FROM main.__views", conn)
+                Using r = c.ExecuteReader()
+                    While r.Read() : tv.Add({r.GetString(0), r.GetString(1)}) : End While
+                End Using
+            End Using
+        Catch
+        End Try
+        For Each v In tv
+            Try : Run("CREATE TEMP VIEW IF NOT EXISTS " & Rewriter.Q(v(0)) & " AS " & v(1)) : Catch : End Try
+        Next
+        tableCache.Clear()
+    End Sub
+
+    Private Sub Attach(f As String)
+        Dim n = DbName(f)
+        Run("ATTACH DATABASE '" & f.Replace("'", "''") & "' AS " & Rewriter.Q(n))
+        attached(n) = n
+    End Sub
+
+    Private Sub CreateDbFile(f As String)
+        Using c As New SqliteConnection("Data Source=" & f & ";Version=3;")
+            c.Open()
+            For Each s In {"PRAGMA journal_mode=WAL",
+                           "CREATE TABLE IF NOT EXISTS __rules (name TEXT PRIMARY KEY COLLATE NOCASE, cond TEXT)",
+                           "CREATE TABLE IF NOT EXISTS __rulebind (tbl TEXT COLLATE NOCASE, col TEXT COLLATE NOCASE, rule TEXT COLLATE NOCASE)",
+                           "CREATE TABLE IF NOT EXISTS __views (name TEXT PRIMARY KEY COLLATE NOCASE, sql TEXT)"}
+                Using cmd As New SqliteCommand(s, c) : cmd.ExecuteNonQuery() : End Using
+            Next
+        End Using
+    End Sub
+
+    Public Sub Close()
+        If conn IsNot Nothing Then
+            Try : conn.Close() : Catch : End Try
+            conn.Dispose()
+            conn = Nothing
+        End If
+    End Sub
+
+    Public Sub ResetSession(loginDb As String)
+        Try
+            If InTran Then RollbackTran()
+            If Not CurrentDb.Equals(loginDb, StringComparison.OrdinalIgnoreCase) Then OpenDatabase(loginDb)
+        Catch
+        End Try
+        fmtOnly = False : keyInfo = False
+    End Sub
+
+    Private Sub Run(sql As String)
+        Using c As New SqliteCommand(sql, conn)
+            c.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Function Scalar(sql As String) As Object
+        Using c As New SqliteCommand(sql, conn)
+            AddParams(c, sql)
+            Return c.ExecuteScalar()
+        End Using
+    End Function
+
+    ' the SQLite schema name for a database named in a statement
+    Public Function SchemaFor(db As String) As String
+        If db.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) Then Return "main"
+        If attached.ContainsKey(db) Then Return Rewriter.Q(attached(db))
+        Dim f = DbFile(db)
+        If f Is Nothing Then Throw New SqlError(911, "Database '" & db & "' does not exist. Make sure that the name is entered correctly.")
+        If InTran Then Throw New SqlError(50000, "Database '" & db & "' was created after this connection's transaction began.")
+        Attach(f)
+        Return Rewriter.Q(attached(db))
+    End Function
+
+    Public Function SysObjectsSql(schema As String) As String
+        Dim ty = "(CASE type WHEN 'table' THEN 'U' WHEN 'view' THEN 'V' ELSE 'TR' END)"
+        Dim s = "SELECT name COLLATE NOCASE AS name, rowid AS id, " & ty & " COLLATE NOCASE AS xtype, " & ty & " COLLATE NOCASE AS type, 1 AS uid FROM " & schema & ".sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND substr(name,1,2) <> '__'" &
+                " UNION ALL SELECT name, -rowid, 'R', 'R', 1 FROM " & schema & ".__rules"
+        If schema = "main" Then s &= " UNION ALL SELECT name, -100000 - rowid, 'V', 'V', 1 FROM temp.sqlite_master WHERE type = 'view'"
+        Return s
+    End Function
+
+    Public Function SysColumnsSql(schema As String) As String
+        Return "SELECT p.name COLLATE NOCASE AS name, m.rowid AS id, p.cid + 1 AS colid, lower(p.type) AS xtype FROM " & schema & ".sqlite_master m JOIN pragma_table_info(m.name, '" & schema.Trim(""""c) & "') p WHERE m.type IN ('table','view')"
+    End Function
+
+    Public Function InfoColumnsSql(schema As String, db As String) As String
+        Return "SELECT '" & db & "' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, " &
+               "lower(CASE WHEN instr(p.type, '(') > 0 THEN substr(p.type, 1, instr(p.type, '(') - 1) ELSE p.type END) AS DATA_TYPE, CASE p.""notnull"" WHEN 1 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE " &
+               "FROM " & schema & ".sqlite_master m JOIN pragma_table_info(m.name, '" & schema.Trim(""""c) & "') p WHERE m.type IN ('table','view') AND substr(m.name,1,2) <> '__'"
+    End Function
+
+    Public Function InfoTablesSql(schema As String, db As String) As String
+        Return "SELECT '" & db & "' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name COLLATE NOCASE AS TABLE_NAME, CASE type WHEN 'view' THEN 'VIEW' ELSE 'BASE TABLE' END AS TABLE_TYPE FROM " & schema & ".sqlite_master WHERE type IN ('table','view') AND substr(name,1,2) <> '__' AND name NOT LIKE 'sqlite%'"
+    End Function
+
+    ' ---------------- catalog ----------------
+    Private Function Schemas() As List(Of String)
+        Dim l As New List(Of String) From {"main"}
+        For Each a In attached.Values : l.Add(Rewriter.Q(a)) : Next
+        Return l
+    End Function
+
+    ' declared columns of a table: name -> type (in the first schema that has it), Nothing when none
+    Private Function TableInfo(schema As String, table As String) As List(Of String())
+        Dim l As New List(Of String())
+        Using c As New SqliteCommand("PRAGMA " & schema & ".table_info(" & Rewriter.Q(table) & ")", conn)
+            Using r = c.ExecuteReader()
+                While r.Read()
+                    l.Add({r.GetValue(1).ToString(), If(r.IsDBNull(2), "", r.GetValue(2).ToString())})
+                End While
+            End Using
+        End Using
+        Return l
+    End Function
+
+    Private Function DateColsOf(table As String) As List(Of String)
+        If seenDdl <> ddlVersion Then tableCache.Clear() : seenDdl = ddlVersion
+        Dim r As List(Of String) = Nothing
+        If tableCache.TryGetValue(table, r) Then Return r
+        r = New List(Of String)
+        For Each sc In Schemas()
+            Dim cols = TableInfo(sc, table)
+            If cols.Count > 0 Then
+                For Each c In cols
+                    If IsDateType(c(1)) Then r.Add(c(0))
+                Next
+                Exit For
+            End If
+        Next
+        tableCache(table) = r
+        Return r
+    End Function
+
+    Private Shared Function BaseType(t As String) As String
+        Dim b = t.ToLowerInvariant().Trim()
+        Dim p = b.IndexOf("("c)
+        If p >= 0 Then b = b.Substring(0, p).Trim()
+        Return b
+    End Function
+
+    Private Shared Function IsDateType(t As String) As Boolean
+        Dim b = BaseType(t)
+        Return b = "datetime" OrElse b = "smalldatetime" OrElse b = "date" OrElse b = "datetime2"
+    End Function
+
+    Private Shared Function IsCharType(t As String) As Boolean
+        Dim b = BaseType(t)
+        Return b.Contains("char") OrElse b = "text" OrElse b = "ntext" OrElse b = "sysname"
+    End Function
+
+    Private Sub Bump()
+        Threading.Interlocked.Increment(ddlVersion)
+    End Sub
+
+    ' ---------------- transactions ----------------
+    Public Sub BeginTran()
+        If InTran Then tranDepth += 1 : Return
+        Run("BEGIN IMMEDIATE")
+        InTran = True : tranDepth = 1
+    End Sub
+    Public Sub CommitTran()
+        If Not InTran Then Throw New SqlError(3902, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.")
+        tranDepth -= 1
+        If tranDepth > 0 Then Return
+        InTran = False
+        Run("COMMIT")
+    End Sub
+    Public Sub RollbackTran()
+        If Not InTran Then Throw New SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
+        InTran = False : tranDepth = 0
+        Try : Run("ROLLBACK") : Catch : End Try
+    End Sub
+    Public Sub SaveTran(name As String)
+        Run("SAVEPOINT " & Rewriter.Q(name))
+    End Sub
+    Public Sub RollbackTo(name As String)
+        Run("ROLLBACK TO " & Rewriter.Q(name))
+    End Sub
+
+    ' ---------------- batches ----------------
+    Public Function ExecuteBatch(sql As String, parameters As Dictionary(Of String, Object)) As List(Of ExecResult)
+        Dim results As New List(Of ExecResult)
+        pars = parameters
+        Try
+            Dim t = Rewriter.Tokenize(sql)
+            ExecRange(t, 0, t.Count, results)
+        Catch ex As BatchAbort
+        Catch ex As Exception
+            results.Add(ToErr(ex))
+        End Try
+        Return results
+    End Function
+
+    Private Function ToErr(ex As Exception) As ExecResult
+        Dim se = MapError(ex)
+        Return New ExecResult With {.Kind = ResultKind.Err, .ErrNumber = se.Number, .Message = se.Message}
+    End Function
+
+    Public Shared Function MapError(ex As Exception) As SqlError
+        If TypeOf ex Is SqlError Then Return CType(ex, SqlError)
+        Dim m = ex.Message
+        Dim lines = m.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        If lines.Length > 0 AndAlso TypeOf ex Is SqliteException Then m = lines(lines.Length - 1).Trim()
+        Dim g = Function(p As String) m.Substring(m.IndexOf(p) + p.Length).Trim()
+        Dim strip = Function(n As String)
+                        Dim i = n.LastIndexOf("."c)
+                        Return If(i >= 0, n.Substring(i + 1), n)
+                    End Function
+        If m.Contains("T-SQL|") Then
+            Dim p = m.Substring(m.IndexOf("T-SQL|") + 6).Split({"|"c}, 2)
+            Return New SqlError(CInt(p(0)), p(1))
+        End If
+        If m.Contains("no such table:") Then Return New SqlError(208, "Invalid object name '" & strip(g("no such table:")) & "'.")
+        If m.Contains("no such view:") Then Return New SqlError(3701, "Cannot drop the view '" & strip(g("no such view:")) & "', because it does not exist or you do not have permission.")
+        If m.Contains("no such column:") Then Return New SqlError(207, "Invalid column name '" & strip(g("no such column:")) & "'.")
+        If m.Contains("has no column named") Then Return New SqlError(207, "Invalid column name '" & g("has no column named") & "'.")
+        If m.Contains("duplicate column name:") Then Return New SqlError(2705, "Column names in each table must be unique. Column name '" & g("duplicate column name:") & "' is specified more than once.")
+        Dim rxExists = System.Text.RegularExpressions.Regex.Match(m, "(table|view|index|trigger) ""?([^"" ]+)""? already exists")
+        If rxExists.Success Then Return New SqlError(2714, "There is already an object named '" & strip(rxExists.Groups(2).Value) & "' in the database.")
+        If m.Contains("UNIQUE constraint failed:") Then
+            Dim tc = g("UNIQUE constraint failed:")
+            Dim tb = tc.Split("."c)(0)
+            Return New SqlError(2627, "Violation of PRIMARY KEY constraint 'PK_" & tb & "'. Cannot insert duplicate key in object 'dbo." & tb & "'.")
+        End If
+        If m.Contains("NOT NULL constraint failed:") Then
+            Dim tc = g("NOT NULL constraint failed:").Split("."c)
+            Return New SqlError(515, "Cannot insert the value NULL into column '" & tc(tc.Length - 1) & "', table 'dbo." & tc(0) & "'; column does not allow nulls. INSERT fails.")
+        End If
+        Dim rxSyn = System.Text.RegularExpressions.Regex.Match(m, "near ""(.*)"": syntax error")
+        If rxSyn.Success Then Return New SqlError(102, "Incorrect syntax near '" & rxSyn.Groups(1).Value & "'.")
+        If m.Contains("incomplete input") Then Return New SqlError(102, "Incorrect syntax near the end of the statement.")
+        If m.Contains("database is locked") OrElse m.Contains("busy") Then Return New SqlError(1222, "Lock request time out period exceeded.")
+        Return New SqlError(50000, m)
+    End Function
+
+    Private Shared ReadOnly StartKw As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "INSERT", "UPDATE", "DELETE", "CREATE", "DROP", "ALTER", "TRUNCATE", "EXEC", "EXECUTE", "USE", "IF", "DECLARE", "PRINT",
+        "BEGIN", "COMMIT", "ROLLBACK", "SET", "SELECT", "WITH"}
+
+    Private Function IsStart(t As List(Of Tok), i As Integer) As Boolean
+        Dim k = t(i)
+        If k.Kind <> TK.Ident Then Return False
+        If k.Text.StartsWith("sp_", StringComparison.OrdinalIgnoreCase) Then Return True
+        If k.IsKw("WITH") Then Return i + 1 < t.Count AndAlso t(i + 1).Kind = TK.Ident AndAlso i + 2 < t.Count AndAlso (t(i + 2).IsKw("AS") OrElse t(i + 2).Kind = TK.LP)
+        Return StartKw.Contains(k.Text)
+    End Function
+
+    ' end (exclusive) of the statement that begins at i
+    Private Function StmtEnd(t As List(Of Tok), i As Integer, e As Integer) As Integer
+        Dim first = t(i)
+        If first.IsKw("IF") Then
+            Dim j = i + 1
+            While j < e AndAlso Not (IsStart(t, j) AndAlso Not t(j).IsKw("SELECT", "WITH", "SET")) : j = Rewriter.NextAt(t, j) : End While
+            If j >= e Then Return e
+            Dim be = StmtEnd(t, j, e)
+            If be < e AndAlso t(be).IsKw("ELSE") Then Return StmtEnd(t, be + 1, e)
+            Return be
+        End If
+        If first.IsKw("BEGIN") AndAlso Not (i + 1 < e AndAlso t(i + 1).IsKw("TRAN", "TRANSACTION")) Then
+            Dim d = 0, j = i
+            While j < e
+                If t(j).IsKw("CASE") Then j = Rewriter.CaseEnd(t, j) + 1 : Continue While
+                If t(j).IsKw("BEGIN") AndAlso Not (j + 1 < e AndAlso t(j + 1).IsKw("TRAN", "TRANSACTION")) Then d += 1
+                If t(j).IsKw("END") Then
+                    d -= 1
+                    If d = 0 Then Return j + 1
+                End If
+                j = Rewriter.NextAt(t, j)
+            End While
+            Return e
+        End If
+        Dim k = i + 1
+        If first.IsKw("BEGIN", "COMMIT", "ROLLBACK") Then
+            While k < e AndAlso (t(k).IsKw("TRAN", "TRANSACTION", "WORK") OrElse (t(k).Kind = TK.Ident AndAlso Not IsStart(t, k) AndAlso Not t(k).IsKw("ELSE", "END"))) : k += 1 : End While
+            Return k
+        End If
+        Dim fu = first.Text.ToUpperInvariant()
+        If fu = "EXEC" OrElse fu = "EXECUTE" Then k = i + 2
+        While k < e
+            Dim x = t(k)
+            If x.Kind = TK.Semi Then Return k
+            If x.IsKw("ELSE", "END") Then Return k
+            If x.IsKw("CASE") Then k = Rewriter.CaseEnd(t, k) + 1 : Continue While
+            If IsStart(t, k) Then
+                Dim prev = t(k - 1)
+                If x.IsKw("SELECT") Then
+                    If prev.IsKw("UNION", "ALL", "EXCEPT", "INTERSECT", "AS") Then k += 1 : Continue While
+                    If fu = "INSERT" OrElse fu = "CREATE" OrElse fu = "IF" Then k += 1 : Continue While
+                    Return k
+                End If
+                If x.IsKw("SET") AndAlso fu = "UPDATE" Then k += 1 : Continue While
+                If x.IsKw("WITH") Then k += 1 : Continue While
+                If fu = "CREATE" AndAlso x.IsKw("UPDATE", "DELETE", "INSERT") Then k += 1 : Continue While
+                Return k
+            End If
+            k = Rewriter.NextAt(t, k)
+        End While
+        Return e
+    End Function
+
+    Private Sub ExecRange(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        Dim i = s
+        While i < e
+            If t(i).Kind = TK.Semi Then i += 1 : Continue While
+            Dim j = StmtEnd(t, i, e)
+            If j <= i Then j = i + 1
+            Try
+                ExecStatement(t, i, j, results)
+            Catch ex As BatchAbort
+                Throw
+            Catch ex As Exception
+                results.Add(ToErr(ex))
+                Throw New BatchAbort()
+            End Try
+            i = j
+            If i < e AndAlso t(i).IsKw("END") Then i += 1
+        End While
+    End Sub
+
+    Private Class BatchAbort
+        Inherits Exception
+    End Class
+
+    Private Function Sub_(t As List(Of Tok), s As Integer, e As Integer) As List(Of Tok)
+        Return t.GetRange(s, e - s)
+    End Function
+
+    Private Sub PrepareDates(t As List(Of Tok), s As Integer, e As Integer)
+        rw.DateCols.Clear()
+        For i = s To e - 1
+            If t(i).Kind = TK.Ident OrElse t(i).Kind = TK.QIdent Then
+                If t(i).Kind = TK.Ident AndAlso Rewriter.Keywords.Contains(t(i).Text) Then Continue For
+                If i + 1 < e AndAlso t(i + 1).Kind = TK.LP Then Continue For
+                For Each c In DateColsOf(t(i).Text) : rw.DateCols.Add(c) : Next
+            End If
+        Next
+    End Sub
+
+    Private Function RwT(t As List(Of Tok), s As Integer, e As Integer) As String
+        PrepareDates(t, s, e)
+        Return rw.Expr(t, s, e)
+    End Function
+
+    Private Sub ExecStatement(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        Dim k = t(s)
+        Dim u = k.Text.ToUpperInvariant()
+        If k.Kind <> TK.Ident Then
+            results.Add(New ExecResult With {.Kind = ResultKind.Rows, .Table = Query(RwT(t, s, e))})
+            Return
+        End If
+        Select Case u
+            Case "USE"
+                OpenDatabase(t(s + 1).Text)
+                results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+            Case "IF"
+                Dim j = s + 1
+                While j < e AndAlso Not (IsStart(t, j) AndAlso Not t(j).IsKw("SELECT", "WITH", "SET")) : j = Rewriter.NextAt(t, j) : End While
+                Dim cond = CLng(Scalar("SELECT CASE WHEN " & RwT(t, s + 1, j) & " THEN 1 ELSE 0 END"))
+                Dim be = StmtEnd(t, j, e)
+                If cond = 1 Then
+                    ExecRange(t, j, be, results)
+                ElseIf be < e AndAlso t(be).IsKw("ELSE") Then
+                    ExecRange(t, be + 1, e, results)
+                End If
+            Case "BEGIN"
+                If s + 1 < e AndAlso t(s + 1).IsKw("TRAN", "TRANSACTION") Then
+                    Dim was = InTran
+                    BeginTran()
+                    results.Add(New ExecResult With {.Kind = If(was, ResultKind.NoCount, ResultKind.TranBegin)})
+                Else
+                    ExecRange(t, s + 1, e - 1, results)
+                End If
+            Case "COMMIT"
+                CommitTran()
+                results.Add(New ExecResult With {.Kind = If(InTran, ResultKind.NoCount, ResultKind.TranEnd), .Count = 1})
+            Case "ROLLBACK"
+                RollbackTran()
+                results.Add(New ExecResult With {.Kind = ResultKind.TranEnd, .Count = 0})
+            Case "SET"
+                Dim txt = String.Join(" ", t.Skip(s).Take(e - s).Select(Function(x) x.Text.ToUpperInvariant()))
+                If txt.Contains("FMTONLY") Then fmtOnly = txt.Contains(" ON")
+                If txt.Contains("NO_BROWSETABLE") Then keyInfo = txt.Contains(" ON")
+                results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+            Case "DECLARE", "PRINT"
+                results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+            Case "CREATE" : ExecCreate(t, s, e, results)
+            Case "DROP" : ExecDrop(t, s, e, results)
+            Case "ALTER" : ExecAlter(t, s, e, results)
+            Case "TRUNCATE"
+                Dim nm = NameAt(t, s + 2)
+                Dim n = NonQuery("DELETE FROM " & RwT(t, s + 2, e))
+                Try : Run("DELETE FROM " & nm.Item1 & ".sqlite_sequence WHERE name = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
+                results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+            Case "EXEC", "EXECUTE" : ExecProc(t, s + 1, e, results)
+            Case "SELECT", "WITH" : ExecSelect(t, s, e, results)
+            Case "INSERT"
+                Dim sql As String
+                If s + 1 < e AndAlso Not t(s + 1).IsKw("INTO") Then
+                    sql = "INSERT INTO " & RwT(t, s + 1, e)
+                Else
+                    sql = RwT(t, s, e)
+                End If
+                results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC3, .Count = NonQuery(sql)})
+            Case "UPDATE"
+                results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC5, .Count = NonQuery(UpdateSql(t, s, e))})
+            Case "DELETE"
+                Dim sql As String
+                If s + 1 < e AndAlso Not t(s + 1).IsKw("FROM") Then
+                    sql = "DELETE FROM " & RwT(t, s + 1, e)
+                Else
+                    sql = RwT(t, s, e)
+                End If
+                results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC4, .Count = NonQuery(sql)})
+            Case Else
+                If u.StartsWith("SP_") Then
+                    ExecProc(t, s, e, results)
+                Else
+                    results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC3, .Count = NonQuery(RwT(t, s, e))})
+                End If
+        End Select
+    End Sub
+
+    ' the (schema, table) of a possibly qualified name at i; also returns the index after it
+    Private Function NameAt(t As List(Of Tok), i As Integer, Optional ByRef after As Integer = 0) As Tuple(Of String, String)
+        Dim parts As New List(Of String)
+        parts.Add(t(i).Text)
+        Dim j = i + 1
+        While j < t.Count AndAlso t(j).Kind = TK.Dot
+            j += 1
+            If j < t.Count AndAlso (t(j).Kind = TK.Ident OrElse t(j).Kind = TK.QIdent) Then
+                parts.Add(t(j).Text) : j += 1
+            Else
+                parts.Add("")
+            End If
+        End While
+        after = j
+        Dim tbl = parts(parts.Count - 1)
+        Dim schema = "main"
+        If parts.Count >= 3 Then schema = SchemaFor(parts(parts.Count - 3))
+        If tbl.StartsWith("#") Then schema = "temp"
+        Return Tuple.Create(schema, tbl)
+    End Function
+
+    Private Function QName(n As Tuple(Of String, String)) As String
+        Return n.Item1 & "." & Rewriter.Q(n.Item2)
+    End Function
+
+    ' ---------------- CREATE / DROP / ALTER ----------------
+    Private Sub ExecCreate(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        Dim what = t(s + 1).Text.ToUpperInvariant()
+        Select Case what
+            Case "DATABASE"
+                Dim nm = t(s + 2).Text
+                If DbFile(nm) IsNot Nothing Then Throw New SqlError(1801, "Database '" & nm & "' already exists. Choose a different database name.")
+                CreateDbFile(Path.Combine(folder, nm & ".db"))
+                If Not InTran AndAlso attached.Count < 9 Then Attach(Path.Combine(folder, nm & ".db"))
+                Bump()
+            Case "TABLE"
+                Dim after As Integer
+                Dim nm = NameAt(t, s + 2, after)
+                Dim lp = after
+                Dim rp = Rewriter.MatchParen(t, lp)
+                Dim defs As New List(Of String)
+                Dim hasIdentity = False
+                For Each c In Rewriter.SplitCommas(t, lp + 1, rp)
+                    If t(c(0)).IsKw("CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK", "INDEX") Then Continue For
+                    defs.Add(ColumnDef(t, c(0), c(1), hasIdentity, True))
+                Next
+                Dim sql = "CREATE " & If(nm.Item1 = "temp", "TEMP ", "") & "TABLE " & If(nm.Item1 = "temp", Rewriter.Q(nm.Item2), QName(nm)) & " (" & String.Join(", ", defs) & ")"
+                Run(sql)
+                Bump()
+                DateTriggers(nm)
+            Case "VIEW"
+                Dim after As Integer
+                Dim nm = NameAt(t, s + 2, after)
+                Dim asI = Rewriter.FindKw(t, after, e, "AS")
+                Dim body = RwT(t, asI + 1, e)
+                Try
+                    Run("CREATE VIEW " & QName(nm) & " AS " & body)
+                Catch ex As SqliteException When ex.Message.Contains("cannot reference objects in database")
+                    ' a view over other databases lives as a temporary view, recorded in __views
+                    Scalar("SELECT 1") ' keep connection
+                    If Scalar("SELECT count(*) FROM sqlite_temp_master WHERE type='view' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE").ToString() <> "0" Then
+                        Throw New SqlError(2714, "There is already an object named '" & nm.Item2 & "' in the database.")
+                    End If
+                    Run("CREATE TEMP VIEW " & Rewriter.Q(nm.Item2) & " AS " & body)
+                    Run("INSERT OR REPLACE INTO " & nm.Item1 & ".__views (name, sql) VALUES ('" & nm.Item2.Replace("'", "''") & "', '" & body.Replace("'", "''") & "')")
+                End Try
+                Bump()
+            Case "RULE"
+                Dim nm = t(s + 2).Text
+                Dim asI = Rewriter.FindKw(t, s + 3, e, "AS")
+                Dim cond = String.Join(" ", t.Skip(asI + 1).Take(e - asI - 1).Select(Function(x) x.ToString()))
+                If CLng(Scalar("SELECT count(*) FROM main.__rules WHERE name = '" & nm.Replace("'", "''") & "'")) > 0 Then
+                    Throw New SqlError(2714, "There is already an object named '" & nm & "' in the database.")
+                End If
+                Run("INSERT INTO main.__rules (name, cond) VALUES ('" & nm.Replace("'", "''") & "', '" & cond.Replace("'", "''") & "')")
+                Bump()
+            Case "INDEX", "UNIQUE", "CLUSTERED", "NONCLUSTERED"
+                ' indexes: accepted, not needed for the answers
+            Case Else
+                Throw New SqlError(156, "Incorrect syntax near the keyword '" & t(s + 1).Text & "'.")
+        End Select
+        results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+    End Sub
+
+    ' one column definition of CREATE TABLE / ALTER TABLE ADD
+    Private Function ColumnDef(t As List(Of Tok), s As Integer, e As Integer, ByRef hasIdentity As Boolean, inCreate As Boolean) As String
+        Dim name = Rewriter.Q(t(s).Text)
+        Dim ts = s + 1
+        Dim te = ts + 1
+        If te < e AndAlso t(te).Kind = TK.LP Then te = Rewriter.MatchParen(t, te) + 1
+        Dim ty = String.Join("", t.Skip(ts).Take(te - ts).Select(Function(x) x.Text))
+        Dim rest As New StringBuilder
+        Dim i = te
+        Dim isIdentity = False, hasDefault = False, notNull = False
+        While i < e
+            If t(i).IsKw("IDENTITY") Then
+                isIdentity = True
+                i += 1
+                If i < e AndAlso t(i).Kind = TK.LP Then i = Rewriter.MatchParen(t, i) + 1
+                Continue While
+            End If
+            If t(i).IsKw("DEFAULT") Then
+                Dim j = i + 1
+                Dim de = If(t(j).Kind = TK.LP, Rewriter.MatchParen(t, j) + 1, j + 1)
+                If t(j).Kind = TK.Op AndAlso t(j).Text = "-" Then de = j + 2
+                rest.Append(" DEFAULT (").Append(RwT(t, j, de)).Append(")")
+                hasDefault = True
+                i = de : Continue While
+            End If
+            If t(i).IsKw("NOT") AndAlso i + 1 < e AndAlso t(i + 1).IsKw("NULL") Then notNull = True : i += 2 : Continue While
+            If t(i).IsKw("PRIMARY") Then rest.Append(" PRIMARY KEY") : i += 2 : Continue While
+            If t(i).IsKw("UNIQUE") Then rest.Append(" UNIQUE") : i += 1 : Continue While
+            i += 1
+        End While
+        If isIdentity Then
+            hasIdentity = True
+            If inCreate Then Return name & " INTEGER PRIMARY KEY AUTOINCREMENT"
+            Return name & " INTEGER"
+        End If
+        Dim r = name & " " & ty
+        If IsCharType(ty) Then r &= " COLLATE NOCASE"
+        If notNull AndAlso (inCreate OrElse hasDefault) Then r &= " NOT NULL"
+        Return r & rest.ToString()
+    End Function
+
+    ' dates are kept as 'yyyy-MM-dd HH:mm:ss.fff': triggers turn what is written into that form
+    Private Sub DateTriggers(nm As Tuple(Of String, String))
+        Dim cols = TableInfo(nm.Item1, nm.Item2).Where(Function(c) IsDateType(c(1))).Select(Function(c) c(0)).ToList()
+        Dim tq = Rewriter.Q(nm.Item2)
+        Dim pre = nm.Item1 & "."
+        For Each sfx In {"_dti", "_dtu", "_dtci", "_dtcu"}
+            Run("DROP TRIGGER IF EXISTS " & pre & Rewriter.Q("__" & nm.Item2 & sfx))
+        Next
+        If cols.Count = 0 Then Return
+        Dim sets = String.Join(", ", cols.Select(Function(c) Rewriter.Q(c) & " = tsql('todate', " & Rewriter.Q(c) & ")"))
+        Dim bad = String.Join(" OR ", cols.Select(Function(c) "(NEW." & Rewriter.Q(c) & " IS NOT NULL AND tsql('todate', NEW." & Rewriter.Q(c) & ") IS NULL)"))
+        Dim msg = "'T-SQL|241|Conversion failed when converting date and/or time from character string.'"
+        Run("CREATE TRIGGER " & pre & Rewriter.Q("__" & nm.Item2 & "_dtci") & " BEFORE INSERT ON " & tq & " WHEN " & bad & " BEGIN SELECT RAISE(ABORT, " & msg & "); END")
+        Run("CREATE TRIGGER " & pre & Rewriter.Q("__" & nm.Item2 & "_dtcu") & " BEFORE UPDATE ON " & tq & " WHEN " & bad & " BEGIN SELECT RAISE(ABORT, " & msg & "); END")
+        Run("CREATE TRIGGER " & pre & Rewriter.Q("__" & nm.Item2 & "_dti") & " AFTER INSERT ON " & tq & " BEGIN UPDATE " & tq & " SET " & sets & " WHERE rowid = NEW.rowid; END")
+        Run("CREATE TRIGGER " & pre & Rewriter.Q("__" & nm.Item2 & "_dtu") & " AFTER UPDATE ON " & tq & " BEGIN UPDATE " & tq & " SET " & sets & " WHERE rowid = NEW.rowid; END")
+    End Sub
+
+    Private Sub ExecDrop(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        Dim what = t(s + 1).Text.ToUpperInvariant()
+        Dim i = s + 2
+        Dim ifExists = False
+        If t(i).IsKw("IF") Then ifExists = True : i += 2
+        Select Case what
+            Case "TABLE", "VIEW"
+                Dim after As Integer
+                Dim nm = NameAt(t, i, after)
+                Dim kind = If(what = "TABLE", "table", "view")
+                Dim found = CLng(Scalar("SELECT count(*) FROM " & nm.Item1 & ".sqlite_master WHERE type = '" & kind & "' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE"))
+                If found = 0 AndAlso what = "VIEW" AndAlso nm.Item1 = "main" Then
+                    If CLng(Scalar("SELECT count(*) FROM sqlite_temp_master WHERE type = 'view' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE")) > 0 Then
+                        Run("DROP VIEW temp." & Rewriter.Q(nm.Item2))
+                        Run("DELETE FROM main.__views WHERE name = '" & nm.Item2.Replace("'", "''") & "'")
+                        Bump()
+                        results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+                        Return
+                    End If
+                End If
+                If found = 0 AndAlso nm.Item1 = "temp" Then found = 1
+                If found = 0 Then
+                    If ifExists Then results.Add(New ExecResult With {.Kind = ResultKind.NoCount}) : Return
+                    Throw New SqlError(3701, "Cannot drop the " & kind & " '" & nm.Item2 & "', because it does not exist or you do not have permission.")
+                End If
+                Run("DROP " & what & " " & QName(nm))
+                If what = "TABLE" Then Run("DELETE FROM " & nm.Item1 & ".__rulebind WHERE tbl = '" & nm.Item2.Replace("'", "''") & "'")
+                Bump()
+            Case "RULE"
+                Dim nm = t(i).Text
+                If CLng(Scalar("SELECT count(*) FROM main.__rules WHERE name = '" & nm.Replace("'", "''") & "'")) = 0 Then
+                    If ifExists Then results.Add(New ExecResult With {.Kind = ResultKind.NoCount}) : Return
+                    Throw New SqlError(3701, "Cannot drop the rule '" & nm & "', because it does not exist or you do not have permission.")
+                End If
+                If CLng(Scalar("SELECT count(*) FROM main.__rulebind WHERE rule = '" & nm.Replace("'", "''") & "'")) > 0 Then
+                    Throw New SqlError(3716, "The rule '" & nm & "' cannot be dropped because it is bound to one or more column.")
+                End If
+                Run("DELETE FROM main.__rules WHERE name = '" & nm.Replace("'", "''") & "'")
+                Bump()
+            Case "INDEX"
+            Case "DATABASE"
+                Throw New SqlError(3702, "Cannot drop database """ & t(i).Text & """ because it is currently in use.")
+            Case Else
+                Throw New SqlError(156, "Incorrect syntax near the keyword '" & t(s + 1).Text & "'.")
+        End Select
+        results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+    End Sub
+
+    Private Sub ExecAlter(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        If Not t(s + 1).IsKw("TABLE") Then Throw New SqlError(156, "Incorrect syntax near the keyword '" & t(s + 1).Text & "'.")
+        Dim after As Integer
+        Dim nm = NameAt(t, s + 2, after)
+        Dim op = t(after)
+        If op.IsKw("ADD") Then
+            Dim hasId = False
+            Dim cols = TableInfo(nm.Item1, nm.Item2)
+            If cols.Count = 0 Then Throw New SqlError(4902, "Cannot find the object """ & nm.Item2 & """ because it does not exist or you do not have permissions.")
+            For Each c In Rewriter.SplitCommas(t, after + 1, e)
+                Dim cn = t(c(0)).Text
+                If cols.Any(Function(x) x(0).Equals(cn, StringComparison.OrdinalIgnoreCase)) Then
+                    Throw New SqlError(2705, "Column names in each table must be unique. Column name '" & cn & "' in table '" & nm.Item2 & "' is specified more than once.")
+                End If
+            Next
+            For Each c In Rewriter.SplitCommas(t, after + 1, e)
+                Run("ALTER TABLE " & QName(nm) & " ADD COLUMN " & ColumnDef(t, c(0), c(1), hasId, False))
+            Next
+            Bump()
+            DateTriggers(nm)
+        ElseIf op.IsKw("DROP") Then
+            Dim i = after + 1
+            If t(i).IsKw("COLUMN") Then i += 1
+            Run("ALTER TABLE " & QName(nm) & " DROP COLUMN " & Rewriter.Q(t(i).Text))
+            Bump()
+        End If
+        ' ALTER COLUMN: the types are kept loosely by SQLite; accepted as is
+        results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+    End Sub
+
+    ' ---------------- procedures ----------------
+    Private Sub ExecProc(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        Dim pn = t(s).Text
+        Dim j = s + 1
+        While j < e AndAlso t(j).Kind = TK.Dot : j += 2 : pn = t(j - 1).Text : End While
+        Dim args As New List(Of String)
+        For Each a In Rewriter.SplitCommas(t, j, e)
+            Dim x = t(a(0))
+            If x.Kind = TK.Var AndAlso pars IsNot Nothing AndAlso pars.ContainsKey(x.Text) Then
+                args.Add(Convert.ToString(pars(x.Text)))
+            Else
+                args.Add(x.Text)
+            End If
+        Next
+        Select Case pn.ToLowerInvariant()
+            Case "sp_bindrule"
+                BindRule(args(0), args(1))
+            Case "sp_unbindrule"
+                UnbindRule(args(0))
+            Case Else
+                Throw New SqlError(2812, "Could not find stored procedure '" & pn & "'.")
+        End Select
+        results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
+    End Sub
+
+    Private Function SplitTableCol(tc As String) As String()
+        Dim p = tc.Replace("[", "").Replace("]", "").Split("."c)
+        Return {p(p.Length - 2), p(p.Length - 1)}
+    End Function
+
+    Private Sub BindRule(rule As String, tc As String)
+        Dim condObj = Scalar("SELECT cond FROM main.__rules WHERE name = '" & rule.Replace("'", "''") & "'")
+        If condObj Is Nothing OrElse TypeOf condObj Is DBNull Then Throw New SqlError(15017, "The rule '" & rule & "' does not exist.")
+        Dim p = SplitTableCol(tc)
+        Dim cols = TableInfo("main", p(0))
+        If Not cols.Any(Function(c) c(0).Equals(p(1), StringComparison.OrdinalIgnoreCase)) Then
+            Throw New SqlError(15148, "The data type or table column '" & tc & "' does not exist or you do not have permission.")
+        End If
+        UnbindRule(tc)
+        Dim ct = Rewriter.Tokenize(CStr(condObj))
+        Dim nt As New List(Of Tok)
+        For Each x In ct
+            If x.Kind = TK.Var Then
+                nt.Add(New Tok(TK.Ident, "NEW")) : nt.Add(New Tok(TK.Dot, ".")) : nt.Add(New Tok(TK.QIdent, p(1)))
+            Else
+                nt.Add(x)
+            End If
+        Next
+        Dim cond = rw.Expr(nt, 0, nt.Count)
+        Dim msg = "T-SQL|513|A column insert or update conflicts with a rule imposed by a previous CREATE RULE statement. The statement was terminated. The conflict occurred in database '" & CurrentDb & "', table 'dbo." & p(0) & "', column '" & p(1) & "'."
+        Dim body = " WHEN NEW." & Rewriter.Q(p(1)) & " IS NOT NULL AND NOT (" & cond & ") BEGIN SELECT RAISE(ABORT, '" & msg.Replace("'", "''") & "'); END"
+        Run("CREATE TRIGGER main." & Rewriter.Q("__rule_" & p(0) & "_" & p(1) & "_i") & " BEFORE INSERT ON " & Rewriter.Q(p(0)) & body)
+        Run("CREATE TRIGGER main." & Rewriter.Q("__rule_" & p(0) & "_" & p(1) & "_u") & " BEFORE UPDATE OF " & Rewriter.Q(p(1)) & " ON " & Rewriter.Q(p(0)) & body)
+        Run("INSERT INTO main.__rulebind (tbl, col, rule) VALUES ('" & p(0).Replace("'", "''") & "', '" & p(1).Replace("'", "''") & "', '" & rule.Replace("'", "''") & "')")
+        Bump()
+    End Sub
+
+    Private Sub UnbindRule(tc As String)
+        Dim p = SplitTableCol(tc)
+        Run("DROP TRIGGER IF EXISTS main." & Rewriter.Q("__rule_" & p(0) & "_" & p(1) & "_i"))
+        Run("DROP TRIGGER IF EXISTS main." & Rewriter.Q("__rule_" & p(0) & "_" & p(1) & "_u"))
+        Run("DELETE FROM main.__rulebind WHERE tbl = '" & p(0).Replace("'", "''") & "' AND col = '" & p(1).Replace("'", "''") & "'")
+        Bump()
+    End Sub
+
+    ' ---------------- SELECT / SELECT INTO / UPDATE FROM ----------------
+    Private Sub ExecSelect(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
+        ' SELECT ... INTO x FROM ...: INTO at the first member's level, before FROM
+        Dim into = Rewriter.FindKw(t, s, e, "INTO")
+        Dim from = Rewriter.FindKw(t, s, e, "FROM")
+        If into >= 0 AndAlso (from < 0 OrElse into < from) Then
+            Dim after As Integer
+            Dim nm = NameAt(t, into + 1, after)
+            Dim nt = t.GetRange(s, into - s)
+            nt.AddRange(t.GetRange(after, e - after))
+            PrepareDates(nt, 0, nt.Count)
+            Dim tbl = Query(rw.Expr(nt, 0, nt.Count))
+            CreateFromResult(nm, tbl)
+            results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC3, .Count = tbl.Rows.Count})
+            Return
+        End If
+        Dim r = Query(RwT(t, s, e))
+        If fmtOnly Then r.Rows.Clear()
+        results.Add(New ExecResult With {.Kind = ResultKind.Rows, .Table = r})
+    End Sub
+
+    Private Sub CreateFromResult(nm As Tuple(Of String, String), tbl As ResultTable)
+        Dim exists = CLng(Scalar("SELECT count(*) FROM " & nm.Item1 & ".sqlite_master WHERE name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE"))
+        If exists > 0 Then Throw New SqlError(2714, "There is already an object named '" & nm.Item2 & "' in the database.")
+        Dim defs As New List(Of String)
+        Dim names As New List(Of String)
+        Dim k = 0
+        For Each c In tbl.Columns
+            Dim n = c.Name
+            If n = "" Then Throw New SqlError(1038, "An object or column name is missing or empty. For SELECT INTO statements, verify each column has a name.")
+            names.Add(Rewriter.Q(n))
+            Dim ty As String
+            Select Case c.Type
+                Case ColType.Int : ty = "int"
+                Case ColType.BigInt : ty = "bigint"
+                Case ColType.Float : ty = "float"
+                Case ColType.Bit : ty = "bit"
+                Case ColType.DateTime : ty = "datetime"
+                Case ColType.Decimal : ty = "numeric(38," & c.Scale & ")"
+                Case ColType.VarBinary : ty = "varbinary(max)"
+                Case Else : ty = If(c.DeclType <> "" AndAlso IsCharType(c.DeclType), c.DeclType, "nvarchar(4000)") & " COLLATE NOCASE"
+            End Select
+            defs.Add(Rewriter.Q(n) & " " & ty)
+        Next
+        Dim tname = If(nm.Item1 = "temp", Rewriter.Q(nm.Item2), QName(nm))
+        Run("CREATE " & If(nm.Item1 = "temp", "TEMP ", "") & "TABLE " & tname & " (" & String.Join(", ", defs) & ")")
+        Bump()
+        Dim own = Not InTran
+        If own Then Run("BEGIN")
+        Try
+            Using c As New SqliteCommand("INSERT INTO " & tname & " (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", names.Select(Function(x, i) "@p" & i)) & ")", conn)
+                Dim ps As New List(Of SqliteParameter)
+                For i = 0 To names.Count - 1
+                    Dim p = New SqliteParameter("@p" & i)
+                    c.Parameters.Add(p) : ps.Add(p)
+                Next
+                For Each row In tbl.Rows
+                    For i = 0 To names.Count - 1
+                        Dim v = row(i)
+                        If TypeOf v Is DateTime Then v = Iso(CDate(v))
+                        If TypeOf v Is Decimal Then v = CDbl(v)
+                        If TypeOf v Is Boolean Then v = If(CBool(v), 1L, 0L)
+                        ps(i).Value = If(v, DBNull.Value)
+                    Next
+                    c.ExecuteNonQuery()
+                Next
+            End Using
+            If own Then Run("COMMIT")
+        Catch
+            If own Then Run("ROLLBACK")
+            Throw
+        End Try
+        DateTriggers(nm)
+    End Sub
+
+    ' UPDATE t SET ... FROM t a, other b WHERE ...  ->  UPDATE t AS a SET ... FROM other b WHERE ...
+    Private Function UpdateSql(t As List(Of Tok), s As Integer, e As Integer) As String
+        Dim setI = Rewriter.FindKw(t, s, e, "SET")
+        Dim fromI = If(setI > 0, Rewriter.FindKw(t, setI, e, "FROM"), -1)
+        PrepareDates(t, s, e)
+        If fromI < 0 Then
+            Return "UPDATE " & rw.Expr(t, s + 1, setI) & " SET " & SetList(t, setI + 1, e)
+        End If
+        Dim whereI = Rewriter.FindKw(t, fromI, e, "WHERE")
+        Dim fromEnd = If(whereI < 0, e, whereI)
+        Dim target = t(setI - 1).Text ' last part of the target name
+        Dim targetSql = rw.Expr(t, s + 1, setI)
+        Dim items = Rewriter.SplitCommas(t, fromI + 1, fromEnd)
+        Dim aliasName As String = Nothing
+        Dim realTable As String = Nothing
+        Dim restFrom As New List(Of String)
+        Dim extraWhere As New List(Of String)
+        For idx = 0 To items.Count - 1
+            Dim it = items(idx)
+            If aliasName Is Nothing AndAlso realTable Is Nothing Then
+                ' the item that names the target (by table or alias)
+                Dim ae As Integer
+                Dim nmI = NameAt(t, it(0), ae)
+                Dim al As String = Nothing
+                Dim p = ae
+                If p < it(1) AndAlso t(p).IsKw("AS") Then p += 1
+                If p < it(1) AndAlso (t(p).Kind = TK.QIdent OrElse (t(p).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(p).Text))) Then al = t(p).Text : p += 1
+                If nmI.Item2.Equals(target, StringComparison.OrdinalIgnoreCase) OrElse (al IsNot Nothing AndAlso al.Equals(target, StringComparison.OrdinalIgnoreCase)) Then
+                    realTable = rw.Expr(t, it(0), ae)
+                    aliasName = If(al, "")
+                    ' joins that follow the target: JOIN x ON cond ...
+                    If p < it(1) Then
+                        Dim j = p
+                        While j < it(1) AndAlso Not t(j).IsKw("JOIN") : j += 1 : End While
+                        Dim onI = Rewriter.FindKw(t, j, it(1), "ON")
+                        If onI > 0 Then
+                            restFrom.Add(rw.Expr(t, j + 1, onI))
+                            Dim nextJ = onI + 1
+                            While nextJ < it(1) AndAlso Not t(nextJ).IsKw("JOIN", "INNER", "LEFT", "RIGHT", "CROSS", "FULL") : nextJ = Rewriter.NextAt(t, nextJ) : End While
+                            extraWhere.Add("(" & rw.Expr(t, onI + 1, nextJ) & ")")
+                            If nextJ < it(1) Then restFrom(restFrom.Count - 1) &= " " & rw.Expr(t, nextJ, it(1))
+                        End If
+                    End If
+                    Continue For
+                End If
+            End If
+            restFrom.Add(rw.Expr(t, it(0), it(1)))
+        Next
+        Dim sb As New StringBuilder("UPDATE ")
+        If realTable IsNot Nothing Then
+            sb.Append(realTable)
+            If aliasName <> "" Then sb.Append(" AS ").Append(Rewriter.Q(aliasName))
+        Else
+            sb.Append(targetSql)
+        End If
+        sb.Append(" SET ").Append(SetList(t, setI + 1, fromI))
+        If restFrom.Count > 0 Then sb.Append(" FROM ").Append(String.Join(", ", restFrom))
+        If whereI >= 0 Then extraWhere.Add("(" & rw.Expr(t, whereI + 1, e) & ")")
+        If extraWhere.Count > 0 Then sb.Append(" WHERE ").Append(String.Join(" AND ", extraWhere))
+        Return sb.ToString()
+    End Function
+
+    ' SET a.col = expr, ...: the column without its qualifier
+    Private Function SetList(t As List(Of Tok), s As Integer, e As Integer) As String
+        Dim whereI = Rewriter.FindKw(t, s, e, "WHERE")
+        Dim setEnd = If(whereI < 0, e, whereI)
+        Dim l As New List(Of String)
+        For Each a In Rewriter.SplitCommas(t, s, setEnd)
+            Dim eq = a(0)
+            While eq < a(1) AndAlso Not (t(eq).Kind = TK.Op AndAlso t(eq).Text = "=") : eq += 1 : End While
+            Dim col = t(eq - 1)
+            l.Add(If(col.Kind = TK.QIdent, Rewriter.Q(col.Text), col.Text) & " = " & rw.Expr(t, eq + 1, a(1)))
+        Next
+        Dim r = String.Join(", ", l)
+        If whereI >= 0 Then r &= " WHERE " & rw.Expr(t, whereI + 1, e)
+        Return r
+    End Function
+
+    ' ---------------- running SQL ----------------
+    Private Sub AddParams(c As SqliteCommand, sql As String)
+        If pars Is Nothing Then Return
+        For Each kv In pars
+            If sql.IndexOf(kv.Key, StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
+            Dim v = kv.Value
+            If TypeOf v Is Decimal Then v = CDbl(v)
+            c.Parameters.Add(New SqliteParameter(kv.Key, If(v, DBNull.Value)))
+        Next
+    End Sub
+
+    Private Function NonQuery(sql As String) As Long
+        Using c As New SqliteCommand(sql, conn)
+            AddParams(c, sql)
+            Return c.ExecuteNonQuery()
+        End Using
+    End Function
+
+    Private Function Query(sql As String) As ResultTable
+        Dim rt As New ResultTable
+        Using c As New SqliteCommand(sql, conn)
+            AddParams(c, sql)
+            Using r = c.ExecuteReader()
+                Dim n = r.FieldCount
+                Dim decl(n - 1) As String
+                Dim ident(n - 1) As Boolean
+                For i = 0 To n - 1
+                    Dim nm = r.GetName(i)
+                    If nm.Contains("(") Then nm = ""
+                    Dim d = ""
+                    Try : d = r.GetDataTypeName(i) : Catch : End Try
+                    decl(i) = If(d, "")
+                    rt.Columns.Add(New ResultColumn With {.Name = nm, .DeclType = decl(i)})
+                Next
+                If keyInfo OrElse fmtOnly Then
+                    Try
+                        Dim st = r.GetSchemaTable()
+                        For i = 0 To Math.Min(n, st.Rows.Count) - 1
+                            Dim row = st.Rows(i)
+                            If st.Columns.Contains("IsAutoIncrement") AndAlso Not IsDBNull(row("IsAutoIncrement")) AndAlso CBool(row("IsAutoIncrement")) Then ident(i) = True
+                        Next
+                    Catch
+                    End Try
+                End If
+                While r.Read()
+                    Dim vals(n - 1) As Object
+                    For i = 0 To n - 1
+                        Try
+                            vals(i) = r.GetValue(i)
+                        Catch
+                            Try : vals(i) = r.GetString(i) : Catch : vals(i) = DBNull.Value : End Try
+                        End Try
+                    Next
+                    rt.Rows.Add(vals)
+                End While
+                For i = 0 To n - 1
+                    TypeColumn(rt, i)
+                    rt.Columns(i).IsIdentity = ident(i)
+                Next
+            End Using
+        End Using
+        Return rt
+    End Function
+
+    ' decides a result column's type (declared type where there is one, else its values') and converts its values
+    Private Sub TypeColumn(rt As ResultTable, i As Integer)
+        Dim col = rt.Columns(i)
+        Dim d = BaseType(col.DeclType)
+        Dim ty As ColType? = Nothing
+        Select Case d
+            Case "int", "smallint", "tinyint" : ty = ColType.Int
+            Case "bigint" : ty = ColType.BigInt
+            Case "float", "real", "double" : ty = ColType.Float
+            Case "bit" : ty = ColType.Bit
+            Case "datetime", "smalldatetime", "date", "datetime2" : ty = ColType.DateTime
+            Case "decimal", "numeric", "money", "smallmoney"
+                If d <> "numeric" OrElse col.DeclType.Contains("(") Then
+                    ty = ColType.Decimal
+                    col.Scale = If(d.Contains("money"), 4, 0)
+                    Dim m = System.Text.RegularExpressions.Regex.Match(col.DeclType, ",\s*(\d+)")
+                    If m.Success Then col.Scale = CInt(m.Groups(1).Value)
+                End If
+            Case "varchar", "nvarchar", "char", "nchar", "text", "ntext", "sysname", "uniqueidentifier" : ty = ColType.NVarChar
+            Case "varbinary", "binary", "image" : ty = ColType.VarBinary
+        End Select
+        Dim vals = rt.Rows.Select(Function(r) r(i)).Where(Function(v) v IsNot Nothing AndAlso Not TypeOf v Is DBNull).ToList()
+        If Not ty.HasValue Then
+            If vals.Count = 0 Then
+                ty = If(d = "integer", ColType.Int, ColType.NVarChar)
+            ElseIf vals.All(Function(v) TypeOf v Is Long OrElse TypeOf v Is Integer OrElse TypeOf v Is Short OrElse TypeOf v Is Byte OrElse TypeOf v Is Boolean) Then
+                ty = If(vals.All(Function(v) TypeOf v Is Boolean OrElse (CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue)), ColType.Int, ColType.BigInt)
+            ElseIf vals.All(Function(v) IsNum(v)) Then
+                ty = ColType.Float
+            ElseIf vals.All(Function(v) TypeOf v Is DateTime OrElse (TypeOf v Is String AndAlso IsIso(CStr(v)))) Then
+                ty = ColType.DateTime
+            ElseIf vals.All(Function(v) TypeOf v Is Byte()) Then
+                ty = ColType.VarBinary
+            Else
+                ty = ColType.NVarChar
+            End If
+        End If
+        col.Type = ty.Value
+        ' convert; on a value that does not fit, the column falls back to text
+        For Each r In rt.Rows
+            Dim v = r(i)
+            If v Is Nothing OrElse TypeOf v Is DBNull Then r(i) = DBNull.Value : Continue For
+            Dim cv = ConvertTo(v, col)
+            If cv Is Nothing Then
+                col.Type = ColType.NVarChar
+                Exit For
+            End If
+            r(i) = cv
+        Next
+        If col.Type = ColType.NVarChar Then
+            For Each r In rt.Rows
+                Dim v = r(i)
+                If v Is Nothing OrElse TypeOf v Is DBNull Then Continue For
+                If TypeOf v Is DateTime Then
+                    r(i) = Iso(CDate(v))
+                ElseIf TypeOf v Is Byte() Then
+                    r(i) = Encoding.UTF8.GetString(CType(v, Byte()))
+                ElseIf Not TypeOf v Is String Then
+                    r(i) = NumToString(v)
+                End If
+                If CStr(r(i)).Length > 4000 Then col.IsMax = True
+            Next
+        ElseIf col.Type = ColType.VarBinary Then
+            col.IsMax = rt.Rows.Any(Function(r) TypeOf r(i) Is Byte() AndAlso CType(r(i), Byte()).Length > 8000)
+        End If
+    End Sub
+
+    Private Function ConvertTo(v As Object, col As ResultColumn) As Object
+        Try
+            Select Case col.Type
+                Case ColType.Int
+                    If TypeOf v Is Boolean Then Return If(CBool(v), 1, 0)
+                    Dim n = ToNum(v)
+                    If n Is Nothing OrElse Not TypeOf n Is Long OrElse CLng(n) > Integer.MaxValue OrElse CLng(n) < Integer.MinValue Then
+                        If n IsNot Nothing AndAlso TypeOf n Is Long Then col.Type = ColType.BigInt : Return CLng(n)
+                        If n IsNot Nothing AndAlso TypeOf n Is Double AndAlso CDbl(n) = Math.Floor(CDbl(n)) AndAlso Math.Abs(CDbl(n)) < Integer.MaxValue Then Return CInt(n)
+                        Return Nothing
+                    End If
+                    Return CInt(n)
+                Case ColType.BigInt
+                    Dim n = ToNum(v)
+                    If n Is Nothing Then Return Nothing
+                    If TypeOf n Is Double Then
+                        If CDbl(n) <> Math.Floor(CDbl(n)) Then Return Nothing
+                        Return CLng(n)
+                    End If
+                    Return CLng(n)
+                Case ColType.Float
+                    Dim n = ToNum(v)
+                    If n Is Nothing Then Return Nothing
+                    Return CDbl(n)
+                Case ColType.Decimal
+                    If TypeOf v Is Decimal Then Return v
+                    Dim n = ToNum(v)
+                    If n Is Nothing Then Return Nothing
+                    Return Math.Round(CDec(CDbl(n)), Math.Min(col.Scale, 28))
+                Case ColType.Bit
+                    If TypeOf v Is Boolean Then Return v
+                    Dim n = ToNum(v)
+                    If n Is Nothing Then
+                        Dim sv = CStr(v).Trim().ToLowerInvariant()
+                        If sv = "true" Then Return True
+                        If sv = "false" Then Return False
+                        Return Nothing
+                    End If
+                    Return CDbl(n) <> 0
+                Case ColType.DateTime
+                    Dim dt = ParseDate(v)
+                    If Not dt.HasValue Then Return Nothing
+                    Return dt.Value
+                Case ColType.VarBinary
+                    If TypeOf v Is Byte() Then Return v
+                    If TypeOf v Is String Then Return Encoding.UTF8.GetBytes(CStr(v))
+                    Return Nothing
+                Case Else
+                    Return v
+            End Select
+        Catch
+            Return Nothing
+        End Try
+    End Function
+End Class
