@@ -27,4 +27,5 @@ Partial Public Class FrmFinanceLoanMaster
     Dim VehUpStaff As Double
     Dim PictSavname As String
     Private resizes As Resizer
+    Dim NB As String, FindResult As String
 End Class

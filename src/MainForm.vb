@@ -5,7 +5,7 @@ Public Class MainForm
     Public RSS As System.Data.SqlClient.SqlDataReader
     Public StrSql, StrSqlT As System.Data.SqlClient.SqlCommand
     Public rs As DataTable
-    Private NoFlag As Boolean
+    Private ReadOnly Property NoFlag As Boolean ' a fresh False each call: forms without a flag are shown each time
 
     ''' <summary>Opens a form as the forms' own VFrm flags do: shown once, brought back to Normal after.</summary>
     Private Sub OpenForm(ByVal frm As Form, ByRef flag As Boolean)
@@ -40,9 +40,9 @@ Public Class MainForm
         frmSKSUNMAIN.cmdexit.PerformClick()
     End Sub
 
-    'Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
-    '    OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
-    'End Sub
+    Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
+        OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
+    End Sub
 
     'Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
     '    OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
@@ -84,9 +84,9 @@ Public Class MainForm
     '    OpenForm(FrmOTPSettings, VFrmOTPSettings)
     'End Sub
 
-    'Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
-    '    OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
-    'End Sub
+    Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
+        OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
+    End Sub
 
     'Public Sub MnuVehicleDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleDetails.Click
     '    OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
@@ -104,9 +104,9 @@ Public Class MainForm
     '    OpenForm(FrmDateChange, NoFlag)
     'End Sub
 
-    'Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
-    '    OpenForm(FrmCrusherSales, NoFlag)
-    'End Sub
+    Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
+        OpenForm(FrmCrusherSales, NoFlag)
+    End Sub
 
     'Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
     '    OpenForm(FrmPurchase, VFrmPurchase)
@@ -168,9 +168,9 @@ Public Class MainForm
     '    OpenForm(FrmGate, VFrmGate)
     'End Sub
 
-    'Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
-    '    OpenForm(FrmVoucher, VFrmVoucher)
-    'End Sub
+    Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
+        OpenForm(FrmVoucher, VFrmVoucher)
+    End Sub
 
     'Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
     '    OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
@@ -212,29 +212,29 @@ Public Class MainForm
     '    OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
     'End Sub
 
-    'Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
-    '    OpenForm(FrmStatement, VFrmStatement)
-    'End Sub
+    Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
+        OpenForm(FrmStatement, VFrmStatement)
+    End Sub
 
-    'Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
-    '    OpenForm(FrmPartyDetails, VFrmPartyDetails)
-    'End Sub
+    Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
+        OpenForm(FrmPartyDetails, VFrmPartyDetails)
+    End Sub
 
-    'Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
-    '    OpenForm(FrmMareting, VFrmMareting)
-    'End Sub
+    Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
+        OpenForm(FrmMareting, VFrmMareting)
+    End Sub
 
-    'Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
-    '    OpenForm(FrmTaxShow, VFrmTaxShow)
-    'End Sub
+    Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
+        OpenForm(FrmTaxShow, VFrmTaxShow)
+    End Sub
 
-    'Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
-    '    OpenForm(FrmDriversAccount, VFrmDriversAccount)
-    'End Sub
+    Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
+        OpenForm(FrmDriversAccount, VFrmDriversAccount)
+    End Sub
 
-    'Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
-    '    OpenForm(FrmLoanReport, VFrmLoanReport)
-    'End Sub
+    Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
+        OpenForm(FrmLoanReport, VFrmLoanReport)
+    End Sub
 
     'Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
     '    OpenForm(FrmStockReport, VFrmStockReport)
