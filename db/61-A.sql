@@ -79,6 +79,8 @@ INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Fina
 GO
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'Y')
 GO
+INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (1, 'CRUSHER', 'Y')
+GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('FINANCECODE', 901, '')
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 902, '')
@@ -170,17 +172,17 @@ CREATE TABLE Sales (Rno int IDENTITY(1,1), BillNo varchar(50), RecIssNo numeric(
   Pieces numeric(18,3), Weight numeric(18,3), NetWeight numeric(18,3), Rate numeric(18,2), MRP numeric(18,2), Amount numeric(18,2), Tax numeric(18,2),
   TaxPer numeric(18,2), Total numeric(18,2), DiamondAmt numeric(18,2), StoneAmt numeric(18,2), DiamondTax numeric(18,2), StoneTax numeric(18,2),
   Metal varchar(5), BillType varchar(5), RecIss varchar(1), Branch numeric(18,0), VehicleNo varchar(30), Hold varchar(1), DelReason varchar(200),
-  MethodDetails varchar(200), RefNo numeric(18,0), YearControl varchar(10), UpStaff numeric(18,0), UpTime varchar(20), De varchar(1))
+  MethodDetails varchar(200), ProjectCode numeric(18,0), RefNo numeric(18,0), YearControl varchar(10), UpStaff numeric(18,0), UpTime varchar(20), De varchar(1))
 GO
 CREATE TABLE SalesStone (RDate datetime, TaxPer numeric(18,2), Branch numeric(18,0), RecIssNo numeric(18,0), YearControl varchar(10), RefNo numeric(18,0),
   Metal varchar(5), StoneSubCode numeric(18,0), Pieces numeric(18,3), GrsWeight numeric(18,3), Rate numeric(18,2), StoneCalc varchar(5),
-  Amount numeric(18,2), Tax numeric(18,2), Total numeric(18,2), BillType varchar(5), RecIss varchar(1), De varchar(1))
+  Amount numeric(18,2), Tax numeric(18,2), Total numeric(18,2), BillType varchar(5), RecIss varchar(1), ProjectCode numeric(18,0), De varchar(1))
 GO
 CREATE TABLE DPurchase (Rno int IDENTITY(1,1), CusCode numeric(18,0), AgainstCusCode numeric(18,0), RDate datetime, BillNo varchar(50),
   RecIssNo numeric(18,0), SubCode numeric(18,0), Pieces numeric(18,3), Weight numeric(18,3), NetWeight numeric(18,3), PureWeight numeric(18,3),
   Rate numeric(18,2), Amount numeric(18,2), Tax numeric(18,2), TaxPer numeric(18,2), Total numeric(18,2), DiamondAmt numeric(18,2),
   StoneAmt numeric(18,2), DiamondTax numeric(18,2), StoneTax numeric(18,2), ConvertString varchar(5), EntryPoint varchar(50), BillType varchar(5),
-  BType varchar(5), Flag varchar(5), RecIss varchar(1), Branch numeric(18,0), RefNo numeric(18,0), YearControl varchar(10), UpStaff numeric(18,0),
+  BType varchar(5), Flag varchar(5), RecIss varchar(1), Branch numeric(18,0), ProjectCode numeric(18,0), RefNo numeric(18,0), YearControl varchar(10), UpStaff numeric(18,0),
   UpTime varchar(20), De varchar(1))
 GO
 CREATE TABLE MemoTrans (BillNo varchar(50), AuditStaff numeric(18,0), PictImage image, De varchar(1))
@@ -214,19 +216,19 @@ INSERT INTO FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Am
 GO
 -- Sales of Ravi Builders (two bills), a collection and a purchase, in the year
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
-  Branch, VehicleNo, Hold, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA1', 1, '10/Apr/2026', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 11, '2627', 1, '10:00:00', 'N')
+  Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
+  VALUES ('SA1', 1, '10/Apr/2026', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
 GO
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
-  Branch, VehicleNo, Hold, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA2', 2, '12/Apr/2026', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 12, '2627', 1, '11:00:00', 'N')
+  Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
+  VALUES ('SA2', 2, '12/Apr/2026', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
 GO
 INSERT INTO Collection (CusCode, RDate, BillDate, BillNo, BType, Amount, RefNo, RecIssNo, YearControl, EntryPoint, RecIss, UpStaff, UpTime, De)
   VALUES (501, '15/Apr/2026', '15/Apr/2026', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
 GO
 INSERT INTO DPurchase (CusCode, RDate, BillNo, RecIssNo, SubCode, Pieces, Rate, Amount, Tax, TaxPer, Total, ConvertString, EntryPoint, BillType, BType, Flag,
-  RecIss, Branch, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES (501, '14/Apr/2026', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 14, '2627', 1, '12:30:00', 'N')
+  RecIss, Branch, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
+  VALUES (501, '14/Apr/2026', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
 GO
 -- Trips of the driver Murugan on TN59AB1234
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)

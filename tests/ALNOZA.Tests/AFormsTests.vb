@@ -1,0 +1,343 @@
+Imports System.Reflection
+Imports ALNOZA.My.MyProject
+
+''' <summary>Group A (issue 7): loans, vouchers, statements and parties, opened from MainForm's menu, on the seed of db/61-A.sql.</summary>
+Public Class AFormsTests
+    Private Shared ReadOnly Fr As New Date(2026, 4, 1), Tod As New Date(2026, 4, 30)
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String)
+        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The row whose column c reads text (-1 when none).</summary>
+    Private Shared Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal c As Integer, ByVal text As String) As Integer
+        For r As Integer = 0 To g.Rows.Count - 1
+            If UCase(Trim(g.Item(r, c) & "")) = UCase(text) Then Return r
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
+    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
+        For Each item As Object In cbo.Items
+            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
+        Next
+        Throw New Exception(cbo.Name & " has no item " & code)
+    End Sub
+
+    ' FrmMareting
+    <Fact>
+    Public Sub MaretingShowsItsHeadings()
+        Login()
+        Forms.MainForm.MnuMareting_Click(Forms.MainForm.MnuMareting, EventArgs.Empty)
+        Click(Forms.FrmMareting.CmdView)
+        Assert.Equal("PARTY NAME", Forms.FrmMareting.Msf(0, 1))
+        Assert.Equal("LAST COLLECTION", Forms.FrmMareting.Msf(0, 6))
+        Assert.Equal(9, Forms.FrmMareting.Msf.Cols.Count)
+    End Sub
+
+    ' FrmPartyDetails
+    <Fact>
+    Public Sub PartyDetailsListsRoutePartiesAndOpensOne()
+        Login()
+        Forms.MainForm.MnuPartyDetails_Click(Forms.MainForm.MnuPartyDetails, EventArgs.Empty)
+        Click(Forms.FrmPartyDetails.CmdView)
+        Dim g = Forms.FrmPartyDetails.Msf
+        Dim r As Integer = RowOf(g, 2, "RAVI BUILDERS")
+        Assert.True(r > 0)
+        Assert.Equal("NORTH ROUTE", g(r, 4) & "")
+        Assert.Equal("KUMAR AGENT", g(r, 10) & "")
+        g.Row = r : g.Col = 2
+        Raise(g, "OnDoubleClick")
+        Assert.Equal("RAVI BUILDERS", Forms.FrmPartyMarketting.TxtName.Text)
+        Assert.Equal("9800000501", Forms.FrmPartyMarketting.TxtCellNo.Text)
+    End Sub
+
+    ' FrmPartyMarketting
+    <Fact>
+    Public Sub PartyMasterAddsAPartyInEveryCompanyDatabase()
+        Login()
+        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
+        Dim f = Forms.FrmPartyMarketting
+        Click(f.CmdAdd)
+        f.TxtName.Text = "SELVAM TRADERS" : f.TxtCellNo.Text = "9800000601" : f.CboArea.Text = "ANNA NAGAR" : f.CboCity.Text = "MADURAI"
+        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1")
+        Dialogs.Answers.Enqueue("Yes")
+        Click(f.CmdSave)
+        Dim code As Double = Scalar(MAINDB, "select CusCode from Customer where CusName='SELVAM TRADERS'")
+        Assert.Contains("Saved Party Code " & code, Dialogs.Seen)
+        Assert.Equal(1001.0, code)
+        Assert.Equal("R1", Scalar(MAINDB, "select AreaCode from Customer where CusCode=1001"))
+        Assert.Equal(1001.0, CDbl(Scalar(MAINDB, "select CusCode from Code")))
+        Assert.Equal("SUNDRY DEBTORS", Scalar(TRANDB, "select AcSubGroup from AcHeadMaster where CusCode=1001"))
+        Assert.Equal(1, CInt(Scalar("LANVALIO82MAIN", "select count(*) from Customer where CusCode=1001")))
+        Assert.Equal(1, CInt(Scalar("LANVALIO81ATRA", "select count(*) from AcHeadMaster where CusCode=1001")))
+    End Sub
+
+    <Fact>
+    Public Sub PartyMasterFindsEditsAndDeletesAParty()
+        Login()
+        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
+        Dim f = Forms.FrmPartyMarketting
+        Click(f.CmdView)
+        f.ChkAllParty.Checked = True
+        f.TxtName.Text = "KU"
+        Assert.True(f.cusflx.Items.Count > 0)
+        f.cusflx.Items(0).Selected = True
+        Press(f.cusflx, Keys.Enter)
+        Assert.Equal("KUMAR AGENT", f.TxtName.Text)
+        f.TxtRemarks.Text = "MEETS ON MONDAYS"
+        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1")
+        Dialogs.Answers.Enqueue("Yes")
+        Click(f.CmdSave)
+        Assert.Equal("MEETS ON MONDAYS", Scalar(MAINDB, "select OtherRemarks from Customer where CusCode=505"))
+        Assert.Equal("Y", Scalar(MAINDB, "select edi from Customer where CusCode=505"))
+        Dialogs.Answers.Enqueue("Yes")
+        Click(f.CmdDelete)
+        Assert.Equal("Y", Scalar(MAINDB, "select De from Customer where CusCode=505"))
+        Assert.Equal("Y", Scalar(TRANDB, "select De from AcHeadMaster where CusCode=505") & "")
+        SKCREATE("update Customer set De='N' where CusCode=505", MainCon)
+    End Sub
+
+    <Fact>
+    Public Sub PartyMasterImportsTheOtherCompanysParties()
+        Login()
+        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
+        Click(Forms.FrmPartyMarketting.CmdImport)
+        Assert.Contains("Import Over", Dialogs.Seen)
+        Assert.Equal("IMPORTED PARTY", Scalar("SRRAPMAIN", "select CusName from Customer where CusCode=801"))
+        Assert.Equal(1, CInt(Scalar("SRRAPATRA", "select count(*) from AcHeadMaster where CusCode=801")))
+    End Sub
+
+    <Fact>
+    Public Sub PartyMasterRefusesAPartyWithoutCell()
+        Login()
+        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
+        Click(Forms.FrmPartyMarketting.CmdAdd)
+        Forms.FrmPartyMarketting.TxtName.Text = "NO CELL PARTY"
+        Click(Forms.FrmPartyMarketting.CmdSave)
+        Assert.Contains("Invalid CellNo", Dialogs.Seen)
+        Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from Customer where CusName='NO CELL PARTY'")))
+    End Sub
+
+    ' FrmLoanReport
+    <Fact>
+    Public Sub LoanReportSetsTheScheduleAgainstPayments()
+        Login()
+        Forms.MainForm.MnuLoanReport_Click(Forms.MainForm.MnuLoanReport, EventArgs.Empty)
+        Dim f = Forms.FrmLoanReport
+        Pick(f.CmbParty, "502")
+        f.TxtInterestPer.Text = "0"
+        Click(f.CmdView)
+        Dim g = f.Msf
+        Dim t As Integer = RowOf(g, 0, "TOTAL")
+        Assert.Equal(30000.0, Val(g(t, 1) & ""))
+        Assert.Equal(10000.0, Val(g(t, 3) & ""))
+        Assert.Equal(20000.0, Val(g(t, 5) & ""))
+        Dim first As Integer = RowOf(g, 0, "1")
+        Assert.Equal("01/May/2026", g(first, 2))
+        Assert.Equal("11/May/2026", g(first, 4))
+        Assert.Equal(-10.0, Val(g(first, 7) & ""))
+    End Sub
+
+    ' FrmStatement
+    Private Shared Sub Statement()
+        Login()
+        Forms.MainForm.MnuPartyStatement_Click(Forms.MainForm.MnuPartyStatement, EventArgs.Empty)
+        Pick(Forms.FrmStatement.CmbParty, "501")
+        Forms.FrmStatement.DtpFrDate.Value = Fr : Forms.FrmStatement.DtpToDate.Value = Tod
+        Click(Forms.FrmStatement.CmdView)
+    End Sub
+
+    <Fact>
+    Public Sub StatementShowsBillsReceiptsAndBalance()
+        Statement()
+        Dim g = Forms.FrmStatement.MsfReport
+        Assert.Equal("1000.00", g(RowOf(g, 5, "Opening Balance"), 9))
+        Dim t As Integer = RowOf(g, 5, "TOTAL")
+        Assert.Equal(5.0, Val(g(t, 6) & ""))
+        Assert.Equal("1000.00", g(t, 9))
+        Assert.Equal("2500.00", g(t, 10))
+        Assert.Equal("1500.00", g(RowOf(g, 5, "BALANCE"), 10))
+        Assert.True(RowOf(g, 19, "SALES") > 0)
+        Assert.True(RowOf(g, 19, "COLLECTION") > 0)
+    End Sub
+
+    <Fact>
+    Public Sub StatementOpensTheSalesBill()
+        Statement()
+        Dim g = Forms.FrmStatement.MsfReport
+        g.Row = RowOf(g, 12, "SA2") : g.Col = 3
+        Raise(g, "OnDoubleClick")
+        Assert.Equal("PARTYSTATEMENT", ReturnSet)
+        Assert.True(Forms.FrmCrusherSales.Visible)
+        Assert.Equal("SA2", Forms.FrmCrusherSales.MsfView(1, 0) & "")
+        Assert.Contains("Bill No 2", Forms.FrmCrusherSales.Text)
+        Assert.Contains("RAVI BUILDERS", Forms.FrmCrusherSales.Text)
+        Assert.Contains("Total 3540.00", Forms.FrmCrusherSales.Text)
+    End Sub
+
+    <Fact>
+    Public Sub StatementAsksForAParty()
+        Login()
+        Forms.MainForm.MnuPartyStatement_Click(Forms.MainForm.MnuPartyStatement, EventArgs.Empty)
+        Forms.FrmStatement.CmbParty.Text = ""
+        Click(Forms.FrmStatement.CmdView)
+        Assert.Contains("Select Party Name", Dialogs.Seen)
+    End Sub
+
+    ' FrmDriversAccount
+    <Fact>
+    Public Sub DriversAccountTotalsTheTrips()
+        Login()
+        Forms.MainForm.MnuDriversAccount_Click(Forms.MainForm.MnuDriversAccount, EventArgs.Empty)
+        Dim f = Forms.FrmDriversAccount
+        Pick(f.CmbParty, "504")
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfReport
+        Dim t As Integer = RowOf(g, 3, "TOTAL")
+        Assert.Equal(180.0, Val(g(t, 4) & ""))
+        Assert.Equal(45.0, Val(g(t, 6) & ""))
+        Assert.Equal("4050.00", g(t, 8))
+        Assert.Equal(250.0, Val(g(t - 2, 11) & ""))
+        Assert.Equal(200.0, Val(g(t - 1, 11) & ""))
+    End Sub
+
+    ' FrmTaxShow
+    <Fact>
+    Public Sub TaxShowSumsSalesAndPurchasesByRate()
+        Login()
+        Forms.MainForm.MnuTaxShow_Click(Forms.MainForm.MnuTaxShow, EventArgs.Empty)
+        Dim f = Forms.FrmTaxShow
+        f.CboProject.Items(0).Checked = True
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdOk)
+        Assert.Contains("Process Finished", Dialogs.Seen)
+        Dim g = f.MsfReport
+        Assert.Equal("5%", Trim(g(1, 1) & "").Replace(".00", ""))
+        Assert.Equal(2500.0, Val(g(1, 5) & ""))
+        Assert.Equal(125.0, Val(g(1, 6) & ""))
+        Assert.Equal(3000.0, Val(g(3, 5) & ""))
+        Assert.Equal(540.0, Val(g(3, 6) & ""))
+        Assert.Equal(6165.0, Val(g(5, 7) & ""))
+    End Sub
+
+    ' FrmVoucher
+    Private Shared Sub VoucherEntry(ByVal party As Boolean)
+        Login()
+        Forms.MainForm.MnuVoucher_Click(Forms.MainForm.MnuVoucher, EventArgs.Empty)
+        Dim f = Forms.FrmVoucher
+        Click(f.CmdAdd)
+        f.DtpTranDate.Value = New Date(2026, 4, 20) : f.DtpFrdate.Value = New Date(2026, 6, 30)
+        Pick(f.cboVoucher, "903") : Pick(f.CboBranch, "1") : Pick(f.cboProject, "1")
+        f.TxtAmount.Text = "500" : f.TxtQty.Text = "2" : f.TxtRemarks.Text = "DIWALI"
+        If party Then Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
+    End Sub
+
+    <Fact>
+    Public Sub VoucherIssuesAndLists()
+        VoucherEntry(True)
+        Dialogs.Answers.Enqueue("Yes")
+        Press(Forms.FrmVoucher.TxtRemarks, Keys.Enter)
+        Assert.Contains("Saved", Dialogs.Seen)
+        Assert.Equal(2, CInt(Scalar(TRANDB, "select count(*) from VoucherTrans where TCusCode=501 and Amount=500")))
+        Assert.Equal("VO1100-26271", Scalar(TRANDB, "select BillNo from VoucherTrans where VoucherNo=100"))
+        Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='R' and CusCode=903")))
+        Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='I' and CusCode=902")))
+        Assert.Equal(102.0, CDbl(Scalar(MAINDB, "select VoucherCode from Code")))
+        Dim f = Forms.FrmVoucher
+        f.DtpFrDateV.Value = Fr : f.DtpToDateV.Value = Tod
+        Click(f.cmdRun)
+        Assert.Equal(3, f.Msf.Rows.Count)
+        Assert.Equal("RAVI BUILDERS", f.Msf(1, "CusName"))
+        Assert.Equal("GIFT VOUCHER", f.Msf(1, "VoucherName"))
+    End Sub
+
+    <Fact>
+    Public Sub VoucherAsksForAParty()
+        VoucherEntry(False)
+        Press(Forms.FrmVoucher.TxtRemarks, Keys.Enter)
+        Assert.Contains("Invalid Party Name", Dialogs.Seen)
+    End Sub
+
+    ' FrmFinanceLoanMaster
+    Private Shared Sub LoanEntry()
+        Login()
+        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = Forms.FrmFinanceLoanMaster
+        Click(f.CmdAdd)
+        f.TxtVehicleNo.Text = "TN59AB1234"
+        Press(f.TxtVehicleNo, Keys.Enter)
+        f.CmbFinancier.Items.Add(LSet("CITY FINANCE", 100) & "`502") : Pick(f.CmbFinancier, "502")
+        f.TxtRegisterNo.Text = "AG200"
+        f.TxtTotalFinance.Text = "24000" : f.TxtDue.Text = "4" : f.TxtDueAmount.Text = "6000"
+        f.DtpEMIDate.Value = New Date(2026, 5, 5)
+    End Sub
+
+    <Fact>
+    Public Sub LoanAccountIsSavedWithItsEmiSchedule()
+        LoanEntry()
+        Dialogs.Answers.Enqueue("Yes")
+        Press(Forms.FrmFinanceLoanMaster.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611 and FinancierCode=502")))
+        Assert.Equal(5, CInt(Scalar(MAINDB, "select count(*) from VehicleMaintain where SubCode=611")))
+        Assert.Equal(4, CInt(Scalar(TRANDB, "select count(*) from FinanceOutStanding where SubCode=611 and RecIss='R' and Amount=6000")))
+        Assert.Equal("05/Aug/2026", CDate(Scalar(TRANDB, "select RDate from FinanceOutStanding where SubCode=611 and Inst_No=4")).ToString("dd/MMM/yyyy"))
+        Assert.Equal(4.0, CDbl(Scalar(MAINDB, "select FinanceTranNo from CashCounter where CashCounterCode='1'")))
+        Assert.Contains("Loan Receipt No : 4", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub LoanAccountRefusesAWrongPassword()
+        LoanEntry()
+        Press(Forms.FrmFinanceLoanMaster.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
+        Assert.Contains("Sorry Invalid Password/User ", Dialogs.Seen)
+        Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611")))
+    End Sub
+
+    <Fact>
+    Public Sub LoanVehiclesAreFoundMarkedAndListed()
+        Login()
+        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = Forms.FrmFinanceLoanMaster
+        Click(f.CmdView)
+        f.TxtVehNoV.Text = "TN59CD"
+        Press(f.TxtVehNoV, Keys.Enter)
+        Dim d = f.DataProduct
+        Dim r As Integer = -1
+        For i As Integer = 0 To d.Rows.Count - 1
+            If d.Item("VehicleNo", i).Value & "" = "TN59CD5678" Then r = i
+        Next
+        Assert.True(r >= 0)
+        d.CurrentCell = d.Item("VehicleNo", r)
+        ' S: mark the vehicle sold (remarks and date through the dialogs)
+        Dialogs.Answers.Enqueue("Yes")
+        Press(d, Keys.S)
+        f.CboFind.Text = "SALES"
+        Press(f.CboFind, Keys.Enter)
+        Assert.Contains("Update Success", Dialogs.Seen)
+        Assert.Equal("SALES", Scalar(MAINDB, "select SalSurScrab from FinanceLoanMaster where SubCode=612"))
+        ' R: release it again
+        Dialogs.Answers.Enqueue("Yes")
+        Press(d, Keys.R)
+        Assert.Equal("", Scalar(MAINDB, "select SalSurScrab from FinanceLoanMaster where SubCode=612") & "")
+        ' P, Yes: the vehicle list as the RepPurchase report
+        Dialogs.Answers.Enqueue("Yes")
+        Press(d, Keys.P)
+        Assert.Equal("VEHICLE MASTER", Forms.RepPurchase.LblReportName.Text)
+        Assert.True(Forms.RepPurchase.Report.Rows.Count >= 2)
+    End Sub
+
+    <Fact>
+    Public Sub LoanVehicleReportShowsTheVehicles()
+        Login()
+        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = Forms.FrmFinanceLoanMaster
+        Raise(f.LblReport, "OnClick")
+        Dim g = f.Msf
+        Assert.True(g.Visible)
+        Assert.True(RowOf(g, g.Cols("VehicleNo").Index, "TN59CD5678") > 0)
+        Assert.True(RowOf(g, g.Cols("VehicleNo").Index, "TRANSPORT VEHICLE") > 0)
+    End Sub
+End Class
