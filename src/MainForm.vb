@@ -48,9 +48,9 @@ Public Class MainForm
         frmSKSUNMAIN.cmdexit.PerformClick()
     End Sub
 
-    'Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
-    '    OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
-    'End Sub
+    Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
+        OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
+    End Sub
 
     'Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
     '    OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
@@ -92,9 +92,9 @@ Public Class MainForm
     '    OpenForm(FrmOTPSettings, VFrmOTPSettings)
     'End Sub
 
-    'Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
-    '    OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
-    'End Sub
+    Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
+        OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
+    End Sub
 
     'Public Sub MnuVehicleDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleDetails.Click
     '    OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
@@ -112,9 +112,9 @@ Public Class MainForm
     '    OpenForm(FrmDateChange, NoFlag)
     'End Sub
 
-    'Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
-    '    OpenForm(FrmCrusherSales, NoFlag)
-    'End Sub
+    Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
+        OpenForm(FrmCrusherSales, NoFlag)
+    End Sub
 
     'Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
     '    OpenForm(FrmPurchase, VFrmPurchase)
@@ -176,9 +176,9 @@ Public Class MainForm
     '    OpenForm(FrmGate, VFrmGate)
     'End Sub
 
-    'Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
-    '    OpenForm(FrmVoucher, VFrmVoucher)
-    'End Sub
+    Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
+        OpenForm(FrmVoucher, VFrmVoucher)
+    End Sub
 
     Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
         OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
@@ -220,29 +220,29 @@ Public Class MainForm
         OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
     End Sub
 
-    'Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
-    '    OpenForm(FrmStatement, VFrmStatement)
-    'End Sub
+    Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
+        OpenForm(FrmStatement, VFrmStatement)
+    End Sub
 
-    'Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
-    '    OpenForm(FrmPartyDetails, VFrmPartyDetails)
-    'End Sub
+    Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
+        OpenForm(FrmPartyDetails, VFrmPartyDetails)
+    End Sub
 
-    'Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
-    '    OpenForm(FrmMareting, VFrmMareting)
-    'End Sub
+    Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
+        OpenForm(FrmMareting, VFrmMareting)
+    End Sub
 
-    'Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
-    '    OpenForm(FrmTaxShow, VFrmTaxShow)
-    'End Sub
+    Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
+        OpenForm(FrmTaxShow, VFrmTaxShow)
+    End Sub
 
-    'Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
-    '    OpenForm(FrmDriversAccount, VFrmDriversAccount)
-    'End Sub
+    Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
+        OpenForm(FrmDriversAccount, VFrmDriversAccount)
+    End Sub
 
-    'Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
-    '    OpenForm(FrmLoanReport, VFrmLoanReport)
-    'End Sub
+    Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
+        OpenForm(FrmLoanReport, VFrmLoanReport)
+    End Sub
 
     'Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
     '    OpenForm(FrmStockReport, VFrmStockReport)
