@@ -7,6 +7,14 @@ Namespace Global.C1.Win.C1FlexGrid
 
     Partial Public Class C1FlexGrid
         Inherits Control
+        Implements System.ComponentModel.ISupportInitialize
+
+        ''' <summary>The designers wrap their settings in BeginInit/EndInit; nothing waits on them here.</summary>
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Friend ReadOnly RowList As New List(Of Row)
         Friend ReadOnly ColList As New List(Of Column)

@@ -45,6 +45,7 @@ Public Module Session
         StartServer()
         SKCurDir = Folder
         compcode = Setting("COMPCODE") : Node_Id = Setting("NODEID")
+        TimeCaption = "21/Jul/2021      02:35:13 PM" ' the release stamp the login form's Load sets before the licence check
         consett()
         Dialogs.Watch()
     End Sub
@@ -55,8 +56,8 @@ Public Module Session
         UserCode = 1 : UserName = "ADMIN" : upstaff = "1"
         DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "ParamLong"))
         company(compcode)
-        Forms.MainForm.DtpToDate.Value = ToDate
-        Forms.MainForm.DtpFrDate.Value = ServerDate
+        MainForm.DtpToDate.Value = ToDate
+        MainForm.DtpFrDate.Value = ServerDate
         MenuVisible(UserCode)
     End Sub
 
@@ -89,16 +90,18 @@ End Module
 Public Module Dialogs
     Public Seen As New List(Of String)
     Public Answers As New Queue(Of String)
-    Private WithEvents Clock As Timer
+    <ThreadStatic> Private Clock As Timer
 
+    ''' <summary>A timer on the test's own thread, which ticks inside the program's modal loops.</summary>
     Public Sub Watch()
         Seen.Clear() : Answers.Clear()
         If Clock IsNot Nothing Then Return
         Clock = New Timer With {.Interval = 50}
+        AddHandler Clock.Tick, AddressOf Clock_Tick
         Clock.Start()
     End Sub
 
-    Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
+    Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not (f.Visible And f.Modal) Then Continue For
             Dim field As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)

@@ -1,0 +1,140 @@
+''' <summary>
+''' The program's default form instances (My.Forms of ALNOZA), so that tests name a form as the program does.
+''' </summary>
+Public Module DefaultInstances
+    Public ReadOnly Property FrmCellActivationReport As ALNOZA.FrmCellActivationReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmCellActivationReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmCrusherSales As ALNOZA.FrmCrusherSales
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmCrusherSales
+        End Get
+    End Property
+    Public ReadOnly Property FrmDayRep As ALNOZA.FrmDayRep
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDayRep
+        End Get
+    End Property
+    Public ReadOnly Property FrmDaySummary As ALNOZA.FrmDaySummary
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDaySummary
+        End Get
+    End Property
+    Public ReadOnly Property FrmDeliverySalesFile As ALNOZA.FrmDeliverySalesFile
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDeliverySalesFile
+        End Get
+    End Property
+    Public ReadOnly Property FrmDriversAccount As ALNOZA.FrmDriversAccount
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDriversAccount
+        End Get
+    End Property
+    Public ReadOnly Property FrmFinanceLoanMaster As ALNOZA.FrmFinanceLoanMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmFinanceLoanMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmHelp As ALNOZA.FrmHelp
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmHelp
+        End Get
+    End Property
+    Public ReadOnly Property FrmLoanReport As ALNOZA.FrmLoanReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmLoanReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmMareting As ALNOZA.FrmMareting
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMareting
+        End Get
+    End Property
+    Public ReadOnly Property FrmMonthlyRegister As ALNOZA.FrmMonthlyRegister
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMonthlyRegister
+        End Get
+    End Property
+    Public ReadOnly Property FrmMonthlyReport As ALNOZA.FrmMonthlyReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMonthlyReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmMsgBox As ALNOZA.FrmMsgBox
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMsgBox
+        End Get
+    End Property
+    Public ReadOnly Property frmOperator As ALNOZA.frmOperator
+        Get
+            Return ALNOZA.My.MyProject.Forms.frmOperator
+        End Get
+    End Property
+    Public ReadOnly Property FrmPartyDetails As ALNOZA.FrmPartyDetails
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPartyDetails
+        End Get
+    End Property
+    Public ReadOnly Property FrmPartyMarketting As ALNOZA.FrmPartyMarketting
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPartyMarketting
+        End Get
+    End Property
+    Public ReadOnly Property FrmSalesCompareReport As ALNOZA.FrmSalesCompareReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSalesCompareReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmSalesOTPAdjt As ALNOZA.FrmSalesOTPAdjt
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSalesOTPAdjt
+        End Get
+    End Property
+    Public ReadOnly Property FrmSalesRegisterQ As ALNOZA.FrmSalesRegisterQ
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSalesRegisterQ
+        End Get
+    End Property
+    Public ReadOnly Property FrmSecurity As ALNOZA.FrmSecurity
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSecurity
+        End Get
+    End Property
+    Public ReadOnly Property frmSKSUNMAIN As ALNOZA.frmSKSUNMAIN
+        Get
+            Return ALNOZA.My.MyProject.Forms.frmSKSUNMAIN
+        End Get
+    End Property
+    Public ReadOnly Property FrmStatement As ALNOZA.FrmStatement
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmStatement
+        End Get
+    End Property
+    Public ReadOnly Property FrmTaxShow As ALNOZA.FrmTaxShow
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmTaxShow
+        End Get
+    End Property
+    Public ReadOnly Property FrmVoucher As ALNOZA.FrmVoucher
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVoucher
+        End Get
+    End Property
+    Public ReadOnly Property MainForm As ALNOZA.MainForm
+        Get
+            Return ALNOZA.My.MyProject.Forms.MainForm
+        End Get
+    End Property
+    Public ReadOnly Property RepPurchase As ALNOZA.RepPurchase
+        Get
+            Return ALNOZA.My.MyProject.Forms.RepPurchase
+        End Get
+    End Property
+    Public ReadOnly Property RepStockReport As ALNOZA.RepStockReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.RepStockReport
+        End Get
+    End Property
+End Module
