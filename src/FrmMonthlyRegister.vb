@@ -236,13 +236,13 @@ Public Class FrmMonthlyRegister
         ' CREATE VIEW has to be the only statement in its batch, so it is sent on its own. On
         ' failure the routine exits with the wait picture still shown.
         If Not SKCREATE("Create View SKDayRep1" & Node_Id & " as " & SearchStr, TranCon) Then MsgBox("Create Error Kindly ReTry") : Exit Sub
-        SearchStr = "select EntryPoint,Sno,Flag,Amount,RecIss from SKDayRep" & Trim(Node_Id) & " where sno in(0,1)"
+        SearchStr = "select EntryPoint,Sno,Flag,Amount,RecIss from SKDayRep1" & Trim(Node_Id) & " where sno in(0,1)"
 
         SearchStr = SearchStr & " union all "
-        SearchStr = SearchStr & " select 'RECEIPTS' EntryPoint,2 Sno,'RECEIPTS' Flag,SUM(Amount) Amount,'R' RecIss from SKDayRep" & Trim(Node_Id) & " where sno in(2,3)"
+        SearchStr = SearchStr & " select 'RECEIPTS' EntryPoint,2 Sno,'RECEIPTS' Flag,SUM(Amount) Amount,'R' RecIss from SKDayRep1" & Trim(Node_Id) & " where sno in(2,3)"
 
         SearchStr = SearchStr & " union all "
-        SearchStr = SearchStr & " select 'PAYMENT' EntryPoint,6 Sno,'PAYMENT' Flag,SUM(Amount) Amount,'I' RecIss from SKDayRep" & Trim(Node_Id) & " where sno in(5,6) Order by Sno "
+        SearchStr = SearchStr & " select 'PAYMENT' EntryPoint,6 Sno,'PAYMENT' Flag,SUM(Amount) Amount,'I' RecIss from SKDayRep1" & Trim(Node_Id) & " where sno in(5,6) Order by Sno "
         SQLRD = SKDATA(SearchStr, TranCon)
         ExpTot = 0
         With Me.MsfReport

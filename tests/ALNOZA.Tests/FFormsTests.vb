@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>Group F (issue 11): the sales reports and registers, opened from MainForm's menu, on the seed of db/66-F.sql.</summary>
 Public Class FFormsTests
-    Private Shared ReadOnly Fr As New Date(2026, 4, 10), Tod As New Date(2026, 4, 11)
+    Private Shared ReadOnly Fr As New Date(2026, 4, 20), Tod As New Date(2026, 4, 21)
 
     Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String)
         GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
