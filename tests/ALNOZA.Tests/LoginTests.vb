@@ -7,9 +7,10 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub SeededOperatorLogsIn()
+    Public Sub SeededOperatorLogsInAndSeesTheMenusHisRowsAllow()
         Start()
         MainForm.DtpToDate.Value = ToDate
+        Scalar(MAINDB, "delete from SecurityMast where Oper_Code=1 and ControlCode='MnuVoucher'")
         Dim before As Integer = Scalar(MAINDB, "select count(*) from OperatorLog where InOut='I'")
         TypePassword(Keys.D1, Keys.D2, Keys.D3, Keys.D4)
         Assert.Equal(1.0, UserCode)
@@ -17,6 +18,9 @@ Public Class LoginTests
         Assert.Equal(before + 1, Scalar(MAINDB, "select count(*) from OperatorLog where InOut='I'"))
         Assert.Equal("Y", Scalar(MAINDB, "select Lok from Operator where Oper_Code=1"))
         Assert.False(frmSKSUNMAIN.panellogin.Visible)
+        Assert.True(MainForm.MnuPurchase.Visible)
+        Assert.False(MainForm.MnuVoucher.Visible)
+        Assert.True(MainForm.MnuFile.Visible)
     End Sub
 
     <Fact>
@@ -26,5 +30,20 @@ Public Class LoginTests
         TypePassword(Keys.D9, Keys.D9)
         Assert.Contains("Sorry Invalid Password", Seen)
         Assert.Equal(0.0, UserCode)
+    End Sub
+
+    <Fact>
+    Public Sub YearSelectRewritesYearTxtAndAttachesTheYear()
+        Start()
+        frmSKSUNMAIN.cmdyear()
+        Assert.Equal("01/Apr/2026", frmSKSUNMAIN.LSTYEAR.Items(0).SubItems(1).Text)
+        Dim created As IntPtr = frmSKSUNMAIN.LSTYEAR.Handle
+        frmSKSUNMAIN.LSTYEAR.Items(0).Selected = True
+        Click(frmSKSUNMAIN.cmdyearselect)
+        Assert.Contains("Year Selection Success", Seen)
+        Assert.True(DbAttach)
+        Assert.Equal("ALNOZATRAN2627", TRANDB)
+        Dim lines() As String = File.ReadAllLines(Path.Combine(SKCurDir, "year.txt"))
+        Assert.Equal({"From Date  :01/Apr/2026", "To Date    :31/Mar/2027", "Setup file :ALNOZA.ini"}, lines)
     End Sub
 End Class
