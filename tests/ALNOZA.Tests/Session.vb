@@ -32,10 +32,10 @@ Public Module Session
         l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         Dim ini As String = Path.Combine(Folder, "ALNOZA.ini")
         IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("127.0.0.1,14330", "127.0.0.1," & Port))
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "SqlServer.exe") & """ " & Port & " """ & Path.Combine(Folder, "data") & """ """ & Path.Combine(Repo(), "db") & """")
-        info.UseShellExecute = False : info.RedirectStandardOutput = True
+        ' The server lives as long as this test process: its shell ends it when our end of stdin closes.
+        Dim info As New ProcessStartInfo("sh", "-c ""mono '" & Path.Combine(bin, "SqlServer.exe") & "' " & Port & " '" & Path.Combine(Folder, "data") & "' '" & Path.Combine(Repo(), "db") & "' & p=$!; cat >/dev/null; kill $p""")
+        info.UseShellExecute = False : info.RedirectStandardOutput = True : info.RedirectStandardInput = True
         Server = Process.Start(info)
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not Server.HasExited Then Server.Kill()
         Dim line As String = Server.StandardOutput.ReadLine()
         If line Is Nothing OrElse Not line.StartsWith("READY") Then Throw New Exception("SQL Server stand-in did not start: " & line)
     End Sub
