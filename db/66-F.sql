@@ -76,6 +76,10 @@ INSERT INTO OutStanding (CusCode, Amount, RecIss, Rdate, projectcode, Branch, de
 INSERT INTO InventoryTrans (TranDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, SubCode, Pieces, MRP, RecIss, BType, OrderNo, Branch, de) VALUES ('01/Apr/2026', 'PU1', 101, '2627', 101, 0, 12, 100, 0, 'R', 'PU', '', 1, '')
 INSERT INTO InventoryTrans (TranDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, SubCode, Pieces, MRP, RecIss, BType, OrderNo, Branch, de) VALUES ('20/Apr/2026', 'BL1', 102, '2627', 102, 0, 12, 40, 0, 'I', 'BL', '', 1, '')
 INSERT INTO InventoryTrans (TranDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, SubCode, Pieces, MRP, RecIss, BType, OrderNo, Branch, de) VALUES ('20/Apr/2026', 'DP1', 103, '2627', 103, 0, 24, 500, 0, 'R', 'PU', '', 1, '')
+-- A cash bill of 22/Apr/2026 (outside the reports' dates) for the delete job
+INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCode, VehicleNo, Pieces, MRP, Total, RecIss, Hold, PONO, UpTime, UpStaff, projectcode, Branch, de) VALUES ('22/Apr/2026', 'C3', 104, '2627', 104, 20, 1, 'TN30A1111', 1, 500, 500, 'I', '', '', '1900-01-01 09:30:00.000', 1, 1, 1, '')
+INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('22/Apr/2026', 'C3', 104, '2627', 104, 20, 20, 500, 'I', '', 'SALES', '', 1, 1, '')
+INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('22/Apr/2026', 'C3', 104, '2627', 104, 20, 20, 500, 'R', '', 'SALES', '', 1, 1, '')
 INSERT INTO MemoTrans (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, AuditDate, de) VALUES ('20/Apr/2026', 'D1', 102, '2627', 102, 21, '', '')
 INSERT INTO CellActivation (RefNo, RecIssNo, Branch, YearControl, CustomerMobile, RetailerMobile, RetailerName, Area, CustomerName, ActivationDate, de) VALUES (1, 1, 1, 2627, '9000000031', '9000000032', 'SHOP ONE', 1, 'KUMAR', '20/Apr/2026', '')
 GO
@@ -96,6 +100,8 @@ GO
 USE SRR80P2627
 GO
 CREATE TABLE MemoTrans (BillNo varchar(30), PictImage image, AuditDate varchar(20), AuditStaff float, AuditTime varchar(30), Transfered varchar(1))
+GO
+INSERT INTO MemoTrans (BillNo, AuditDate) VALUES ('D1', '')
 GO
 USE SRR82Main
 GO

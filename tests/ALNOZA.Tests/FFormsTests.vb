@@ -111,28 +111,99 @@ Public Class FFormsTests
 
     <Fact>
     Public Sub SalesRegisterListsBills()
-        Login()
-        MainForm.MnuSalesRegister_Click(MainForm.MnuSalesRegister, EventArgs.Empty)
-        FrmSalesRegisterQ.DtpFrDate.Value = Fr : FrmSalesRegisterQ.DtpToDate.Value = Tod
-        FrmSalesRegisterQ.CmbParty.Text = "ALL" : FrmSalesRegisterQ.CboType.Text = "ALL"
-        Click(FrmSalesRegisterQ.CmdView)
+        SalesRegister(Fr)
         Dim g = FrmSalesRegisterQ.MsfReport
-        Dim text As String = String.Join("|", Enumerable.Range(1, g.Rows.Count - 1).SelectMany(Function(r) Enumerable.Range(0, g.Cols.Count).Select(Function(c) Trim(g.Item(r, c) & ""))))
-        Assert.Contains("|RAVI TRADERS|", text)
-        Assert.Contains("|SIVA BUILDERS|", text)
+        Assert.Equal("RAVI TRADERS", g.Item(RowOf(g, 15, "C1"), 4))
+        Assert.Equal("SIVA BUILDERS", g.Item(RowOf(g, 15, "D1"), 4))
     End Sub
 
     <Fact>
-    Public Sub OTPAdjustmentListsAndQueuesTheMDOtp()
+    Public Sub OTPAdjustmentQueuesTheMDOtpAndVerifiesIt()
         Login()
         MainForm.MnuSalesOTPAdjt_Click(MainForm.MnuSalesOTPAdjt, EventArgs.Empty)
         Click(FrmSalesOTPAdjt.CmdView)
         Dim g = FrmSalesOTPAdjt.MsfReport
         g.Row = RowOf(g, 0, "RAVI TRADERS")
         Assert.True(g.Row > 0)
-        Dim before As Integer = Scalar(MAINDB, "select count(*) from SMSTable")
         Click(FrmSalesOTPAdjt.cmdMD)
-        Assert.Equal(before + 1, Scalar(MAINDB, "select count(*) from SMSTable"))
+        Assert.Contains("OTP Successfully Send to MD", Dialogs.Seen)
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from SMSTable where Mobile='9000000002' and PortNo='C2' and Message='RATE ADJUSTMENT BILL C2  [OTP] 4711'"))
+        ' the SMS gateway sends the queued row and marks it sent
+        Scalar(MAINDB, "update SMSTable set Send='Y' where PortNo='C2'")
+        ' a wrong code is refused and asked again; an empty one ends the try
+        Dialogs.Answers.Enqueue("1111") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("")
+        Click(FrmSalesOTPAdjt.cmdOTP)
+        Assert.Contains("Invalid Code", Dialogs.Seen)
+        Assert.Contains("Invalid OTP", Dialogs.Seen)
+        Assert.Equal("", Scalar(BACKDB, "select isnull(Adjt,'') from SMSTableChk where BillNo='C2'"))
+        Dialogs.Answers.Enqueue("4711")
+        Click(FrmSalesOTPAdjt.cmdOTP)
+        Assert.Equal("Y", Scalar(BACKDB, "select Adjt from SMSTableChk where BillNo='C2'"))
+        Assert.Equal(1.0, CDbl(Scalar(BACKDB, "select DESTAFF from SMSTableChk where BillNo='C2'")))
+        Assert.Equal(-1, RowOf(g, 0, "RAVI TRADERS"))
+    End Sub
+
+    Private Shared Sub SalesRegister(ByVal day As Date)
+        Login()
+        MainForm.MnuSalesRegister_Click(MainForm.MnuSalesRegister, EventArgs.Empty)
+        FrmSalesRegisterQ.DtpFrDate.Value = day : FrmSalesRegisterQ.DtpToDate.Value = day
+        FrmSalesRegisterQ.CmbParty.Text = "ALL" : FrmSalesRegisterQ.CboType.Text = "ALL"
+        Click(FrmSalesRegisterQ.CmdView)
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterDeletesABillWithItsRows()
+        SalesRegister(New Date(2026, 4, 22))
+        frmSKSUNMAIN.lblusercode.Text = "1" ' the login's operator
+        Dim g = FrmSalesRegisterQ.MsfReport
+        g.Row = RowOf(g, 15, "C3")
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("WRONG PARTY")
+        Press(g, Keys.Delete)
+        Assert.Contains("Delete Success", Dialogs.Seen)
+        Assert.Equal("Y|WRONG PARTY|1", Scalar(TRANDB, "select de + '|' + DelReason + '|' + convert(varchar, DESTAFF) from Sales where BillNo='C3'"))
+        Assert.Equal(2, Scalar(TRANDB, "select count(*) from Collection where BillNo='C3' and de='Y'"))
+        Assert.Equal(-1, RowOf(g, 15, "C3"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterDeleteNeedsUserPermissionAndReason()
+        SalesRegister(Tod)
+        Dim g = FrmSalesRegisterQ.MsfReport
+        g.Row = RowOf(g, 15, "C2")
+        frmSKSUNMAIN.lblusercode.Text = ""
+        Press(g, Keys.Delete)
+        frmSKSUNMAIN.lblusercode.Text = "2"
+        Press(g, Keys.Delete)
+        frmSKSUNMAIN.lblusercode.Text = "1"
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("ABC")
+        Press(g, Keys.Delete)
+        Assert.Equal("Invalid User", Dialogs.Seen(0))
+        Assert.Equal("You are not Authorised", Dialogs.Seen(1))
+        Assert.Equal("Reason Minimum 5 Characters", Dialogs.Seen.Last)
+        Assert.Equal("", Scalar(TRANDB, "select isnull(de,'') from Sales where BillNo='C2'"))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryMemoPhotoIsSaved()
+        Login()
+        frmSKSUNMAIN.lblusercode.Text = "1"
+        MainForm.MnuDeliverySalesFile_Click(MainForm.MnuDeliverySalesFile, EventArgs.Empty)
+        Dim photo As String = Path.Combine(Folder, "memo-d1.jpg")
+        Using b As New Bitmap(8, 8) : b.Save(photo, Imaging.ImageFormat.Jpeg) : End Using
+        FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
+        Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
+        Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
+        ' the photo is picked in the file dialog
+        FrmDeliverySalesFile.SKOpenFileDialog.FileName = photo
+        Dialogs.Answers.Enqueue("Open")
+        Click(FrmDeliverySalesFile.cmdFile)
+        FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
+        Click(FrmDeliverySalesFile.CmdSave)
+        Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
+        Assert.True(File.Exists(saved), saved)
+        Assert.Equal(New FileInfo(photo).Length, CLng(Scalar("SRR80P2627", "select datalength(PictImage) from MemoTrans where BillNo='D1'")))
+        Assert.Equal(1.0, CDbl(Scalar(TRANDB, "select AuditStaff from MemoTrans where BillNo='D1'")))
+        Assert.Equal("", FrmDeliverySalesFile.TxtRefNo.Text)
     End Sub
 
     <Fact>

@@ -109,6 +109,9 @@ Public Module Dialogs
             Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
             Dim buttons As List(Of Button) = f.Controls.OfType(Of Button).Where(Function(b) b.Visible).ToList
             If TypeOf f Is FrmMsgBox And answer <> "" And MsgShow = "3" Then CType(f, FrmMsgBox).TxtInput.Text = answer : answer = ""
+            ' An InputBox: the answer is typed into its text box, then OK
+            Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
+            If box IsNot Nothing And Not TypeOf f Is FrmMsgBox And answer <> "" And Not buttons.Any(Function(b) String.Equals(b.Text, answer, StringComparison.OrdinalIgnoreCase)) Then box.Text = answer : answer = ""
             Dim button As Button = buttons.FirstOrDefault(Function(b) String.Equals(b.Text.Replace("&", ""), answer, StringComparison.OrdinalIgnoreCase))
             If button Is Nothing Then button = If(TypeOf f Is FrmMsgBox, CType(f, FrmMsgBox).CmdYes, buttons.FirstOrDefault)
             If button IsNot Nothing Then button.PerformClick() Else f.Close()
