@@ -123,18 +123,25 @@ Namespace Global.C1.Win.C1FlexGrid
             Return -1
         End Function
 
-        ' Keeps the cursor inside the grid after rows or columns come and go.
+        ' Keeps the cursor inside the grid after rows or columns come and go. A row or column the cursor is on
+        ' stays while it is still inside the grid, a fixed one too (the forms set Row = 0 and write the header
+        ' while they add columns); one that fell off the end moves to the last data row/column (none: -1);
+        ' with no cursor yet (-1) it goes to the first data row/column once there is one.
         Friend Sub CursorCheck()
             If _loading Then Return
-            Dim r As Integer = _row, c As Integer = _col
-            If r >= RowList.Count Then r = RowList.Count - 1
-            If r < _rows.Fixed Then r = If(RowList.Count > _rows.Fixed, _rows.Fixed, -1)
-            If c >= ColList.Count Then c = ColList.Count - 1
-            If c < _cols.Fixed Then c = If(ColList.Count > _cols.Fixed, _cols.Fixed, -1)
-            If _rowSel >= RowList.Count OrElse _rowSel < _rows.Fixed Then _rowSel = r
-            If _colSel >= ColList.Count OrElse _colSel < _cols.Fixed Then _colSel = c
+            Dim r As Integer = KeptIndex(_row, RowList.Count, _rows.Fixed)
+            Dim c As Integer = KeptIndex(_col, ColList.Count, _cols.Fixed)
+            If _rowSel >= RowList.Count OrElse _rowSel < 0 Then _rowSel = r
+            If _colSel >= ColList.Count OrElse _colSel < 0 Then _colSel = c
             If r <> _row OrElse c <> _col Then SetCursor(r, c, True)
         End Sub
+
+        Private Shared Function KeptIndex(ByVal i As Integer, ByVal count As Integer, ByVal fixedCount As Integer) As Integer
+            If i >= 0 AndAlso i < count Then Return i
+            If i >= count Then i = count - 1 Else i = -1
+            If i < fixedCount Then i = If(count > fixedCount, fixedCount, -1)
+            Return i
+        End Function
 
         ' "count,fixed columns,...,default width,Columns:" as the designers write it.
         Public Property ColumnInfo() As String
