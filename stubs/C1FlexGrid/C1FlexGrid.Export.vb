@@ -204,10 +204,18 @@ Namespace Global.C1.Win.C1FlexGrid
                     End Using
                 End If
                 If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
-                    Using d As New PrintPreviewDialog()
-                        d.Document = doc
-                        d.ShowDialog(FindForm())
-                    End Using
+                    ' The preview instead of printing at once: the user prints from its Print button (through the
+                    ' print dialog when the flags ask for it) or closes it without printing.
+                    Dim controller As PrintController = doc.PrintController
+                    Try
+                        Using d As New PrintPreviewDialog()
+                            d.Document = doc
+                            HookPreviewPrint(d, Sub() PrintFromPreview(doc, controller, (flags And PrintGridFlags.ShowPrintDialog) <> 0, d))
+                            d.ShowDialog(FindForm())
+                        End Using
+                    Finally
+                        doc.PrintController = controller
+                    End Try
                     Return True
                 End If
                 If (flags And PrintGridFlags.ShowPrintDialog) <> 0 Then
@@ -223,6 +231,38 @@ Namespace Global.C1.Win.C1FlexGrid
                 RemoveHandler doc.PrintPage, AddressOf DocPrintPage
             End Try
         End Function
+
+        ' Mono's PrintPreviewDialog has a Print button (the first button of its ToolBar) that only writes
+        ' "do print here" to the console, and its preview leaves the document's PrintController on the preview
+        ' controller. The button is made to print here as .NET's does (the document printed through its own
+        ' controller). .NET's dialog has a ToolStrip instead, whose button prints already: left alone.
+        Private Shared Sub HookPreviewPrint(ByVal d As PrintPreviewDialog, ByVal print As Action)
+            For Each c As Control In d.Controls
+                Dim bar As ToolBar = TryCast(c, ToolBar)
+                If bar Is Nothing OrElse bar.Buttons.Count = 0 Then Continue For
+                Dim button As ToolBarButton = bar.Buttons(0)
+                AddHandler bar.ButtonClick, Sub(sender As Object, e As ToolBarButtonClickEventArgs)
+                                                If e.Button Is button Then print()
+                                            End Sub
+                Return
+            Next
+        End Sub
+
+        Private Sub PrintFromPreview(ByVal doc As PrintDocument, ByVal controller As PrintController, ByVal askPrinter As Boolean, ByVal owner As Form)
+            If askPrinter Then
+                Using p As New PrintDialog()
+                    p.Document = doc
+                    If p.ShowDialog(owner) <> DialogResult.OK Then Return
+                End Using
+            End If
+            Dim previewing As PrintController = doc.PrintController
+            doc.PrintController = controller
+            Try
+                doc.Print()
+            Finally
+                doc.PrintController = previewing
+            End Try
+        End Sub
 
         Private Shared Function PxToUnits(ByVal px As Integer) As Single
             Return px * 100.0F / 96.0F
