@@ -54,6 +54,7 @@ Public Module Session
     Public Sub Login()
         Start()
         UserCode = 1 : UserName = "ADMIN" : upstaff = "1"
+        frmSKSUNMAIN.lblusercode.Text = "1" : frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
         DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "ParamLong"))
         company(compcode)
         MainForm.DtpToDate.Value = ToDate
