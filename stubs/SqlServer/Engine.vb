@@ -13,6 +13,9 @@ Public Class Engine
     Private conn As SqliteConnection
     Public CurrentDb As String = ""
     Private ReadOnly attached As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    ' SQLite attaches at most 10 databases: the least recently named one not named by the running batch makes room
+    Private ReadOnly useOrder As New List(Of String)
+    Private ReadOnly batchDbs As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Public InTran As Boolean
     Private tranDepth As Integer
     Private rw As Rewriter
@@ -57,9 +60,11 @@ Public Class Engine
         conn = New SqliteConnection("Data Source=" & f & ";Version=3;")
         conn.Open()
         CurrentDb = DbName(f)
-        attached.Clear()
+        attached.Clear() : useOrder.Clear()
         Run("PRAGMA busy_timeout=15000")
-        For Each other In Directory.GetFiles(folder, "*.db")
+        ' the databases of the conventions (the company's prefix) first
+        Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
+        For Each other In Directory.GetFiles(folder, "*.db").OrderBy(Function(x) If(DbName(x).StartsWith(pre, StringComparison.OrdinalIgnoreCase), 0, 1)).ThenBy(Function(x) DbName(x), StringComparer.OrdinalIgnoreCase)
             If other <> f AndAlso attached.Count < 9 Then Attach(other)
         Next
         Dim tv = New List(Of String())
@@ -79,8 +84,37 @@ Public Class Engine
 
     Private Sub Attach(f As String)
         Dim n = DbName(f)
+        If attached.Count >= 9 Then
+            For Each victim In useOrder.Where(Function(x) Not batchDbs.Contains(x)).ToList()
+                Try
+                    Run("DETACH DATABASE " & Rewriter.Q(victim))
+                    attached.Remove(victim) : useOrder.Remove(victim)
+                    Exit For
+                Catch ex As SqliteException
+                    ' in the transaction: try the next
+                End Try
+            Next
+            If attached.Count >= 9 Then Throw New SqlError(50000, "Database '" & n & "' cannot be opened beside the " & attached.Count & " others this connection uses.")
+        End If
         Run("ATTACH DATABASE '" & f.Replace("'", "''") & "' AS " & Rewriter.Q(n))
         attached(n) = n
+        useOrder.Add(n)
+    End Sub
+
+    ' attaches, before a batch runs outside a transaction, the databases its db.dbo.name / db..name parts name
+    Private Sub AttachNamed(t As List(Of Tok))
+        batchDbs.Clear()
+        For i = 0 To t.Count - 3
+            If (t(i).Kind = TK.Ident OrElse t(i).Kind = TK.QIdent) AndAlso t(i + 1).Kind = TK.Dot AndAlso
+               (t(i + 2).Kind = TK.Dot OrElse (t(i + 2).Text.Equals("dbo", StringComparison.OrdinalIgnoreCase) AndAlso i + 3 < t.Count AndAlso t(i + 3).Kind = TK.Dot)) Then
+                Dim db = t(i).Text
+                If db.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) OrElse DbFile(db) Is Nothing Then Continue For
+                batchDbs.Add(db)
+            End If
+        Next
+        For Each db In batchDbs.ToList()
+            Try : SchemaFor(db) : Catch : End Try
+        Next
     End Sub
 
     Private Sub CreateDbFile(f As String)
@@ -128,10 +162,13 @@ Public Class Engine
     ' the SQLite schema name for a database named in a statement
     Public Function SchemaFor(db As String) As String
         If db.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) Then Return "main"
-        If attached.ContainsKey(db) Then Return Rewriter.Q(attached(db))
+        batchDbs.Add(db)
+        If attached.ContainsKey(db) Then
+            useOrder.Remove(attached(db)) : useOrder.Add(attached(db))
+            Return Rewriter.Q(attached(db))
+        End If
         Dim f = DbFile(db)
         If f Is Nothing Then Throw New SqlError(911, "Database '" & db & "' does not exist. Make sure that the name is entered correctly.")
-        If InTran Then Throw New SqlError(50000, "Database '" & db & "' was created after this connection's transaction began.")
         Attach(f)
         Return Rewriter.Q(attached(db))
     End Function
@@ -248,6 +285,7 @@ Public Class Engine
         pars = parameters
         Try
             Dim t = Rewriter.Tokenize(sql)
+            AttachNamed(t)
             ExecRange(t, 0, t.Count, results)
         Catch ex As BatchAbort
         Catch ex As Exception
@@ -518,7 +556,6 @@ Public Class Engine
                 Dim nm = t(s + 2).Text
                 If DbFile(nm) IsNot Nothing Then Throw New SqlError(1801, "Database '" & nm & "' already exists. Choose a different database name.")
                 CreateDbFile(Path.Combine(folder, nm & ".db"))
-                If Not InTran AndAlso attached.Count < 9 Then Attach(Path.Combine(folder, nm & ".db"))
                 Bump()
             Case "TABLE"
                 Dim after As Integer
