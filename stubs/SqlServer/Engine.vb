@@ -613,6 +613,8 @@ Public Class Engine
         Dim te = ts + 1
         If te < e AndAlso t(te).Kind = TK.LP Then te = Rewriter.MatchParen(t, te) + 1
         Dim ty = String.Join("", t.Skip(ts).Take(te - ts).Select(Function(x) x.Text))
+        ' (max): SQLite takes only numbers in a type's brackets
+        ty = System.Text.RegularExpressions.Regex.Replace(ty, "\(\s*max\s*\)", "(2147483647)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         Dim rest As New StringBuilder
         Dim i = te
         Dim isIdentity = False, hasDefault = False, notNull = False
