@@ -1000,9 +1000,29 @@ Public Class Engine
                 If keyInfo OrElse fmtOnly Then
                     Try
                         Dim st = r.GetSchemaTable()
+                        Dim txt = Function(row As DataRow, cn As String) If(st.Columns.Contains(cn) AndAlso Not IsDBNull(row(cn)), row(cn).ToString(), "")
+                        If keyInfo Then rt.Tables = New List(Of String())
                         For i = 0 To Math.Min(n, st.Rows.Count) - 1
                             Dim row = st.Rows(i)
-                            If st.Columns.Contains("IsAutoIncrement") AndAlso Not IsDBNull(row("IsAutoIncrement")) AndAlso CBool(row("IsAutoIncrement")) Then ident(i) = True
+                            If txt(row, "IsAutoIncrement") = "True" Then ident(i) = True
+                            If Not keyInfo Then Continue For
+                            ' browse mode: the base table (TABNAME) and column (COLINFO) of each column
+                            Dim tbl = txt(row, "BaseTableName"), cat = txt(row, "BaseCatalogName"), bc = txt(row, "BaseColumnName")
+                            Dim col = rt.Columns(i)
+                            If tbl = "" OrElse bc = "" Then col.IsExpression = True : Continue For
+                            Dim parts As String()
+                            If cat = "" OrElse cat.Equals("main", StringComparison.OrdinalIgnoreCase) Then
+                                parts = {"dbo", tbl}
+                            ElseIf cat.Equals("temp", StringComparison.OrdinalIgnoreCase) Then
+                                parts = {"tempdb", "dbo", tbl}
+                            Else
+                                parts = {cat, "dbo", tbl}
+                            End If
+                            Dim k = rt.Tables.FindIndex(Function(x) String.Join(".", x).Equals(String.Join(".", parts), StringComparison.OrdinalIgnoreCase))
+                            If k < 0 Then rt.Tables.Add(parts) : k = rt.Tables.Count - 1
+                            col.TableNum = k + 1
+                            col.BaseName = bc
+                            col.IsKey = txt(row, "IsKey") = "True"
                         Next
                     Catch
                     End Try

@@ -90,11 +90,18 @@ Public Class ResultColumn
     Public IsMax As Boolean
     Public IsIdentity As Boolean
     Public DeclType As String
+    ' browse mode (SET NO_BROWSETABLE ON): base table number (1-based, 0 for an expression), key, base column name
+    Public TableNum As Integer
+    Public IsKey As Boolean
+    Public IsExpression As Boolean
+    Public BaseName As String
 End Class
 
 Public Class ResultTable
     Public Columns As New List(Of ResultColumn)
     Public Rows As New List(Of Object())
+    ' browse mode: the base tables' name parts, sent as TABNAME and COLINFO after COLMETADATA
+    Public Tables As List(Of String())
 End Class
 
 Public Class ExecResult

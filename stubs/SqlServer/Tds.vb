@@ -543,6 +543,28 @@ Public Class TokenWriter
             End Select
             BVarChar(c.Name)
         Next
+        If t.Tables IsNot Nothing Then
+            Dim tn As New TokenWriter
+            For Each parts In t.Tables
+                tn.B(CByte(parts.Length))
+                For Each p In parts : tn.USVarChar(p) : Next
+            Next
+            Dim tb = tn.ToArray()
+            B(&HA4) : U16(tb.Length) : Bytes(tb)
+            Dim ci As New TokenWriter
+            For i = 0 To t.Columns.Count - 1
+                Dim c = t.Columns(i)
+                Dim st As Integer = 0
+                If c.IsExpression OrElse c.TableNum = 0 Then st = st Or 4
+                If c.IsKey Then st = st Or 8
+                Dim diff = c.TableNum > 0 AndAlso c.BaseName IsNot Nothing AndAlso Not c.BaseName.Equals(c.Name, StringComparison.Ordinal)
+                If diff Then st = st Or &H20
+                ci.B(CByte(i + 1)) : ci.B(CByte(c.TableNum)) : ci.B(CByte(st))
+                If diff Then ci.BVarChar(c.BaseName)
+            Next
+            Dim cb = ci.ToArray()
+            B(&HA5) : U16(cb.Length) : Bytes(cb)
+        End If
         For Each row In t.Rows
             B(&HD1)
             For i = 0 To t.Columns.Count - 1
