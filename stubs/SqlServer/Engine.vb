@@ -23,7 +23,10 @@ Public Class Engine
     Private fmtOnly As Boolean
     Private keyInfo As Boolean
     Private seenDdl As Integer = -1
-    Private ReadOnly tableCache As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly tableCache As New Dictionary(Of String, List(Of String()))(StringComparer.OrdinalIgnoreCase)
+    ' the decimal scale of the running SELECT's result columns, by position and by name (see ExecSelect)
+    Private resultScales As List(Of Integer?)
+    Private resultScaleByName As Dictionary(Of String, Integer)
 
     Public Shared Sub Init()
         SqliteFunction.RegisterFunction(GetType(TsqlFunction))
@@ -215,22 +218,31 @@ Public Class Engine
         Return l
     End Function
 
-    Private Function DateColsOf(table As String) As List(Of String)
+    ' the declared columns {name, type} of a table named in a statement (in the first database that has it)
+    Private Function ColsOf(table As String) As List(Of String())
         If seenDdl <> ddlVersion Then tableCache.Clear() : seenDdl = ddlVersion
-        Dim r As List(Of String) = Nothing
+        Dim r As List(Of String()) = Nothing
         If tableCache.TryGetValue(table, r) Then Return r
-        r = New List(Of String)
+        r = New List(Of String())
         For Each sc In Schemas()
             Dim cols = TableInfo(sc, table)
-            If cols.Count > 0 Then
-                For Each c In cols
-                    If IsDateType(c(1)) Then r.Add(c(0))
-                Next
-                Exit For
-            End If
+            If cols.Count > 0 Then r = cols : Exit For
         Next
         tableCache(table) = r
         Return r
+    End Function
+
+    ' a declared type's scale: n for numeric/decimal(p,n), 4 for money, -1 for integers, -2 for the rest
+    Public Shared Function TypeScale(ty As String) As Integer
+        Dim b = BaseType(ty)
+        Select Case b
+            Case "numeric", "decimal"
+                Dim m = System.Text.RegularExpressions.Regex.Match(ty, ",\s*(\d+)")
+                Return If(m.Success, CInt(m.Groups(1).Value), 0)
+            Case "money", "smallmoney" : Return 4
+            Case "int", "integer", "bigint", "smallint", "tinyint", "bit" : Return -1
+        End Select
+        Return -2
     End Function
 
     Private Shared Function BaseType(t As String) As String
@@ -428,15 +440,55 @@ Public Class Engine
         Return t.GetRange(s, e - s)
     End Function
 
+    ' the date columns and the numeric columns' scales of the tables a statement names
     Private Sub PrepareDates(t As List(Of Tok), s As Integer, e As Integer)
         rw.DateCols.Clear()
+        rw.ColScale.Clear()
         For i = s To e - 1
             If t(i).Kind = TK.Ident OrElse t(i).Kind = TK.QIdent Then
                 If t(i).Kind = TK.Ident AndAlso Rewriter.Keywords.Contains(t(i).Text) Then Continue For
                 If i + 1 < e AndAlso t(i + 1).Kind = TK.LP Then Continue For
-                For Each c In DateColsOf(t(i).Text) : rw.DateCols.Add(c) : Next
+                For Each c In ColsOf(t(i).Text)
+                    If IsDateType(c(1)) Then rw.DateCols.Add(c(0))
+                    If Not rw.ColScale.ContainsKey(c(0)) Then rw.ColScale(c(0)) = TypeScale(c(1))
+                Next
             End If
         Next
+    End Sub
+
+    ' the scales of the select list's decimal expressions (SUM(amount), CAST(x AS numeric(15,2)) ...)
+    Private Sub PrepareScales(t As List(Of Tok), s As Integer, e As Integer)
+        resultScales = New List(Of Integer?)
+        resultScaleByName = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+        Dim sel = Rewriter.FindKw(t, s, e, "SELECT")
+        If sel < 0 Then Return
+        Dim a = sel + 1
+        If a < e AndAlso t(a).IsKw("DISTINCT", "ALL") Then a += 1
+        If a < e AndAlso t(a).IsKw("TOP") Then
+            a += 1
+            a = Rewriter.NextAt(t, a)
+            If a < e AndAlso t(a).IsKw("PERCENT") Then a += 1
+        End If
+        Dim b = Rewriter.FindKw(t, a, e, "FROM", "INTO", "UNION", "WHERE", "GROUP", "ORDER")
+        If b < 0 Then b = e
+        Dim star = False
+        For Each it In Rewriter.SplitCommas(t, a, b)
+            Dim x = it(0), y = it(1)
+            If y <= x Then resultScales.Add(Nothing) : Continue For
+            ' a * makes the positions unknown: names only
+            If t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" AndAlso (y - 1 = x OrElse t(y - 2).Kind = TK.Dot) Then star = True : Continue For
+            Dim nm As String = Nothing
+            If y - x > 2 AndAlso (t(x).Kind = TK.Ident OrElse t(x).Kind = TK.QIdent) AndAlso t(x + 1).Kind = TK.Op AndAlso t(x + 1).Text = "=" Then
+                nm = t(x).Text : x += 2
+            ElseIf y - x > 1 AndAlso (t(y - 1).Kind = TK.QIdent OrElse t(y - 1).Kind = TK.Str OrElse (t(y - 1).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(y - 1).Text))) AndAlso t(y - 2).Kind <> TK.Dot AndAlso Not (t(y - 2).Kind = TK.Op) Then
+                nm = t(y - 1).Text : y -= 1
+                If t(y - 1).IsKw("AS") Then y -= 1
+            End If
+            Dim sc = rw.DecScale(t, x, y)
+            resultScales.Add(sc)
+            If sc.HasValue AndAlso nm IsNot Nothing Then resultScaleByName(nm) = sc.Value
+        Next
+        If star Then resultScales = Nothing
     End Sub
 
     Private Function RwT(t As List(Of Tok), s As Integer, e As Integer) As String
@@ -821,12 +873,15 @@ Public Class Engine
             Dim nt = t.GetRange(s, into - s)
             nt.AddRange(t.GetRange(after, e - after))
             PrepareDates(nt, 0, nt.Count)
+            PrepareScales(nt, 0, nt.Count)
             Dim tbl = Query(rw.Expr(nt, 0, nt.Count))
             CreateFromResult(nm, tbl)
             results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC3, .Count = tbl.Rows.Count})
             Return
         End If
-        Dim r = Query(RwT(t, s, e))
+        PrepareDates(t, s, e)
+        PrepareScales(t, s, e)
+        Dim r = Query(rw.Expr(t, s, e))
         If fmtOnly Then r.Rows.Clear()
         results.Add(New ExecResult With {.Kind = ResultKind.Rows, .Table = r})
     End Sub
@@ -1039,9 +1094,18 @@ Public Class Engine
                     rt.Rows.Add(vals)
                 End While
                 For i = 0 To n - 1
+                    ' an expression of decimals (SUM(amount) ...) is a decimal of its scale, as SQL Server types it
+                    If resultScales IsNot Nothing OrElse resultScaleByName IsNot Nothing Then
+                        Dim sc As Integer? = Nothing
+                        If resultScales IsNot Nothing AndAlso resultScales.Count = n Then sc = resultScales(i)
+                        Dim byName As Integer
+                        If Not sc.HasValue AndAlso resultScaleByName IsNot Nothing AndAlso rt.Columns(i).Name <> "" AndAlso resultScaleByName.TryGetValue(rt.Columns(i).Name, byName) Then sc = byName
+                        If sc.HasValue AndAlso TypeScale(rt.Columns(i).DeclType) < 0 Then rt.Columns(i).DeclType = "numeric(38," & sc.Value & ")"
+                    End If
                     TypeColumn(rt, i)
                     rt.Columns(i).IsIdentity = ident(i)
                 Next
+                resultScales = Nothing : resultScaleByName = Nothing
             End Using
         End Using
         Return rt

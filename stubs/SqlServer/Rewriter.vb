@@ -59,6 +59,8 @@ Public Class Rewriter
 
     Public ReadOnly Eng As Engine
     Public DateCols As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+    ' column -> scale of the statement's tables' columns (Engine.TypeScale: n for numeric(p,n), -1 integers, -2 other)
+    Public ColScale As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
 
     Public Sub New(e As Engine)
         Eng = e
@@ -543,11 +545,11 @@ Public Class Rewriter
                 Dim ty = TypeSpec(t, parts(0)(0), parts(0)(1))
                 Dim ex = Expr(t, parts(1)(0), parts(1)(1))
                 Dim style = If(parts.Count > 2, Expr(t, parts(2)(0), parts(2)(1)), "NULL")
-                Return Conv(ty, ex, style)
+                Return Conv(ty, ex, style, DecScale(t, parts(1)(0), parts(1)(1)))
             Case "cast"
                 Dim asI = FindKw(t, lp + 1, rp, "AS")
                 Dim ty = TypeSpec(t, asI + 1, rp)
-                Return Conv(ty, Expr(t, lp + 1, asI), "NULL")
+                Return Conv(ty, Expr(t, lp + 1, asI), "NULL", DecScale(t, lp + 1, asI))
             Case "dateadd", "datediff", "datepart", "datename"
                 Dim parts = SplitCommas(t, lp + 1, rp)
                 Dim p = "'" & t(parts(0)(0)).Text.Trim("'"c) & "'"
@@ -583,6 +585,81 @@ Public Class Rewriter
         Return fname & "(" & String.Join(", ", a) & ")"
     End Function
 
+    ' the scale SQL Server gives an expression of exact numerics: numeric/decimal/money columns and literals,
+    ' + and -, SUM/MIN/MAX/ISNULL/ABS, CASE branches, CAST/CONVERT to numeric; Nothing when it is no decimal
+    Public Function DecScale(t As List(Of Tok), s As Integer, e As Integer) As Integer?
+        Dim res = -1
+        If Not DecWalk(t, s, e, res) OrElse res < 0 Then Return Nothing
+        Return res
+    End Function
+
+    Private Function DecWalk(t As List(Of Tok), s As Integer, e As Integer, ByRef res As Integer) As Boolean
+        Dim i = s
+        While i < e
+            Dim k = t(i)
+            Select Case k.Kind
+                Case TK.Num
+                    If k.Text.IndexOfAny({"e"c, "E"c}) >= 0 Then Return False
+                    Dim p = k.Text.IndexOf("."c)
+                    If p >= 0 Then res = Math.Max(res, k.Text.Length - p - 1)
+                    i += 1
+                Case TK.Op
+                    If k.Text <> "+" AndAlso k.Text <> "-" Then Return False
+                    i += 1
+                Case TK.LP, TK.RP, TK.Comma
+                    i += 1
+                Case TK.Ident, TK.QIdent
+                    If k.IsKw("NULL") Then i += 1 : Continue While
+                    If k.IsKw("CASE") Then
+                        Dim ce = CaseEnd(t, i)
+                        Dim j = i + 1, vs = -1
+                        While j < ce
+                            If t(j).IsKw("THEN", "ELSE", "WHEN") Then
+                                If vs >= 0 AndAlso Not DecWalk(t, vs, j, res) Then Return False
+                                vs = If(t(j).IsKw("WHEN"), -1, j + 1)
+                            End If
+                            j = If(t(j).IsKw("CASE"), CaseEnd(t, j) + 1, NextAt(t, j))
+                        End While
+                        If vs >= 0 AndAlso Not DecWalk(t, vs, ce, res) Then Return False
+                        i = ce + 1 : Continue While
+                    End If
+                    If k.Kind = TK.Ident AndAlso i + 1 < e AndAlso t(i + 1).Kind = TK.LP Then
+                        Dim rp = MatchParen(t, i + 1)
+                        Select Case k.Text.ToLowerInvariant()
+                            Case "sum", "min", "max", "isnull", "abs", "coalesce"
+                                If Not DecWalk(t, i + 2, rp, res) Then Return False
+                            Case "cast", "convert"
+                                Dim ts As Integer, te As Integer
+                                If k.IsKw("CAST") Then
+                                    ts = FindKw(t, i + 2, rp, "AS") + 1 : te = rp
+                                Else
+                                    Dim parts = SplitCommas(t, i + 2, rp)
+                                    ts = parts(0)(0) : te = parts(0)(1)
+                                End If
+                                If ts <= 0 OrElse ts >= te Then Return False
+                                Dim ty = TypeSpec(t, ts, te)
+                                Dim sc = Engine.TypeScale(ty(0) & If(ty(1) <> "", "(" & ty(1) & If(ty(2) <> "", "," & ty(2), "") & ")", ""))
+                                If sc = -2 Then Return False
+                                res = Math.Max(res, sc)
+                            Case Else
+                                Return False
+                        End Select
+                        i = rp + 1 : Continue While
+                    End If
+                    ' a column, maybe qualified: its last part names it
+                    Dim j2 = i
+                    While j2 + 2 < e AndAlso t(j2 + 1).Kind = TK.Dot : j2 += 2 : End While
+                    Dim cs As Integer
+                    If Not ColScale.TryGetValue(t(j2).Text, cs) OrElse cs = -2 Then Return False
+                    res = Math.Max(res, cs)
+                    i = j2 + 1
+                Case Else
+                    Return False
+            End Select
+        End While
+        Return True
+    End Function
+
     ' a type: name [(n [, m])] -> {name, n, m}
     Public Shared Function TypeSpec(t As List(Of Tok), s As Integer, e As Integer) As String()
         Dim nm = t(s).Text.ToLowerInvariant()
@@ -594,10 +671,12 @@ Public Class Rewriter
         Return {nm, n1, n2}
     End Function
 
-    Private Function Conv(ty As String(), ex As String, style As String) As String
+    Private Function Conv(ty As String(), ex As String, style As String, Optional scale As Integer? = Nothing) As String
         Select Case ty(0)
             Case "varchar", "nvarchar", "char", "nchar", "text", "ntext", "sysname"
                 Dim n = If(ty(1) = "", "30", If(ty(1).ToLowerInvariant() = "max", "0", ty(1)))
+                ' a decimal keeps its scale as text: 1500.50
+                If scale.HasValue Then Return "tsql('varchar', " & ex & ", " & style & ", " & n & ", " & scale.Value & ")"
                 Return "tsql('varchar', " & ex & ", " & style & ", " & n & ")"
             Case "int", "integer", "bigint", "smallint", "tinyint"
                 Return "tsql('int', " & ex & ")"

@@ -311,6 +311,9 @@ Public Module SqlFunctions
                 Dim r As String
                 If TypeOf a(0) Is String AndAlso IsIso(CStr(a(0))) Then
                     r = FormatDate(ParseDate(a(0)).Value, If(st < 0, 0, st))
+                ElseIf a.Length > 3 AndAlso Not Nul(a(3)) AndAlso ToNum(a(0)) IsNot Nothing Then
+                    ' a decimal: as many places as its scale
+                    r = CDec(CDbl(ToNum(a(0)))).ToString("F" & CInt(ToNum(a(3))), Inv)
                 Else
                     r = S(a(0))
                 End If
