@@ -65,10 +65,11 @@ Public Class Engine
         CurrentDb = DbName(f)
         attached.Clear() : useOrder.Clear()
         Run("PRAGMA busy_timeout=15000")
-        ' the databases of the conventions (the company's prefix) first
+        ' the databases of the conventions (the company's prefix) first; three places stay free for the ones a
+        ' statement names, which a transaction (BEGIN IMMEDIATE holds every attached database) cannot make room for
         Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
         For Each other In Directory.GetFiles(folder, "*.db").OrderBy(Function(x) If(DbName(x).StartsWith(pre, StringComparison.OrdinalIgnoreCase), 0, 1)).ThenBy(Function(x) DbName(x), StringComparer.OrdinalIgnoreCase)
-            If other <> f AndAlso attached.Count < 9 Then Attach(other)
+            If other <> f AndAlso attached.Count < 6 Then Attach(other)
         Next
         Dim tv = New List(Of String())
         Try
