@@ -270,6 +270,16 @@ Public Class Engine
     ' ---------------- transactions ----------------
     Public Sub BeginTran()
         If InTran Then tranDepth += 1 : Return
+        ' BEGIN IMMEDIATE holds every attached database: leave places free for the ones the transaction names
+        Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
+        For Each x In useOrder.OrderBy(Function(n) If(n.StartsWith(pre, StringComparison.OrdinalIgnoreCase), 1, 0)).ToList()
+            If attached.Count <= 6 Then Exit For
+            Try
+                Run("DETACH DATABASE " & Rewriter.Q(x))
+                attached.Remove(x) : useOrder.Remove(x)
+            Catch ex As SqliteException
+            End Try
+        Next
         Run("BEGIN IMMEDIATE")
         InTran = True : tranDepth = 1
     End Sub
