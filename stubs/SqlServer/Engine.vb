@@ -467,12 +467,49 @@ Public Class Engine
         Next
     End Sub
 
-    ' the scales of the select list's decimal expressions (SUM(amount), CAST(x AS numeric(15,2)) ...)
+    ' the scales of the select list's decimal expressions (SUM(amount), CAST(x AS numeric(15,2)) ...); in a UNION
+    ' a position is decimal when one member has a decimal there and the others decimals, integers or NULL
     Private Sub PrepareScales(t As List(Of Tok), s As Integer, e As Integer)
         resultScales = New List(Of Integer?)
         resultScaleByName = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+        Dim names As New List(Of String)
+        Dim star = False
+        Dim first = True
+        Dim ms = s, i = s
+        While ms < e
+            i = ms
+            While i < e AndAlso Not t(i).IsKw("UNION", "EXCEPT", "INTERSECT") : i = Rewriter.NextAt(t, i) : End While
+            Dim l = MemberScales(t, ms, i, If(first, names, Nothing), star)
+            If first Then
+                resultScales = l
+            ElseIf l Is Nothing OrElse resultScales Is Nothing OrElse l.Count <> resultScales.Count Then
+                resultScales = Nothing
+            Else
+                For k = 0 To l.Count - 1
+                    Dim x = resultScales(k), y = l(k)
+                    resultScales(k) = If(x.HasValue AndAlso y.HasValue, CType(Math.Max(x.Value, y.Value), Integer?), Nothing)
+                Next
+            End If
+            first = False
+            If resultScales Is Nothing Then Exit While
+            ms = i + 1
+            If ms < e AndAlso t(ms).IsKw("ALL") Then ms += 1
+        End While
+        If resultScales IsNot Nothing Then
+            For k = 0 To resultScales.Count - 1
+                If resultScales(k).HasValue AndAlso resultScales(k).Value < 0 Then resultScales(k) = Nothing
+                If resultScales(k).HasValue AndAlso names(k) IsNot Nothing Then resultScaleByName(names(k)) = resultScales(k).Value
+            Next
+        End If
+        ' a * makes the positions unknown: names only
+        If star Then resultScales = Nothing
+    End Sub
+
+    ' one member's select list: per position the scale (-1 integer), Nothing for other types
+    Private Function MemberScales(t As List(Of Tok), s As Integer, e As Integer, names As List(Of String), ByRef star As Boolean) As List(Of Integer?)
+        Dim r As New List(Of Integer?)
         Dim sel = Rewriter.FindKw(t, s, e, "SELECT")
-        If sel < 0 Then Return
+        If sel < 0 Then Return Nothing
         Dim a = sel + 1
         If a < e AndAlso t(a).IsKw("DISTINCT", "ALL") Then a += 1
         If a < e AndAlso t(a).IsKw("TOP") Then
@@ -480,27 +517,28 @@ Public Class Engine
             a = Rewriter.NextAt(t, a)
             If a < e AndAlso t(a).IsKw("PERCENT") Then a += 1
         End If
-        Dim b = Rewriter.FindKw(t, a, e, "FROM", "INTO", "UNION", "WHERE", "GROUP", "ORDER")
+        Dim b = Rewriter.FindKw(t, a, e, "FROM", "INTO", "WHERE", "GROUP", "ORDER")
         If b < 0 Then b = e
-        Dim star = False
         For Each it In Rewriter.SplitCommas(t, a, b)
             Dim x = it(0), y = it(1)
-            If y <= x Then resultScales.Add(Nothing) : Continue For
-            ' a * makes the positions unknown: names only
-            If t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" AndAlso (y - 1 = x OrElse t(y - 2).Kind = TK.Dot) Then star = True : Continue For
             Dim nm As String = Nothing
+            If y <= x OrElse (t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" AndAlso (y - 1 = x OrElse t(y - 2).Kind = TK.Dot)) Then
+                If y > x Then star = True
+                r.Add(Nothing)
+                If names IsNot Nothing Then names.Add(Nothing)
+                Continue For
+            End If
             If y - x > 2 AndAlso (t(x).Kind = TK.Ident OrElse t(x).Kind = TK.QIdent) AndAlso t(x + 1).Kind = TK.Op AndAlso t(x + 1).Text = "=" Then
                 nm = t(x).Text : x += 2
             ElseIf y - x > 1 AndAlso (t(y - 1).Kind = TK.QIdent OrElse t(y - 1).Kind = TK.Str OrElse (t(y - 1).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(y - 1).Text))) AndAlso t(y - 2).Kind <> TK.Dot AndAlso Not (t(y - 2).Kind = TK.Op) Then
                 nm = t(y - 1).Text : y -= 1
                 If t(y - 1).IsKw("AS") Then y -= 1
             End If
-            Dim sc = rw.DecScale(t, x, y)
-            resultScales.Add(sc)
-            If sc.HasValue AndAlso nm IsNot Nothing Then resultScaleByName(nm) = sc.Value
+            r.Add(rw.ExactScale(t, x, y))
+            If names IsNot Nothing Then names.Add(nm)
         Next
-        If star Then resultScales = Nothing
-    End Sub
+        Return r
+    End Function
 
     Private Function RwT(t As List(Of Tok), s As Integer, e As Integer) As String
         PrepareDates(t, s, e)

@@ -593,6 +593,13 @@ Public Class Rewriter
         Return res
     End Function
 
+    ' as DecScale, -1 for an expression of integers
+    Public Function ExactScale(t As List(Of Tok), s As Integer, e As Integer) As Integer?
+        Dim res = -1
+        If Not DecWalk(t, s, e, res) Then Return Nothing
+        Return res
+    End Function
+
     Private Function DecWalk(t As List(Of Tok), s As Integer, e As Integer, ByRef res As Integer) As Boolean
         Dim i = s
         While i < e
