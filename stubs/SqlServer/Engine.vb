@@ -71,6 +71,16 @@ Public Class Engine
         For Each other In Directory.GetFiles(folder, "*.db").OrderBy(Function(x) If(DbName(x).StartsWith(pre, StringComparison.OrdinalIgnoreCase), 0, 1)).ThenBy(Function(x) DbName(x), StringComparer.OrdinalIgnoreCase)
             If other <> f AndAlso attached.Count < 6 Then Attach(other)
         Next
+        SyncViews()
+        tableCache.Clear()
+    End Sub
+
+    ' views over other databases live as this connection's temporary views, recorded in __views: when any
+    ' connection made or dropped one, a batch first takes the current set, as SQL Server's views are everyone's
+    Private Shared viewVersion As Integer = 0
+    Private seenViews As Integer = -1
+    Private Sub SyncViews()
+        seenViews = viewVersion
         Dim tv = New List(Of String())
         Try
             Using c As New SqliteCommand("SELECT name, sql FROM main.__views", conn)
@@ -80,10 +90,19 @@ Public Class Engine
             End Using
         Catch
         End Try
+        Dim have As New List(Of String())
+        Using c As New SqliteCommand("SELECT name, sql FROM sqlite_temp_master WHERE type = 'view'", conn)
+            Using r = c.ExecuteReader()
+                While r.Read() : have.Add({r.GetString(0), r.GetString(1)}) : End While
+            End Using
+        End Using
+        For Each h In have
+            Dim keep = tv.Any(Function(v) v(0).Equals(h(0), StringComparison.OrdinalIgnoreCase) AndAlso h(1).EndsWith(" AS " & v(1)))
+            If Not keep Then Try : Run("DROP VIEW temp." & Rewriter.Q(h(0))) : Catch : End Try
+        Next
         For Each v In tv
             Try : Run("CREATE TEMP VIEW IF NOT EXISTS " & Rewriter.Q(v(0)) & " AS " & v(1)) : Catch : End Try
         Next
-        tableCache.Clear()
     End Sub
 
     Private Sub Attach(f As String)
@@ -309,6 +328,7 @@ Public Class Engine
         Try
             Dim t = Rewriter.Tokenize(sql)
             AttachNamed(t)
+            If seenViews <> viewVersion Then SyncViews()
             ExecRange(t, 0, t.Count, results)
         Catch ex As BatchAbort
         Catch ex As Exception
@@ -688,6 +708,7 @@ Public Class Engine
                     End If
                     Run("CREATE TEMP VIEW " & Rewriter.Q(nm.Item2) & " AS " & body)
                     Run("INSERT OR REPLACE INTO " & nm.Item1 & ".__views (name, sql) VALUES ('" & nm.Item2.Replace("'", "''") & "', '" & body.Replace("'", "''") & "')")
+                    Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                 End Try
                 Bump()
             Case "RULE"
@@ -783,6 +804,7 @@ Public Class Engine
                     If CLng(Scalar("SELECT count(*) FROM sqlite_temp_master WHERE type = 'view' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE")) > 0 Then
                         Run("DROP VIEW temp." & Rewriter.Q(nm.Item2))
                         Run("DELETE FROM main.__views WHERE name = '" & nm.Item2.Replace("'", "''") & "'")
+                        Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                         Bump()
                         results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
                         Return
