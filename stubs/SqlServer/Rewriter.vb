@@ -393,6 +393,12 @@ Public Class Rewriter
                 acc = acc & " " & ops(k - 1) & " " & tt
             End If
         Next
+        ' decimals are kept as binary floats: + and - of them round to their scale, as SQL Server's exact sums
+        ' (100.10 - 100.10 is 0, not 1E-14)
+        If terms.Count > 1 Then
+            Dim sc = DecScale(t, i, j)
+            If sc.HasValue AndAlso sc.Value > 0 Then acc = "round(" & acc & ", " & sc.Value & ")"
+        End If
         Return acc
     End Function
 
@@ -582,6 +588,10 @@ Public Class Rewriter
                 Dim fileName = If(fileTok Is Nothing, "", fileTok.Text)
                 Return "(SELECT tsql('readfile', '" & fileName.Replace("'", "''") & "') AS BulkColumn)"
         End Select
+        If f = "sum" Then
+            Dim sc = DecScale(t, lp + 1, rp)
+            If sc.HasValue AndAlso sc.Value > 0 Then Return "round(" & fname & "(" & String.Join(", ", a) & "), " & sc.Value & ")"
+        End If
         Return fname & "(" & String.Join(", ", a) & ")"
     End Function
 
