@@ -588,7 +588,7 @@ Public Class Rewriter
                 Dim fileName = If(fileTok Is Nothing, "", fileTok.Text)
                 Return "(SELECT tsql('readfile', '" & fileName.Replace("'", "''") & "') AS BulkColumn)"
         End Select
-        If f = "sum" Then
+        If f = "sum" AndAlso Not (rp + 1 < t.Count AndAlso t(rp + 1).IsKw("OVER")) Then
             Dim sc = DecScale(t, lp + 1, rp)
             If sc.HasValue AndAlso sc.Value > 0 Then Return "round(" & fname & "(" & String.Join(", ", a) & "), " & sc.Value & ")"
         End If
