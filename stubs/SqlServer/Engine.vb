@@ -27,6 +27,7 @@ Public Class Engine
     ' the decimal scale of the running SELECT's result columns, by position and by name (see ExecSelect)
     Private resultScales As List(Of Integer?)
     Private resultScaleByName As Dictionary(Of String, Integer)
+    Private resultStar As Boolean
 
     Public Shared Sub Init()
         SqliteFunction.RegisterFunction(GetType(TsqlFunction))
@@ -220,7 +221,7 @@ Public Class Engine
 
     ' ---------------- catalog ----------------
     Private Function Schemas() As List(Of String)
-        Dim l As New List(Of String) From {"main"}
+        Dim l As New List(Of String) From {"temp", "main"}
         For Each a In attached.Values : l.Add(Rewriter.Q(a)) : Next
         Return l
     End Function
@@ -246,11 +247,42 @@ Public Class Engine
         r = New List(Of String())
         For Each sc In Schemas()
             Dim cols = TableInfo(sc, table)
-            If cols.Count > 0 Then r = cols : Exit For
+            If cols.Count > 0 Then
+                r = cols
+                ' a view's decimal expressions: the scale recorded when it was made
+                Try
+                    Using c As New SqliteCommand("SELECT col, scale FROM " & If(sc = "temp", "main", sc) & ".__viewcols WHERE view = @v", conn)
+                        c.Parameters.Add(New SqliteParameter("@v", table))
+                        Using rd = c.ExecuteReader()
+                            While rd.Read()
+                                Dim cn = rd.GetString(0), scale = rd.GetInt32(1)
+                                For Each x In r
+                                    If x(0).Equals(cn, StringComparison.OrdinalIgnoreCase) AndAlso TypeScale(x(1)) < 0 Then x(1) = "numeric(38," & scale & ")"
+                                Next
+                            End While
+                        End Using
+                    End Using
+                Catch ex As SqliteException
+                End Try
+                Exit For
+            End If
         Next
         tableCache(table) = r
         Return r
     End Function
+
+    ' records the scales of a view's decimal expressions (SQLite gives a view's expressions no type)
+    Private Sub ViewScales(schema As String, view As String, t As List(Of Tok), s As Integer, e As Integer)
+        Run("CREATE TABLE IF NOT EXISTS " & schema & ".__viewcols (view TEXT COLLATE NOCASE, col TEXT COLLATE NOCASE, scale INT)")
+        Run("DELETE FROM " & schema & ".__viewcols WHERE view = '" & view.Replace("'", "''") & "'")
+        PrepareDates(t, s, e)
+        PrepareScales(t, s, e)
+        Dim byName = resultScaleByName
+        resultScales = Nothing : resultScaleByName = Nothing
+        For Each kv In byName
+            Run("INSERT INTO " & schema & ".__viewcols (view, col, scale) VALUES ('" & view.Replace("'", "''") & "', '" & kv.Key.Replace("'", "''") & "', " & kv.Value & ")")
+        Next
+    End Sub
 
     ' a declared type's scale: n for numeric/decimal(p,n), 4 for money, -1 for integers, -2 for the rest
     Public Shared Function TypeScale(ty As String) As Integer
@@ -523,6 +555,7 @@ Public Class Engine
         End If
         ' a * makes the positions unknown: names only
         If star Then resultScales = Nothing
+        resultStar = star
     End Sub
 
     ' one member's select list: per position the scale (-1 integer), Nothing for other types
@@ -710,6 +743,7 @@ Public Class Engine
                     Run("INSERT OR REPLACE INTO " & nm.Item1 & ".__views (name, sql) VALUES ('" & nm.Item2.Replace("'", "''") & "', '" & body.Replace("'", "''") & "')")
                     Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                 End Try
+                ViewScales(nm.Item1, nm.Item2, t, asI + 1, e)
                 Bump()
             Case "RULE"
                 Dim nm = t(s + 2).Text
@@ -1171,12 +1205,14 @@ Public Class Engine
                         If resultScales IsNot Nothing AndAlso resultScales.Count = n Then sc = resultScales(i)
                         Dim byName As Integer
                         If Not sc.HasValue AndAlso resultScaleByName IsNot Nothing AndAlso rt.Columns(i).Name <> "" AndAlso resultScaleByName.TryGetValue(rt.Columns(i).Name, byName) Then sc = byName
+                        ' SELECT * from a view: its decimal expressions (they come without a declared type)
+                        If Not sc.HasValue AndAlso resultStar AndAlso rt.Columns(i).DeclType = "" AndAlso rw.ColScale.TryGetValue(rt.Columns(i).Name, byName) AndAlso byName >= 0 Then sc = byName
                         If sc.HasValue AndAlso TypeScale(rt.Columns(i).DeclType) < 0 Then rt.Columns(i).DeclType = "numeric(38," & sc.Value & ")"
                     End If
                     TypeColumn(rt, i)
                     rt.Columns(i).IsIdentity = ident(i)
                 Next
-                resultScales = Nothing : resultScaleByName = Nothing
+                resultScales = Nothing : resultScaleByName = Nothing : resultStar = False
             End Using
         End Using
         Return rt
