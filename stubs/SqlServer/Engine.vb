@@ -251,7 +251,7 @@ Public Class Engine
                 r = cols
                 ' a view's decimal expressions: the scale recorded when it was made
                 Try
-                    Using c As New SqliteCommand("SELECT col, scale FROM " & If(sc = "temp", "main", sc) & ".__viewcols WHERE view = @v", conn)
+                    Using c As New SqliteCommand("SELECT col, scale FROM " & If(sc = "temp", "main", sc) & ".__viewcols WHERE view = @v AND EXISTS (SELECT 1 FROM " & sc & ".sqlite_master WHERE type = 'view' AND name = @v COLLATE NOCASE)", conn)
                         c.Parameters.Add(New SqliteParameter("@v", table))
                         Using rd = c.ExecuteReader()
                             While rd.Read()
@@ -838,6 +838,7 @@ Public Class Engine
                     If CLng(Scalar("SELECT count(*) FROM sqlite_temp_master WHERE type = 'view' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE")) > 0 Then
                         Run("DROP VIEW temp." & Rewriter.Q(nm.Item2))
                         Run("DELETE FROM main.__views WHERE name = '" & nm.Item2.Replace("'", "''") & "'")
+                        Try : Run("DELETE FROM main.__viewcols WHERE view = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
                         Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                         Bump()
                         results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
@@ -851,6 +852,7 @@ Public Class Engine
                 End If
                 Run("DROP " & what & " " & QName(nm))
                 If what = "TABLE" Then Run("DELETE FROM " & nm.Item1 & ".__rulebind WHERE tbl = '" & nm.Item2.Replace("'", "''") & "'")
+                If what = "VIEW" Then Try : Run("DELETE FROM " & nm.Item1 & ".__viewcols WHERE view = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
                 Bump()
             Case "RULE"
                 Dim nm = t(i).Text
