@@ -64,7 +64,7 @@ Partial Public Class FrmSubDivisionRateMaster
 
     End Sub
 
-    Private Sub DataGridView1_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataGridView1_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtMRP.Focus()
             ' Marked handled so the grid does not act on Enter itself.
@@ -75,7 +75,7 @@ Partial Public Class FrmSubDivisionRateMaster
     ''' <summary>
     ''' Uses the same column mapping as DataView_RowEnter; keep the two in step.
     ''' </summary>
-    Private Sub DataGridView1_RowEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_RowEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.RowEnter
 
         If (e.RowIndex = DataGridView1.Rows.Count - 1) Then Exit Sub
 
@@ -120,7 +120,7 @@ Partial Public Class FrmSubDivisionRateMaster
 
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 
@@ -136,7 +136,7 @@ Partial Public Class FrmSubDivisionRateMaster
     ''' On Enter, loads the product list filtered by the checked divisions, the department and,
     ''' optionally, existing rates.
     ''' </summary>
-    Private Sub CheckWOFix_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CheckWOFix_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles CheckWOFix.KeyDown
         Dim I As Integer, Div As String
         If e.KeyCode = Keys.Enter Then
             ' No product list is loaded until at least one division is checked.
@@ -175,5 +175,33 @@ Partial Public Class FrmSubDivisionRateMaster
             ' Focus moves to the freshly loaded product list.
             CboProduct.Focus()
         End If
+    End Sub
+
+    ''' <summary>The division list that CheckWOFix's product pick reads (the form had no Load to fill it).</summary>
+    Private Sub FrmSubDivisionRateMaster_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+        CboDivision = conset.FillListView(CboDivision, 517, "select Division Name,DivisionCode Code from Division order by Division", conset.MainCon, "ALL")
+    End Sub
+
+    ''' <summary>The rate rows in SubRateMaster (the list that DataView's F1 edit and Delete act on; its loader was missing).</summary>
+    Private Sub CmdView_Click(sender As System.Object, e As System.EventArgs) Handles CmdView.Click
+        Dim Ad As New SqlClient.SqlDataAdapter("select (Select Top 1 ProName from Product WITH (NOLOCK) where ProCode=S.ProCode) ItemName,ProCode,Rno,PerAmt,UpStaff,Updated,Uptime,Edistaff,Edidated," & _
+            "MrpPer [MRP %],MrpAmt [MRP AMT],SalRatePer [SAL %],SalRateAmt [SAL AMT],WholeSale1Per [CASH %],WholeSale1Amt [CASH AMT],WholeSale2Per [CREDIT %],WholeSale2Amt [CREDIT AMT]," & _
+            "WholeSale3Per [FUNC %],WholeSale3Amt [FUNC AMT],WholeSale4Per [Staff %],WholeSale4Amt [Staff AMT],WholeSale5Per [Commission %],WholeSale5Amt [Commission AMT],Active," & _
+            "MrpPer MRPPer,MrpAmt MRPAmt,SalRatePer,SalRateAmt,WholeSale1Per,WholeSale1Amt,WholeSale2Per,WholeSale2Amt,WholeSale3Per,WholeSale3Amt,WholeSale4Per,WholeSale4Amt,WholeSale5Per,WholeSale5Amt " & _
+            "from SubRateMaster S WITH (NOLOCK) where isnull(de,'')<>'Y' and isnull(active,'')<>'N' order by ItemName", MainStr)
+        Dim Dt As New DataTable
+        Ad.Fill(Dt)
+        With DataView
+            .DataSource = Nothing
+            .DataSource = Dt
+            ' % or AMT columns by CboType, as the product grid shows them; codes and the plain-named copies stay hidden.
+            For I As Integer = 1 To .Columns.Count - 1
+                .Columns(I).Visible = (I >= 3 And I <= 8) Or (I >= 9 And I <= 22 And ((I Mod 2 = 0) = (UCase(Trim(CboType.Text)) = "AMOUNT")))
+            Next
+            ViewDate = True
+            .Visible = True
+            .BringToFront()
+            .Focus()
+        End With
     End Sub
 End Class

@@ -106,7 +106,7 @@ NextCol:
                 .ActiveCell.Worksheet.SaveAs(Excel_File)
             End With
 
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objApp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(objApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objApp)
             objApp = Nothing
 
             MsfToExcelColor = True

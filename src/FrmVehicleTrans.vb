@@ -12,6 +12,12 @@ Partial Public Class FrmVehicleTrans
 
     Dim mail As New MailMessage()
     Dim EntMode As Integer
+    Private components As System.ComponentModel.IContainer
+    Dim TRANS As SqlTransaction
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
 
     Private Sub FrmVehicleTrans_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' This runs on every activation, so the size and position are restored after the form is

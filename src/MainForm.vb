@@ -64,13 +64,13 @@ Public Class MainForm
     '    OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
     'End Sub
 
-    'Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
-    '    OpenForm(FrmVehicleRateMaster, NoFlag)
-    'End Sub
+    Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
+        OpenForm(FrmVehicleRateMaster, NoFlag)
+    End Sub
 
-    'Public Sub MnuSubDivisionRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSubDivisionRateMaster.Click
-    '    OpenForm(FrmSubDivisionRateMaster, NoFlag)
-    'End Sub
+    Public Sub MnuSubDivisionRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSubDivisionRateMaster.Click
+        OpenForm(FrmSubDivisionRateMaster, NoFlag)
+    End Sub
 
     'Public Sub MnuDOPRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDOPRateMaster.Click
     '    OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
@@ -128,9 +128,9 @@ Public Class MainForm
     '    OpenForm(FrmDailyProduction, VFrmDailyProduction)
     'End Sub
 
-    'Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
-    '    OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
-    'End Sub
+    Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
+        OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
+    End Sub
 
     'Public Sub MnuDieselOilExpenses_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselOilExpenses.Click
     '    OpenForm(DieselOilExpenses, NoFlag)
@@ -264,17 +264,17 @@ Public Class MainForm
     '    End If
     'End Sub
 
-    'Public Sub MnuVehicleProfitLoss_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleProfitLoss.Click
-    '    OpenForm(FrmVehicleProfitLoss, NoFlag)
-    'End Sub
+    Public Sub MnuVehicleProfitLoss_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleProfitLoss.Click
+        OpenForm(FrmVehicleProfitLoss, NoFlag)
+    End Sub
 
-    'Public Sub MnuVehiclePL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePL.Click
-    '    OpenForm(FrmVehiclePL, VFrmVehiclePL)
-    'End Sub
+    Public Sub MnuVehiclePL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePL.Click
+        OpenForm(FrmVehiclePL, VFrmVehiclePL)
+    End Sub
 
-    'Public Sub MnuVehiclePaymentReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePaymentReport.Click
-    '    OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
-    'End Sub
+    Public Sub MnuVehiclePaymentReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePaymentReport.Click
+        OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
+    End Sub
 
     Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
         OpenForm(FrmCellActivationReport, NoFlag)

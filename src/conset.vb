@@ -181,7 +181,7 @@ Public Module conset
     End Function
 
     ''' <summary>numeric 1: the code is a number; 0: the code is text.</summary>
-    Public Function FillComboBox1(ByVal cbo As ComboBox, ByVal sql As String, ByVal con As SqlConnection, ByVal first As String, ByVal numeric As Integer) As ComboBox
+    Public Function FillComboBox1(ByVal cbo As ComboBox, ByVal sql As String, ByVal con As SqlConnection, ByVal first As String, Optional ByVal numeric As Integer = 1) As ComboBox
         cbo.Items.Clear()
         If first <> "" Then cbo.Items.Add(first)
         Dim r As SqlDataReader = SKDATA(sql, con)
