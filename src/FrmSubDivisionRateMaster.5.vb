@@ -180,6 +180,7 @@ Partial Public Class FrmSubDivisionRateMaster
     ''' <summary>The division list that CheckWOFix's product pick reads (the form had no Load to fill it).</summary>
     Private Sub FrmSubDivisionRateMaster_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         CboDivision = conset.FillListView(CboDivision, 517, "select Division Name,DivisionCode Code from Division order by Division", conset.MainCon, "ALL")
+        CboType.Items.AddRange(New Object() {"AMOUNT", "PERCENTAGE"})
     End Sub
 
     ''' <summary>The rate rows in SubRateMaster (the list that DataView's F1 edit and Delete act on; its loader was missing).</summary>
