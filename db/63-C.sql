@@ -123,11 +123,15 @@ ALTER TABLE ParamControl ADD ParamText varchar(100)
 GO
 ALTER TABLE ParamControl ADD ParamLong float
 GO
-CREATE TABLE VehicleMaster (SubCode float, VehiclePictPath varchar(100))
+CREATE TABLE VehicleMaster (SubCode float, VehiclePictPath varchar(100), Active varchar(100), de varchar(100))
 GO
 ALTER TABLE VehicleMaster ADD SubCode float
 GO
 ALTER TABLE VehicleMaster ADD VehiclePictPath varchar(100)
+GO
+ALTER TABLE VehicleMaster ADD Active varchar(100)
+GO
+ALTER TABLE VehicleMaster ADD de varchar(100)
 GO
 CREATE TABLE VehicleScheme (SchemeCode float, SchemeName varchar(100), SchemeOrder float, Active varchar(100))
 GO
@@ -387,10 +391,15 @@ CREATE TABLE Production (Rno int IDENTITY(1,1), MachineCode float, CategoryCode 
 GO
 USE ALNOZABACK
 GO
-CREATE TABLE EstProductionTran (Rno int IDENTITY(1,1), MachineCode float, CategoryCode varchar(100), Meterials varchar(100), RDate datetime, VehicleCode float, Driver_Code float, Oper_Code float, PSuperVisor float, PManager float, PHelper float, PRoadMaintainer float, StartKm float, EndKm float, Km float, StartHrs float, EndHrs float, Hrs float, Trips float, TotTon float, Rate float, Amount float, MacRate float, MacAmount float, VehRate float, VehAmount float, Shifts float, PitCode float, SUBPitCode float, Remarks varchar(100), Remarks1 varchar(100), EstDate datetime, SEstNo float, RefNo float, RecIssNo float, YearControl varchar(100), Node_Id varchar(100), CashCounterCode varchar(100), Branch varchar(100), updated datetime, upstaff varchar(100), uptime varchar(100), edi varchar(100), de varchar(100), IntLineSet float, RecIss varchar(100), Transfered varchar(100), DESTAFF varchar(100), dedated datetime, DEtime varchar(100))
+CREATE TABLE EstProductionTran (RNo int IDENTITY(1,1), MachineCode float, CategoryCode varchar(100), Meterials varchar(100), RDate datetime, VehicleCode float, Driver_Code float, Oper_Code float, PSuperVisor float, PManager float, PHelper float, PRoadMaintainer float, StartKm float, EndKm float, Km float, StartHrs float, EndHrs float, Hrs float, Trips float, TotTon float, Rate float, Amount float, MacRate float, MacAmount float, VehRate float, VehAmount float, Shifts float, PitCode float, SUBPitCode float, Remarks varchar(100), Remarks1 varchar(100), EstDate datetime, SEstNo float, RefNo float, RecIssNo float, YearControl varchar(100), Node_Id varchar(100), CashCounterCode varchar(100), Branch varchar(100), updated datetime, upstaff varchar(100), uptime varchar(100), edi varchar(100), de varchar(100), IntLineSet float, RecIss varchar(100), Transfered varchar(100), DESTAFF varchar(100), dedated datetime, DEtime varchar(100))
 GO
 
 USE ALNOZAMAIN
+GO
+-- the branch and this node's cash counter, when no earlier file has put them in
+IF NOT EXISTS (SELECT * FROM Branch WHERE BranchCode=1) INSERT INTO Branch (BranchCode, Branch, Active) VALUES (1, 'MAIN BRANCH', 'Y')
+GO
+IF NOT EXISTS (SELECT * FROM CashCounter WHERE CashCounterCode='1') INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES ('1', 'COUNTER 1', '1', 1, 'Y')
 GO
 INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (1, 'PACKAGE', 1, 'Y')
 INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (2, 'PER KM', 2, 'Y')
@@ -403,6 +412,7 @@ INSERT INTO Division (DivisionCode, Division) VALUES (631, 'GRANITE')
 INSERT INTO Product (ProCode, ProName, Category, Pieces, Active) VALUES (632, 'GRANITE SLAB', 'SALES', 0, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, Pieces, Active) VALUES (6320, 'GRANITE SLAB 2FT', '', 632, 1, 631, 'SALES', 0, 'Y')
 INSERT INTO RateMaster (SubCode, ProCode, PurRate, Mrp, SalRate, MrpPer, MRPAmt, SalRatePer, SalRateAmt, PerAmt, Active, de) VALUES (6320, 632, 900, 1200, 1100, 0, 1200, 0, 1100, 'A', 'Y', 'N')
+INSERT INTO SubRateMaster (ProCode, PerAmt, MrpAmt, MrpPer, SalRateAmt, SalRatePer, WholeSale1Amt, WholeSale1Per, WholeSale2Amt, WholeSale2Per, WholeSale3Amt, WholeSale3Per, WholeSale4Amt, WholeSale4Per, WholeSale5Amt, WholeSale5Per, UpStaff, Updated, Uptime, Active, de) VALUES (633, 'P', 0, 0, 0, 10, 0, 8, 0, 9, 0, 7, 0, 5, 0, 3, 'ADMIN', '01/Apr/2026', '10:0:0', 'Y', 'N')
 INSERT INTO Division (DivisionCode, Division) VALUES (632, 'TIPPER FLEET')
 INSERT INTO Product (ProCode, ProName, Category, Pieces, Active) VALUES (633, 'TIPPER', 'LOADS', 0, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, Pieces, Active) VALUES (6331, 'TN63 T 1001', '631', 633, 2, 632, 'LOADS', 4, 'Y')
@@ -412,6 +422,13 @@ INSERT INTO Customer (CusCode, CusName, Category, de) VALUES (6302, 'FUEL BUNK',
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('DRIVERBATACODE', '', 6391)
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('DRIVERINCENTIVECODE', '', 6392)
 INSERT INTO Meterial (MeterialCode, PartsName) VALUES (38, 'TOLL GATE')
+INSERT INTO VehicleMaster (SubCode, VehiclePictPath, Active, de) VALUES (6331, '', 'Y', 'N')
+INSERT INTO Shifts (ShiftCode, ShiftName) VALUES (1, 'DAY')
+INSERT INTO Shifts (ShiftCode, ShiftName) VALUES (2, 'NIGHT')
+INSERT INTO PitMaster (PitCode, PitName, Active) VALUES (1, 'NORTH PIT', 'Y')
+INSERT INTO Operator (Oper_Code, OperName, OperType, Retd, de) VALUES (631, 'RAJA', 'DRIVER', 'N', 'N')
+INSERT INTO OperDepartMent (Oper_Code, Branch, De) VALUES (631, 0, 'N')
+INSERT INTO OperDepartMent (Oper_Code, Branch, De) VALUES (631, 1, 'N')
 INSERT INTO Meterial (MeterialCode, PartsName) VALUES (40, 'TYRE')
 GO
 USE ALNOZATRAN2627

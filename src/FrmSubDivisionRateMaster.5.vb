@@ -185,7 +185,7 @@ Partial Public Class FrmSubDivisionRateMaster
 
     ''' <summary>The rate rows in SubRateMaster (the list that DataView's F1 edit and Delete act on; its loader was missing).</summary>
     Private Sub CmdView_Click(sender As System.Object, e As System.EventArgs) Handles CmdView.Click
-        Dim Ad As New SqlClient.SqlDataAdapter("select (Select Top 1 ProName from Product WITH (NOLOCK) where ProCode=S.ProCode) ItemName,ProCode,Rno,PerAmt,UpStaff,Updated,Uptime,Edistaff,Edidated," & _
+        Dim Ad As New SqlClient.SqlDataAdapter("select (Select Top 1 ProName from Product WITH (NOLOCK) where ProCode=S.ProCode) ItemName,ProCode,Rno rno,PerAmt,UpStaff,Updated,Uptime,Edistaff,Edidated," & _
             "MrpPer [MRP %],MrpAmt [MRP AMT],SalRatePer [SAL %],SalRateAmt [SAL AMT],WholeSale1Per [CASH %],WholeSale1Amt [CASH AMT],WholeSale2Per [CREDIT %],WholeSale2Amt [CREDIT AMT]," & _
             "WholeSale3Per [FUNC %],WholeSale3Amt [FUNC AMT],WholeSale4Per [Staff %],WholeSale4Amt [Staff AMT],WholeSale5Per [Commission %],WholeSale5Amt [Commission AMT],Active," & _
             "MrpPer MRPPer,MrpAmt MRPAmt,SalRatePer,SalRateAmt,WholeSale1Per,WholeSale1Amt,WholeSale2Per,WholeSale2Amt,WholeSale3Per,WholeSale3Amt,WholeSale4Per,WholeSale4Amt,WholeSale5Per,WholeSale5Amt " & _
