@@ -396,9 +396,7 @@ GO
 
 USE ALNOZAMAIN
 GO
--- the branch and this node's cash counter, when no earlier file has put them in
-IF NOT EXISTS (SELECT * FROM Branch WHERE BranchCode=1) INSERT INTO Branch (BranchCode, Branch, Active) VALUES (1, 'MAIN BRANCH', 'Y')
-GO
+-- this node's cash counter, when no earlier file has put it in
 IF NOT EXISTS (SELECT * FROM CashCounter WHERE CashCounterCode='1') INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES ('1', 'COUNTER 1', '1', 1, 'Y')
 GO
 INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (1, 'PACKAGE', 1, 'Y')
