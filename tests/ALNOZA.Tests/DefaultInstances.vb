@@ -112,9 +112,39 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmStatement
         End Get
     End Property
+    Public ReadOnly Property FrmSubDivisionRateMaster As ALNOZA.FrmSubDivisionRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSubDivisionRateMaster
+        End Get
+    End Property
     Public ReadOnly Property FrmTaxShow As ALNOZA.FrmTaxShow
         Get
             Return ALNOZA.My.MyProject.Forms.FrmTaxShow
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehiclePaymentReport As ALNOZA.FrmVehiclePaymentReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehiclePaymentReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehiclePL As ALNOZA.FrmVehiclePL
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehiclePL
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleProfitLoss As ALNOZA.FrmVehicleProfitLoss
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleProfitLoss
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleRateMaster As ALNOZA.FrmVehicleRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleTrans As ALNOZA.FrmVehicleTrans
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleTrans
         End Get
     End Property
     Public ReadOnly Property FrmVoucher As ALNOZA.FrmVoucher

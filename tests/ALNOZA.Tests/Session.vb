@@ -47,6 +47,7 @@ Public Module Session
         compcode = Setting("COMPCODE") : Node_Id = Setting("NODEID")
         TimeCaption = "21/Jul/2021      02:35:13 PM" ' the release stamp the login form's Load sets before the licence check
         consett()
+        MainForm.Show() ' the login form's constructor shows it, so the menus' forms load as they open
         Dialogs.Watch()
     End Sub
 
