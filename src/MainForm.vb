@@ -64,9 +64,9 @@ Public Class MainForm
     '    OpenForm(FrmSubDivisionRateMaster, NoFlag)
     'End Sub
 
-    'Public Sub MnuDOPRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDOPRateMaster.Click
-    '    OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
-    'End Sub
+    Public Sub MnuDOPRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDOPRateMaster.Click
+        OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
+    End Sub
 
     'Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
     '    OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
@@ -124,21 +124,21 @@ Public Class MainForm
     '    OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
     'End Sub
 
-    'Public Sub MnuDieselOilExpenses_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselOilExpenses.Click
-    '    OpenForm(DieselOilExpenses, NoFlag)
-    'End Sub
+    Public Sub MnuDieselOilExpenses_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselOilExpenses.Click
+        OpenForm(DieselOilExpenses, NoFlag)
+    End Sub
 
-    'Public Sub MnuDieselPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselPurchase.Click
-    '    OpenForm(FrmDieselPurchaseAndDistribution, VFrmDieselPurchaseAndDistribution)
-    'End Sub
+    Public Sub MnuDieselPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselPurchase.Click
+        OpenForm(FrmDieselPurchaseAndDistribution, VFrmDieselPurchaseAndDistribution)
+    End Sub
 
-    'Public Sub MnuDieselIssue_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselIssue.Click
-    '    OpenForm(FrmDieselIssue, VFrmDieselIssue)
-    'End Sub
+    Public Sub MnuDieselIssue_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselIssue.Click
+        OpenForm(FrmDieselIssue, VFrmDieselIssue)
+    End Sub
 
-    'Public Sub MnuBarrelToEquipMent_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBarrelToEquipMent.Click
-    '    OpenForm(FrmBarrelToEquipMent, VFrmBarrelToEquipMent)
-    'End Sub
+    Public Sub MnuBarrelToEquipMent_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBarrelToEquipMent.Click
+        OpenForm(FrmBarrelToEquipMent, VFrmBarrelToEquipMent)
+    End Sub
 
     'Public Sub MnuTravelsOrder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsOrder.Click
     '    OpenForm(FrmTravelsOrder, NoFlag)
@@ -240,21 +240,21 @@ Public Class MainForm
     '    OpenForm(FrmStockReport, VFrmStockReport)
     'End Sub
 
-    'Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
-    '    OpenForm(FrmDieselReport, VFrmDieselReport)
-    'End Sub
+    Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
+        OpenForm(FrmDieselReport, VFrmDieselReport)
+    End Sub
 
-    'Public Sub MnuExplosiveReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuExplosiveReport.Click
-    '    OpenForm(FrmExplosiveReport, VFrmExplosiveReport)
-    'End Sub
+    Public Sub MnuExplosiveReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuExplosiveReport.Click
+        OpenForm(FrmExplosiveReport, VFrmExplosiveReport)
+    End Sub
 
-    'Public Sub MnuEquipmentsReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEquipmentsReport.Click
-    '    If UCase(Trim(compcode)) = "SRR80" Or UCase(Trim(compcode)) = "SRR81" Or UCase(Trim(compcode)) = "SRR82" Or UCase(Trim(compcode)) = "SRRAP" Then
-    '        OpenForm(FrmEquipmentReportS, VFrmEquipmentsReports)
-    '    Else
-    '        OpenForm(FrmEquipmentsReport, VFrmEquipmentsReport)
-    '    End If
-    'End Sub
+    Public Sub MnuEquipmentsReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEquipmentsReport.Click
+        If UCase(Trim(compcode)) = "SRR80" Or UCase(Trim(compcode)) = "SRR81" Or UCase(Trim(compcode)) = "SRR82" Or UCase(Trim(compcode)) = "SRRAP" Then
+            OpenForm(FrmEquipmentReportS, VFrmEquipmentsReports)
+        Else
+            OpenForm(FrmEquipmentsReport, VFrmEquipmentsReport)
+        End If
+    End Sub
 
     'Public Sub MnuVehicleProfitLoss_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleProfitLoss.Click
     '    OpenForm(FrmVehicleProfitLoss, NoFlag)
