@@ -1,0 +1,461 @@
+Imports System.Reflection
+
+''' <summary>
+''' Group E (issue 13): the diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
+''' </summary>
+Public Class EFormsTests
+    ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
+    Private Shared ReadOnly Typed As New Queue(Of String)
+    Private Shared WithEvents Typist As Timer
+
+    Public Sub New()
+        Login()
+        App.MainForm.DtpServerDate.Value = Now
+        Typed.Clear()
+        If Typist Is Nothing Then
+            Typist = New Timer With {.Interval = 5}
+            Typist.Start()
+        End If
+    End Sub
+
+    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
+        If Typed.Count = 0 Then Return
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
+            Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
+            Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+            If box Is Nothing Or ok Is Nothing Then Continue For
+            box.Text = Typed.Dequeue()
+            ok.PerformClick()
+            Exit For
+        Next
+    End Sub
+
+    ''' <summary>The program's forms (its My.Forms default instances).</summary>
+    Private Shared ReadOnly Property App As ALNOZA.My.MyProject.MyForms
+        Get
+            Return ALNOZA.My.MyProject.Forms
+        End Get
+    End Property
+
+    Private Shared Function Tran(ByVal sql As String) As Object
+        Return Scalar(TRANDB, sql)
+    End Function
+
+    Private Shared Function Main(ByVal sql As String) As Object
+        Return Scalar(MAINDB, sql)
+    End Function
+
+    Private Shared Sub Answer(ByVal ParamArray answers() As String)
+        For Each a As String In answers
+            Dialogs.Answers.Enqueue(a)
+        Next
+    End Sub
+
+    Private Shared Function Today() As String
+        Return Now.ToString("dd/MMM/yyyy")
+    End Function
+
+    ' ---------- DieselOilExpenses ----------
+
+    Private Function OpenExpenses() As DieselOilExpenses
+        App.MainForm.MnuDieselOilExpenses_Click(App.MainForm.MnuDieselOilExpenses, EventArgs.Empty)
+        Dim f As DieselOilExpenses = App.DieselOilExpenses
+        Click(f.CmdAdd)
+        Return f
+    End Function
+
+    ''' <summary>One diesel line typed in and saved: Enter in the remarks, "No" to another entry, "Yes" to add.</summary>
+    Private Sub EnterExpense(ByVal f As DieselOilExpenses, ByVal amount As String)
+        f.CboSubProduct.Text = "TN30AB1234`32"
+        Press(f.CboSubProduct, Keys.Enter)
+        f.CmbParty.Text = "VEHICLE EXPENSES`201"
+        f.CmbParty1.Text = "DIESEL BUNK`101"
+        f.CboDOP.Text = "DIESEL"
+        f.TxtKM.Text = "1500"
+        f.TxtLtr.Text = "40"
+        f.TxtRate.Text = "92.50"
+        f.TxtAmount.Text = amount
+        f.TxtRemarks.Text = "trip fuel"
+        Answer("No", "Yes", "No")
+        Press(f.TxtRemarks, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesSaveTheBatch()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        Dim paid As Integer = Tran("select isnull(max(PaymentNo),0) from BControl")
+        EnterExpense(f, "3700")
+        Assert.Equal(paid + 1, CInt(Tran("select PaymentNo from BControl")))
+        Assert.Equal(3700D, CDec(Tran("select Amount from VehicleExpenses where RecPay='EXP' and RecIssNo=" & paid + 1)))
+        Assert.Equal("DIESEL", Tran("select DOP from VehicleExpenses where RecPay='EXP' and RecIssNo=" & paid + 1))
+        Assert.Equal(2, CInt(Tran("select count(*) from Collection where EntryPoint='DieselOilExpenses' and ProjectCode=26 and RecIssNo=" & paid + 1)))
+        Assert.Equal("CR", Tran("select Flag from Collection where RecIss='R' and CusCode=101 and RecIssNo=" & paid + 1))
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesRateComesFromTheDaysDOPRate()
+        Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Today() & "', 'DIESEL', 90.25, 900)")
+        Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Today() & "', 'DIESEL', 91.75, 901)")
+        Dim f As DieselOilExpenses = OpenExpenses()
+        f.CboDOP.Text = "DIESEL"
+        Press(f.CboDOP, Keys.Enter)
+        Assert.Equal("91.75", f.TxtRate.Text)
+        f.CboDOP.Text = "GAS"
+        Press(f.TxtRate, Keys.F1)
+        Assert.Equal("", f.TxtRate.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesRefuseAFutureDate()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        Dim before As Integer = Tran("select count(*) from VehicleExpenses")
+        f.DtpTranDate.Value = Now.AddDays(2)
+        f.CboSubProduct.Text = "TN30AB1234`32"
+        f.CmbParty.Text = "VEHICLE EXPENSES`201" : f.CmbParty1.Text = "DIESEL BUNK`101"
+        f.TxtKM.Text = "1" : f.TxtAmount.Text = "10"
+        Answer("No")
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Contains("Not Accept Future Date ", Seen)
+        Assert.Equal(before, CInt(Tran("select count(*) from VehicleExpenses")))
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesLineNeedsKMAndAmount()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        f.TxtKM.Text = ""
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Contains("Invalid Kilo Meter", Seen)
+        f.TxtKM.Text = "10" : f.TxtAmount.Text = ""
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Contains("Invalid Amount", Seen)
+        Assert.Equal(1, f.Msf.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesViewADateRange()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        EnterExpense(f, "1850")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        Dim n As Integer = Tran("select count(*) from VehicleExpenses where isnull(de,'')<>'Y' and RDate='" & Today() & "'")
+        Assert.Equal(n, f.DataGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Contains(f.DataGrid.Rows.Cast(Of DataGridViewRow), Function(r) Val(r.Cells("Amount").Value & "") = 1850)
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesDeleteNeedsAReasonThenSoftDeletes()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        EnterExpense(f, "777")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 777)
+        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
+        Dim no As Integer = row.Cells("RecIssNo").Value
+        Answer("Yes") : Typed.Enqueue("short")
+        Press(f.DataGrid, Keys.Delete)
+        Assert.Contains("Reason Minimum 10 Letters", Seen)
+        Answer("Yes") : Typed.Enqueue("entered twice by mistake")
+        Press(f.DataGrid, Keys.Delete)
+        Assert.Contains("Delete Over", Seen)
+        Assert.Equal("Y", Tran("select de from VehicleExpenses where RecIssNo=" & no))
+        Assert.Equal(0, CInt(Tran("select count(*) from Collection where isnull(de,'')<>'Y' and EntryPoint='DieselOilExpenses' and RecIssNo=" & no)))
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesPrintTheVoucherToThePrinterFile()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        EnterExpense(f, "555")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 555)
+        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
+        Dim out As String = Path.Combine(SKCurDir, "DOP.txt")
+        If IO.File.Exists(out) Then IO.File.Delete(out)
+        Answer("No")
+        Press(f.DataGrid, Keys.D)
+        Assert.True(IO.File.Exists(out))
+        Assert.Contains("555", IO.File.ReadAllText(out))
+    End Sub
+
+    ' ---------- FrmDOPRateMaster ----------
+
+    Private Function OpenRates() As FrmDOPRateMaster
+        App.MainForm.MnuDOPRateMaster_Click(App.MainForm.MnuDOPRateMaster, EventArgs.Empty)
+        Return App.FrmDOPRateMaster
+    End Function
+
+    Private Sub AddRate(ByVal f As FrmDOPRateMaster, ByVal dop As String, ByVal rate As String)
+        f.CboMetal.Text = dop
+        Press(f.CboMetal, Keys.Enter)
+        f.TxtGRate.Text = rate
+        Press(f.TxtGRate, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub RatesSaveAfterThePassword()
+        Dim f As FrmDOPRateMaster = OpenRates()
+        f.DtpDate.Value = Now.Date.AddDays(-3)
+        Press(f.DtpDate, Keys.Enter)
+        Dim group As Integer = Main("select isnull(max(RateGroup),0) from DOPRateMaster")
+        AddRate(f, "DIESEL", "94.5")
+        AddRate(f, "PETROL", "102")
+        Answer("Yes", "OK")
+        Press(f.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Assert.Contains("Saved", Seen)
+        Assert.Equal(2, CInt(Main("select count(*) from DOPRateMaster where RateGroup=" & group + 1)))
+        Assert.Equal(94.5D, CDec(Main("select Rate from DOPRateMaster where DOP='DIESEL' and RateGroup=" & group + 1)))
+        Assert.Equal(2, f.LstAdd.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RatesRefuseAWrongPasswordAndAnEmptyRate()
+        Dim f As FrmDOPRateMaster = OpenRates()
+        f.CboMetal.Text = "OIL"
+        Press(f.CboMetal, Keys.Enter)
+        f.TxtGRate.Text = ""
+        Press(f.TxtGRate, Keys.Enter)
+        Assert.Contains("Fill Rate", Seen)
+        Dim n As Integer = Main("select count(*) from DOPRateMaster")
+        Press(f.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
+        Assert.Contains("Sorry Invalid Password/User ", Seen)
+        Assert.Equal(n, CInt(Main("select count(*) from DOPRateMaster")))
+    End Sub
+
+    <Fact>
+    Public Sub RatesViewDeleteAndChart()
+        Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Now.AddDays(-10).ToString("dd/MMM/yyyy") & "', 'OIL', 310, 800)")
+        Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Now.AddDays(-10).ToString("dd/MMM/yyyy") & "', 'GAS', 70, 800)")
+        Dim f As FrmDOPRateMaster = OpenRates()
+        f.DtpFrDate.Value = Now.Date.AddDays(-10) : f.DtpToDate.Value = Now.Date.AddDays(-10)
+        Click(f.cmdView)
+        Assert.Equal(2, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Click(f.CmdGraph)
+        Dim chart As Object = f.Controls.Find("ChartSales", True)(0)
+        Assert.True(chart.Series(0).Points.Count >= 1)
+        f.DataProduct.CurrentCell = f.DataProduct.Rows(0).Cells("RateGroup")
+        Press(f.DataProduct, Keys.Delete)
+        Assert.Equal(2, CInt(Main("select count(*) from DOPRateMaster where de='Y' and RateGroup=800")))
+    End Sub
+
+    ' ---------- FrmDieselPurchaseAndDistribution ----------
+
+    Private Function OpenPurchase() As FrmDieselPurchaseAndDistribution
+        App.MainForm.MnuDieselPurchase_Click(App.MainForm.MnuDieselPurchase, EventArgs.Empty)
+        Dim f As FrmDieselPurchaseAndDistribution = App.FrmDieselPurchaseAndDistribution
+        Click(f.CmdAdd)
+        Return f
+    End Function
+
+    Private Sub AddLine(ByVal product As ComboBox, ByVal qty As TextBox, ByVal hrs As TextBox, ByVal equipment As String, ByVal litres As String, ByVal hours As String)
+        product.Text = equipment : qty.Text = litres : hrs.Text = hours
+        Press(hrs, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseSavesWithItsDistribution()
+        Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        f.CmbParty.Text = "DIESEL BUNK`101"
+        f.TxtBillNo.Text = "B-77" : f.TxtQty.Text = "100" : f.TxtRate.Text = "90"
+        Press(f.TxtRate, Keys.Enter)
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "60", "1200")
+        Answer("Yes", "Yes")
+        Click(f.CmdSave)
+        Assert.Equal(9000D, CDec(Tran("select Amount from Collection where RecIss='R' and Flag='CR' and RefNo=" & ref)))
+        Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where RecIss='I' and SubCode=31 and RefNo=" & ref)))
+        Assert.Equal(60D, CDec(Tran("select sum(Pieces) from VehicleExpenses where RecIss='I' and RefNo=" & ref)))
+        Assert.True(CInt(Tran("select count(*) from InventoryTrans where RefNo=" & ref)) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseRefusesBadInput()
+        Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+        f.TxtQty.Text = ""
+        Press(f.TxtQty, Keys.Enter)
+        Assert.Contains("Invalid LTR", Seen)
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "10", "")
+        Assert.Contains("Invalid HRS", Seen)
+        f.CmbParty.Text = ""
+        f.TxtQty.Text = "" : f.TxtAmount.Text = ""
+        Click(f.CmdSave)
+        Assert.Contains("Invalid Party", Seen)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseViewDetailsAndDelete()
+        Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        f.CmbParty.Text = "DIESEL BUNK`101"
+        f.TxtBillNo.Text = "B-88" : f.TxtQty.Text = "20" : f.TxtRate.Text = "90"
+        Press(f.TxtRate, Keys.Enter)
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "20", "1201")
+        Answer("Yes")
+        Click(f.CmdSave)
+        Click(f.CmdView)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.Button1)
+        Dim r As Integer = Enumerable.Range(1, f.MsfView.Rows.Count - 1).First(Function(i) Val(f.MsfView.Item(i, "RefNo") & "") = ref)
+        f.MsfView.Row = r
+        Assert.Equal(20D, CDec(Val(f.MsfView.Item(r, "Qty") & "")))
+        Typed.Enqueue("XX")
+        Press(f.MsfView, Keys.Delete)
+        Assert.Equal("Y", Tran("select de from Collection where RecIss='R' and RefNo=" & ref))
+        Assert.Equal(0, CInt(Tran("select count(*) from VehicleExpenses where isnull(de,'')<>'Y' and RefNo=" & ref)))
+    End Sub
+
+    ' ---------- FrmDieselIssue ----------
+
+    <Fact>
+    Public Sub IssueSavesAndShowsTheStockRegister()
+        App.MainForm.MnuDieselIssue_Click(App.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = App.FrmDieselIssue
+        Click(f.CmdAdd)
+        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        f.TxtRate.Text = "90"
+        Press(f.TxtRate, Keys.Enter)
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "15", "1300")
+        Answer("Yes", "Yes")
+        Click(f.CmdSave)
+        Assert.Equal(15D, CDec(Tran("select Pieces from VehicleExpenses where RecPay='LI' and RecIss='I' and RefNo=" & ref)))
+        Assert.Equal(15D, CDec(Tran("select Pieces from InventoryTrans where RecIss='I' and RefNo=" & ref)))
+        Click(f.CmdView)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.Button1)
+        Dim issued As Decimal = Tran("select sum(Pieces) from VehicleExpenses where isnull(de,'')<>'Y' and RecIss='I' and MeterialCode=24 and RDate='" & Today() & "'")
+        Dim total As Integer = Enumerable.Range(1, f.MsfDetails.Rows.Count - 1).First(Function(i) f.MsfDetails.Item(i, "EquipmentName") & "" = "Total")
+        Assert.Equal(issued, CDec(Val(f.MsfDetails.Item(total, "Issue") & "")))
+    End Sub
+
+    <Fact>
+    Public Sub IssueRefusesNoLitres()
+        App.MainForm.MnuDieselIssue_Click(App.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = App.FrmDieselIssue
+        Click(f.CmdAdd)
+        Click(f.CmdSave)
+        Assert.Contains("Invalid LTR", Seen)
+    End Sub
+
+    ' ---------- FrmBarrelToEquipMent ----------
+
+    <Fact>
+    Public Sub BarrelIssueSaves()
+        App.MainForm.MnuBarrelToEquipMent_Click(App.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
+        Dim f As FrmBarrelToEquipMent = App.FrmBarrelToEquipMent
+        Click(f.CmdAdd)
+        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        f.CmbParty.Text = "DIESEL EXPENSES`336.00001"
+        f.TxtRate.Text = "90"
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "25", "1400")
+        Answer("Yes")
+        Click(f.CmdSave)
+        Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='R' and SubCode=28 and RefNo=" & ref)))
+        Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='I' and SubCode=31 and MeterialCode=24 and RefNo=" & ref)))
+    End Sub
+
+    ' ---------- FrmEquipmentsReport and FrmEquipmentReportS ----------
+
+    Private Function OpenEquipment() As FrmEquipmentsReport
+        App.MainForm.MnuEquipmentsReport_Click(App.MainForm.MnuEquipmentsReport, EventArgs.Empty)
+        Return App.FrmEquipmentsReport
+    End Function
+
+    <Fact>
+    Public Sub EquipmentOpeningReadingAndReport()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.TxtHRS.Text = "1500" : f.TxtLtrs.Text = "30"
+        Answer("Yes", "Yes")
+        Click(f.cmdSave)
+        Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where Remarks='EQUIPMENT REPORT' and CurrFixHrs=1500")))
+        f.DtpFrDate.Value = Now.Date.AddDays(-1) : f.DtpToDate.Value = Now.Date
+        f.CmdView_Click(f.CmdView, EventArgs.Empty)
+        Dim input As Decimal = Tran("select sum(case when RecIss='R' then -Pieces else Pieces end) from VehicleExpenses where isnull(de,'')<>'Y' and SubCode=31 and MeterialCode=24")
+        Dim last As Integer = f.MsfReport.Rows.Count - 1
+        Assert.Equal("Total", f.MsfReport.Item(last, 1) & "")
+        Assert.Equal(input, CDec(Val(f.MsfReport.Item(last, 6) & "")))
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentCorrectAndDeleteARow()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.TxtHRS.Text = "1600" : f.TxtLtrs.Text = "12"
+        Answer("Yes", "Yes")
+        Click(f.cmdSave)
+        Dim rno As Integer = Tran("select max(RNo) from VehicleExpenses where CurrFixHrs=1600")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        f.CmdView_Click(f.CmdView, EventArgs.Empty)
+        f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
+        Typed.Enqueue("1610")
+        Press(f.MsfReport, Keys.E)
+        Assert.Equal(1610D, CDec(Tran("select NextFixHrs from VehicleExpenses where RNo=" & rno)))
+        f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
+        Typed.Enqueue("YY")
+        Press(f.MsfReport, Keys.Delete)
+        Assert.Contains("Invalid Password", Seen)
+        Typed.Enqueue("XX")
+        Press(f.MsfReport, Keys.Delete)
+        Assert.Equal("Y", Tran("select de from VehicleExpenses where RNo=" & rno))
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentOpeningNeedsHours()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.TxtHRS.Text = ""
+        Click(f.cmdSave)
+        Assert.Contains("Invalid Hours", Seen)
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentShiftReportForTheSRRCompanies()
+        Tran("insert into VehicleExpenses (SubCode, MeterialCode, RecIss, RDate, CurrFixHrs, NextFixHrs, Pieces, uptime, RefNo) values (31, 24, 'I', '" & Today() & "', 2000, 2008, 40, '09:00:00', 0)")
+        Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Today() & "', 'DIESEL', 95, 950)")
+        Dim saved As String = compcode
+        compcode = "SRR80"
+        Try
+            App.MainForm.MnuEquipmentsReport_Click(App.MainForm.MnuEquipmentsReport, EventArgs.Empty)
+            Dim f As FrmEquipmentReportS = App.FrmEquipmentReportS
+            f.CboSubProduct.Text = "EXCAVATOR EX1"
+            f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+            f.CmdView_Click(f.CmdView, EventArgs.Empty)
+            Assert.True(f.MsfReport.Rows.Count > 2)
+            Assert.Contains(Enumerable.Range(0, f.MsfReport.Cols.Count), Function(c) Val(f.MsfReport.Item(f.MsfReport.Rows.Count - 1, c) & "") = 40)
+        Finally
+            compcode = saved
+        End Try
+    End Sub
+
+    ' ---------- FrmDieselReport and FrmExplosiveReport ----------
+
+    <Fact>
+    Public Sub DieselStockReport()
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'R', 500, '" & Now.AddDays(-5).ToString("dd/MMM/yyyy") & "')")
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'I', 120, '" & Today() & "')")
+        App.MainForm.MnuDieselReport_Click(App.MainForm.MnuDieselReport, EventArgs.Empty)
+        Dim f As FrmDieselReport = App.FrmDieselReport
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.cmdView)
+        Dim open As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<'" & Today() & "'")
+        Dim close As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<='" & Today() & "'")
+        Dim g = f.MsfReport
+        Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "DIESEL")
+        Assert.Equal(open, CDec(Val(g.Item(r, "Opening Stock") & "")))
+        Assert.Equal(close, CDec(Val(g.Item(r, "Closing Stock") & "")))
+    End Sub
+
+    <Fact>
+    Public Sub ExplosiveStockReport()
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'R', 50, '" & Today() & "', 101, 1, 'E1', 1, 1)")
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'I', 20, '" & Today() & "', 101, 2, 'E2', 2, 1)")
+        App.MainForm.MnuExplosiveReport_Click(App.MainForm.MnuExplosiveReport, EventArgs.Empty)
+        Dim f As FrmExplosiveReport = App.FrmExplosiveReport
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.cmdView)
+        Dim g = f.MsfReport
+        Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "GELATIN")
+        Assert.Equal(50D, CDec(Val(g.Item(r, "Purchase") & "")))
+        Assert.Equal(20D, CDec(Val(g.Item(r, "Issue") & "")))
+    End Sub
+End Class
