@@ -35,7 +35,7 @@ GO
 INSERT INTO Customer (CusCode, CusName, Add1, City, Category, De) VALUES (101, 'DIESEL BUNK', 'MAIN ROAD', 'SALEM', 'VENDOR', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (336.00001, 'DIESEL EXPENSES', 'EXPENSES', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (201, 'VEHICLE EXPENSES', 'EXPENSES', 'N')
-INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (24, 'DIESEL', 'DSL', 1, 1, 1, 1, 0, 1, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (24, 'DIESEL', 'DSL', 4, 1, 1, 1, 0, 1, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (28, 'BARREL', 'BRL', 1, 1, 1, 1, 0, 2, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Sales, Active) VALUES (12, 'GELATIN', 'GEL', 1, 1, 1, 1, 0, 3, 'Y', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Sales, Active) VALUES (13, 'DETONATOR', 'DET', 1, 1, 1, 1, 0, 4, 'Y', 'Y')

@@ -69,6 +69,7 @@ Public Class EFormsTests
     Private Sub EnterExpense(ByVal f As DieselOilExpenses, ByVal amount As String)
         f.CboSubProduct.Text = "TN30AB1234`32"
         Press(f.CboSubProduct, Keys.Enter)
+        f.CboSubProName.Text = "DIESEL`24"
         f.CmbParty.Text = "VEHICLE EXPENSES`201"
         f.CmbParty1.Text = "DIESEL BUNK`101"
         f.CboDOP.Text = "DIESEL"
@@ -111,7 +112,7 @@ Public Class EFormsTests
         Dim f As DieselOilExpenses = OpenExpenses()
         Dim before As Integer = Tran("select count(*) from VehicleExpenses")
         f.DtpTranDate.Value = Now.AddDays(2)
-        f.CboSubProduct.Text = "TN30AB1234`32"
+        f.CboSubProduct.Text = "TN30AB1234`32" : f.CboSubProName.Text = "DIESEL`24"
         f.CmbParty.Text = "VEHICLE EXPENSES`201" : f.CmbParty1.Text = "DIESEL BUNK`101"
         f.TxtKM.Text = "1" : f.TxtAmount.Text = "10"
         Answer("No")
