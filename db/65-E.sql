@@ -32,6 +32,38 @@ GO
 CREATE TABLE SMSTable (Message varchar(1000), InsertDate datetime, InsertTime datetime, Send varchar(1), PortNo varchar(50), Node_Id varchar(30),
   CusCode numeric(18,5), Mobile varchar(20))
 GO
+-- Columns of the above that the same tables lack where an earlier db/ file defines them first (an ALTER that finds
+-- the column there already fails harmlessly).
+ALTER TABLE SubProduct ADD Pieces numeric(18,3)
+GO
+ALTER TABLE SubProduct ADD Sorder numeric(18,0)
+GO
+ALTER TABLE SubProduct ADD PurchaseReturn varchar(1)
+GO
+ALTER TABLE Category ADD Category varchar(50)
+GO
+ALTER TABLE BankMaster ADD BankAcCode numeric(18,5)
+GO
+ALTER TABLE Branch ADD BranchCode numeric(18,0)
+GO
+ALTER TABLE Branch ADD Active varchar(1)
+GO
+ALTER TABLE CashCounter ADD CashCounterCode numeric(18,0)
+GO
+ALTER TABLE CashCounter ADD CashCounter varchar(100)
+GO
+ALTER TABLE CashCounter ADD BranchCode numeric(18,0)
+GO
+ALTER TABLE CashCounter ADD Active varchar(1)
+GO
+ALTER TABLE VehicleMaintain ADD FixedDate datetime
+GO
+ALTER TABLE VehicleMaintain ADD TmpNextDue numeric(18,2)
+GO
+ALTER TABLE VehicleMaintain ADD TmpNextDueDate datetime
+GO
+ALTER TABLE VehicleMaintain ADD Transfered varchar(1)
+GO
 INSERT INTO Customer (CusCode, CusName, Add1, City, Category, De) VALUES (101, 'DIESEL BUNK', 'MAIN ROAD', 'SALEM', 'VENDOR', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (336.00001, 'DIESEL EXPENSES', 'EXPENSES', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (201, 'VEHICLE EXPENSES', 'EXPENSES', 'N')
@@ -49,11 +81,7 @@ INSERT INTO PCounter (CounterCode, Counter) VALUES (2, 'QUARRY')
 INSERT INTO Product (ProCode, ProName) VALUES (1, 'FUEL')
 INSERT INTO Product (ProCode, ProName) VALUES (2, 'EXCAVATOR')
 INSERT INTO Product (ProCode, ProName) VALUES (3, 'TIPPER')
-INSERT INTO Branch (BranchCode, Branch, Active) VALUES (1, 'MAIN', 'Y')
-INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES (1, 'COUNTER 1', '1', 1, 'Y')
-INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (13, 'QUARRY', 'Y')
 INSERT INTO SecurityMast (ControlCode, Oper_Code, Visible, Access) VALUES ('SK5', 1, 'Y', 'Y')
-INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('CASHCODE', 1)
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, NextDue, TmpNextDue, Active) VALUES (1, 'ENGINE OIL', 'KILO METER', 'OIL FILTER', 32, 3, 0, 0, 'Y')
 GO
 USE ALNOZATRAN2627
@@ -94,7 +122,50 @@ CREATE TABLE InventoryTrans (CusCode numeric(18,5), SubCode numeric(18,0), Proco
   Branch numeric(18,0), IssBranch numeric(18,0), Node_Id varchar(30), Active varchar(1),
   updated datetime, upstaff numeric(18,0), uptime datetime, de varchar(1))
 GO
-INSERT INTO BControl (PaymentNo, RefNo, TyreTransNo, YearControl) VALUES (0, 0, 0, 'A')
+-- Columns of the above that the same tables lack where an earlier db/ file defines them first (an ALTER that finds
+-- the column there already fails harmlessly).
+ALTER TABLE BControl ADD PaymentNo numeric(18,0)
+GO
+ALTER TABLE BControl ADD TyreTransNo numeric(18,0)
+GO
+ALTER TABLE Collection ADD InvoiceNo varchar(50)
+GO
+ALTER TABLE Collection ADD Transfered varchar(1)
+GO
+ALTER TABLE Collection ADD DelReason varchar(200)
+GO
+ALTER TABLE Collection ADD DeStaff numeric(18,0)
+GO
+ALTER TABLE Collection ADD DeDated datetime
+GO
+ALTER TABLE Collection ADD DeTime datetime
+GO
+ALTER TABLE OutStanding ADD BillNo varchar(50)
+GO
+ALTER TABLE OutStanding ADD Flag varchar(10)
+GO
+ALTER TABLE OutStanding ADD RefNo numeric(18,0)
+GO
+ALTER TABLE OutStanding ADD RecIssNo numeric(18,0)
+GO
+ALTER TABLE OutStanding ADD YearControl varchar(10)
+GO
+ALTER TABLE OutStanding ADD Branch numeric(18,0)
+GO
+ALTER TABLE OutStanding ADD Node_Id varchar(30)
+GO
+ALTER TABLE OutStanding ADD CashCounterCode varchar(30)
+GO
+ALTER TABLE OutStanding ADD Transfered varchar(1)
+GO
+ALTER TABLE OutStanding ADD DelReason varchar(200)
+GO
+ALTER TABLE OutStanding ADD DeStaff numeric(18,0)
+GO
+ALTER TABLE OutStanding ADD DeDated datetime
+GO
+ALTER TABLE OutStanding ADD DeTime datetime
+GO
 INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (101, 'CREDITORS', 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (336.00001, 'EXPENSES', 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (201, 'EXPENSES', 'N')

@@ -10,7 +10,7 @@ Public Class EFormsTests
 
     Public Sub New()
         Login()
-        App.MainForm.DtpServerDate.Value = Now
+        Forms.MainForm.DtpServerDate.Value = Now
         Typed.Clear()
         If Typist Is Nothing Then
             Typist = New Timer With {.Interval = 5}
@@ -20,7 +20,7 @@ Public Class EFormsTests
 
     Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
         If Typed.Count = 0 Then Return
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
             Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
             Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
@@ -30,13 +30,6 @@ Public Class EFormsTests
             Exit For
         Next
     End Sub
-
-    ''' <summary>The program's forms (its My.Forms default instances).</summary>
-    Private Shared ReadOnly Property App As ALNOZA.My.MyProject.MyForms
-        Get
-            Return ALNOZA.My.MyProject.Forms
-        End Get
-    End Property
 
     Private Shared Function Tran(ByVal sql As String) As Object
         Return Scalar(TRANDB, sql)
@@ -59,8 +52,8 @@ Public Class EFormsTests
     ' ---------- DieselOilExpenses ----------
 
     Private Function OpenExpenses() As DieselOilExpenses
-        App.MainForm.MnuDieselOilExpenses_Click(App.MainForm.MnuDieselOilExpenses, EventArgs.Empty)
-        Dim f As DieselOilExpenses = App.DieselOilExpenses
+        Forms.MainForm.MnuDieselOilExpenses_Click(Forms.MainForm.MnuDieselOilExpenses, EventArgs.Empty)
+        Dim f As DieselOilExpenses = Forms.DieselOilExpenses
         Click(f.CmdAdd)
         Return f
     End Function
@@ -182,8 +175,8 @@ Public Class EFormsTests
     ' ---------- FrmDOPRateMaster ----------
 
     Private Function OpenRates() As FrmDOPRateMaster
-        App.MainForm.MnuDOPRateMaster_Click(App.MainForm.MnuDOPRateMaster, EventArgs.Empty)
-        Return App.FrmDOPRateMaster
+        Forms.MainForm.MnuDOPRateMaster_Click(Forms.MainForm.MnuDOPRateMaster, EventArgs.Empty)
+        Return Forms.FrmDOPRateMaster
     End Function
 
     Private Sub AddRate(ByVal f As FrmDOPRateMaster, ByVal dop As String, ByVal rate As String)
@@ -242,8 +235,8 @@ Public Class EFormsTests
     ' ---------- FrmDieselPurchaseAndDistribution ----------
 
     Private Function OpenPurchase() As FrmDieselPurchaseAndDistribution
-        App.MainForm.MnuDieselPurchase_Click(App.MainForm.MnuDieselPurchase, EventArgs.Empty)
-        Dim f As FrmDieselPurchaseAndDistribution = App.FrmDieselPurchaseAndDistribution
+        Forms.MainForm.MnuDieselPurchase_Click(Forms.MainForm.MnuDieselPurchase, EventArgs.Empty)
+        Dim f As FrmDieselPurchaseAndDistribution = Forms.FrmDieselPurchaseAndDistribution
         Click(f.CmdAdd)
         Return f
     End Function
@@ -309,8 +302,8 @@ Public Class EFormsTests
 
     <Fact>
     Public Sub IssueSavesAndShowsTheStockRegister()
-        App.MainForm.MnuDieselIssue_Click(App.MainForm.MnuDieselIssue, EventArgs.Empty)
-        Dim f As FrmDieselIssue = App.FrmDieselIssue
+        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = Forms.FrmDieselIssue
         Click(f.CmdAdd)
         Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
         f.TxtRate.Text = "90"
@@ -330,8 +323,8 @@ Public Class EFormsTests
 
     <Fact>
     Public Sub IssueRefusesNoLitres()
-        App.MainForm.MnuDieselIssue_Click(App.MainForm.MnuDieselIssue, EventArgs.Empty)
-        Dim f As FrmDieselIssue = App.FrmDieselIssue
+        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = Forms.FrmDieselIssue
         Click(f.CmdAdd)
         Click(f.CmdSave)
         Assert.Contains("Invalid LTR", Seen)
@@ -341,8 +334,8 @@ Public Class EFormsTests
 
     <Fact>
     Public Sub BarrelIssueSaves()
-        App.MainForm.MnuBarrelToEquipMent_Click(App.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
-        Dim f As FrmBarrelToEquipMent = App.FrmBarrelToEquipMent
+        Forms.MainForm.MnuBarrelToEquipMent_Click(Forms.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
+        Dim f As FrmBarrelToEquipMent = Forms.FrmBarrelToEquipMent
         Click(f.CmdAdd)
         Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
         f.CmbParty.Text = "DIESEL EXPENSES`336.00001"
@@ -357,8 +350,8 @@ Public Class EFormsTests
     ' ---------- FrmEquipmentsReport and FrmEquipmentReportS ----------
 
     Private Function OpenEquipment() As FrmEquipmentsReport
-        App.MainForm.MnuEquipmentsReport_Click(App.MainForm.MnuEquipmentsReport, EventArgs.Empty)
-        Return App.FrmEquipmentsReport
+        Forms.MainForm.MnuEquipmentsReport_Click(Forms.MainForm.MnuEquipmentsReport, EventArgs.Empty)
+        Return Forms.FrmEquipmentsReport
     End Function
 
     <Fact>
@@ -416,8 +409,8 @@ Public Class EFormsTests
         Dim saved As String = compcode
         compcode = "SRR80"
         Try
-            App.MainForm.MnuEquipmentsReport_Click(App.MainForm.MnuEquipmentsReport, EventArgs.Empty)
-            Dim f As FrmEquipmentReportS = App.FrmEquipmentReportS
+            Forms.MainForm.MnuEquipmentsReport_Click(Forms.MainForm.MnuEquipmentsReport, EventArgs.Empty)
+            Dim f As FrmEquipmentReportS = Forms.FrmEquipmentReportS
             f.CboSubProduct.Text = "EXCAVATOR EX1"
             f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
             f.CmdView_Click(f.CmdView, EventArgs.Empty)
@@ -434,8 +427,8 @@ Public Class EFormsTests
     Public Sub DieselStockReport()
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'R', 500, '" & Now.AddDays(-5).ToString("dd/MMM/yyyy") & "')")
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'I', 120, '" & Today() & "')")
-        App.MainForm.MnuDieselReport_Click(App.MainForm.MnuDieselReport, EventArgs.Empty)
-        Dim f As FrmDieselReport = App.FrmDieselReport
+        Forms.MainForm.MnuDieselReport_Click(Forms.MainForm.MnuDieselReport, EventArgs.Empty)
+        Dim f As FrmDieselReport = Forms.FrmDieselReport
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         Click(f.cmdView)
         Dim open As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<'" & Today() & "'")
@@ -450,8 +443,8 @@ Public Class EFormsTests
     Public Sub ExplosiveStockReport()
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'R', 50, '" & Today() & "', 101, 1, 'E1', 1, 1)")
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'I', 20, '" & Today() & "', 101, 2, 'E2', 2, 1)")
-        App.MainForm.MnuExplosiveReport_Click(App.MainForm.MnuExplosiveReport, EventArgs.Empty)
-        Dim f As FrmExplosiveReport = App.FrmExplosiveReport
+        Forms.MainForm.MnuExplosiveReport_Click(Forms.MainForm.MnuExplosiveReport, EventArgs.Empty)
+        Dim f As FrmExplosiveReport = Forms.FrmExplosiveReport
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         Click(f.cmdView)
         Dim g = f.MsfReport
