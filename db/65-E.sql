@@ -81,6 +81,8 @@ INSERT INTO PCounter (CounterCode, Counter) VALUES (2, 'QUARRY')
 INSERT INTO Product (ProCode, ProName) VALUES (1, 'FUEL')
 INSERT INTO Product (ProCode, ProName) VALUES (2, 'EXCAVATOR')
 INSERT INTO Product (ProCode, ProName) VALUES (3, 'TIPPER')
+INSERT INTO Branch (BranchCode, Branch, Active) VALUES (1, 'MAIN BRANCH', 'Y')
+INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES (1, 'COUNTER 1', '1', 1, 'Y')
 INSERT INTO SecurityMast (ControlCode, Oper_Code, Visible, Access) VALUES ('SK5', 1, 'Y', 'Y')
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, NextDue, TmpNextDue, Active) VALUES (1, 'ENGINE OIL', 'KILO METER', 'OIL FILTER', 32, 3, 0, 0, 'Y')
 GO
@@ -111,8 +113,8 @@ CREATE TABLE VehicleExpenses (RNo int IDENTITY(1,1), DriverCode numeric(18,5), C
   RunningKM numeric(18,2), RunningHrs numeric(18,2), RDate datetime, BillDate datetime, BillNo varchar(50), SubCode numeric(18,0), MeterialCode numeric(18,0),
   Pieces numeric(18,3), Ltr numeric(18,2), Rate numeric(18,2), Amount numeric(18,2), DOP varchar(20), FullTank varchar(10), TranNo varchar(50),
   RefNo numeric(18,0), RecIssNo numeric(18,0), YearControl varchar(10), Remarks varchar(200), Remark1 varchar(200), ChqNo varchar(30), ChqDate datetime,
-  Node_Id varchar(30), CashCounterCode varchar(30), Branch numeric(18,0), ProjectCode numeric(18,0), RecPay varchar(10), RecIss varchar(1), Flag varchar(10),
-  updated datetime, upstaff numeric(18,0), uptime datetime, edi varchar(1), EdiStaff numeric(18,0), de varchar(1), Transfered varchar(1),
+  Node_Id varchar(30), cashcountercode varchar(30), Branch numeric(18,0), ProjectCode numeric(18,0), RecPay varchar(10), RecIss varchar(1), Flag varchar(10),
+  updated datetime, upstaff numeric(18,0), uptime datetime, edi varchar(1), EdiStaff numeric(18,0), De varchar(1), Transfered varchar(1),
   Adjt varchar(1), AdjtDate datetime, AdjtTime datetime, AdjtStaff numeric(18,0), AdjtRefNo numeric(18,0),
   DelReason varchar(200), DeStaff numeric(18,0), DeDated datetime, DeTime datetime)
 GO

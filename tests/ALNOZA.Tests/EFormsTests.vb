@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports ALNOZA.My.MyProject
 
 ''' <summary>
 ''' Group E (issue 13): the diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
@@ -6,7 +7,7 @@ Imports System.Reflection
 Public Class EFormsTests
     ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
     Private Shared ReadOnly Typed As New Queue(Of String)
-    Private Shared WithEvents Typist As Timer
+    <ThreadStatic> Private Shared Typist As Timer
 
     Public Sub New()
         Login()
@@ -14,11 +15,12 @@ Public Class EFormsTests
         Typed.Clear()
         If Typist Is Nothing Then
             Typist = New Timer With {.Interval = 5}
+            AddHandler Typist.Tick, AddressOf Typist_Tick
             Typist.Start()
         End If
     End Sub
 
-    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
+    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs)
         If Typed.Count = 0 Then Return
         For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
@@ -166,10 +168,11 @@ Public Class EFormsTests
         f.DataGrid.CurrentCell = row.Cells("RecIssNo")
         Dim out As String = Path.Combine(SKCurDir, "DOP.txt")
         If IO.File.Exists(out) Then IO.File.Delete(out)
-        Answer("No")
+        Answer("Yes", "No")
         Press(f.DataGrid, Keys.D)
         Assert.True(IO.File.Exists(out))
-        Assert.Contains("555", IO.File.ReadAllText(out))
+        Assert.Contains("VEHICLE NO : TN30AB1234", IO.File.ReadAllText(out))
+        Assert.Contains("DIESEL     : 40 Ltr", IO.File.ReadAllText(out))
     End Sub
 
     ' ---------- FrmDOPRateMaster ----------
