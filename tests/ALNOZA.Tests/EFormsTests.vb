@@ -5,32 +5,12 @@ Imports ALNOZA.My.MyProject
 ''' Group E (issue 13): the diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
 ''' </summary>
 Public Class EFormsTests
-    ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
-    Private Shared ReadOnly Typed As New Queue(Of String)
-    <ThreadStatic> Private Shared Typist As Timer
-
     Public Sub New()
         Login()
         Forms.MainForm.DtpServerDate.Value = Now
-        Typed.Clear()
-        If Typist Is Nothing Then
-            Typist = New Timer With {.Interval = 5}
-            AddHandler Typist.Tick, AddressOf Typist_Tick
-            Typist.Start()
-        End If
-    End Sub
-
-    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs)
-        If Typed.Count = 0 Then Return
-        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
-            If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
-            Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
-            Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
-            If box Is Nothing Or ok Is Nothing Then Continue For
-            box.Text = Typed.Dequeue()
-            ok.PerformClick()
-            Exit For
-        Next
+        ' The start's seed row of Branch has no BranchCode (its Branch column holds the code); the forms list
+        ' branches by BranchCode and take the only one, so that row is set aside (a seed conflict for the lead).
+        Main("update Branch set Active='N' where BranchCode is null")
     End Sub
 
     Private Shared Function Tran(ByVal sql As String) As Object
@@ -83,10 +63,11 @@ Public Class EFormsTests
         Dim paid As Integer = Tran("select isnull(max(PaymentNo),0) from BControl")
         EnterExpense(f, "3700")
         Assert.Equal(paid + 1, CInt(Tran("select PaymentNo from BControl")))
-        Assert.Equal(3700D, CDec(Tran("select Amount from VehicleExpenses where RecPay='EXP' and RecIssNo=" & paid + 1)))
-        Assert.Equal("DIESEL", Tran("select DOP from VehicleExpenses where RecPay='EXP' and RecIssNo=" & paid + 1))
-        Assert.Equal(2, CInt(Tran("select count(*) from Collection where EntryPoint='DieselOilExpenses' and ProjectCode=26 and RecIssNo=" & paid + 1)))
-        Assert.Equal("CR", Tran("select Flag from Collection where RecIss='R' and CusCode=101 and RecIssNo=" & paid + 1))
+        Dim ref As String = " and RefNo=" & Tran("select RefNo from BControl")
+        Assert.Equal(3700D, CDec(Tran("select Amount from VehicleExpenses where RecPay='EXP'" & ref)))
+        Assert.Equal("DIESEL", Tran("select DOP from VehicleExpenses where RecPay='EXP'" & ref))
+        Assert.Equal(2, CInt(Tran("select count(*) from Collection where EntryPoint='DieselOilExpenses' and ProjectCode=26" & ref)))
+        Assert.Equal("CR", Tran("select Flag from Collection where RecIss='R' and CusCode=101" & ref))
     End Sub
 
     <Fact>
@@ -148,10 +129,10 @@ Public Class EFormsTests
         Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 777)
         f.DataGrid.CurrentCell = row.Cells("RecIssNo")
         Dim no As Integer = row.Cells("RecIssNo").Value
-        Answer("Yes") : Typed.Enqueue("short")
+        Answer("Yes", "short")
         Press(f.DataGrid, Keys.Delete)
         Assert.Contains("Reason Minimum 10 Letters", Seen)
-        Answer("Yes") : Typed.Enqueue("entered twice by mistake")
+        Answer("Yes", "entered twice by mistake")
         Press(f.DataGrid, Keys.Delete)
         Assert.Contains("Delete Over", Seen)
         Assert.Equal("Y", Tran("select de from VehicleExpenses where RecIssNo=" & no))
@@ -295,7 +276,7 @@ Public Class EFormsTests
         Dim r As Integer = Enumerable.Range(1, f.MsfView.Rows.Count - 1).First(Function(i) Val(f.MsfView.Item(i, "RefNo") & "") = ref)
         f.MsfView.Row = r
         Assert.Equal(20D, CDec(Val(f.MsfView.Item(r, "Qty") & "")))
-        Typed.Enqueue("XX")
+        Answer("XX")
         Press(f.MsfView, Keys.Delete)
         Assert.Equal("Y", Tran("select de from Collection where RecIss='R' and RefNo=" & ref))
         Assert.Equal(0, CInt(Tran("select count(*) from VehicleExpenses where isnull(de,'')<>'Y' and RefNo=" & ref)))
@@ -362,7 +343,6 @@ Public Class EFormsTests
         Dim f As FrmEquipmentsReport = OpenEquipment()
         f.CboSubProduct.Text = "EXCAVATOR EX1"
         f.TxtHRS.Text = "1500" : f.TxtLtrs.Text = "30"
-        Answer("Yes", "Yes")
         Click(f.cmdSave)
         Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where Remarks='EQUIPMENT REPORT' and CurrFixHrs=1500")))
         f.DtpFrDate.Value = Now.Date.AddDays(-1) : f.DtpToDate.Value = Now.Date
@@ -378,20 +358,19 @@ Public Class EFormsTests
         Dim f As FrmEquipmentsReport = OpenEquipment()
         f.CboSubProduct.Text = "EXCAVATOR EX1"
         f.TxtHRS.Text = "1600" : f.TxtLtrs.Text = "12"
-        Answer("Yes", "Yes")
         Click(f.cmdSave)
         Dim rno As Integer = Tran("select max(RNo) from VehicleExpenses where CurrFixHrs=1600")
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         f.CmdView_Click(f.CmdView, EventArgs.Empty)
         f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
-        Typed.Enqueue("1610")
+        Answer("1610")
         Press(f.MsfReport, Keys.E)
         Assert.Equal(1610D, CDec(Tran("select NextFixHrs from VehicleExpenses where RNo=" & rno)))
         f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
-        Typed.Enqueue("YY")
+        Answer("YY")
         Press(f.MsfReport, Keys.Delete)
         Assert.Contains("Invalid Password", Seen)
-        Typed.Enqueue("XX")
+        Answer("XX")
         Press(f.MsfReport, Keys.Delete)
         Assert.Equal("Y", Tran("select de from VehicleExpenses where RNo=" & rno))
     End Sub
@@ -417,8 +396,9 @@ Public Class EFormsTests
             f.CboSubProduct.Text = "EXCAVATOR EX1"
             f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
             f.CmdView_Click(f.CmdView, EventArgs.Empty)
-            Assert.True(f.MsfReport.Rows.Count > 2)
-            Assert.Contains(Enumerable.Range(0, f.MsfReport.Cols.Count), Function(c) Val(f.MsfReport.Item(f.MsfReport.Rows.Count - 1, c) & "") = 40)
+            Dim g = f.MsfReport
+            Dim r As Integer = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
+            Assert.Equal({2000.0, 2008.0, 8.0, 95.0}, {Val(g.Item(r, 2) & ""), Val(g.Item(r, 3) & ""), Val(g.Item(r, 4) & ""), Val(g.Item(r, 10) & "")})
         Finally
             compcode = saved
         End Try
