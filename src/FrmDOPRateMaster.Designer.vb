@@ -58,7 +58,7 @@ Partial Class FrmDOPRateMaster
         Me.cmdAdd = New System.Windows.Forms.Button()
         CType(Me.DataProduct, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.FrameView.SuspendLayout()
-        'CType(Me.ChartSales, System.ComponentModel.ISupportInitialize).BeginInit() (Mono's Chart does not implement ISupportInitialize)
+        CType(Me.ChartSales, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -506,7 +506,7 @@ Partial Class FrmDOPRateMaster
         CType(Me.DataProduct, System.ComponentModel.ISupportInitialize).EndInit()
         Me.FrameView.ResumeLayout(False)
         Me.FrameView.PerformLayout()
-        'CType(Me.ChartSales, System.ComponentModel.ISupportInitialize).EndInit() (Mono's Chart does not implement ISupportInitialize)
+        CType(Me.ChartSales, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
         Me.ResumeLayout(False)
