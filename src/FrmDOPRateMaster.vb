@@ -400,7 +400,7 @@ ExitSub:
                 .DataSource = ds.Tables("DOP" & Node_Id)
                 .Columns(0).Width = 200
                 .Columns(1).Visible = False
-                .Columns(3).Width = 0
+                .Columns(3).Visible = False
                 .Columns(5).Width = 150
                 .RowsDefaultCellStyle.BackColor = Color.PowderBlue
                 .Refresh()

@@ -31,6 +31,41 @@ Public Class EFormsTests
         Return Now.ToString("dd/MMM/yyyy")
     End Function
 
+    ''' <summary>Runs the action with an answerer in front of Dialogs: answer(box) takes the boxes it knows (True), Dialogs the rest.</summary>
+    Private Shared Sub WithAnswerer(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>F4 on a grid: the save dialog gets a new file name in the program folder and Save; the file's text.</summary>
+    Private Shared Function Export(ByVal grid As Control) As String
+        Dim file As String = Path.Combine(SKCurDir, "export-" & Guid.NewGuid.ToString("N") & ".xls")
+        WithAnswerer(Function(box)
+                         Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                         Dim save As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
+                         If name Is Nothing Or save Is Nothing Then Return False
+                         name.Text = file : save.PerformClick()
+                         Return True
+                     End Function, Sub() Press(grid, Keys.F4))
+        Assert.True(IO.File.Exists(file))
+        Return IO.File.ReadAllText(file)
+    End Function
+
     ' ---------- DieselOilExpenses ----------
 
     Private Function OpenExpenses() As DieselOilExpenses
@@ -206,8 +241,10 @@ Public Class EFormsTests
         Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Now.AddDays(-10).ToString("dd/MMM/yyyy") & "', 'GAS', 70, 800)")
         Dim f As FrmDOPRateMaster = OpenRates()
         f.DtpFrDate.Value = Now.Date.AddDays(-10) : f.DtpToDate.Value = Now.Date.AddDays(-10)
+        f.CboMetalV.Text = "OIL"
         Click(f.cmdView)
-        Assert.Equal(2, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Equal(310D, CDec(f.DataProduct.Rows(0).Cells("Rate").Value))
         Click(f.CmdGraph)
         Dim chart As Object = f.Controls.Find("ChartSales", True)(0)
         Assert.True(chart.Series(0).Points.Count >= 1)
@@ -244,6 +281,57 @@ Public Class EFormsTests
         Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where RecIss='I' and SubCode=31 and RefNo=" & ref)))
         Assert.Equal(60D, CDec(Tran("select sum(Pieces) from VehicleExpenses where RecIss='I' and RefNo=" & ref)))
         Assert.True(CInt(Tran("select count(*) from InventoryTrans where RefNo=" & ref)) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseAsksTheOTPForTheSRRCompanies()
+        Dim saved As String = compcode
+        compcode = "SRR80"
+        Try
+            Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+            Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+            f.CmbParty.Text = "DIESEL BUNK`101"
+            f.TxtBillNo.Text = "B-99" : f.TxtQty.Text = "30" : f.TxtRate.Text = "90"
+            Press(f.TxtRate, Keys.Enter)
+            AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "30", "1250")
+            Answer("Yes")
+            ' The outside sender sends the queued SMS (Send='Y'); the user types the code it carried.
+            WithAnswerer(Function(box)
+                             If Not (TypeOf box Is FrmMsgBox AndAlso MsgShow = "3") Then Return False
+                             Dim sms As String = Main("select Message from SMSTable where Mobile='9000000011' and isnull(Send,'')<>'Y'")
+                             Main("update SMSTable set Send='Y' where Mobile='9000000011'")
+                             CType(box, FrmMsgBox).TxtInput.Text = Mid(sms, InStr(sms, "[OTP] ") + 6)
+                             CType(box, FrmMsgBox).CmdYes.PerformClick()
+                             Return True
+                         End Function, Sub() Click(f.CmdSave))
+            Assert.StartsWith("Diesel Distribution DIESEL BUNK30 Ltr", CStr(Main("select Message from SMSTable where Mobile='9000000011'")))
+            Assert.Equal(30D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='I' and SubCode=31 and RefNo=" & ref)))
+        Finally
+            compcode = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseLineOpensTheEquipmentReport()
+        Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        f.CmbParty.Text = "DIESEL BUNK`101"
+        f.TxtBillNo.Text = "B-66" : f.TxtQty.Text = "10" : f.TxtRate.Text = "90"
+        Press(f.TxtRate, Keys.Enter)
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "10", "1260")
+        Answer("Yes")
+        Click(f.CmdSave)
+        Click(f.CmdView)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.Button1)
+        f.MsfView.Row = f.MsfView.Rows.Count - 1
+        f.MsfView.Row = Enumerable.Range(1, f.MsfView.Rows.Count - 1).First(Function(i) Val(f.MsfView.Item(i, "RefNo") & "") = ref)
+        f.MsfDetails.Row = Enumerable.Range(1, f.MsfDetails.Rows.Count - 1).First(Function(i) Val(f.MsfDetails.Item(i, "SubCode") & "") = 31)
+        GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.MsfDetails, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Dim g = Forms.FrmEquipmentsReport.MsfReport
+        Assert.Equal("EXCAVATOR EX1", Forms.FrmEquipmentsReport.CboSubProduct.Text)
+        Assert.Equal("Total", g.Item(g.Rows.Count - 1, 1) & "")
+        Assert.Contains(Enumerable.Range(1, g.Rows.Count - 2), Function(i) Val(g.Item(i, 2) & "") = 1260)
     End Sub
 
     <Fact>
@@ -303,6 +391,18 @@ Public Class EFormsTests
         Dim issued As Decimal = Tran("select sum(Pieces) from VehicleExpenses where isnull(de,'')<>'Y' and RecIss='I' and MeterialCode=24 and RDate='" & Today() & "'")
         Dim total As Integer = Enumerable.Range(1, f.MsfDetails.Rows.Count - 1).First(Function(i) f.MsfDetails.Item(i, "EquipmentName") & "" = "Total")
         Assert.Equal(issued, CDec(Val(f.MsfDetails.Item(total, "Issue") & "")))
+    End Sub
+
+    <Fact>
+    Public Sub IssueRegisterExport()
+        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = Forms.FrmDieselIssue
+        Click(f.CmdView)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.Button1)
+        Dim text As String = Export(f.MsfDetails)
+        Assert.Contains("Opening", text)
+        Assert.Contains("Closing", text)
     End Sub
 
     <Fact>
@@ -376,6 +476,17 @@ Public Class EFormsTests
     End Sub
 
     <Fact>
+    Public Sub EquipmentReportExport()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.DtpFrDate.Value = Now.Date.AddDays(-30) : f.DtpToDate.Value = Now.Date
+        f.CmdView_Click(f.CmdView, EventArgs.Empty)
+        Dim text As String = Export(f.MsfReport)
+        Assert.Contains("AVG/LPH", text)
+        Assert.Contains("Total", text)
+    End Sub
+
+    <Fact>
     Public Sub EquipmentOpeningNeedsHours()
         Dim f As FrmEquipmentsReport = OpenEquipment()
         f.CboSubProduct.Text = "EXCAVATOR EX1"
@@ -420,6 +531,7 @@ Public Class EFormsTests
         Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "DIESEL")
         Assert.Equal(open, CDec(Val(g.Item(r, "Opening Stock") & "")))
         Assert.Equal(close, CDec(Val(g.Item(r, "Closing Stock") & "")))
+        Assert.Contains("DIESEL", Export(g))
     End Sub
 
     <Fact>
@@ -434,5 +546,6 @@ Public Class EFormsTests
         Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "GELATIN")
         Assert.Equal(50D, CDec(Val(g.Item(r, "Purchase") & "")))
         Assert.Equal(20D, CDec(Val(g.Item(r, "Issue") & "")))
+        Assert.Contains("GELATIN", Export(g))
     End Sub
 End Class
