@@ -191,6 +191,25 @@ Public Class EFormsTests
         Assert.Contains("DIESEL     : 40 Ltr", IO.File.ReadAllText(out))
     End Sub
 
+    <Fact>
+    Public Sub ExpensesPrintTheVoucherOnTheLaserPrinter()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        EnterExpense(f, "444")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        f.DataGrid.CurrentCell = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 444).Cells("RecIssNo")
+        ' The default printer is the PDF printer (scripts/pdf-printer.sh): the slip lands as a new PDF file.
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
+        Answer("Yes", "Yes")
+        Press(f.DataGrid, Keys.D)
+        Dim waited As Integer = 0
+        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
+            Threading.Thread.Sleep(100) : waited += 1
+        End While
+        Assert.True(IO.Directory.GetFiles(pdfs).Length > before)
+    End Sub
+
     ' ---------- FrmDOPRateMaster ----------
 
     Private Function OpenRates() As FrmDOPRateMaster
@@ -429,6 +448,15 @@ Public Class EFormsTests
         Click(f.CmdSave)
         Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='R' and SubCode=28 and RefNo=" & ref)))
         Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='I' and SubCode=31 and MeterialCode=24 and RefNo=" & ref)))
+    End Sub
+
+    <Fact>
+    Public Sub BarrelIssueNeedsLitres()
+        Forms.MainForm.MnuBarrelToEquipMent_Click(Forms.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
+        Dim f As FrmBarrelToEquipMent = Forms.FrmBarrelToEquipMent
+        Click(f.CmdAdd)
+        Click(f.CmdSave)
+        Assert.Contains("Invalid LTR", Seen)
     End Sub
 
     ' ---------- FrmEquipmentsReport and FrmEquipmentReportS ----------
