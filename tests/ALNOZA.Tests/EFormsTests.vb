@@ -95,7 +95,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub ExpensesSaveTheBatch()
         Dim f As DieselOilExpenses = OpenExpenses()
-        Dim paid As Integer = Tran("select isnull(max(PaymentNo),0) from BControl")
+        Dim paid As Integer = Val(Tran("select max(PaymentNo) from BControl") & "")
         EnterExpense(f, "3700")
         Assert.Equal(paid + 1, CInt(Tran("select PaymentNo from BControl")))
         Dim ref As String = " and RefNo=" & Tran("select RefNo from BControl")
@@ -229,7 +229,7 @@ Public Class EFormsTests
         Dim f As FrmDOPRateMaster = OpenRates()
         f.DtpDate.Value = Now.Date.AddDays(-3)
         Press(f.DtpDate, Keys.Enter)
-        Dim group As Integer = Main("select isnull(max(RateGroup),0) from DOPRateMaster")
+        Dim group As Integer = Val(Main("select max(RateGroup) from DOPRateMaster") & "")
         AddRate(f, "DIESEL", "94.5")
         AddRate(f, "PETROL", "102")
         Answer("Yes", "OK")
@@ -289,7 +289,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub PurchaseSavesWithItsDistribution()
         Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
-        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-77" : f.TxtQty.Text = "100" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
@@ -308,7 +308,7 @@ Public Class EFormsTests
         compcode = "SRR80"
         Try
             Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
-            Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+            Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
             f.CmbParty.Text = "DIESEL BUNK`101"
             f.TxtBillNo.Text = "B-99" : f.TxtQty.Text = "30" : f.TxtRate.Text = "90"
             Press(f.TxtRate, Keys.Enter)
@@ -333,7 +333,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub PurchaseLineOpensTheEquipmentReport()
         Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
-        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-66" : f.TxtQty.Text = "10" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
@@ -370,7 +370,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub PurchaseViewDetailsAndDelete()
         Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
-        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-88" : f.TxtQty.Text = "20" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
@@ -396,7 +396,7 @@ Public Class EFormsTests
         Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
         Dim f As FrmDieselIssue = Forms.FrmDieselIssue
         Click(f.CmdAdd)
-        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
         AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "15", "1300")
@@ -440,7 +440,7 @@ Public Class EFormsTests
         Forms.MainForm.MnuBarrelToEquipMent_Click(Forms.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
         Dim f As FrmBarrelToEquipMent = Forms.FrmBarrelToEquipMent
         Click(f.CmdAdd)
-        Dim ref As Integer = Tran("select isnull(max(RefNo),0) from BControl") + 1
+        Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.CmbParty.Text = "DIESEL EXPENSES`336.00001"
         f.TxtRate.Text = "90"
         AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "25", "1400")
