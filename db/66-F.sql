@@ -3,28 +3,11 @@
 -- FrmSalesOTPAdjt, FrmDeliverySalesFile, FrmCellActivationReport, RepStockReport.
 -- Cross-database names the code hard-codes: SRR82<yyyy of TRANDB> (FrmSalesRegisterQ delete), SRR80P<yyyy> and SRR82Main (FrmDeliverySalesFile).
 CREATE DATABASE SRR822627
-GO
 CREATE DATABASE SRR80P2627
-GO
 CREATE DATABASE SRR82Main
 GO
 USE ALNOZAMAIN
 GO
--- Tables the start (10-start.sql) or group A (61-A.sql) already make get only the columns they lack here.
-ALTER TABLE Branch ADD BranchCode float, Active varchar(1)
-GO
-ALTER TABLE Customer ADD BadDebts varchar(1)
-GO
-ALTER TABLE SubProduct ADD SOrder float
-GO
-ALTER TABLE AgentMaster ADD de varchar(1)
-GO
-CREATE TABLE Flag (Flag varchar(10), FlagDetail varchar(100))
-GO
-CREATE TABLE SMSTable (Rno int identity(1,1), Mobile varchar(20), Message varchar(500), InsertDate datetime, InsertTime datetime, Send varchar(1), PortNo varchar(50), Node_Id varchar(10), CusCode float)
-GO
--- The cash account is 902, the CASHCODE that 61-A.sql seeds
-INSERT INTO Branch (BranchCode, Branch, compcode, Active) VALUES (1, 'MAIN BRANCH', 'ALNOZA', 'Y')
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (902, 'CASH', 'CASH', 'SALEM', '', '', '', '')
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (20, 'RAVI TRADERS', 'CUSTOMER', 'SALEM', '', '9000000020', '', '')
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (21, 'SIVA BUILDERS', 'CUSTOMER', 'ERODE', '', '9000000021', '', '')
@@ -41,27 +24,6 @@ INSERT INTO ParamControl (ParamCode, ParamText) VALUES ('MULTYBRANCHCODE', '')
 GO
 USE ALNOZATRAN2627
 GO
-ALTER TABLE OutStanding ADD Branch float
-GO
-ALTER TABLE DPurchase ADD Remarks varchar(200)
-GO
-ALTER TABLE OpeningBal ADD projectcode float, Branch float
-GO
-ALTER TABLE Collection ADD CashCounterReport varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
-GO
-ALTER TABLE Sales ADD VehCode float, PONO varchar(30), DeliveryPlace varchar(100), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
-GO
-ALTER TABLE MemoTrans ADD Rno int identity(1,1), RDate datetime, RefNo float, YearControl varchar(10), RecIssNo float, CusCode float, AuditDate varchar(20), AuditTime varchar(30), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
-GO
-ALTER TABLE TravelsBill ADD KM float
-GO
-CREATE TABLE InventoryTrans (TranDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, CusCode float, SubCode float, Pieces float, MRP float, RecIss varchar(1), BType varchar(5), OrderNo varchar(30), Branch float, RDate datetime, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
-GO
-CREATE TABLE CardTrans (Rno int)
-GO
-CREATE TABLE CellActivation (Rno int identity(1,1), RefNo float, RecIssNo float, Branch float, YearControl float, CustomerMobile varchar(20), RetailerMobile varchar(20), RetailerName varchar(100), Area float, CustomerName varchar(100), ActivationDate datetime, LcsDate datetime, EndDate datetime, de varchar(1))
-GO
--- Two days of sales (20-21/Apr/2026, after group A's seed): crusher (Hold '') and delivery (Hold 'D'), a credit bill paid in part
 INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCode, VehicleNo, Pieces, MRP, Total, RecIss, Hold, PONO, UpTime, UpStaff, projectcode, Branch, de) VALUES ('20/Apr/2026', 'C1', 101, '2627', 101, 20, 1, 'TN30A1111', 10, 500, 5000, 'I', '', '', '1900-01-01 09:00:00.000', 1, 1, 1, '')
 INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCode, VehicleNo, Pieces, MRP, Total, RecIss, Hold, PONO, UpTime, UpStaff, projectcode, Branch, de) VALUES ('20/Apr/2026', 'D1', 102, '2627', 102, 21, 2, 'TN30A2222', 5, 800, 4000, 'I', 'D', '', '1900-01-01 15:00:00.000', 1, 1, 1, '')
 INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCode, VehicleNo, Pieces, MRP, Total, RecIss, Hold, PONO, UpTime, UpStaff, projectcode, Branch, de) VALUES ('21/Apr/2026', 'C2', 103, '2627', 103, 20, 2, 'TN30A1111', 3, 800, 2400, 'I', '', '', '1900-01-01 10:00:00.000', 1, 1, 1, '')
@@ -85,25 +47,9 @@ INSERT INTO CellActivation (RefNo, RecIssNo, Branch, YearControl, CustomerMobile
 GO
 USE ALNOZABACK
 GO
-CREATE TABLE SMSTableChk (Rno int identity(1,1), Mobile varchar(20), Message varchar(500), InsertDate datetime, InsertTime datetime, RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, CusCode float, ErrMsg varchar(50), Adjt varchar(1), de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20), EdiSTAFF float, Edidated datetime, Editime varchar(20))
-GO
 INSERT INTO SMSTableChk (Mobile, Message, InsertDate, InsertTime, RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, ErrMsg, Adjt, de) VALUES ('9000000020', 'RATE ADJUSTMENT BILL C2', '21/Apr/2026', '01/Jan/1900 10:30', '21/Apr/2026', 'C2', 103, '2627', 103, 20, '4711', '', '')
-GO
-USE SRR822627
-GO
-CREATE TABLE Sales (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
-GO
-CREATE TABLE TravelsBill (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
-GO
-CREATE TABLE Collection (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
 GO
 USE SRR80P2627
 GO
-CREATE TABLE MemoTrans (BillNo varchar(30), PictImage image, AuditDate varchar(20), AuditStaff float, AuditTime varchar(30), Transfered varchar(1))
-GO
 INSERT INTO MemoTrans (BillNo, AuditDate) VALUES ('D1', '')
-GO
-USE SRR82Main
-GO
-CREATE TABLE SubProduct (SubCode float, SubProName varchar(100))
 GO
