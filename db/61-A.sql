@@ -103,6 +103,8 @@ INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (
 GO
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (505, 'KUMAR AGENT', 'WEST STREET', 'MADURAI', '9800000505', 'AGENT', 'N')
 GO
+INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (506, 'TOWN FINANCE', 'SOUTH STREET', 'MADURAI', '9800000506', 'FINANCIER', 'N')
+GO
 INSERT INTO AgentMaster (AgentCode, AgentName) VALUES (505, 'KUMAR AGENT')
 GO
 INSERT INTO AreaMaster (AreaCode, AreaName, AreaOrder, Active) VALUES ('R1', 'NORTH ROUTE', 1, 'Y')
@@ -198,6 +200,8 @@ GO
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (502, 'LIABILITIES', 'LOANS', 1, 'N')
 GO
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (503, 'LIABILITIES', 'SUNDRY CREDITORS', 1, 'N')
+GO
+INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (506, 'LIABILITIES', 'LOANS', 1, 'N')
 GO
 INSERT INTO OpeningBal (CusCode, RecIss, Amount, ConvertString, De) VALUES (501, 'I', 1000, '', 'N')
 GO

@@ -242,7 +242,7 @@ Public Class FrmTaxShow
         PrintLine(1, "")
         LineCount = LineCount + 4
     End Sub
-    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
         Dim DtpFrDatev As DateTimePicker = MainForm.DtpFrDate
         Dim DtpToDatev As DateTimePicker = MainForm.DtpToDate
         If DtpFrDatev.Value > DtpToDatev.Value Then

@@ -269,7 +269,7 @@ Public Class AFormsTests
         Click(f.CmdAdd)
         f.TxtVehicleNo.Text = "TN59AB1234"
         Press(f.TxtVehicleNo, Keys.Enter)
-        f.CmbFinancier.Items.Add(LSet("CITY FINANCE", 100) & "`502") : Pick(f.CmbFinancier, "502")
+        Pick(f.CmbFinancier, "506")
         f.TxtRegisterNo.Text = "AG200"
         f.TxtTotalFinance.Text = "24000" : f.TxtDue.Text = "4" : f.TxtDueAmount.Text = "6000"
         f.DtpEMIDate.Value = New Date(2026, 5, 5)
@@ -280,7 +280,7 @@ Public Class AFormsTests
         LoanEntry()
         Dialogs.Answers.Enqueue("Yes")
         Press(Forms.FrmFinanceLoanMaster.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
-        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611 and FinancierCode=502")))
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611 and FinancierCode=506")))
         Assert.Equal(5, CInt(Scalar(MAINDB, "select count(*) from VehicleMaintain where SubCode=611")))
         Assert.Equal(4, CInt(Scalar(TRANDB, "select count(*) from FinanceOutStanding where SubCode=611 and RecIss='R' and Amount=6000")))
         Assert.Equal("05/Aug/2026", CDate(Scalar(TRANDB, "select RDate from FinanceOutStanding where SubCode=611 and Inst_No=4")).ToString("dd/MMM/yyyy"))
