@@ -3,6 +3,15 @@
 -- Tables and columns their SQL uses, and the least seed data their jobs need.
 USE ALNOZAMAIN
 GO
+-- Tables of the start (10-start.sql): the columns these forms add
+ALTER TABLE Operator ADD OperType varchar(30), CusCode numeric(18,0)
+GO
+ALTER TABLE Branch ADD BranchCode numeric(18,0), Active varchar(1)
+GO
+ALTER TABLE CashCounter ADD CashCounterCode varchar(20), CashCounter varchar(100), BranchCode numeric(18,0), FinanceTranNo numeric(18,0), Active varchar(1)
+GO
+ALTER TABLE Code ADD CusCode numeric(18,0), VoucherCode numeric(18,0)
+GO
 CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName varchar(100), DoorNo varchar(50), Add1 varchar(100), Add2 varchar(100),
   Add3 varchar(100), Area varchar(50), City varchar(50), State varchar(50), PinCode varchar(10), Phone varchar(30), Cell varchar(30), Email varchar(100),
   Category varchar(30), Cof varchar(50), Sof varchar(50), TinNo varchar(30), PanNo varchar(30), GstNos varchar(30), BankName varchar(100),
@@ -17,9 +26,6 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO
-CREATE TABLE Operator (Oper_Code numeric(18,0), OperName varchar(100), OperPass varchar(50), OperType varchar(30), CusCode numeric(18,0),
-  Active varchar(1), Retd varchar(1))
-GO
 CREATE TABLE SubProduct (Rno int IDENTITY(1,1), SubCode numeric(18,0), SubProName varchar(100), SubShName varchar(30), ProCode numeric(18,0),
   PDepartmentCode numeric(18,0), DivisionCode numeric(18,0), Category varchar(30), PCounter numeric(18,0), Passengers numeric(18,0),
   OilChangeKM numeric(18,2), RegisterNo varchar(50), Metal varchar(5), Taged varchar(1), Sales varchar(1), Active varchar(1))
@@ -33,15 +39,6 @@ GO
 CREATE TABLE Division (DivisionCode numeric(18,0), Division varchar(100))
 GO
 CREATE TABLE Project (ProjectCode numeric(18,0), ProjectName varchar(100), Active varchar(1))
-GO
-CREATE TABLE Branch (BranchCode numeric(18,0), Branch varchar(100), CompCode varchar(20), Active varchar(1))
-GO
-CREATE TABLE CashCounter (CashCounterCode varchar(20), CashCounter varchar(100), Node_Id varchar(30), BranchCode numeric(18,0),
-  FinanceTranNo numeric(18,0), Active varchar(1))
-GO
-CREATE TABLE ParamControl (ParamCode varchar(50), ParamLong numeric(18,5), ParamText varchar(200))
-GO
-CREATE TABLE Code (CusCode numeric(18,0), VoucherCode numeric(18,0))
 GO
 CREATE TABLE Params (Area varchar(50), State varchar(50), PinCode varchar(10), Active varchar(1))
 GO
@@ -73,10 +70,6 @@ CREATE TABLE VehicleMaintain (Code numeric(18,0), Remarks varchar(200), ProCode 
   uptime varchar(20), edi varchar(1), De varchar(1))
 GO
 -- Base rows the jobs read (the login seed may hold them too)
-INSERT INTO Branch (BranchCode, Branch, CompCode, Active) VALUES (1, 'MAIN BRANCH', 'ALNOZA', 'Y')
-GO
-INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, FinanceTranNo, Active) VALUES ('1', 'COUNTER 1', '1', 1, 0, 'Y')
-GO
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'Y')
 GO
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (1, 'CRUSHER', 'Y')
@@ -88,8 +81,6 @@ GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('VOUCHERACCODE', 903, '')
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('PICTUREPATH', 0, 'Pictures')
-GO
-INSERT INTO Code (CusCode, VoucherCode) VALUES (1000, 100)
 GO
 -- Parties: a customer, a financier, an insurer, a driver, an agent
 INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Area, City, State, PinCode, Cell, Category, AreaCode, AgentCode, MemberClass, Branch, De)
@@ -120,7 +111,7 @@ INSERT INTO Category (CategoryCode, CategoryName, Vehicle, Active) VALUES ('TRAN
 GO
 INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (61, 'TIPPER LORRY', 'TRANS', 'Y')
 GO
-INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (62, 'M SAND', 'SALES', 'Y')
+INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (62, 'BLUE METAL', 'SALES', 'Y')
 GO
 INSERT INTO Division (DivisionCode, Division) VALUES (61, 'TIPPER')
 GO
@@ -131,7 +122,7 @@ INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode
   VALUES (612, 'TN59CD5678', 'TIP1', 61, 2, 61, 'TRANS', 0, 'N', 'N', 'Y')
 GO
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, Sales, Active)
-  VALUES (621, 'M SAND', 'MS', 62, 1, 0, 'SALES', 'Y', 'Y')
+  VALUES (621, 'BLUE METAL', 'BM', 62, 1, 0, 'SALES', 'Y', 'Y')
 GO
 INSERT INTO VehicleMilage (SubCode, Pieces, FrDate, Active) VALUES (611, 4, '01/Apr/2026', 'Y')
 GO
@@ -218,21 +209,21 @@ GO
 INSERT INTO FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De)
   VALUES (502, '11/May/2026', 'AG100', 1, 'FP1', 10000, 2, 2, '2627', 612, 'I', 'N')
 GO
--- Sales of Ravi Builders (two bills), a collection and a purchase, in the year
+-- Sales of Ravi Builders (two bills), a collection and a purchase, in January 2027
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA1', 1, '10/Apr/2026', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
+  VALUES ('SA1', 1, '05/Jan/2027', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
 GO
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA2', 2, '12/Apr/2026', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
+  VALUES ('SA2', 2, '07/Jan/2027', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
 GO
 INSERT INTO Collection (CusCode, RDate, BillDate, BillNo, BType, Amount, RefNo, RecIssNo, YearControl, EntryPoint, RecIss, UpStaff, UpTime, De)
-  VALUES (501, '15/Apr/2026', '15/Apr/2026', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
+  VALUES (501, '10/Jan/2027', '10/Jan/2027', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
 GO
 INSERT INTO DPurchase (CusCode, RDate, BillNo, RecIssNo, SubCode, Pieces, Rate, Amount, Tax, TaxPer, Total, ConvertString, EntryPoint, BillType, BType, Flag,
   RecIss, Branch, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES (501, '14/Apr/2026', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
+  VALUES (501, '09/Jan/2027', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
 GO
 -- Trips of the driver Murugan on TN59AB1234
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)

@@ -189,7 +189,7 @@ Partial Public Class FrmFinanceLoanMaster
             ' SalSurScrab fields.
             .Columns(0).Width = 50
             .Columns(1).Width = 300
-            .Columns(2).Width = 0
+            .Columns(2).Width = .Columns(2).MinimumWidth ' the least width (.NET takes 0 as it; Mono refuses it)
             .Columns(3).Width = 250
             .Columns(4).Visible = False
             .Columns(5).Width = 200

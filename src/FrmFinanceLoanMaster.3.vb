@@ -194,7 +194,7 @@ Partial Public Class FrmFinanceLoanMaster
         capture.SKWeb(hCap, WM_CAP_DRIVER_DISCONNECT, 0, SKCurDir & "\" & Node_Id & ".JPG")
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, False, 0)
 
-        PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
 
         ' Closing after the snap disconnects the driver and shows the still picture again.
         cmdCloseCamara_Click(cmdCloseCamara, e)
@@ -202,7 +202,7 @@ Partial Public Class FrmFinanceLoanMaster
     End Sub
 
     Private Sub cmdphotoclear_Click(sender As Object, e As EventArgs) Handles cmdphotoclear.Click
-        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
     End Sub
 
     Private Sub cmdFile_Click(sender As Object, e As EventArgs) Handles cmdFile.Click
@@ -211,12 +211,12 @@ Partial Public Class FrmFinanceLoanMaster
         ' A cancelled dialog gives an empty name, and Dir returns "" for a missing file. Both
         ' cases show the sksun.jpg placeholder.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         Else
             ' A chosen file is copied to the same node file the webcam snap writes, so later steps
             ' find the photo in one place.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

@@ -369,7 +369,7 @@ Partial Public Class FrmFinanceLoanMaster
         ' Add mode is set before the fields are cleared. The default picture is loaded from
         ' SKCurDir.
         EntMode = 1
-        PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
         cls()
         ' New entries start marked as owned.
         ChkOwn.Checked = True

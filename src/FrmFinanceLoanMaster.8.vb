@@ -202,11 +202,11 @@ Partial Public Class FrmFinanceLoanMaster
                     Dim ms As New System.IO.MemoryStream(AddressData, False)
                     Dim img As Drawing.Image
                     img = Drawing.Image.FromStream(ms)
-                    img.Save(SKCurDir & "\" & Node_Id & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                    img.Save(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
                     img.Dispose()
-                    PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+                    PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
                 Else
-                    PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                    PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
 
                 With LstAdd

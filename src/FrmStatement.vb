@@ -58,7 +58,7 @@ Public Class FrmStatement
     Private Sub FrmStatement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' sksun.jpg is the default picture. Its path is the marker that RowColChange and
         ' Button1_Click use for "no slip shown".
-        Me.PhotoPicture.Load(SKCurDir & "\" & "sksun.jpg")
+        Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         Me.TxtPictPath.Text = SKPARAMCONTROL("PICTUREPATH", "PARAMTEXT")
         If Trim(TxtPictPath.Text) = "" Then
             MsgBox("Invalid Picture Path")
@@ -773,7 +773,7 @@ Public Class FrmStatement
         LblManualBill.Text = Trim(MsfReport.Item(MsfReport.Row, 21) & "")
         Dim SqlDrP As SqlDataReader
         Dim TxtFileName As String = ""
-        Me.PhotoPicture.Load(SKCurDir & "\" & "sksun.jpg")
+        Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         ' Which database holds the scanned slips depends on compcode: these four codes read from
         ' the LANVALIO80P database, and all others read from SRRF0P.
         If UCase(Trim(compcode)) = "LANVALIO80" Or UCase(Trim(compcode)) = "LANVALIO81" Or UCase(Trim(compcode)) = "LANVALIO82" Or UCase(Trim(compcode)) = "SRRAP" Then
@@ -793,24 +793,24 @@ Public Class FrmStatement
                 ' Image, because Load sets ImageLocation. The check below and Button1_Click
                 ' compare ImageLocation with the default picture path to tell whether a slip was
                 ' found. The file name carries Node_Id, so each workstation writes its own copy.
-                bmp.Save(SKCurDir & "\" & Node_Id & "OpDr" & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                bmp.Save(IO.Path.Combine(SKCurDir, Node_Id & "OpDr.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
                 bmp.Dispose()
-                Me.PhotoPicture.Load(SKCurDir & "\" & Node_Id & "OpDr.jpg")
+                Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & "OpDr.jpg"))
             End If
         End If
         ' Only when no stored image was loaded does this fall back to a file named after the bill
         ' in the picture folder. A missing file or an empty BillNo keeps the default picture.
-        If UCase(Trim(PhotoPicture.ImageLocation)) = UCase(Trim(SKCurDir & "\" & "sksun.jpg")) Then
+        If UCase(Trim(PhotoPicture.ImageLocation)) = UCase(Trim(IO.Path.Combine(SKCurDir, "sksun.jpg"))) Then
             If Trim(MsfReport.Item(MsfReport.Row, 12) & "") <> "" Then
                 TxtFileName = Trim(MsfReport.Item(MsfReport.Row, 12) & "") & ".Jpg"
                 ' Dir returns an empty string when the file does not exist.
                 If Dir(Trim(TxtPictPath.Text) & "\" & TxtFileName) <> "" Then
                     Me.PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & TxtFileName)
                 Else
-                    Me.PhotoPicture.Load(SKCurDir & "\" & "sksun.jpg")
+                    Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
             Else
-                Me.PhotoPicture.Load(SKCurDir & "\" & "sksun.jpg")
+                Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             End If
         End If
     End Sub
@@ -819,7 +819,7 @@ Public Class FrmStatement
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Printing happens only when a slip is shown, that is, when the picture path differs from
         ' the default picture.
-        If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "\" & "sksun.jpg")) Then
+        If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(IO.Path.Combine(SKCurDir, "sksun.jpg"))) Then
             SKPrintDialog.ShowDialog()
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             SKPrint.PrinterSettings.Copies = 1

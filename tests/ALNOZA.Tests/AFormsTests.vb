@@ -1,12 +1,17 @@
 Imports System.Reflection
-Imports ALNOZA.My.MyProject
 
 ''' <summary>Group A (issue 7): loans, vouchers, statements and parties, opened from MainForm's menu, on the seed of db/61-A.sql.</summary>
 Public Class AFormsTests
-    Private Shared ReadOnly Fr As New Date(2026, 4, 1), Tod As New Date(2026, 4, 30)
+    Private Shared ReadOnly Fr As New Date(2027, 1, 1), Tod As New Date(2027, 1, 31)
 
     Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String)
         GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The session a login leaves, with MainForm on screen as the login shows it.</summary>
+    Private Shared Sub SignIn()
+        Login()
+        If Not MainForm.Visible Then MainForm.Show()
     End Sub
 
     ''' <summary>The row whose column c reads text (-1 when none).</summary>
@@ -28,40 +33,40 @@ Public Class AFormsTests
     ' FrmMareting
     <Fact>
     Public Sub MaretingShowsItsHeadings()
-        Login()
-        Forms.MainForm.MnuMareting_Click(Forms.MainForm.MnuMareting, EventArgs.Empty)
-        Click(Forms.FrmMareting.CmdView)
-        Assert.Equal("PARTY NAME", Forms.FrmMareting.Msf(0, 1))
-        Assert.Equal("LAST COLLECTION", Forms.FrmMareting.Msf(0, 6))
-        Assert.Equal(9, Forms.FrmMareting.Msf.Cols.Count)
+        SignIn()
+        MainForm.MnuMareting_Click(MainForm.MnuMareting, EventArgs.Empty)
+        Click(FrmMareting.CmdView)
+        Assert.Equal("PARTY NAME", FrmMareting.Msf(0, 1))
+        Assert.Equal("LAST COLLECTION", FrmMareting.Msf(0, 6))
+        Assert.Equal(9, FrmMareting.Msf.Cols.Count)
     End Sub
 
     ' FrmPartyDetails
     <Fact>
     Public Sub PartyDetailsListsRoutePartiesAndOpensOne()
-        Login()
-        Forms.MainForm.MnuPartyDetails_Click(Forms.MainForm.MnuPartyDetails, EventArgs.Empty)
-        Click(Forms.FrmPartyDetails.CmdView)
-        Dim g = Forms.FrmPartyDetails.Msf
+        SignIn()
+        MainForm.MnuPartyDetails_Click(MainForm.MnuPartyDetails, EventArgs.Empty)
+        Click(FrmPartyDetails.CmdView)
+        Dim g = FrmPartyDetails.Msf
         Dim r As Integer = RowOf(g, 2, "RAVI BUILDERS")
         Assert.True(r > 0)
         Assert.Equal("NORTH ROUTE", g(r, 4) & "")
         Assert.Equal("KUMAR AGENT", g(r, 10) & "")
         g.Row = r : g.Col = 2
         Raise(g, "OnDoubleClick")
-        Assert.Equal("RAVI BUILDERS", Forms.FrmPartyMarketting.TxtName.Text)
-        Assert.Equal("9800000501", Forms.FrmPartyMarketting.TxtCellNo.Text)
+        Assert.Equal("RAVI BUILDERS", FrmPartyMarketting.TxtName.Text)
+        Assert.Equal("9800000501", FrmPartyMarketting.TxtCellNo.Text)
     End Sub
 
     ' FrmPartyMarketting
     <Fact>
     Public Sub PartyMasterAddsAPartyInEveryCompanyDatabase()
-        Login()
-        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
-        Dim f = Forms.FrmPartyMarketting
+        SignIn()
+        MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
+        Dim f = FrmPartyMarketting
         Click(f.CmdAdd)
         f.TxtName.Text = "SELVAM TRADERS" : f.TxtCellNo.Text = "9800000601" : f.CboArea.Text = "ANNA NAGAR" : f.CboCity.Text = "MADURAI"
-        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1")
+        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1") : f.TxtRouteNo.Text = "R1"
         Dialogs.Answers.Enqueue("Yes")
         Click(f.CmdSave)
         Dim code As Double = Scalar(MAINDB, "select CusCode from Customer where CusName='SELVAM TRADERS'")
@@ -76,9 +81,9 @@ Public Class AFormsTests
 
     <Fact>
     Public Sub PartyMasterFindsEditsAndDeletesAParty()
-        Login()
-        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
-        Dim f = Forms.FrmPartyMarketting
+        SignIn()
+        MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
+        Dim f = FrmPartyMarketting
         Click(f.CmdView)
         f.ChkAllParty.Checked = True
         f.TxtName.Text = "KU"
@@ -87,7 +92,7 @@ Public Class AFormsTests
         Press(f.cusflx, Keys.Enter)
         Assert.Equal("KUMAR AGENT", f.TxtName.Text)
         f.TxtRemarks.Text = "MEETS ON MONDAYS"
-        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1")
+        Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1") : f.TxtRouteNo.Text = "R1"
         Dialogs.Answers.Enqueue("Yes")
         Click(f.CmdSave)
         Assert.Equal("MEETS ON MONDAYS", Scalar(MAINDB, "select OtherRemarks from Customer where CusCode=505"))
@@ -101,9 +106,9 @@ Public Class AFormsTests
 
     <Fact>
     Public Sub PartyMasterImportsTheOtherCompanysParties()
-        Login()
-        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
-        Click(Forms.FrmPartyMarketting.CmdImport)
+        SignIn()
+        MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
+        Click(FrmPartyMarketting.CmdImport)
         Assert.Contains("Import Over", Dialogs.Seen)
         Assert.Equal("IMPORTED PARTY", Scalar("SRRAPMAIN", "select CusName from Customer where CusCode=801"))
         Assert.Equal(1, CInt(Scalar("SRRAPATRA", "select count(*) from AcHeadMaster where CusCode=801")))
@@ -111,11 +116,11 @@ Public Class AFormsTests
 
     <Fact>
     Public Sub PartyMasterRefusesAPartyWithoutCell()
-        Login()
-        Forms.MainForm.MnuPartyMaster_Click(Forms.MainForm.MnuPartyMaster, EventArgs.Empty)
-        Click(Forms.FrmPartyMarketting.CmdAdd)
-        Forms.FrmPartyMarketting.TxtName.Text = "NO CELL PARTY"
-        Click(Forms.FrmPartyMarketting.CmdSave)
+        SignIn()
+        MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
+        Click(FrmPartyMarketting.CmdAdd)
+        FrmPartyMarketting.TxtName.Text = "NO CELL PARTY"
+        Click(FrmPartyMarketting.CmdSave)
         Assert.Contains("Invalid CellNo", Dialogs.Seen)
         Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from Customer where CusName='NO CELL PARTY'")))
     End Sub
@@ -123,9 +128,9 @@ Public Class AFormsTests
     ' FrmLoanReport
     <Fact>
     Public Sub LoanReportSetsTheScheduleAgainstPayments()
-        Login()
-        Forms.MainForm.MnuLoanReport_Click(Forms.MainForm.MnuLoanReport, EventArgs.Empty)
-        Dim f = Forms.FrmLoanReport
+        SignIn()
+        MainForm.MnuLoanReport_Click(MainForm.MnuLoanReport, EventArgs.Empty)
+        Dim f = FrmLoanReport
         Pick(f.CmbParty, "502")
         f.TxtInterestPer.Text = "0"
         Click(f.CmdView)
@@ -142,17 +147,17 @@ Public Class AFormsTests
 
     ' FrmStatement
     Private Shared Sub Statement()
-        Login()
-        Forms.MainForm.MnuPartyStatement_Click(Forms.MainForm.MnuPartyStatement, EventArgs.Empty)
-        Pick(Forms.FrmStatement.CmbParty, "501")
-        Forms.FrmStatement.DtpFrDate.Value = Fr : Forms.FrmStatement.DtpToDate.Value = Tod
-        Click(Forms.FrmStatement.CmdView)
+        SignIn()
+        MainForm.MnuPartyStatement_Click(MainForm.MnuPartyStatement, EventArgs.Empty)
+        Pick(FrmStatement.CmbParty, "501")
+        FrmStatement.DtpFrDate.Value = Fr : FrmStatement.DtpToDate.Value = Tod
+        Click(FrmStatement.CmdView)
     End Sub
 
     <Fact>
     Public Sub StatementShowsBillsReceiptsAndBalance()
         Statement()
-        Dim g = Forms.FrmStatement.MsfReport
+        Dim g = FrmStatement.MsfReport
         Assert.Equal("1000.00", g(RowOf(g, 5, "Opening Balance"), 9))
         Dim t As Integer = RowOf(g, 5, "TOTAL")
         Assert.Equal(5.0, Val(g(t, 6) & ""))
@@ -166,34 +171,34 @@ Public Class AFormsTests
     <Fact>
     Public Sub StatementOpensTheSalesBill()
         Statement()
-        Dim g = Forms.FrmStatement.MsfReport
+        Dim g = FrmStatement.MsfReport
         g.Row = RowOf(g, 12, "SA2") : g.Col = 3
         Raise(g, "OnDoubleClick")
         Assert.Equal("PARTYSTATEMENT", ReturnSet)
-        Assert.True(Forms.FrmCrusherSales.Visible)
-        Assert.Equal("SA2", Forms.FrmCrusherSales.MsfView(1, 0) & "")
-        Assert.Contains("Bill No 2", Forms.FrmCrusherSales.Text)
-        Assert.Contains("RAVI BUILDERS", Forms.FrmCrusherSales.Text)
-        Assert.Contains("Total 3540.00", Forms.FrmCrusherSales.Text)
+        Assert.True(FrmCrusherSales.Visible)
+        Assert.Equal("SA2", FrmCrusherSales.MsfView(1, 0) & "")
+        Assert.Contains("Bill No 2", FrmCrusherSales.Text)
+        Assert.Contains("RAVI BUILDERS", FrmCrusherSales.Text)
+        Assert.Contains("Total 3540.00", FrmCrusherSales.Text)
     End Sub
 
     <Fact>
     Public Sub StatementAsksForAParty()
-        Login()
-        Forms.MainForm.MnuPartyStatement_Click(Forms.MainForm.MnuPartyStatement, EventArgs.Empty)
-        Forms.FrmStatement.CmbParty.Text = ""
-        Click(Forms.FrmStatement.CmdView)
+        SignIn()
+        MainForm.MnuPartyStatement_Click(MainForm.MnuPartyStatement, EventArgs.Empty)
+        FrmStatement.CmbParty.Text = ""
+        Click(FrmStatement.CmdView)
         Assert.Contains("Select Party Name", Dialogs.Seen)
     End Sub
 
     ' FrmDriversAccount
     <Fact>
     Public Sub DriversAccountTotalsTheTrips()
-        Login()
-        Forms.MainForm.MnuDriversAccount_Click(Forms.MainForm.MnuDriversAccount, EventArgs.Empty)
-        Dim f = Forms.FrmDriversAccount
+        SignIn()
+        MainForm.MnuDriversAccount_Click(MainForm.MnuDriversAccount, EventArgs.Empty)
+        Dim f = FrmDriversAccount
         Pick(f.CmbParty, "504")
-        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        f.DtpFrDate.Value = New Date(2026, 4, 1) : f.DtpToDate.Value = New Date(2026, 4, 30)
         Click(f.CmdView)
         Dim g = f.MsfReport
         Dim t As Integer = RowOf(g, 3, "TOTAL")
@@ -207,9 +212,9 @@ Public Class AFormsTests
     ' FrmTaxShow
     <Fact>
     Public Sub TaxShowSumsSalesAndPurchasesByRate()
-        Login()
-        Forms.MainForm.MnuTaxShow_Click(Forms.MainForm.MnuTaxShow, EventArgs.Empty)
-        Dim f = Forms.FrmTaxShow
+        SignIn()
+        MainForm.MnuTaxShow_Click(MainForm.MnuTaxShow, EventArgs.Empty)
+        Dim f = FrmTaxShow
         f.CboProject.Items(0).Checked = True
         f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
         Click(f.CmdOk)
@@ -225,11 +230,11 @@ Public Class AFormsTests
 
     ' FrmVoucher
     Private Shared Sub VoucherEntry(ByVal party As Boolean)
-        Login()
-        Forms.MainForm.MnuVoucher_Click(Forms.MainForm.MnuVoucher, EventArgs.Empty)
-        Dim f = Forms.FrmVoucher
+        SignIn()
+        MainForm.MnuVoucher_Click(MainForm.MnuVoucher, EventArgs.Empty)
+        Dim f = FrmVoucher
         Click(f.CmdAdd)
-        f.DtpTranDate.Value = New Date(2026, 4, 20) : f.DtpFrdate.Value = New Date(2026, 6, 30)
+        f.DtpTranDate.Value = New Date(2027, 1, 20) : f.DtpFrdate.Value = New Date(2027, 3, 31)
         Pick(f.cboVoucher, "903") : Pick(f.CboBranch, "1") : Pick(f.cboProject, "1")
         f.TxtAmount.Text = "500" : f.TxtQty.Text = "2" : f.TxtRemarks.Text = "DIWALI"
         If party Then Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
@@ -239,14 +244,14 @@ Public Class AFormsTests
     Public Sub VoucherIssuesAndLists()
         VoucherEntry(True)
         Dialogs.Answers.Enqueue("Yes")
-        Press(Forms.FrmVoucher.TxtRemarks, Keys.Enter)
+        Press(FrmVoucher.TxtRemarks, Keys.Enter)
         Assert.Contains("Saved", Dialogs.Seen)
         Assert.Equal(2, CInt(Scalar(TRANDB, "select count(*) from VoucherTrans where TCusCode=501 and Amount=500")))
         Assert.Equal("VO1100-26271", Scalar(TRANDB, "select BillNo from VoucherTrans where VoucherNo=100"))
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='R' and CusCode=903")))
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='I' and CusCode=902")))
         Assert.Equal(102.0, CDbl(Scalar(MAINDB, "select VoucherCode from Code")))
-        Dim f = Forms.FrmVoucher
+        Dim f = FrmVoucher
         f.DtpFrDateV.Value = Fr : f.DtpToDateV.Value = Tod
         Click(f.cmdRun)
         Assert.Equal(3, f.Msf.Rows.Count)
@@ -257,15 +262,15 @@ Public Class AFormsTests
     <Fact>
     Public Sub VoucherAsksForAParty()
         VoucherEntry(False)
-        Press(Forms.FrmVoucher.TxtRemarks, Keys.Enter)
+        Press(FrmVoucher.TxtRemarks, Keys.Enter)
         Assert.Contains("Invalid Party Name", Dialogs.Seen)
     End Sub
 
     ' FrmFinanceLoanMaster
     Private Shared Sub LoanEntry()
-        Login()
-        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
-        Dim f = Forms.FrmFinanceLoanMaster
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
         Click(f.CmdAdd)
         f.TxtVehicleNo.Text = "TN59AB1234"
         Press(f.TxtVehicleNo, Keys.Enter)
@@ -279,7 +284,7 @@ Public Class AFormsTests
     Public Sub LoanAccountIsSavedWithItsEmiSchedule()
         LoanEntry()
         Dialogs.Answers.Enqueue("Yes")
-        Press(Forms.FrmFinanceLoanMaster.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Press(FrmFinanceLoanMaster.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611 and FinancierCode=506")))
         Assert.Equal(5, CInt(Scalar(MAINDB, "select count(*) from VehicleMaintain where SubCode=611")))
         Assert.Equal(4, CInt(Scalar(TRANDB, "select count(*) from FinanceOutStanding where SubCode=611 and RecIss='R' and Amount=6000")))
@@ -291,16 +296,16 @@ Public Class AFormsTests
     <Fact>
     Public Sub LoanAccountRefusesAWrongPassword()
         LoanEntry()
-        Press(Forms.FrmFinanceLoanMaster.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
+        Press(FrmFinanceLoanMaster.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
         Assert.Contains("Sorry Invalid Password/User ", Dialogs.Seen)
         Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611")))
     End Sub
 
     <Fact>
     Public Sub LoanVehiclesAreFoundMarkedAndListed()
-        Login()
-        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
-        Dim f = Forms.FrmFinanceLoanMaster
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
         Click(f.CmdView)
         f.TxtVehNoV.Text = "TN59CD"
         Press(f.TxtVehNoV, Keys.Enter)
@@ -325,15 +330,15 @@ Public Class AFormsTests
         ' P, Yes: the vehicle list as the RepPurchase report
         Dialogs.Answers.Enqueue("Yes")
         Press(d, Keys.P)
-        Assert.Equal("VEHICLE MASTER", Forms.RepPurchase.LblReportName.Text)
-        Assert.True(Forms.RepPurchase.Report.Rows.Count >= 2)
+        Assert.Equal("VEHICLE MASTER", RepPurchase.LblReportName.Text)
+        Assert.True(RepPurchase.Report.Rows.Count >= 2)
     End Sub
 
     <Fact>
     Public Sub LoanVehicleReportShowsTheVehicles()
-        Login()
-        Forms.MainForm.MnuFinanceLoanMaster_Click(Forms.MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
-        Dim f = Forms.FrmFinanceLoanMaster
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
         Raise(f.LblReport, "OnClick")
         Dim g = f.Msf
         Assert.True(g.Visible)
