@@ -237,7 +237,7 @@ Public Class AFormsTests
         f.DtpTranDate.Value = New Date(2027, 1, 20) : f.DtpFrdate.Value = New Date(2027, 3, 31)
         Pick(f.cboVoucher, "903") : Pick(f.CboBranch, "1") : Pick(f.cboProject, "1")
         f.TxtAmount.Text = "500" : f.TxtQty.Text = "2" : f.TxtRemarks.Text = "DIWALI"
-        If party Then Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
+        If party Then Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
     End Sub
 
     <Fact>
@@ -278,6 +278,9 @@ Public Class AFormsTests
         f.TxtRegisterNo.Text = "AG200"
         f.TxtTotalFinance.Text = "24000" : f.TxtDue.Text = "4" : f.TxtDueAmount.Text = "6000"
         f.DtpEMIDate.Value = New Date(2026, 5, 5)
+        For Each d As DateTimePicker In {f.DtpInsRemainder, f.DtpRoadTaxRemainder, f.DtpFCRemainder, f.DtpPermitRemainder, f.DtpAgreementDate}
+            d.Checked = True
+        Next
     End Sub
 
     <Fact>
@@ -296,9 +299,11 @@ Public Class AFormsTests
     <Fact>
     Public Sub LoanAccountRefusesAWrongPassword()
         LoanEntry()
+        Dim before As Integer = Scalar(MAINDB, "select count(*) from FinanceLoanMaster")
         Press(FrmFinanceLoanMaster.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
         Assert.Contains("Sorry Invalid Password/User ", Dialogs.Seen)
-        Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=611")))
+        Assert.Equal(before, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster")))
+        Assert.False(FrmFinanceLoanMaster.CmdSave.Enabled)
     End Sub
 
     <Fact>
@@ -308,7 +313,6 @@ Public Class AFormsTests
         Dim f = FrmFinanceLoanMaster
         Click(f.CmdView)
         f.TxtVehNoV.Text = "TN59CD"
-        Press(f.TxtVehNoV, Keys.Enter)
         Dim d = f.DataProduct
         Dim r As Integer = -1
         For i As Integer = 0 To d.Rows.Count - 1
@@ -342,7 +346,8 @@ Public Class AFormsTests
         Raise(f.LblReport, "OnClick")
         Dim g = f.Msf
         Assert.True(g.Visible)
-        Assert.True(RowOf(g, g.Cols("VehicleNo").Index, "TN59CD5678") > 0)
-        Assert.True(RowOf(g, g.Cols("VehicleNo").Index, "TRANSPORT VEHICLE") > 0)
+        Assert.Equal("VehicleNo", g(0, 3))
+        Assert.Equal("RAVI BUILDERS", g(RowOf(g, 3, "TN59CD5678"), 4))
+        Assert.True(RowOf(g, 3, "TRANSPORT VEHICLE") > 0)
     End Sub
 End Class
