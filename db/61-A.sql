@@ -22,7 +22,7 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime,
   LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100),
   CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2),
-  AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
+  AadharNo varchar(20), YC varchar(1), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO
@@ -268,7 +268,7 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime,
   LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100),
   CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2),
-  AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
+  AadharNo varchar(20), YC varchar(1), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO
@@ -289,7 +289,7 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime,
   LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100),
   CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2),
-  AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
+  AadharNo varchar(20), YC varchar(1), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO
@@ -305,7 +305,7 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime,
   LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100),
   CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2),
-  AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
+  AadharNo varchar(20), YC varchar(1), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO
@@ -321,7 +321,7 @@ CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName var
   LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime,
   LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100),
   CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2),
-  AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
+  AadharNo varchar(20), YC varchar(1), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1),
   Edidated datetime, Edistaff numeric(18,0), editime varchar(20), Transfered varchar(1), BckUp varchar(1), BR1 varchar(1),
   De varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0))
 GO

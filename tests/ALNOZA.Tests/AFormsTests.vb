@@ -10,6 +10,10 @@ Public Class AFormsTests
 
     ''' <summary>The session a login leaves, with MainForm on screen as the login shows it.</summary>
     Private Shared Sub SignIn()
+        ReturnSet = ""
+        For Each child As Form In MainForm.MdiChildren
+            child.Close() ' each test opens its forms afresh (Login reopens the connections their Load opened)
+        Next
         Login()
         If Not MainForm.Visible Then MainForm.Show()
     End Sub
