@@ -1,6 +1,7 @@
 -- Group A (issue 7): FrmFinanceLoanMaster, FrmVoucher, FrmLoanReport, FrmStatement, FrmDriversAccount, FrmTaxShow,
 -- FrmPartyDetails, FrmMareting, FrmPartyMarketting, FrmCrusherSales, RepPurchase.
 -- Tables and columns their SQL uses, and the least seed data their jobs need.
+-- Tables of the start (10-start.sql): the columns these forms add
 USE ALNOZAMAIN
 GO
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'Y')
@@ -15,6 +16,7 @@ INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (503, 'SAFE INSURANCE', 'EAST STREET', 'MADURAI', '9800000503', 'INSURANCE', 'N')
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (504, 'MURUGAN', 'NORTH STREET', 'MADURAI', '9800000504', 'DRIVER', 'N')
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (505, 'KUMAR AGENT', 'WEST STREET', 'MADURAI', '9800000505', 'AGENT', 'N')
+INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (506, 'TOWN FINANCE', 'SOUTH STREET', 'MADURAI', '9800000506', 'FINANCIER', 'N')
 INSERT INTO AgentMaster (AgentCode, AgentName) VALUES (505, 'KUMAR AGENT')
 INSERT INTO AreaMaster (AreaCode, AreaName, AreaOrder, Active) VALUES ('R1', 'NORTH ROUTE', 1, 'Y')
 INSERT INTO Params (Area, State, PinCode, Active) VALUES ('ANNA NAGAR', 'TAMIL NADU', '625020', 'Y')
@@ -22,14 +24,14 @@ INSERT INTO BankMaster (Code, BankName, Flag, Active) VALUES (903, 'GIFT VOUCHER
 INSERT INTO Category (CategoryCode, CategoryName, Vehicle, Active) VALUES ('LOADS', 'LOADS', 'Y', 'Y')
 INSERT INTO Category (CategoryCode, CategoryName, Vehicle, Active) VALUES ('TRANS', 'TRANS', 'Y', 'Y')
 INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (61, 'TIPPER LORRY', 'TRANS', 'Y')
-INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (62, 'M SAND', 'SALES', 'Y')
+INSERT INTO Product (ProCode, ProName, Category, Active) VALUES (62, 'BLUE METAL', 'SALES', 'Y')
 INSERT INTO Division (DivisionCode, Division) VALUES (61, 'TIPPER')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, PCounter, Sales, Taged, Active)
   VALUES (611, 'TN59AB1234', 'TIP1', 61, 2, 61, 'TRANS', 0, 'N', 'N', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, PCounter, Sales, Taged, Active)
   VALUES (612, 'TN59CD5678', 'TIP1', 61, 2, 61, 'TRANS', 0, 'N', 'N', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, Sales, Active)
-  VALUES (621, 'M SAND', 'MS', 62, 1, 0, 'SALES', 'Y', 'Y')
+  VALUES (621, 'BLUE METAL', 'BM', 62, 1, 0, 'SALES', 'Y', 'Y')
 INSERT INTO VehicleMilage (SubCode, Pieces, FrDate, Active) VALUES (611, 4, '01/Apr/2026', 'Y')
 INSERT INTO FinanceLoanMaster (SubCode, ProCode, PurchaseDate, FinancierCode, FinanceAmt, FinanceInterest, FinanceIntAmt, DueMonth, DueAmount,
   RegisterNo, AgreementDate, FirstDueDate, OwnerCode, EngineNo, ChasisNo, Model, InsuranceCode, InsurenceDate, FCDate, PermitDate, RoadTaxDate,
@@ -43,6 +45,7 @@ INSERT INTO BControl (RefNo, YearControl, Lok) VALUES (0, '2627', 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (501, 'ASSETS', 'SUNDRY DEBTORS', 1, 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (502, 'LIABILITIES', 'LOANS', 1, 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (503, 'LIABILITIES', 'SUNDRY CREDITORS', 1, 'N')
+INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (506, 'LIABILITIES', 'LOANS', 1, 'N')
 INSERT INTO OpeningBal (CusCode, RecIss, Amount, ConvertString, De) VALUES (501, 'I', 1000, '', 'N')
 INSERT INTO FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De)
   VALUES (502, '01/May/2026', 'AG100', 1, 'FI1-1', 10000, 1, 1, '2627', 612, 'R', 'N')
@@ -54,15 +57,15 @@ INSERT INTO FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Am
   VALUES (502, '11/May/2026', 'AG100', 1, 'FP1', 10000, 2, 2, '2627', 612, 'I', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA1', 1, '10/Apr/2026', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
+  VALUES ('SA1', 1, '05/Jan/2027', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA2', 2, '12/Apr/2026', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
+  VALUES ('SA2', 2, '07/Jan/2027', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
 INSERT INTO Collection (CusCode, RDate, BillDate, BillNo, BType, Amount, RefNo, RecIssNo, YearControl, EntryPoint, RecIss, UpStaff, UpTime, De)
-  VALUES (501, '15/Apr/2026', '15/Apr/2026', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
+  VALUES (501, '10/Jan/2027', '10/Jan/2027', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
 INSERT INTO DPurchase (CusCode, RDate, BillNo, RecIssNo, SubCode, Pieces, Rate, Amount, Tax, TaxPer, Total, ConvertString, EntryPoint, BillType, BType, Flag,
   RecIss, Branch, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES (501, '14/Apr/2026', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
+  VALUES (501, '09/Jan/2027', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)
   VALUES ('TB1', 1, '05/Apr/2026', 504, 611, 1000, 1100, 90, 2250, 0, 100, 0, 'MADURAI', 21, '2627', 'N')
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)

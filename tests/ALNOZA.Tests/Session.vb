@@ -19,30 +19,61 @@ Public Module Session
         Return dir.FullName
     End Function
 
-    ''' <summary>The stand-in server and the program folder, once a test run.</summary>
+    Private Template As String
+
+    ''' <summary>
+    ''' A new stand-in server on a new port over a fresh copy of the data that db/ makes (made once a run), and a fresh
+    ''' program folder: each test begins from the seed.
+    ''' </summary>
     Public Sub StartServer()
-        If Server IsNot Nothing Then Return
-        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        Folder = Path.Combine(Path.GetTempPath(), "alnoza-" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(Path.Combine(Folder, "data"))
+        If Server IsNot Nothing Then
+            Server.StandardInput.Close()
+            Server.WaitForExit(10000)
+        End If
+        If Folder Is Nothing Then Folder = Path.Combine(Path.GetTempPath(), "alnoza-" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
         For Each f As String In IO.Directory.GetFiles(Path.Combine(Repo(), "src", "Files"))
-            IO.File.Copy(f, Path.Combine(Folder, Path.GetFileName(f)))
+            IO.File.Copy(f, Path.Combine(Folder, Path.GetFileName(f)), True)
         Next
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        If Template Is Nothing Then
+            Template = Path.Combine(Folder, "template")
+            IO.Directory.CreateDirectory(Template)
+            RunServer(Template)
+            Server.StandardInput.Close()
+            Server.WaitForExit(10000)
+        End If
+        Dim data As String = Path.Combine(Folder, "data-" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(data)
+        For Each f As String In IO.Directory.GetFiles(Template)
+            IO.File.Copy(f, Path.Combine(data, Path.GetFileName(f)))
+        Next
+        RunServer(data)
         Dim ini As String = Path.Combine(Folder, "ALNOZA.ini")
         IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("127.0.0.1,14330", "127.0.0.1," & Port))
+    End Sub
+
+    Private Sub RunServer(ByVal data As String)
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         ' The server lives as long as this test process: its shell ends it when our end of stdin closes.
-        Dim info As New ProcessStartInfo("sh", "-c ""mono '" & Path.Combine(bin, "SqlServer.exe") & "' " & Port & " '" & Path.Combine(Folder, "data") & "' '" & Path.Combine(Repo(), "db") & "' & p=$!; cat >/dev/null; kill $p""")
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlServer.exe")
+        Dim info As New ProcessStartInfo("sh", "-c ""mono '" & exe & "' " & Port & " '" & data & "' '" & Path.Combine(Repo(), "db") & "' & p=$!; cat >/dev/null; kill $p; wait $p""")
         info.UseShellExecute = False : info.RedirectStandardOutput = True : info.RedirectStandardInput = True
         Server = Process.Start(info)
         Dim line As String = Server.StandardOutput.ReadLine()
-        If line Is Nothing OrElse Not line.StartsWith("READY") Then Throw New Exception("SQL Server stand-in did not start: " & line)
+        While line IsNot Nothing AndAlso Not line.StartsWith("READY")
+            line = Server.StandardOutput.ReadLine()
+        End While
+        If line Is Nothing Then Throw New Exception("SQL Server stand-in did not start")
     End Sub
 
-    ''' <summary>The program folder and settings that the start sets before the login form loads.</summary>
+    ''' <summary>The program folder and settings that the start sets before the login form loads; no form but MainForm open.</summary>
     Public Sub Start()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not (TypeOf f Is ALNOZA.MainForm Or TypeOf f Is ALNOZA.frmSKSUNMAIN) Then f.Close()
+        Next
         StartServer()
+        SqlConnection.ClearAllPools()
         SKCurDir = Folder
         compcode = Setting("COMPCODE") : Node_Id = Setting("NODEID")
         TimeCaption = "21/Jul/2021      02:35:13 PM" ' the release stamp the login form's Load sets before the licence check
