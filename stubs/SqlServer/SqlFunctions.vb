@@ -13,7 +13,8 @@ Public Module SqlFunctions
         Dim dates = {"yyyy-MM-dd", "yyyy/MM/dd", "yyyyMMdd", "d/MMM/yyyy", "d-MMM-yyyy", "d MMM yyyy", "MMM d yyyy", "MMM d, yyyy",
                      "d/MMMM/yyyy", "d-MMMM-yyyy", "d MMMM yyyy", "MMMM d yyyy", "MMMM d, yyyy", "d/MMM/yy", "d-MMM-yy", "d MMM yy",
                      "M/d/yyyy", "M-d-yyyy", "M.d.yyyy", "d/M/yyyy", "d-M-yyyy", "d.M.yyyy"}
-        Dim times = {"", " H:mm", " H:mm:ss", " H:mm:ss.FFFFFFF", " H:mm:ss:FFF", " h:mm tt", " h:mm:ss tt", " h:mmtt", " h:mm:sstt", " h:mm:ss.FFF tt", " h tt", " htt",
+        ' minutes and seconds of one or two digits, as SQL Server takes them ('10:5:3', the program's Now.Hour & ":" & Now.Minute ...)
+        Dim times = {"", " H:m", " H:m:s", " H:m:s.FFFFFFF", " H:m:s:FFF", " h:m tt", " h:m:s tt", " h:mtt", " h:m:stt", " h:m:s.FFF tt", " h tt", " htt",
                      "THH:mm:ss", "THH:mm:ss.FFFFFFF"}
         Dim l As New List(Of String)
         For Each d In dates
@@ -21,7 +22,7 @@ Public Module SqlFunctions
                 l.Add(d & t)
             Next
         Next
-        l.Add("H:mm:ss") : l.Add("H:mm") : l.Add("h:mm:ss tt") : l.Add("h:mm tt")
+        l.Add("H:m:s") : l.Add("H:m") : l.Add("h:m:s tt") : l.Add("h:m tt")
         DateFormats = l.ToArray()
     End Sub
 
