@@ -279,12 +279,12 @@ Public Class Engine
         PrepareScales(t, s, e)
         Dim byName = resultScaleByName
         resultScales = Nothing : resultScaleByName = Nothing
-        For Each kv In byName
+        For Each kv In byName.Where(Function(x) x.Value >= 0)
             Run("INSERT INTO " & schema & ".__viewcols (view, col, scale) VALUES ('" & view.Replace("'", "''") & "', '" & kv.Key.Replace("'", "''") & "', " & kv.Value & ")")
         Next
     End Sub
 
-    ' a declared type's scale: n for numeric/decimal(p,n), 4 for money, -1 for integers, -2 for the rest
+    ' a declared type's scale: n for numeric/decimal(p,n), 4 for money, -1 for integers, -3 for floats, -2 for the rest
     Public Shared Function TypeScale(ty As String) As Integer
         Dim b = BaseType(ty)
         Select Case b
@@ -293,6 +293,7 @@ Public Class Engine
                 Return If(m.Success, CInt(m.Groups(1).Value), 0)
             Case "money", "smallmoney" : Return 4
             Case "int", "integer", "bigint", "smallint", "tinyint", "bit" : Return -1
+            Case "float", "real", "double" : Return -3
         End Select
         Return -2
     End Function
@@ -539,7 +540,7 @@ Public Class Engine
             Else
                 For k = 0 To l.Count - 1
                     Dim x = resultScales(k), y = l(k)
-                    resultScales(k) = If(x.HasValue AndAlso y.HasValue, CType(Math.Max(x.Value, y.Value), Integer?), Nothing)
+                    resultScales(k) = If(x.HasValue AndAlso y.HasValue, CType(If(x.Value = -3 OrElse y.Value = -3, -3, Math.Max(x.Value, y.Value)), Integer?), Nothing)
                 Next
             End If
             first = False
@@ -549,7 +550,6 @@ Public Class Engine
         End While
         If resultScales IsNot Nothing Then
             For k = 0 To resultScales.Count - 1
-                If resultScales(k).HasValue AndAlso resultScales(k).Value < 0 Then resultScales(k) = Nothing
                 If resultScales(k).HasValue AndAlso names(k) IsNot Nothing Then resultScaleByName(names(k)) = resultScales(k).Value
             Next
         End If
@@ -1209,7 +1209,11 @@ Public Class Engine
                         If Not sc.HasValue AndAlso resultScaleByName IsNot Nothing AndAlso rt.Columns(i).Name <> "" AndAlso resultScaleByName.TryGetValue(rt.Columns(i).Name, byName) Then sc = byName
                         ' SELECT * from a view: its decimal expressions (they come without a declared type)
                         If Not sc.HasValue AndAlso resultStar AndAlso rt.Columns(i).DeclType = "" AndAlso rw.ColScale.TryGetValue(rt.Columns(i).Name, byName) AndAlso byName >= 0 Then sc = byName
-                        If sc.HasValue AndAlso TypeScale(rt.Columns(i).DeclType) < 0 Then rt.Columns(i).DeclType = "numeric(38," & sc.Value & ")"
+                        If sc.HasValue AndAlso sc.Value >= 0 AndAlso TypeScale(rt.Columns(i).DeclType) < 0 Then rt.Columns(i).DeclType = "numeric(38," & sc.Value & ")"
+                        ' an expression of integers or floats that gave only NULLs: int or float, not text
+                        If sc.HasValue AndAlso sc.Value < 0 AndAlso rt.Columns(i).DeclType = "" AndAlso rt.Rows.All(Function(row) row(i) Is Nothing OrElse TypeOf row(i) Is DBNull) Then
+                            rt.Columns(i).DeclType = If(sc.Value = -3, "float", "int")
+                        End If
                     End If
                     TypeColumn(rt, i)
                     rt.Columns(i).IsIdentity = ident(i)

@@ -598,25 +598,25 @@ Public Class Rewriter
     ' the scale SQL Server gives an expression of exact numerics: numeric/decimal/money columns and literals,
     ' + and -, SUM/MIN/MAX/ISNULL/ABS, CASE branches, CAST/CONVERT to numeric; Nothing when it is no decimal
     Public Function DecScale(t As List(Of Tok), s As Integer, e As Integer) As Integer?
-        Dim res = -1
-        If Not DecWalk(t, s, e, res) OrElse res < 0 Then Return Nothing
+        Dim res = -1, flt = False
+        If Not DecWalk(t, s, e, res, flt) OrElse flt OrElse res < 0 Then Return Nothing
         Return res
     End Function
 
-    ' as DecScale, -1 for an expression of integers
+    ' as DecScale, -1 for an expression of integers, -3 for one with floats
     Public Function ExactScale(t As List(Of Tok), s As Integer, e As Integer) As Integer?
-        Dim res = -1
-        If Not DecWalk(t, s, e, res) Then Return Nothing
-        Return res
+        Dim res = -1, flt = False
+        If Not DecWalk(t, s, e, res, flt) Then Return Nothing
+        Return If(flt, -3, res)
     End Function
 
-    Private Function DecWalk(t As List(Of Tok), s As Integer, e As Integer, ByRef res As Integer) As Boolean
+    Private Function DecWalk(t As List(Of Tok), s As Integer, e As Integer, ByRef res As Integer, ByRef flt As Boolean) As Boolean
         Dim i = s
         While i < e
             Dim k = t(i)
             Select Case k.Kind
                 Case TK.Num
-                    If k.Text.IndexOfAny({"e"c, "E"c}) >= 0 Then Return False
+                    If k.Text.IndexOfAny({"e"c, "E"c}) >= 0 Then flt = True : i += 1 : Continue While
                     Dim p = k.Text.IndexOf("."c)
                     If p >= 0 Then res = Math.Max(res, k.Text.Length - p - 1)
                     i += 1
@@ -632,19 +632,19 @@ Public Class Rewriter
                         Dim j = i + 1, vs = -1
                         While j < ce
                             If t(j).IsKw("THEN", "ELSE", "WHEN") Then
-                                If vs >= 0 AndAlso Not DecWalk(t, vs, j, res) Then Return False
+                                If vs >= 0 AndAlso Not DecWalk(t, vs, j, res, flt) Then Return False
                                 vs = If(t(j).IsKw("WHEN"), -1, j + 1)
                             End If
                             j = If(t(j).IsKw("CASE"), CaseEnd(t, j) + 1, NextAt(t, j))
                         End While
-                        If vs >= 0 AndAlso Not DecWalk(t, vs, ce, res) Then Return False
+                        If vs >= 0 AndAlso Not DecWalk(t, vs, ce, res, flt) Then Return False
                         i = ce + 1 : Continue While
                     End If
                     If k.Kind = TK.Ident AndAlso i + 1 < e AndAlso t(i + 1).Kind = TK.LP Then
                         Dim rp = MatchParen(t, i + 1)
                         Select Case k.Text.ToLowerInvariant()
                             Case "sum", "min", "max", "isnull", "abs", "coalesce"
-                                If Not DecWalk(t, i + 2, rp, res) Then Return False
+                                If Not DecWalk(t, i + 2, rp, res, flt) Then Return False
                             Case "cast", "convert"
                                 Dim ts As Integer, te As Integer
                                 If k.IsKw("CAST") Then
@@ -657,7 +657,7 @@ Public Class Rewriter
                                 Dim ty = TypeSpec(t, ts, te)
                                 Dim sc = Engine.TypeScale(ty(0) & If(ty(1) <> "", "(" & ty(1) & If(ty(2) <> "", "," & ty(2), "") & ")", ""))
                                 If sc = -2 Then Return False
-                                res = Math.Max(res, sc)
+                                If sc = -3 Then flt = True Else res = Math.Max(res, sc)
                             Case Else
                                 Return False
                         End Select
@@ -668,7 +668,7 @@ Public Class Rewriter
                     While j2 + 2 < e AndAlso t(j2 + 1).Kind = TK.Dot : j2 += 2 : End While
                     Dim cs As Integer
                     If Not ColScale.TryGetValue(t(j2).Text, cs) OrElse cs = -2 Then Return False
-                    res = Math.Max(res, cs)
+                    If cs = -3 Then flt = True Else res = Math.Max(res, cs)
                     i = j2 + 1
                 Case Else
                     Return False
