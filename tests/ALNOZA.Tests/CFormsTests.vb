@@ -143,7 +143,7 @@ Public Class CFormsTests
         Assert.False(f.DataGridView1.Columns("SAL %").Visible)
     End Sub
 
-    <Fact(Skip:="The SQL Server stand-in attaches at most 9 other databases to a connection and cannot attach one inside a transaction: the save's INSERT INTO ALNOZAMAIN.dbo.SubRateMaster on TranCon fails with ""Database 'ALNOZAMAIN' was created after this connection's transaction began""")>
+    <Fact>
     Public Sub SubDivisionRateSavesRates()
         Dim f = SubDivision()
         Tick(f.CboProduct, "632")
