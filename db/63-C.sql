@@ -123,7 +123,9 @@ ALTER TABLE ParamControl ADD ParamText varchar(100)
 GO
 ALTER TABLE ParamControl ADD ParamLong float
 GO
-CREATE TABLE VehicleMaster (SubCode float, VehiclePictPath varchar(100), Active varchar(100), de varchar(100))
+CREATE TABLE VehicleMaster (SubCode float, VehiclePictPath varchar(100), BillRatePerHrs float, Active varchar(100), de varchar(100))
+GO
+ALTER TABLE VehicleMaster ADD BillRatePerHrs float
 GO
 ALTER TABLE VehicleMaster ADD SubCode float
 GO
@@ -299,7 +301,7 @@ CREATE TABLE VehSalaryMaster (Oper_Code float, ProCode float, FirstShift float, 
 GO
 CREATE TABLE StaffAttnd (Rno int IDENTITY(1,1), Oper_Code float, DesignationCode float, SUBCode float, StartHrs float, EndHrs float, Shifts float, AInOut varchar(100), ADate datetime, ATime varchar(100), updated datetime, uptime varchar(100), upstaff varchar(100), edi varchar(100), de varchar(100), Transfered varchar(100), DelReason varchar(100))
 GO
-CREATE TABLE EmailTable (Rno int IDENTITY(1,1), RecIss varchar(100), INSERTDATE datetime, INSERTTIME varchar(100), SEND varchar(100), ProjectCode float, PORTNO varchar(100), Node_Id varchar(100), CUSCODE float, EmailID varchar(100))
+CREATE TABLE EmailTable (Rno int IDENTITY(1,1), RecIss varchar(100), Message varchar(500), INSERTDATE datetime, INSERTTIME varchar(100), SEND varchar(100), ProjectCode float, PORTNO varchar(100), Node_Id varchar(100), CUSCODE float, EmailID varchar(100))
 GO
 USE ALNOZATRAN2627
 GO
@@ -428,6 +430,12 @@ INSERT INTO Operator (Oper_Code, OperName, OperType, Retd, de) VALUES (631, 'RAJ
 INSERT INTO OperDepartMent (Oper_Code, Branch, De) VALUES (631, 0, 'N')
 INSERT INTO OperDepartMent (Oper_Code, Branch, De) VALUES (631, 1, 'N')
 INSERT INTO Meterial (MeterialCode, PartsName) VALUES (40, 'TYRE')
+-- the production sheet's loader machine, its hire rate, and the mail account of the e-mail job
+INSERT INTO SubProduct (SubCode, SubProName, SubShName, ProCode, PDepartmentCode, DivisionCode, Category, Pieces, Active) VALUES (6333, 'EXCAVATOR EX1', '', 634, 3, 0, 'LOADS', 0, 'Y')
+INSERT INTO VehicleMaster (SubCode, VehiclePictPath, BillRatePerHrs, Active, de) VALUES (6333, '', 1200, 'Y', 'N')
+UPDATE VehicleMaster SET BillRatePerHrs=500 WHERE SubCode=6331
+INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_ID', 'alnoza.reports@mail.example', 0)
+INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_PASSWORD', 'app-password', 0)
 GO
 USE ALNOZATRAN2627
 GO
@@ -436,5 +444,10 @@ INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, CusCode, SubCode, 
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, CusCode, SubCode, FrKm, ToKm, KM, Hrs, OilRate, OilAmt, WaitingAmt, Amount, TotalAmt, Discount, DriverBata, IncentiveAmt, RefNo, YearControl, de) VALUES ('T3', 6303, '07/May/2026', 6301, 6302, 6332, 500, 520, 20, 2, 90, 800, 0, 3000, 3000, 0, 0, 0, 3, '2627', 'N')
 INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, Ltr, CurrFix, FullTank, de) VALUES ('05/May/2026', 6331, 6302, 38, 'I', 250, '', 0, 0, 'N', 'N')
 INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, Ltr, CurrFix, FullTank, de) VALUES ('06/May/2026', 6331, 6302, 40, 'I', 1200, '', 0, 0, 'N', 'N')
+-- two posted production sheets (10 and 11 May 2026)
+INSERT INTO ProductionTran (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '10/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 3, 30, 50, 150, 1, 1, 'SHEET 6301', 6301, 6301, '2627', '1', '1', 'N', 1, 'I')
+INSERT INTO Production (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '10/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 3, 30, 50, 150, 1, 1, 'SHEET 6301', 6301, 6301, '2627', '1', '1', 'N', 1, 'I')
+INSERT INTO ProductionTran (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '11/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 2, 20, 50, 100, 1, 1, 'SHEET 6302', 6302, 6302, '2627', '1', '1', 'N', 1, 'I')
+INSERT INTO Production (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '11/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 2, 20, 50, 100, 1, 1, 'SHEET 6302', 6302, 6302, '2627', '1', '1', 'N', 1, 'I')
 GO
 

@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports ALNOZA.My.MyProject
 
 ''' <summary>Group C (issue 9): vehicle rates, sub-division rates and the vehicle reports, opened from MainForm's menu, on the seed of db/63-C.sql.</summary>
@@ -332,4 +334,118 @@ Public Class CFormsTests
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from StaffAttnd where Oper_Code=631 and isnull(de,'')<>'Y'")))
         Assert.True(Val(Scalar(BACKDB, "select RefNo from EstProductionTran where RecIssNo=" & no & " and Remarks='POSTED'") & "") > 0)
     End Sub
+
+    ''' <summary>The posted sheet's rows in the day's view (DataView), the new row left out.</summary>
+    Private Shared Function Posted(ByVal f As FrmVehicleTrans, ByVal sheet As Integer) As List(Of DataGridViewRow)
+        Return f.DataView.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso Val(x.Cells("RecIssNo").Value & "") = sheet).ToList
+    End Function
+
+    <Fact>
+    Public Sub VehicleTransShowsTheDaysPostedProduction()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 10)
+        Click(f.CmdView)
+        Assert.True(f.DataView.Visible)
+        Dim r = Posted(f, 6301).Single
+        Assert.Equal("EXCAVATOR EX1", r.Cells("Details").Value & "")
+        Assert.Equal(30.0, CDbl(r.Cells("TotTon").Value))
+        Assert.Equal(150.0, CDbl(r.Cells("Amount").Value))
+        Assert.Empty(Posted(f, 6302)) ' the next day's sheet
+        Press(f.DataView, Keys.Escape)
+        Assert.False(f.DataView.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleTransDeletesAPostedSheetOnlyWithThePassword()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 11)
+        Click(f.CmdView)
+        f.DataView.CurrentCell = Posted(f, 6302).Single.Cells("Details")
+        Dialogs.Answers.Enqueue("123")
+        Press(f.DataView, Keys.Delete)
+        Assert.Contains("Enter Password", Dialogs.Seen)
+        Assert.Equal(0, CInt(Scalar(TRANDB, "select count(*) from Production where RecIssNo=6302 and de='Y'")))
+        Dialogs.Answers.Enqueue("***123")
+        Press(f.DataView, Keys.Delete)
+        Assert.Contains("Delete Over", Dialogs.Seen)
+        Assert.Equal("Y", Scalar(TRANDB, "select de from Production where RecIssNo=6302"))
+        Assert.Equal("Y", Scalar(TRANDB, "select de from ProductionTran where RecIssNo=6302"))
+        Assert.Equal("N", Scalar(TRANDB, "select de from Production where RecIssNo=6301"))
+        Assert.Empty(Posted(f, 6302))
+    End Sub
+
+    <Fact>
+    Public Sub VehicleTransAddsAMachineHoursLine()
+        Dim f = VehicleTrans()
+        Click(f.CmdAdd)
+        Press(f.CboMachine, Keys.F1) : Pick(f.CboMachine, "6333")
+        Press(f.CboOperator, Keys.F1) : Pick(f.CboOperator, "631")
+        Pick(f.CboShift, "2")
+        f.TxtStartHrs.Text = "300" : f.TxtEndHrs.Text = "330" : f.TxtHrs.Text = "30" : f.TxtRemark1.Text = "LOADER"
+        Press(f.TxtRemark2, Keys.Enter)
+        Assert.Contains("Invalid Machine Hours", Dialogs.Seen)
+        Dim sheet As String = " from EstProductionTran where RecIssNo=" & f.TxtBillNo.Text & " and isnull(de,'')<>'Y'"
+        Assert.Equal(0, CInt(Scalar(BACKDB, "select count(*)" & sheet)))
+        f.TxtEndHrs.Text = "308" : f.TxtHrs.Text = "8"
+        Dialogs.Answers.Enqueue("No") ' the save that follows the line is declined: the line stays on the sheet
+        Press(f.TxtRemark2, Keys.Enter)
+        Assert.Contains("No Record Save", Dialogs.Seen)
+        Assert.Equal("NONE", Scalar(BACKDB, "select Meterials" & sheet))
+        Assert.Equal(6333.0, CDbl(Scalar(BACKDB, "select MachineCode" & sheet)))
+        Assert.Equal(8.0, CDbl(Scalar(BACKDB, "select Hrs" & sheet)))
+        Assert.Equal(631.0, CDbl(Scalar(BACKDB, "select Oper_Code" & sheet)))
+        Assert.Equal(0, CInt(Scalar(TRANDB, "select count(*) from ProductionTran where Remarks='LOADER'")))
+    End Sub
+
+    ' The e-mail job ends the program (End), so it runs in a process of its own (tests/ChildRunner), on this
+    ' run's SQL Server stand-in, and sends to the mail server stand-in on smtp.gmail.com:587 (scripts/mail-host.sh).
+    <Fact(Skip:="The C1FlexGrid stand-in's CellStyle.Font is Nothing for a style made by Styles.Add (C1 gives the Normal style's font): VehPL's New Font(CE.Font.Name, 14, FontStyle.Bold) (FrmVehicleTrans.9.vb) throws. Passes when the getter returns the grid's font")>
+    Public Sub VehicleTransMailsTheProductionReport()
+        Login()
+        Const pfx As String = "/etc/alnoza-smtp/smtp.pfx"
+        Assert.True(IO.File.Exists(pfx), "run scripts/mail-host.sh as root first (smtp.gmail.com on this machine, the certificate)")
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim box As String = Path.Combine(Folder, "mail")
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "MailServer.exe") & """ 587 """ & box & """ " & pfx)
+        info.UseShellExecute = False : info.RedirectStandardOutput = True
+        Dim server As Process = Process.Start(info)
+        Dim err As String, code As Integer
+        Try
+            Assert.Equal("READY 587", server.StandardOutput.ReadLine())
+            info = New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(CFormsTests).Assembly.Location & """ " & GetType(CFormsTests).FullName & " MailReportInChild " & Port & " """ & Folder & """")
+            info.UseShellExecute = False : info.RedirectStandardError = True
+            Dim child As Process = Process.Start(info)
+            err = child.StandardError.ReadToEnd()
+            child.WaitForExit() : code = child.ExitCode
+        Finally
+            server.Kill()
+        End Try
+        Assert.True(code = 0, "the job did not end (" & code & "): " & err)
+        Dim text As String = File.ReadAllText(Directory.GetFiles(box, "*.eml").Single)
+        Assert.Contains("Subject: PRODUCTION REPORT ON 10/May/2026", text)
+        Assert.Contains("To: production.reports@mail.example", text)
+        Assert.Contains("X-Authenticated-User: alnoza.reports@mail.example", text)
+        ' the day's loader and tipper: 4 vehicle hours at 500 and 6 machine hours at 1200 for 30 tons
+        Assert.Contains(">9200<", Attached(text, "Email.Xls"))
+        Assert.Contains(">306.67<", Attached(text, "Email.Xls"))
+        Assert.Contains(">1450<", Attached(text, "EmailPL.Xls")) ' the tipper's May expenses
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from EmailTable where Message like '% 10/May/2026 Day 3 Trips 30.000 Cub.M   By ADMIN' and PORTNO='0' and ProjectCode=10 and SEND='Y' and EmailID='production.reports@mail.example'")))
+    End Sub
+
+    ''' <summary>The child's part: the form as MainForm opens it, the day set, the (hidden) mail button's click.</summary>
+    Public Shared Sub MailReportInChild(ByVal args() As String)
+        Port = CInt(args(0)) : Folder = args(1)
+        GetType(Session).GetField("Server", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Process.GetCurrentProcess()) ' the parent's server
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 10)
+        Click(f.CmdSMS)
+        Console.Error.WriteLine("boxes: " & String.Join(" | ", Dialogs.Seen))
+    End Sub
+
+    ''' <summary>The text of a message's base64 attachment.</summary>
+    Private Shared Function Attached(ByVal message As String, ByVal name As String) As String
+        Dim m As Match = Regex.Match(message, "filename=""?" & Regex.Escape(name) & """?\r\n\r\n(?<b>[A-Za-z0-9+/=\r\n]+?)\r\n\r\n")
+        Assert.True(m.Success, name & " is not attached")
+        Return Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups("b").Value.Replace(vbCrLf, "")))
+    End Function
 End Class
