@@ -436,6 +436,9 @@ INSERT INTO VehicleMaster (SubCode, VehiclePictPath, BillRatePerHrs, Active, de)
 UPDATE VehicleMaster SET BillRatePerHrs=500 WHERE SubCode=6331
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_ID', 'alnoza.reports@mail.example', 0)
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_PASSWORD', 'app-password', 0)
+-- the vehicles' photo folder (set by the user; empty until then) and the tipper's photo file
+INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('VEHICLEPICTPATH', '', 0)
+UPDATE VehicleMaster SET VehiclePictPath='TN63T1001.jpg' WHERE SubCode=6331
 GO
 USE ALNOZATRAN2627
 GO
@@ -444,6 +447,10 @@ INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, CusCode, SubCode, 
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, CusCode, SubCode, FrKm, ToKm, KM, Hrs, OilRate, OilAmt, WaitingAmt, Amount, TotalAmt, Discount, DriverBata, IncentiveAmt, RefNo, YearControl, de) VALUES ('T3', 6303, '07/May/2026', 6301, 6302, 6332, 500, 520, 20, 2, 90, 800, 0, 3000, 3000, 0, 0, 0, 3, '2627', 'N')
 INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, Ltr, CurrFix, FullTank, de) VALUES ('05/May/2026', 6331, 6302, 38, 'I', 250, '', 0, 0, 'N', 'N')
 INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, Ltr, CurrFix, FullTank, de) VALUES ('06/May/2026', 6331, 6302, 40, 'I', 1200, '', 0, 0, 'N', 'N')
+-- the tipper's diesel fills in June 2026 (meter reading, litres, full tank)
+INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, DOP, Ltr, CurrFix, FullTank, de) VALUES ('08/Jun/2026', 6331, 6302, 0, 'I', 0, '', 'DIESEL', 50, 10000, 'Y', 'N')
+INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, DOP, Ltr, CurrFix, FullTank, de) VALUES ('12/Jun/2026', 6331, 6302, 0, 'I', 0, '', 'DIESEL', 20, 10200, 'N', 'N')
+INSERT INTO VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, DOP, Ltr, CurrFix, FullTank, de) VALUES ('15/Jun/2026', 6331, 6302, 0, 'I', 0, '', 'DIESEL', 20, 10400, 'Y', 'N')
 -- two posted production sheets (10 and 11 May 2026)
 INSERT INTO ProductionTran (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '10/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 3, 30, 50, 150, 1, 1, 'SHEET 6301', 6301, 6301, '2627', '1', '1', 'N', 1, 'I')
 INSERT INTO Production (MachineCode, Meterials, RDate, VehicleCode, Driver_Code, Oper_Code, StartKm, EndKm, Km, StartHrs, EndHrs, Hrs, Trips, TotTon, Rate, Amount, Shifts, PitCode, Remarks, RefNo, RecIssNo, YearControl, Node_Id, Branch, de, IntLineSet, RecIss) VALUES (6333, 'ROUGH STONE', '10/May/2026', 6331, 631, 631, 100, 104, 4, 200, 206, 6, 3, 30, 50, 150, 1, 1, 'SHEET 6301', 6301, 6301, '2627', '1', '1', 'N', 1, 'I')

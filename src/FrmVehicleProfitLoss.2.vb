@@ -120,9 +120,9 @@ Partial Public Class FrmVehicleProfitLoss
             ' Dir returns "" when no file matches, and then the default picture from the
             ' application folder is shown instead.
             If (Dir((PhotoPath + "\" + PictSavname)) <> "") Then
-                PhotoPicture.Load((PhotoPath + "\" + PictSavname))
+                PhotoPicture.Load(IO.Path.Combine(PhotoPath, PictSavname))
             Else
-                PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             End If
 
             DtpFrDate.Focus()

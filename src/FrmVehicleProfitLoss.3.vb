@@ -52,16 +52,16 @@ Partial Public Class FrmVehicleProfitLoss
         ' When several vehicles share a sub-product, only one vehicle's picture path is returned.
         Rs = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))), MainCon)
         If Not Rs.Read Then
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             MsgBox("Invalid Vehicle") : Exit Sub
         Else
             PictSavname = Trim(Rs!VehiclePictPath & "")
             ' Dir returns an empty string when no file matches, so the default image is shown
             ' instead.
             If Dir(VehicPath & "\" & PictSavname) <> "" Then
-                PhotoPicture.Load(VehicPath & "\" & PictSavname)
+                PhotoPicture.Load(IO.Path.Combine(VehicPath, PictSavname))
             Else
-                PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
 
             End If
         End If

@@ -240,9 +240,9 @@ Public Class CFormsTests
         Assert.Equal(2540.0, CDbl(g(r, 9)))
     End Sub
     ' FrmVehicleProfitLoss
-    Private Shared Function ProfitLoss(ByVal kind As RadioButton) As C1.Win.C1FlexGrid.C1FlexGrid
+    Private Shared Function ProfitLoss(ByVal kind As RadioButton, Optional ByVal month As Integer = 5) As C1.Win.C1FlexGrid.C1FlexGrid
         Dim f = Forms.FrmVehicleProfitLoss
-        f.DtpFrDate.Value = New Date(2026, 5, 1) : f.DtpToDate.Value = New Date(2026, 5, 31)
+        f.DtpFrDate.Value = New Date(2026, month, 1) : f.DtpToDate.Value = New Date(2026, month, Date.DaysInMonth(2026, month))
         f.CboCategory.Text = "" : f.CboProduct.Text = "" : f.CboSubProduct.Text = "TN63 T 1001`6331"
         kind.Checked = True
         Click(f.CmdView)
@@ -284,6 +284,100 @@ Public Class CFormsTests
             Scalar(MAINDB, "update ParamControl set ParamLong=6391 where ParamCode='DRIVERBATACODE'")
         End Try
         Assert.Contains("Please Fill ParamControl Set DRIVERBATACODE Account Code", Dialogs.Seen)
+    End Sub
+    <Fact>
+    Public Sub VehicleProfitLossGivesKmPerLitreOfDiesel()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioDiesel, 6)
+        Assert.Equal("DIESEL", g(0, 7) & "")
+        Dim r As Integer = RowOf(g, 0, "15/Jun/2026") ' full tank again: 400 km on the 20 + 20 litres since the last
+        Assert.Equal("200.00", g(r, 5) & "")
+        Assert.Equal("10400.00", g(r, 8) & "")
+        Assert.Equal("10.00", g(r, 9) & "")
+        r = RowOf(g, 1, "Total")
+        Assert.Equal("400.00", g(r, 5) & "")
+        Assert.Equal("90.00", g(r, 7) & "")
+        Assert.Equal("4.44", g(r, 8) & "")
+        Assert.Equal("10.00", g(r, 9) & "")
+    End Sub
+
+    <Fact>
+    Public Sub VehicleProfitLossShowsTheVehiclesPhoto()
+        Login()
+        Dim photos As String = Path.Combine(Folder, "VehiclePhotos")
+        IO.Directory.CreateDirectory(photos)
+        Using b As New Bitmap(40, 30)
+            b.Save(Path.Combine(photos, "TN63T1001.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Scalar(MAINDB, "update ParamControl set ParamText='" & photos & "' where ParamCode='VEHICLEPICTPATH'")
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim f = Forms.FrmVehicleProfitLoss
+        f.CboProduct.Text = "TIPPER`633" : f.CboSubProduct.Text = "TN63 T 1001`6331"
+        Press(f.CboSubProduct, Keys.Enter)
+        Assert.Equal(40, f.PhotoPicture.Image.Width)
+        Assert.EndsWith("TN63T1001.jpg", f.PhotoPicture.ImageLocation)
+    End Sub
+
+    ''' <summary>Runs the action while answer(box) answers the modal boxes it knows (True); Dialogs the rest.</summary>
+    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
+    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
+        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
+        If b Is Nothing Then Return False
+        b.PerformClick() : Return True
+    End Function
+
+    ' Print and export, once for the group's reports: the vehicle P&L grid
+    <Fact>
+    Public Sub VehicleProfitLossPrintsToThePdfPrinter()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
+        Answering(Function(box) PressButton(box, "OK"), Sub() Press(g, Keys.Control Or Keys.P)) ' the page setup box: OK
+        Dim waited As Integer = 0
+        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
+            Threading.Thread.Sleep(100) : waited += 1
+        End While
+        Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleProfitLossExportsTheGrid()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
+        Dim file As String = Path.Combine(Folder, "vehicle-pl-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box)
+                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                      If name Is Nothing Then Return False
+                      name.Text = file
+                      Return PressButton(box, "Save")
+                  End Function, Sub() Press(g, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("CURRENT PERIOD", text)
+        Assert.Contains(">12000<", text)
     End Sub
     ' FrmVehicleTrans
     Private Shared Function VehicleTrans() As FrmVehicleTrans
