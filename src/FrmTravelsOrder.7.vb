@@ -1,5 +1,4 @@
 Imports ALNOZA.conset
-Imports System.IO.File
 Imports System.IO
 Imports ALNOZA.Win32Declarations
 Imports System.Data.SqlClient

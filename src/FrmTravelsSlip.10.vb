@@ -234,7 +234,7 @@ Partial Public Class FrmTravelsSlip
                 Exit Sub
             End If
 
-            CboScheme.Focus()
+            CboSchemeE.Focus()
         End If
     End Sub
 

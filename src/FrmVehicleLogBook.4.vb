@@ -5,6 +5,7 @@ Imports System.Drawing.Printing
 Imports System.Management
 Partial Public Class FrmVehicleLogBook
     Inherits System.Windows.Forms.Form
+    Dim SQuery As String
 
     ''' <summary>
     ''' Grid shortcuts: Ctrl+P prints, F4 exports to Excel, C records closing KM, T adds a toll

@@ -88,9 +88,9 @@ Public Class MainForm
     '    OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
     'End Sub
 
-    'Public Sub MnuVehicleDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleDetails.Click
-    '    OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
-    'End Sub
+    Public Sub MnuVehicleDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleDetails.Click
+        OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
+    End Sub
 
     'Public Sub MnuMasterImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMasterImport.Click
     '    OpenForm(FrmMasterImport, VFrmMasterImport)
@@ -140,21 +140,21 @@ Public Class MainForm
     '    OpenForm(FrmBarrelToEquipMent, VFrmBarrelToEquipMent)
     'End Sub
 
-    'Public Sub MnuTravelsOrder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsOrder.Click
-    '    OpenForm(FrmTravelsOrder, NoFlag)
-    'End Sub
+    Public Sub MnuTravelsOrder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsOrder.Click
+        OpenForm(FrmTravelsOrder, NoFlag)
+    End Sub
 
-    'Public Sub MnuTravelsSlip_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsSlip.Click
-    '    OpenForm(FrmTravelsSlip, NoFlag)
-    'End Sub
+    Public Sub MnuTravelsSlip_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsSlip.Click
+        OpenForm(FrmTravelsSlip, NoFlag)
+    End Sub
 
-    'Public Sub MnuVehicleLogBook_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleLogBook.Click
-    '    OpenForm(FrmVehicleLogBook, VFrmVehicleLogBook)
-    'End Sub
+    Public Sub MnuVehicleLogBook_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleLogBook.Click
+        OpenForm(FrmVehicleLogBook, VFrmVehicleLogBook)
+    End Sub
 
-    'Public Sub MnuLoadBook_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoadBook.Click
-    '    OpenForm(FrmLoadBook, NoFlag)
-    'End Sub
+    Public Sub MnuLoadBook_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoadBook.Click
+        OpenForm(FrmLoadBook, NoFlag)
+    End Sub
 
     'Public Sub MnuEntryPass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEntryPass.Click
     '    OpenForm(FrmEntryPass, VFrmEntryPass)
@@ -184,9 +184,9 @@ Public Class MainForm
     '    OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
     'End Sub
 
-    'Public Sub MnuVehicleRemainder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRemainder.Click
-    '    OpenForm(FrmVehicleRemainder, VFrmVehicleRemainder)
-    'End Sub
+    Public Sub MnuVehicleRemainder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRemainder.Click
+        OpenForm(FrmVehicleRemainder, VFrmVehicleRemainder)
+    End Sub
 
     'Public Sub MnuDaySummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDaySummary.Click
     '    OpenForm(FrmDaySummary, VFrmDaySummary)
