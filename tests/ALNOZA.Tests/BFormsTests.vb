@@ -1,0 +1,458 @@
+Imports System.Reflection
+
+''' <summary>
+''' Group B (issue 8): travels booking and slip, vehicle log book (and the load book it opens), vehicle mileage and
+''' maintenance reminders, opened from MainForm's menu and driven by keys and clicks.
+''' </summary>
+Public Class BFormsTests
+    ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
+    Private Shared ReadOnly Typed As New Queue(Of String)
+    Private Shared WithEvents Typist As Timer
+
+    Public Sub New()
+        Login()
+        App.frmSKSUNMAIN.lblusercode.Text = "1"
+        App.MainForm.DtpServerDate.Value = Now
+        Typed.Clear()
+        If Typist Is Nothing Then
+            Typist = New Timer With {.Interval = 5}
+            Typist.Start()
+        End If
+    End Sub
+
+    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
+        If Typed.Count = 0 Then Return
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
+            Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
+            Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+            If box Is Nothing Or ok Is Nothing Then Continue For
+            box.Text = Typed.Dequeue()
+            ok.PerformClick()
+            Exit For
+        Next
+    End Sub
+
+    Private Shared ReadOnly Property App As ALNOZA.My.MyProject.MyForms
+        Get
+            Return ALNOZA.My.MyProject.Forms
+        End Get
+    End Property
+
+    Private Shared Function Tran(ByVal sql As String) As Object
+        Return Scalar(TRANDB, sql)
+    End Function
+
+    Private Shared Function Main(ByVal sql As String) As Object
+        Return Scalar(MAINDB, sql)
+    End Function
+
+    Private Shared Sub Answer(ByVal ParamArray answers() As String)
+        For Each a As String In answers
+            Dialogs.Answers.Enqueue(a)
+        Next
+    End Sub
+
+    ''' <summary>The combo's item that starts with the name (items are "Name`Code").</summary>
+    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal name As String)
+        cbo.Text = cbo.Items.Cast(Of Object).Select(Function(i) i.ToString).First(Function(i) i.StartsWith(name))
+    End Sub
+
+    Private Shared Sub DoubleClick(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ' ---------- FrmTravelsOrder ----------
+
+    Private Function OpenOrder() As FrmTravelsOrder
+        App.MainForm.MnuTravelsOrder_Click(App.MainForm.MnuTravelsOrder, EventArgs.Empty)
+        Return App.FrmTravelsOrder
+    End Function
+
+    ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
+    Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date)
+        Pick(f.CboProduct, "INNOVA")
+        Pick(f.CboSubProduct, "TN01AB1111")
+        Pick(f.CmbParty, "RAVI KUMAR")
+        Press(f.CmbParty, Keys.Enter)
+        Press(f.CboDriver, Keys.F1)
+        Pick(f.CboDriver, "SELVAM")
+        Press(f.CboDriver, Keys.Enter)
+        Pick(f.CboScheme, "LOCAL")
+        f.CboAcNonAc.Text = "YES"
+        Press(f.CboAcNonAc, Keys.Enter)
+        Press(f.DataSearch, Keys.Enter)
+        f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
+        f.DtpStartDate.Value = start : Press(f.DtpStartDate, Keys.Enter)
+        f.DtpEndDate.Value = start.AddHours(10) : Press(f.DtpEndDate, Keys.Enter)
+        Press(f.TxtHaltAmt, Keys.Enter)
+        f.TxtAdvance.Text = "500" : Press(f.TxtAdvance, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub OrderBooksVehicleWithAdvanceAndSms()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Dim before As Integer = CInt(Tran("select count(*) from TravelsOrder"))
+        TypeBooking(f, New Date(2027, 1, 5, 6, 0, 0))
+        Assert.Equal("1900.00", f.TxtBalance.Text)
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='05/Jan/2027'")
+        Assert.Matches("^OR\d+-A1$", no)
+        Assert.Equal(before + 1, CInt(Tran("select count(*) from TravelsOrder")))
+        Assert.Equal(2400.0, CDbl(Tran("select Total from TravelsOrder where OrderNo='" & no & "'")))
+        Assert.Equal("Y", Tran("select AcNonAc from TravelsOrder where OrderNo='" & no & "'"))
+        Assert.Equal(2, CInt(Tran("select count(*) from Collection where BillNo='" & no & "' and EntryPoint='TravelsBooking' and Amount=500")))
+        Assert.Equal(500.0, CDbl(Tran("select Amount from OutStanding where OrderNo='" & no & "' and RecIss='R' and CusCode=1")))
+        Assert.Equal(2, CInt(Main("select count(*) from SMSTable where Send='N' and Message like '%" & no & "%'")))
+    End Sub
+
+    <Fact>
+    Public Sub OrderReceiptPrints40Columns()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
+        Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Answer("Yes", "Yes", "Yes")
+        Press(f.TxtBalance, Keys.Enter)
+        Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='08/Jan/2027'")
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains(no, text)
+        Assert.Contains("RAVI KUMAR", text)
+    End Sub
+
+    <Fact>
+    Public Sub OrderRefusesBookedStartDate()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Pick(f.CboProduct, "INNOVA")
+        Pick(f.CboSubProduct, "TN01AB1111")
+        f.DtpStartDate.Value = New Date(2026, 12, 20, 10, 0, 0)
+        Press(f.DtpStartDate, Keys.Enter)
+        Assert.Contains("This Date Already Booked  Kindly Check", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub OrderWithoutSchemeIsNotSaved()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Dim before As Integer = CInt(Tran("select count(*) from TravelsOrder"))
+        f.CboScheme.Text = ""
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Contains("Invalid Scheme", Dialogs.Seen)
+        Assert.Equal(before, CInt(Tran("select count(*) from TravelsOrder")))
+    End Sub
+
+    <Fact>
+    Public Sub OrderFreeTimeGridListsBookings()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Pick(f.CboSubProduct, "TN01AB1111")
+        f.DtpOrderDate.Value = New Date(2026, 12, 1)
+        Press(f.CboSubProduct, Keys.F3)
+        Assert.True(f.Msf.Visible)
+        Assert.True(f.Msf.Rows.Count > 1)
+        Assert.StartsWith("20/12/2026", f.Msf.Item(1, 1) & "")
+    End Sub
+
+    <Fact>
+    Public Sub OrderViewListsBookingsAndEscCloses()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Click(f.CmdView)
+        f.CboType.Text = "Order"
+        f.DtpFrDate.Value = New Date(2026, 12, 1) : f.DtpToDate.Value = New Date(2026, 12, 1)
+        Click(f.cmdViewE)
+        Assert.Equal("OR1-A1", f.DataProduct.Item("OrderNo", 0).Value & "")
+        Assert.Equal(500.0, CDbl(f.DataProduct.Item("ADVANCE", 0).Value))
+        Press(f.DataProduct, Keys.Escape)
+        Assert.False(f.FrameView.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub OrderNewCustomerOpensCustomerForm()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        Click(f.cmdNewAddress)
+        Assert.Equal("TRAVELSBOOK", ReturnSet)
+        Assert.True(VfrmCustomerForm)
+        Assert.True(App.frmCustomerForm.Visible)
+        App.frmCustomerForm.Close()
+        Assert.False(VfrmCustomerForm)
+    End Sub
+
+    ' ---------- FrmTravelsSlip ----------
+
+    Private Function OpenSlipWithOrder() As FrmTravelsSlip
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        Press(f.CboOrderNo, Keys.F1)
+        f.CboOrderNo.Text = "OR1-A1"
+        Press(f.CboOrderNo, Keys.Enter)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub SlipLoadsUndeliveredOrder()
+        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+        Assert.StartsWith("RAVI KUMAR", f.CmbParty.Text)
+        Assert.Equal("SELVAM`5", f.CboDriver.Text)
+        Assert.Equal("CHENNAI", f.CboStartPlace.Text)
+        Assert.True(Val(f.TxtAdvance.Text) >= 500)
+    End Sub
+
+    <Fact>
+    Public Sub SlipResavesOrderKeepingItsNumbers()
+        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+        Dim deleted As Integer = CInt(Tran("select count(*) from TravelsOrder where OrderNo='OR1-A1' and De='Y'"))
+        f.TxtDriverMsg1.Text = "pick up at gate"
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(deleted + 1, CInt(Tran("select count(*) from TravelsOrder where OrderNo='OR1-A1' and De='Y'")))
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where OrderNo='OR1-A1' and isnull(De,'')<>'Y' and RefNo=9 and RecIssNo=1 and DriverMsg1='PICK UP AT GATE'")))
+    End Sub
+
+    <Fact>
+    Public Sub SlipTakesAdvanceReceipt()
+        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+        Dim before As Integer = CInt(Tran("select count(*) from OutStanding where OrderNo='OR1-A1' and EntryPoint='TravelsAdvance'"))
+        Click(f.LblAdvance)
+        f.CboRecIss.Text = "RECEIPT" : Press(f.CboRecIss, Keys.Enter)
+        f.TxtCurrent.Text = "250" : Press(f.TxtCurrent, Keys.Enter)
+        Answer("Yes")
+        Press(f.TxtAdvBalance, Keys.Enter)
+        Assert.Contains(Dialogs.Seen, Function(s) s.StartsWith("ReceiptNo : "))
+        Assert.Equal(before + 1, CInt(Tran("select count(*) from OutStanding where OrderNo='OR1-A1' and EntryPoint='TravelsAdvance' and RecIss='R' and Amount=250")))
+        Assert.True(CInt(Tran("select count(*) from Collection where BillNo='OR1-A1' and EntryPoint='TravelsAdvance'")) >= 2)
+    End Sub
+
+    <Fact>
+    Public Sub SlipAdvanceNeedsAmount()
+        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+        Click(f.LblAdvance)
+        f.CboRecIss.Text = "RECEIPT"
+        f.TxtCurrent.Text = ""
+        Press(f.TxtAdvBalance, Keys.Enter)
+        Assert.Contains("Invalid Amount", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub SlipViewPrintsDriverSlip()
+        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+        Click(f.CmdView)
+        f.CboType.Text = "Start"
+        f.DtpFrDate.Value = New Date(2026, 12, 20) : f.DtpToDate.Value = New Date(2026, 12, 20)
+        Press(f.DtpToDate, Keys.Enter)
+        Assert.Equal("OR1-A1", f.DataProduct.Item("OrderNo", 0).Value & "")
+        Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        f.DataProduct.CurrentCell = f.DataProduct.Item(0, 0)
+        Answer("No", "No")
+        Press(f.DataProduct, Keys.Control Or Keys.P)
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("Order Driver Slip Report", text)
+        Assert.Contains("GANDHI STREET", text)
+        Assert.Contains("SELVAM", text)
+    End Sub
+
+    ' ---------- FrmVehicleLogBook and FrmLoadBook ----------
+
+    Private Function OpenLogBook() As FrmVehicleLogBook
+        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        Dim f As FrmVehicleLogBook = App.FrmVehicleLogBook
+        f.CboSubProduct.Text = "TN30TP2222"
+        f.DtpFrDate.Value = New Date(2026, 4, 1) : f.DtpToDate.Value = New Date(2026, 4, 30)
+        Click(f.CmdView)
+        Return f
+    End Function
+
+    ''' <summary>Selects a trip row as a double-click outside column 1 does.</summary>
+    Private Shared Sub SelectTrip(ByVal f As FrmVehicleLogBook, ByVal row As Integer)
+        f.MsfReport.Row = row : f.MsfReport.Col = 2
+        DoubleClick(f.MsfReport)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookReportsTripProfitAndLoss()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        With f.MsfReport
+            Assert.Equal(4, .Rows.Count)
+            Assert.Equal("1", .Item(1, 1) & "")
+            Assert.Equal(45.0, Val(.Item(1, 4) & ""))
+            Assert.Equal("10.00", .Item(1, 6) & "")
+            Assert.Equal("900.00", .Item(1, 8) & "")
+            Assert.Equal(150.0, Val(.Item(1, 27) & ""))
+            Assert.Equal(122.0, Val(.Item(1, 33) & ""))
+            Assert.Equal("-47.00", .Item(1, 35) & "")
+            Assert.Equal("-940.00", .Item(1, 36) & "")
+            Assert.Equal("TOTAL", .Item(3, 3) & "")
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub LogBookNeedsVehicle()
+        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        App.FrmVehicleLogBook.CboSubProduct.Text = ""
+        Click(App.FrmVehicleLogBook.CmdView)
+        Assert.Contains("Invalid Vehicle No", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookPostsDriverCashPaid()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        Dim oil As Double = Tran("select OilAmt from TravelsBill where BillNo='TB2'")
+        SelectTrip(f, 2)
+        Assert.Equal("Y", f.MsfReport.Item(2, 12) & "")
+        f.TxtCashPaid.Text = "300"
+        Click(f.cmdCPaidOK)
+        Assert.Contains(Dialogs.Seen, Function(s) s.StartsWith("PaymentNo : "))
+        Assert.Equal(oil + 300, CDbl(Tran("select OilAmt from TravelsBill where BillNo='TB2'")))
+        Assert.True(CInt(Tran("select count(*) from Collection where BillNo='TB2' and EntryPoint='Vehicle LogBook' and Amount=300")) >= 2)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookCashNeedsSelectedTrip()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        f.MsfReport.Row = 2
+        f.TxtCashPaid.Text = "300"
+        Click(f.cmdCPaidOK)
+        Assert.Contains("Invalid Selection Kindly ReTry", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookPostsClosingKm()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        f.MsfReport.Row = 2
+        Typed.Enqueue("1080")
+        Press(f.MsfReport, Keys.C)
+        Assert.Equal(1080.0, CDbl(Tran("select ToKm from TravelsBill where BillNo='TB2'")))
+        Assert.Equal(35.0, CDbl(Tran("select KM from TravelsBill where BillNo='TB2'")))
+        Assert.Equal(35.0, Val(f.MsfReport.Item(2, 4) & ""))
+    End Sub
+
+    <Fact>
+    Public Sub LogBookRefusesZeroKm()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        f.MsfReport.Row = 2
+        Typed.Enqueue("0")
+        Press(f.MsfReport, Keys.C)
+        Assert.Contains("Invalid KM", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookPostsTollExpense()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        Dim toll As Double = Tran("select isnull(TollGateAmt,0) from TravelsBill where BillNo='TB2'")
+        SelectTrip(f, 2)
+        Typed.Enqueue("75")
+        Press(f.MsfReport, Keys.T)
+        Assert.Equal(toll + 75, CDbl(Tran("select TollGateAmt from TravelsBill where BillNo='TB2'")))
+        Assert.True(CInt(Tran("select count(*) from VehicleExpenses where BillNo='TB2' and Amount=75")) >= 1)
+    End Sub
+
+    <Fact>
+    Public Sub LogBookOpensTripBillInLoadBook()
+        Dim f As FrmVehicleLogBook = OpenLogBook()
+        f.MsfReport.Row = 1 : f.MsfReport.Col = 1
+        DoubleClick(f.MsfReport)
+        Assert.Equal("VEHICLELOGBOOK", ReturnSet)
+        Assert.True(App.FrmLoadBook.ViewDate)
+        With App.FrmLoadBook.MsfView
+            Assert.Equal(2, .Rows.Count)
+            Assert.Equal("TB1", .Item(1, 0) & "")
+            Assert.Equal(1500.0, Val(.Item(1, 7) & ""))
+        End With
+    End Sub
+
+    ' ---------- FrmVehicleMilage ----------
+
+    Private Function OpenMilage() As FrmVehicleMilage
+        App.MainForm.MnuVehicleDetails_Click(App.MainForm.MnuVehicleDetails, EventArgs.Empty)
+        Return App.FrmVehicleMilage
+    End Function
+
+    Private Shared Function RowOf(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer, ByVal value As String) As Integer
+        For r As Integer = 1 To grid.Rows.Count - 1
+            If grid.Item(r, col) & "" = value Then Return r
+        Next
+        Return -1
+    End Function
+
+    <Fact>
+    Public Sub MilageListsVehiclesWithLatestMilage()
+        Dim f As FrmVehicleMilage = OpenMilage()
+        Dim r As Integer = RowOf(f.MsfReport, 2, "TN30TP2222")
+        Assert.True(r > 0)
+        Assert.Equal(4.5, Val(f.MsfReport.Item(r, 3) & ""))
+        Assert.Equal("01/Apr/2026", f.MsfReport.Item(r, 4) & "")
+    End Sub
+
+    <Fact>
+    Public Sub MilageSavesNewMilage()
+        Dim f As FrmVehicleMilage = OpenMilage()
+        Dim r As Integer = RowOf(f.MsfReport, 2, "TN30TP3333")
+        f.MsfReport.Item(r, 3) = 5
+        f.MsfReport.Item(r, 4) = "01/Dec/2026"
+        Answer("Yes")
+        Click(f.cmdSave)
+        Assert.Contains("UpDate Success", Dialogs.Seen)
+        Assert.Equal(1, CInt(Main("select count(*) from VehicleMilage where SubCode=43 and Pieces=5 and Active='Y' and FrDate='01/Dec/2026'")))
+    End Sub
+
+    <Fact>
+    Public Sub MilageSaveNeedsAccess()
+        Dim f As FrmVehicleMilage = OpenMilage()
+        App.frmSKSUNMAIN.lblusercode.Text = "2"
+        Click(f.cmdSave)
+        Assert.Contains("You are not Authorised", Dialogs.Seen)
+    End Sub
+
+    ' ---------- FrmVehicleRemainder ----------
+
+    Private Function OpenRemainder(ByVal type As String) As FrmVehicleRemainder
+        App.MainForm.MnuVehicleRemainder_Click(App.MainForm.MnuVehicleRemainder, EventArgs.Empty)
+        Dim f As FrmVehicleRemainder = App.FrmVehicleRemainder
+        f.CboMaintain.Text = type
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub RemainderListsKmDueItems()
+        Dim f As FrmVehicleRemainder = OpenRemainder("KILO METER")
+        Answer("No")
+        Press(f.CboMaintain, Keys.Enter)
+        Assert.Equal("TN30TP2222", f.Msf.Item(1, "VehicleNo") & "")
+        Assert.Equal(5800.0, Val(f.Msf.Item(1, "CurStatus") & ""))
+    End Sub
+
+    <Fact>
+    Public Sub RemainderListsDateDueItems()
+        Dim f As FrmVehicleRemainder = OpenRemainder("DATE")
+        Press(f.CboMaintain, Keys.Enter)
+        f.DtpFrDate.Value = New Date(2026, 12, 1)
+        Press(f.DtpFrDate, Keys.Enter)
+        f.DtpTranDate.Value = New Date(2026, 12, 31)
+        Answer("Yes")
+        Press(f.DtpTranDate, Keys.Enter)
+        Assert.Equal("INSURANCE", f.Msf.Item(1, "MainTainName") & "")
+        Assert.Equal("20/12/2026", f.Msf.Item(1, "DueDate") & "")
+    End Sub
+
+    <Fact>
+    Public Sub RemainderReleasesItem()
+        Dim f As FrmVehicleRemainder = OpenRemainder("KILO METER")
+        Answer("Yes")
+        Press(f.CboMaintain, Keys.Enter)
+        Dim rno As Integer = Val(f.Msf.Item(1, "Rno") & "")
+        Dim rows As Integer = f.Msf.Rows.Count
+        f.Msf.Row = 1
+        Answer("Yes")
+        Press(f.Msf, Keys.R)
+        Assert.Contains("Release Over ", Dialogs.Seen)
+        Assert.Equal("Y", Tran("select Adjt from VehicleExpenses where Rno=" & rno))
+        Assert.Equal(rows - 1, f.Msf.Rows.Count)
+        Tran("update VehicleExpenses set Adjt=null where Rno=" & rno)
+    End Sub
+
+    <Fact>
+    Public Sub RemainderNeedsMaintainType()
+        Dim f As FrmVehicleRemainder = OpenRemainder("")
+        Press(f.CboMaintain, Keys.Enter)
+        Assert.Contains("Kindly Select Maintain Type", Dialogs.Seen)
+    End Sub
+End Class
