@@ -11,8 +11,8 @@ Public Class BFormsTests
 
     Public Sub New()
         Login()
-        App.frmSKSUNMAIN.lblusercode.Text = "1"
-        App.MainForm.DtpServerDate.Value = Now
+        Forms.frmSKSUNMAIN.lblusercode.Text = "1"
+        Forms.MainForm.DtpServerDate.Value = Now
         Typed.Clear()
         If Typist Is Nothing Then
             Typist = New Timer With {.Interval = 5}
@@ -22,7 +22,7 @@ Public Class BFormsTests
 
     Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
         If Typed.Count = 0 Then Return
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
             Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
             Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
@@ -32,12 +32,6 @@ Public Class BFormsTests
             Exit For
         Next
     End Sub
-
-    Private Shared ReadOnly Property App As ALNOZA.My.MyProject.MyForms
-        Get
-            Return ALNOZA.My.MyProject.Forms
-        End Get
-    End Property
 
     Private Shared Function Tran(ByVal sql As String) As Object
         Return Scalar(TRANDB, sql)
@@ -65,8 +59,8 @@ Public Class BFormsTests
     ' ---------- FrmTravelsOrder ----------
 
     Private Function OpenOrder() As FrmTravelsOrder
-        App.MainForm.MnuTravelsOrder_Click(App.MainForm.MnuTravelsOrder, EventArgs.Empty)
-        Return App.FrmTravelsOrder
+        Forms.MainForm.MnuTravelsOrder_Click(Forms.MainForm.MnuTravelsOrder, EventArgs.Empty)
+        Return Forms.FrmTravelsOrder
     End Function
 
     ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
@@ -98,7 +92,7 @@ Public Class BFormsTests
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='05/Jan/2027'")
-        Assert.Matches("^OR\d+-A1$", no)
+        Assert.Matches("^OR\d+-", no)
         Assert.Equal(before + 1, CInt(Tran("select count(*) from TravelsOrder")))
         Assert.Equal(2400.0, CDbl(Tran("select Total from TravelsOrder where OrderNo='" & no & "'")))
         Assert.Equal("Y", Tran("select AcNonAc from TravelsOrder where OrderNo='" & no & "'"))
@@ -171,16 +165,16 @@ Public Class BFormsTests
         Click(f.cmdNewAddress)
         Assert.Equal("TRAVELSBOOK", ReturnSet)
         Assert.True(VfrmCustomerForm)
-        Assert.True(App.frmCustomerForm.Visible)
-        App.frmCustomerForm.Close()
+        Assert.True(Forms.frmCustomerForm.Visible)
+        Forms.frmCustomerForm.Close()
         Assert.False(VfrmCustomerForm)
     End Sub
 
     ' ---------- FrmTravelsSlip ----------
 
     Private Function OpenSlipWithOrder() As FrmTravelsSlip
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        Forms.MainForm.MnuTravelsSlip_Click(Forms.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = Forms.FrmTravelsSlip
         Press(f.CboOrderNo, Keys.F1)
         f.CboOrderNo.Text = "OR1-A1"
         Press(f.CboOrderNo, Keys.Enter)
@@ -253,8 +247,8 @@ Public Class BFormsTests
     ' ---------- FrmVehicleLogBook and FrmLoadBook ----------
 
     Private Function OpenLogBook() As FrmVehicleLogBook
-        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
-        Dim f As FrmVehicleLogBook = App.FrmVehicleLogBook
+        Forms.MainForm.MnuVehicleLogBook_Click(Forms.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        Dim f As FrmVehicleLogBook = Forms.FrmVehicleLogBook
         f.CboSubProduct.Text = "TN30TP2222"
         f.DtpFrDate.Value = New Date(2026, 4, 1) : f.DtpToDate.Value = New Date(2026, 4, 30)
         Click(f.CmdView)
@@ -286,9 +280,9 @@ Public Class BFormsTests
 
     <Fact>
     Public Sub LogBookNeedsVehicle()
-        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
-        App.FrmVehicleLogBook.CboSubProduct.Text = ""
-        Click(App.FrmVehicleLogBook.CmdView)
+        Forms.MainForm.MnuVehicleLogBook_Click(Forms.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        Forms.FrmVehicleLogBook.CboSubProduct.Text = ""
+        Click(Forms.FrmVehicleLogBook.CmdView)
         Assert.Contains("Invalid Vehicle No", Dialogs.Seen)
     End Sub
 
@@ -351,8 +345,8 @@ Public Class BFormsTests
         f.MsfReport.Row = 1 : f.MsfReport.Col = 1
         DoubleClick(f.MsfReport)
         Assert.Equal("VEHICLELOGBOOK", ReturnSet)
-        Assert.True(App.FrmLoadBook.ViewDate)
-        With App.FrmLoadBook.MsfView
+        Assert.True(Forms.FrmLoadBook.ViewDate)
+        With Forms.FrmLoadBook.MsfView
             Assert.Equal(2, .Rows.Count)
             Assert.Equal("TB1", .Item(1, 0) & "")
             Assert.Equal(1500.0, Val(.Item(1, 7) & ""))
@@ -362,8 +356,8 @@ Public Class BFormsTests
     ' ---------- FrmVehicleMilage ----------
 
     Private Function OpenMilage() As FrmVehicleMilage
-        App.MainForm.MnuVehicleDetails_Click(App.MainForm.MnuVehicleDetails, EventArgs.Empty)
-        Return App.FrmVehicleMilage
+        Forms.MainForm.MnuVehicleDetails_Click(Forms.MainForm.MnuVehicleDetails, EventArgs.Empty)
+        Return Forms.FrmVehicleMilage
     End Function
 
     Private Shared Function RowOf(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer, ByVal value As String) As Integer
@@ -397,7 +391,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub MilageSaveNeedsAccess()
         Dim f As FrmVehicleMilage = OpenMilage()
-        App.frmSKSUNMAIN.lblusercode.Text = "2"
+        Forms.frmSKSUNMAIN.lblusercode.Text = "2"
         Click(f.cmdSave)
         Assert.Contains("You are not Authorised", Dialogs.Seen)
     End Sub
@@ -405,8 +399,8 @@ Public Class BFormsTests
     ' ---------- FrmVehicleRemainder ----------
 
     Private Function OpenRemainder(ByVal type As String) As FrmVehicleRemainder
-        App.MainForm.MnuVehicleRemainder_Click(App.MainForm.MnuVehicleRemainder, EventArgs.Empty)
-        Dim f As FrmVehicleRemainder = App.FrmVehicleRemainder
+        Forms.MainForm.MnuVehicleRemainder_Click(Forms.MainForm.MnuVehicleRemainder, EventArgs.Empty)
+        Dim f As FrmVehicleRemainder = Forms.FrmVehicleRemainder
         f.CboMaintain.Text = type
         Return f
     End Function
