@@ -28,7 +28,7 @@ GO
 CREATE TABLE VehicleRateMaster (Rno int IDENTITY(1,1), RateCode numeric(18,0), RateSchemeCode numeric(18,0), ProCode numeric(18,0), SchemeCode numeric(18,0),
   AmountAc numeric(18,2), AmountNonAc numeric(18,2), DriverBata numeric(18,2), OilKm numeric(18,2), RatePerKMAc numeric(18,2), RatePerKMNonAc numeric(18,2),
   ExAmtAcPerKM numeric(18,2), ExAmtNonAcPerKM numeric(18,2), ExAmtAcPerHrs numeric(18,2), ExAmtNonAcPerHrs numeric(18,2), StartAmt numeric(18,2),
-  WaitingAmtPerHrs numeric(18,2), FreeHours numeric(18,2), KM numeric(18,2), De varchar(1))
+  WaitingAmtPerHrs numeric(18,2), FreeHours numeric(18,2), Km numeric(18,2), De varchar(1))
 GO
 CREATE TABLE RatePlaces (Rno int IDENTITY(1,1), Places varchar(100), SchemeCode numeric(18,0), De varchar(1))
 GO
@@ -50,8 +50,8 @@ ALTER TABLE VehicleMilage ADD DeTime varchar(20)
 GO
 ALTER TABLE VehicleMaintain ADD RemainderIntervel numeric(18,2)
 GO
-ALTER TABLE SMSTable ADD Node_Id varchar(30)
-ALTER TABLE SMSTable ADD CusCode numeric(18,5)
+CREATE TABLE SMSTable (Rno int IDENTITY(1,1), Message varchar(1000), InsertDate datetime, InsertTime datetime, Send varchar(1), PortNo varchar(50), Node_Id varchar(30),
+  CusCode numeric(18,5), Mobile varchar(20))
 GO
 INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Add2, Add3, Area, City, PinCode, Phone, Cell, Category, De) VALUES (1, 'RAVI KUMAR', '12', 'GANDHI STREET', 'NEAR BUS STAND', '', 'ANNA NAGAR', 'CHENNAI', '600040', '0442222333', '9876543210', 'CUSTOMER', 'N')
 INSERT INTO Customer (CusCode, CusName, Cell, Category, De) VALUES (2, 'MURUGAN', '9000011111', 'DRIVER', 'N')
@@ -70,15 +70,17 @@ INSERT INTO Division (DivisionCode, Division) VALUES (1, 'NORTH')
 INSERT INTO VehicleMaster (SubCode, VehiclePictPath) VALUES (41, '')
 INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (1, 'LOCAL', 1, 'Y')
 INSERT INTO Scheme (SchemeCode, SchemeName) VALUES (1, 'LOCAL')
-INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, AmountAc, AmountNonAc, DriverBata, OilKm, RatePerKMAc, RatePerKMNonAc, ExAmtAcPerKM, ExAmtNonAcPerKM, ExAmtAcPerHrs, ExAmtNonAcPerHrs, StartAmt, WaitingAmtPerHrs, FreeHours, KM, De)
+INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, AmountAc, AmountNonAc, DriverBata, OilKm, RatePerKMAc, RatePerKMNonAc, ExAmtAcPerKM, ExAmtNonAcPerKM, ExAmtAcPerHrs, ExAmtNonAcPerHrs, StartAmt, WaitingAmtPerHrs, FreeHours, Km, De)
   VALUES (1, 1, 11, 1, 2000, 1500, 300, 0, 15, 12, 16, 13, 150, 120, 100, 50, 8, 100, 'N')
 INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('CHENNAI', 1, 'N')
 INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('VELLORE', 1, 'N')
-UPDATE Branch SET BranchCode=1, Active='Y' WHERE Branch=1
-UPDATE CashCounter SET CashCounterCode=1, CashCounter='COUNTER 1', BranchCode=1, Active='Y' WHERE Node_Id='1'
+INSERT INTO Branch (BranchCode, Branch, BranchName, compcode, Active) VALUES (1, 1, 'MAIN', 'ALNOZA', 'Y')
+INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES (1, 'COUNTER 1', '1', 1, 'Y')
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('TRAVELSORDERCODE', 9001)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('CREDITCODE', 9003)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('VEHICLEEXPENSESCODE', 9004)
+INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('VEHICLEPICTPATH', 0, 'Pictures')
+INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('OPERPICTPATH', 0, 'Pictures')
 INSERT INTO VehicleMilage (SubCode, Pieces, FrDate, Active) VALUES (42, 4.5, '01/Apr/2026', 'Y')
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, RemainderIntervel, NextDue, Charges, De, Active) VALUES (1, 'ENGINE OIL', 'KILO METER', 'OIL FILTER', 42, 5000, 500, 0, 800, 'N', 'Y')
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, RemainderIntervel, StartDate, CurrentDate, NextDueDate, Charges, De, Active) VALUES (2, 'INSURANCE', 'DATE', 'POLICY', 42, 365, 30, '20/Dec/2025', '20/Dec/2025', '20/Dec/2026', 15000, 'N', 'Y')
@@ -140,7 +142,7 @@ CREATE TABLE VehicleExpenses (Rno int IDENTITY(1,1), RDate datetime, BillDate da
   Adjt varchar(1), AdjtStaff numeric(18,0), AdjtDate datetime, AdjtTime varchar(20),
   updated datetime, upstaff numeric(18,0), uptime varchar(20), Edi varchar(1), De varchar(1))
 GO
-ALTER TABLE CardTrans ADD RefNo numeric(18,0)
+CREATE TABLE CardTrans (Rno int, RefNo numeric(18,0))
 GO
 UPDATE BControl SET RefNo=10, TravelsOrderNo=1, PaymentNo=0, OutStandReceiptNo=0, OutStandIssueNo=0
 INSERT INTO TravelsOrder (CusCode, RDate, OrderDate, OrderNo, ProCode, SubCode, DriverCode, StartPlace, EndPlace, StartDate, EndDate, StartTime, EndTime,
@@ -151,9 +153,9 @@ INSERT INTO TravelsOrder (CusCode, RDate, OrderDate, OrderNo, ProCode, SubCode, 
 INSERT INTO OutStanding (CusCode, AgainstCusCode, RDate, BillDate, BillNo, OrderNo, Amount, RefNo, RecIssNo, YearControl, Node_Id, CashCounterCode, Branch, ProjectCode, EntryPoint, RecIss, Edi, De)
   VALUES (1, 9001, '01/Dec/2026', '01/Dec/2026', 'OR1-A1', 'OR1-A1', 500, 9, 1, 'A', '1', '1', 1, 9, 'TravelsBooking', 'R', 'N', 'N')
 INSERT INTO TravelsBill (RDate, BillNo, RecIssNo, RefNo, YearControl, SubCode, DriverCode, CusCode, FrKm, ToKm, KM, ExKM, RatePerKM, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, De)
-  VALUES ('10/Apr/2026', 'TB1', 1, 1, 'A', 42, 2, 1, 1000, 1045, 45, 20, 75, 90, 2000, 0, 120, 50, 'N')
+  VALUES ('10/Apr/2026', 'LB1', 1, 1, 'A', 42, 2, 1, 1000, 1045, 45, 20, 75, 90, 2000, 0, 120, 50, 'N')
 INSERT INTO TravelsBill (RDate, BillNo, RecIssNo, RefNo, YearControl, SubCode, DriverCode, CusCode, FrKm, ToKm, KM, ExKM, RatePerKM, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, De)
-  VALUES ('11/Apr/2026', 'TB2', 2, 2, 'A', 42, 2, 1, 1045, 0, 0, 10, 75, 90, 1000, 0, 0, 0, 'N')
+  VALUES ('11/Apr/2026', 'LB2', 2, 2, 'A', 42, 2, 1, 1045, 0, 0, 10, 75, 90, 1000, 0, 0, 0, 'N')
 INSERT INTO VehicleExpenses (RDate, SubCode, MaintainCode, MaintainType, PartsName, EanCode, CurrFix, NextFix, RunningKM, Amount, De)
   VALUES ('01/Apr/2026', 42, 1, 'KILO METER', 'OIL FILTER', 'OF-1', 1000, 6000, 5800, 800, 'N')
-INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, Total, RefNo, YearControl, De) VALUES ('TB1', 1, '10/Apr/2026', 1, 1500, 1, 'A', 'N')
+INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, Total, RefNo, YearControl, De) VALUES ('LB1', 1, '10/Apr/2026', 1, 1500, 1, 'A', 'N')

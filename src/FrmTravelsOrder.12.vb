@@ -220,7 +220,7 @@ Partial Public Class FrmTravelsOrder
             End If
             ' The default picture is loaded first so that the previous driver's photo is not left
             ' showing when no operator row is found.
-            PhotoPicture1.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             Dim OPERPICTPATH As String = ""
             OPERPICTPATH = SKPARAMCONTROL("OPERPICTPATH", "PARAMTEXT")
             Dim Str As String = "Select * from Operator where Oper_code=" & Val(Mid(Trim(CboDriver.Text), InStr(Trim(CboDriver.Text), "`") + 1)) & " and isnull(de,'')<>'Y'"
@@ -232,10 +232,10 @@ Partial Public Class FrmTravelsOrder
                     If Dir(OPERPICTPATH & "\" & Trim(Rs.Item("pictpath") & "")) <> "" Then
                         PhotoPicture1.Load(OPERPICTPATH & "\" & Trim(Rs.Item("pictpath") & ""))
                     Else
-                        PhotoPicture1.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                     End If
                 Else
-                    PhotoPicture1.Load(SKCurDir & "\sksun.jpg")
+                    PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
             End If
             TxtDriverMsg1.Focus()

@@ -280,7 +280,7 @@ Partial Public Class FrmTravelsOrder
             If Dir(TmpPictPath & "\" & PictSavname) <> "" Then
                 PhotoPicture.Load(TmpPictPath & "\" & PictSavname)
             Else
-                PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             End If
             ' The product list is narrowed to the product of the chosen vehicle, and its first
             ' entry is selected.

@@ -57,10 +57,10 @@ Partial Public Class FrmTravelsOrder
                         If Not Dir(PICTPATH & "\" & PictSavname) = "" Then
                             PhotoPictur2.Load(PICTPATH & "\" & PictSavname)
                         Else
-                            PhotoPictur2.Load(SKCurDir & "\sksun.jpg")
+                            PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                         End If
                     Else
-                        PhotoPictur2.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                     End If
                     R += 1
                 Loop

@@ -11,7 +11,7 @@ Partial Public Class FrmTravelsOrder
         ' backtick, the whole text goes to Val, and leading non-digits give 0.
         Dr = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
         If Dr.Read = False Then
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             MsgBox("Invalid Vehicle")
             Exit Sub
         End If
@@ -22,7 +22,7 @@ Partial Public Class FrmTravelsOrder
         If Dir(PictPath & "\" & PictSavname) <> "" Then
             PhotoPicture.Load(PictPath & "\" & PictSavname)
         Else
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         End If
 
         With Msf

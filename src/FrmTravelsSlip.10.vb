@@ -99,7 +99,7 @@ Partial Public Class FrmTravelsSlip
             If InStr(Trim(CboDriver.Text), "`") <= 0 Then MsgBox("Invalid Driver") : Exit Sub
             ' The default photo goes in first. If no active operator row matches, the previous
             ' driver's photo is not left showing.
-            PhotoPicture1.Load(SKCurDir + "\sksun.jpg")
+            PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             OperDir = SKPARAMCONTROL("OPERPICTPATH", "PARAMTEXT")
             Dr = SKDATA("Select * from Operator where Oper_code=" & Val(Mid(Trim(CboDriver.Text), InStr(Trim(CboDriver.Text), "`") + 1)) & " and isnull(de,'')<>'Y'", MainCon)
             If Dr.Read Then
@@ -109,10 +109,10 @@ Partial Public Class FrmTravelsSlip
                     If Dir(OperDir & "\" & Trim(Dr!pictpath & ""), FileAttribute.Normal) <> "" Then
                         PhotoPicture1.Load(OperDir & "\" & Trim(Dr!pictpath & ""))
                     Else
-                        PhotoPicture1.Load(SKCurDir + "\sksun.jpg")
+                        PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                     End If
                 Else
-                    PhotoPicture1.Load(SKCurDir + "\sksun.jpg")
+                    PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
             End If
 

@@ -5,7 +5,7 @@ Partial Public Class FrmTravelsSlip
     Private Sub CboDriver_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboDriver.SelectedIndexChanged
         ' The default photo is loaded first so the last driver's photo never stays when no
         ' operator row matches.
-        PhotoPicture1.Load(SKCurDir & "\" & "sksun.jpg")
+        PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         Dim OperImage As String = SKPARAMCONTROL("OPERPICTPATH", "PARAMTEXT")
         Dim DRR As SqlDataReader
         ' The operator code is the number after the backtick in the combo text. With no backtick
@@ -19,10 +19,10 @@ Partial Public Class FrmTravelsSlip
                 If Dir$(OperImage & "\" & Trim(DRR!pictpath & "")) <> "" Then
                     PhotoPicture1.Load(OperImage & "\" & Trim(DRR!pictpath & ""))
                 Else
-                    PhotoPicture1.Load(SKCurDir & "\" & "sksun.jpg")
+                    PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
             Else
-                PhotoPicture1.Load(SKCurDir & "\" & "sksun.jpg")
+                PhotoPicture1.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             End If
         End If
     End Sub

@@ -280,7 +280,7 @@ Partial Public Class FrmTravelsSlip
             If Dir(VehPictPath & "\" & PictSavname) <> "" Then
                 PhotoPicture.Load(VehPictPath & "\" & PictSavname)
             Else
-                PhotoPicture.Load(conset.SKCurDir & "\" & "sksun.jpg")
+                PhotoPicture.Load(IO.Path.Combine(conset.SKCurDir, "sksun.jpg"))
             End If
 
             CboProduct = conset.FillComboBox1(CboProduct, "select ProName Name,ProCode Code from Product where isnull(Active,'')<>'N' " & _

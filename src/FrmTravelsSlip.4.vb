@@ -96,10 +96,10 @@ Partial Public Class FrmTravelsSlip
                     If Dir(PICTPATH & "\" & PictSavname) <> "" Then
                         PhotoPictur2.Load(PICTPATH & "\" & PictSavname)
                     Else
-                        PhotoPictur2.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                     End If
                 Else
-                    PhotoPictur2.Load(SKCurDir & "\sksun.jpg")
+                    PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If
 
                 R += 1
@@ -220,7 +220,7 @@ Partial Public Class FrmTravelsSlip
         ' With no SubProduct row, the default picture is shown before the message so the previous
         ' vehicle's photo does not remain.
         If DrVehicle.Read = False Then
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             MsgBox("Invalid Vehicle")
             Exit Sub
         End If
@@ -228,7 +228,7 @@ Partial Public Class FrmTravelsSlip
         If Dir(PICTUREPATH & "\" & PictSavname) <> "" Then
             PhotoPicture.Load(PICTUREPATH & "\" & PictSavname)
         Else
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
         End If
     End Sub
     Private Sub TxtDriverMsg1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDriverMsg1.Enter

@@ -7,20 +7,22 @@ Imports System.Reflection
 Public Class BFormsTests
     ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
     Private Shared ReadOnly Typed As New Queue(Of String)
-    Private Shared WithEvents Typist As Timer
+    <ThreadStatic> Private Shared Typist As Timer
 
     Public Sub New()
         Login()
-        Forms.frmSKSUNMAIN.lblusercode.Text = "1"
-        Forms.MainForm.DtpServerDate.Value = Now
+        App.frmSKSUNMAIN.lblusercode.Text = "1"
+        App.MainForm.DtpServerDate.Value = Now
+        App.MainForm.Show()
         Typed.Clear()
         If Typist Is Nothing Then
             Typist = New Timer With {.Interval = 5}
+            AddHandler Typist.Tick, AddressOf Typist_Tick
             Typist.Start()
         End If
     End Sub
 
-    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Typist.Tick
+    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs)
         If Typed.Count = 0 Then Return
         For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
@@ -32,6 +34,13 @@ Public Class BFormsTests
             Exit For
         Next
     End Sub
+
+    ''' <summary>The program's forms (its My.Forms default instances).</summary>
+    Private Shared ReadOnly Property App As ALNOZA.My.MyProject.MyForms
+        Get
+            Return ALNOZA.My.MyProject.Forms
+        End Get
+    End Property
 
     Private Shared Function Tran(ByVal sql As String) As Object
         Return Scalar(TRANDB, sql)
@@ -49,7 +58,16 @@ Public Class BFormsTests
 
     ''' <summary>The combo's item that starts with the name (items are "Name`Code").</summary>
     Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal name As String)
-        cbo.Text = cbo.Items.Cast(Of Object).Select(Function(i) i.ToString).First(Function(i) i.StartsWith(name))
+        Dim items As List(Of String) = cbo.Items.Cast(Of Object).Select(Function(i) i.ToString).ToList
+        Dim hit As String = items.FirstOrDefault(Function(i) i.StartsWith(name))
+        If hit Is Nothing Then Throw New Exception(cbo.Name & " has no " & name & ": " & String.Join(" | ", items))
+        cbo.Text = hit
+    End Sub
+
+    ''' <summary>The node's cash counter picked and Enter pressed (the seed may hold more than one counter for the node).</summary>
+    Private Shared Sub PickCounter(ByVal cbo As ComboBox)
+        Pick(cbo, "COUNTER 1")
+        Press(cbo, Keys.Enter)
     End Sub
 
     Private Shared Sub DoubleClick(ByVal ctl As Control)
@@ -59,13 +77,15 @@ Public Class BFormsTests
     ' ---------- FrmTravelsOrder ----------
 
     Private Function OpenOrder() As FrmTravelsOrder
-        Forms.MainForm.MnuTravelsOrder_Click(Forms.MainForm.MnuTravelsOrder, EventArgs.Empty)
-        Return Forms.FrmTravelsOrder
+        App.MainForm.MnuTravelsOrder_Click(App.MainForm.MnuTravelsOrder, EventArgs.Empty)
+        PickCounter(App.FrmTravelsOrder.CboCashCounter)
+        Return App.FrmTravelsOrder
     End Function
 
     ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
     Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date)
         Pick(f.CboProduct, "INNOVA")
+        Press(f.CboProduct, Keys.Enter)
         Pick(f.CboSubProduct, "TN01AB1111")
         Pick(f.CmbParty, "RAVI KUMAR")
         Press(f.CmbParty, Keys.Enter)
@@ -119,6 +139,7 @@ Public Class BFormsTests
     Public Sub OrderRefusesBookedStartDate()
         Dim f As FrmTravelsOrder = OpenOrder()
         Pick(f.CboProduct, "INNOVA")
+        Press(f.CboProduct, Keys.Enter)
         Pick(f.CboSubProduct, "TN01AB1111")
         f.DtpStartDate.Value = New Date(2026, 12, 20, 10, 0, 0)
         Press(f.DtpStartDate, Keys.Enter)
@@ -138,6 +159,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub OrderFreeTimeGridListsBookings()
         Dim f As FrmTravelsOrder = OpenOrder()
+        Press(f.CboSubProduct, Keys.F1)
         Pick(f.CboSubProduct, "TN01AB1111")
         f.DtpOrderDate.Value = New Date(2026, 12, 1)
         Press(f.CboSubProduct, Keys.F3)
@@ -165,16 +187,17 @@ Public Class BFormsTests
         Click(f.cmdNewAddress)
         Assert.Equal("TRAVELSBOOK", ReturnSet)
         Assert.True(VfrmCustomerForm)
-        Assert.True(Forms.frmCustomerForm.Visible)
-        Forms.frmCustomerForm.Close()
+        Assert.True(App.frmCustomerForm.Visible)
+        App.frmCustomerForm.Close()
         Assert.False(VfrmCustomerForm)
     End Sub
 
     ' ---------- FrmTravelsSlip ----------
 
     Private Function OpenSlipWithOrder() As FrmTravelsSlip
-        Forms.MainForm.MnuTravelsSlip_Click(Forms.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = Forms.FrmTravelsSlip
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
         Press(f.CboOrderNo, Keys.F1)
         f.CboOrderNo.Text = "OR1-A1"
         Press(f.CboOrderNo, Keys.Enter)
@@ -226,7 +249,7 @@ Public Class BFormsTests
     End Sub
 
     <Fact>
-    Public Sub SlipViewPrintsDriverSlip()
+    Public Sub SlipViewPrintsDriverSlip80Columns()
         Dim f As FrmTravelsSlip = OpenSlipWithOrder()
         Click(f.CmdView)
         f.CboType.Text = "Start"
@@ -236,21 +259,23 @@ Public Class BFormsTests
         Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
         If IO.File.Exists(file) Then IO.File.Delete(file)
         f.DataProduct.CurrentCell = f.DataProduct.Item(0, 0)
-        Answer("No", "No")
+        Answer("Yes")
         Press(f.DataProduct, Keys.Control Or Keys.P)
         Dim text As String = IO.File.ReadAllText(file)
         Assert.Contains("Order Driver Slip Report", text)
-        Assert.Contains("GANDHI STREET", text)
+        Assert.Contains("TN01AB1111", text)
         Assert.Contains("SELVAM", text)
+        Assert.Contains("RAVI KUMAR - 9876543210", text)
     End Sub
 
     ' ---------- FrmVehicleLogBook and FrmLoadBook ----------
 
     Private Function OpenLogBook() As FrmVehicleLogBook
-        Forms.MainForm.MnuVehicleLogBook_Click(Forms.MainForm.MnuVehicleLogBook, EventArgs.Empty)
-        Dim f As FrmVehicleLogBook = Forms.FrmVehicleLogBook
+        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        Dim f As FrmVehicleLogBook = App.FrmVehicleLogBook
         f.CboSubProduct.Text = "TN30TP2222"
         f.DtpFrDate.Value = New Date(2026, 4, 1) : f.DtpToDate.Value = New Date(2026, 4, 30)
+        If f.CboCashCounter.Text = "" Then Click(f.CmdView) : PickCounter(f.CboCashCounter)
         Click(f.CmdView)
         Return f
     End Function
@@ -280,23 +305,23 @@ Public Class BFormsTests
 
     <Fact>
     Public Sub LogBookNeedsVehicle()
-        Forms.MainForm.MnuVehicleLogBook_Click(Forms.MainForm.MnuVehicleLogBook, EventArgs.Empty)
-        Forms.FrmVehicleLogBook.CboSubProduct.Text = ""
-        Click(Forms.FrmVehicleLogBook.CmdView)
+        App.MainForm.MnuVehicleLogBook_Click(App.MainForm.MnuVehicleLogBook, EventArgs.Empty)
+        App.FrmVehicleLogBook.CboSubProduct.Text = ""
+        Click(App.FrmVehicleLogBook.CmdView)
         Assert.Contains("Invalid Vehicle No", Dialogs.Seen)
     End Sub
 
     <Fact>
     Public Sub LogBookPostsDriverCashPaid()
         Dim f As FrmVehicleLogBook = OpenLogBook()
-        Dim oil As Double = Tran("select OilAmt from TravelsBill where BillNo='TB2'")
+        Dim oil As Double = Tran("select OilAmt from TravelsBill where BillNo='LB2'")
         SelectTrip(f, 2)
         Assert.Equal("Y", f.MsfReport.Item(2, 12) & "")
         f.TxtCashPaid.Text = "300"
         Click(f.cmdCPaidOK)
         Assert.Contains(Dialogs.Seen, Function(s) s.StartsWith("PaymentNo : "))
-        Assert.Equal(oil + 300, CDbl(Tran("select OilAmt from TravelsBill where BillNo='TB2'")))
-        Assert.True(CInt(Tran("select count(*) from Collection where BillNo='TB2' and EntryPoint='Vehicle LogBook' and Amount=300")) >= 2)
+        Assert.Equal(oil + 300, CDbl(Tran("select OilAmt from TravelsBill where BillNo='LB2'")))
+        Assert.True(CInt(Tran("select count(*) from Collection where BillNo='LB2' and EntryPoint='Vehicle LogBook' and Amount=300")) >= 2)
     End Sub
 
     <Fact>
@@ -314,8 +339,8 @@ Public Class BFormsTests
         f.MsfReport.Row = 2
         Typed.Enqueue("1080")
         Press(f.MsfReport, Keys.C)
-        Assert.Equal(1080.0, CDbl(Tran("select ToKm from TravelsBill where BillNo='TB2'")))
-        Assert.Equal(35.0, CDbl(Tran("select KM from TravelsBill where BillNo='TB2'")))
+        Assert.Equal(1080.0, CDbl(Tran("select ToKm from TravelsBill where BillNo='LB2'")))
+        Assert.Equal(35.0, CDbl(Tran("select KM from TravelsBill where BillNo='LB2'")))
         Assert.Equal(35.0, Val(f.MsfReport.Item(2, 4) & ""))
     End Sub
 
@@ -331,12 +356,12 @@ Public Class BFormsTests
     <Fact>
     Public Sub LogBookPostsTollExpense()
         Dim f As FrmVehicleLogBook = OpenLogBook()
-        Dim toll As Double = Tran("select isnull(TollGateAmt,0) from TravelsBill where BillNo='TB2'")
+        Dim toll As Double = Tran("select isnull(TollGateAmt,0) from TravelsBill where BillNo='LB2'")
         SelectTrip(f, 2)
         Typed.Enqueue("75")
         Press(f.MsfReport, Keys.T)
-        Assert.Equal(toll + 75, CDbl(Tran("select TollGateAmt from TravelsBill where BillNo='TB2'")))
-        Assert.True(CInt(Tran("select count(*) from VehicleExpenses where BillNo='TB2' and Amount=75")) >= 1)
+        Assert.Equal(toll + 75, CDbl(Tran("select TollGateAmt from TravelsBill where BillNo='LB2'")))
+        Assert.True(CInt(Tran("select count(*) from VehicleExpenses where BillNo='LB2' and Amount=75")) >= 1)
     End Sub
 
     <Fact>
@@ -345,10 +370,10 @@ Public Class BFormsTests
         f.MsfReport.Row = 1 : f.MsfReport.Col = 1
         DoubleClick(f.MsfReport)
         Assert.Equal("VEHICLELOGBOOK", ReturnSet)
-        Assert.True(Forms.FrmLoadBook.ViewDate)
-        With Forms.FrmLoadBook.MsfView
+        Assert.True(App.FrmLoadBook.ViewDate)
+        With App.FrmLoadBook.MsfView
             Assert.Equal(2, .Rows.Count)
-            Assert.Equal("TB1", .Item(1, 0) & "")
+            Assert.Equal("LB1", .Item(1, 0) & "")
             Assert.Equal(1500.0, Val(.Item(1, 7) & ""))
         End With
     End Sub
@@ -356,8 +381,8 @@ Public Class BFormsTests
     ' ---------- FrmVehicleMilage ----------
 
     Private Function OpenMilage() As FrmVehicleMilage
-        Forms.MainForm.MnuVehicleDetails_Click(Forms.MainForm.MnuVehicleDetails, EventArgs.Empty)
-        Return Forms.FrmVehicleMilage
+        App.MainForm.MnuVehicleDetails_Click(App.MainForm.MnuVehicleDetails, EventArgs.Empty)
+        Return App.FrmVehicleMilage
     End Function
 
     Private Shared Function RowOf(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer, ByVal value As String) As Integer
@@ -391,7 +416,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub MilageSaveNeedsAccess()
         Dim f As FrmVehicleMilage = OpenMilage()
-        Forms.frmSKSUNMAIN.lblusercode.Text = "2"
+        App.frmSKSUNMAIN.lblusercode.Text = "2"
         Click(f.cmdSave)
         Assert.Contains("You are not Authorised", Dialogs.Seen)
     End Sub
@@ -399,8 +424,8 @@ Public Class BFormsTests
     ' ---------- FrmVehicleRemainder ----------
 
     Private Function OpenRemainder(ByVal type As String) As FrmVehicleRemainder
-        Forms.MainForm.MnuVehicleRemainder_Click(Forms.MainForm.MnuVehicleRemainder, EventArgs.Empty)
-        Dim f As FrmVehicleRemainder = Forms.FrmVehicleRemainder
+        App.MainForm.MnuVehicleRemainder_Click(App.MainForm.MnuVehicleRemainder, EventArgs.Empty)
+        Dim f As FrmVehicleRemainder = App.FrmVehicleRemainder
         f.CboMaintain.Text = type
         Return f
     End Function
