@@ -5,6 +5,7 @@ Imports System.Reflection
 ''' maintenance reminders, opened from MainForm's menu and driven by keys and clicks.
 ''' </summary>
 Public Class BFormsTests
+    Implements IDisposable
     ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
     Private Shared ReadOnly Typed As New Queue(Of String)
     <ThreadStatic> Private Shared Typist As Timer
@@ -20,6 +21,15 @@ Public Class BFormsTests
             AddHandler Typist.Tick, AddressOf Typist_Tick
             Typist.Start()
         End If
+    End Sub
+
+    ''' <summary>Each test closes the group's forms it opened, as a user closes them, so the next test opens them anew.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim mine() As Type = {GetType(FrmTravelsOrder), GetType(FrmTravelsSlip), GetType(FrmVehicleLogBook), GetType(FrmLoadBook),
+                              GetType(FrmVehicleMilage), GetType(FrmVehicleRemainder), GetType(frmCustomerForm)}
+        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
+            If mine.Contains(f.GetType) Then f.Close()
+        Next
     End Sub
 
     Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs)
@@ -95,6 +105,7 @@ Public Class BFormsTests
         Pick(f.CboScheme, "LOCAL")
         f.CboAcNonAc.Text = "YES"
         Press(f.CboAcNonAc, Keys.Enter)
+        f.DataSearch.CurrentCell = f.DataSearch.Item(0, 0)
         Press(f.DataSearch, Keys.Enter)
         f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
         f.DtpStartDate.Value = start : Press(f.DtpStartDate, Keys.Enter)
