@@ -74,7 +74,6 @@ INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, Am
   VALUES (1, 1, 11, 1, 2000, 1500, 300, 0, 15, 12, 16, 13, 150, 120, 100, 50, 8, 100, 'N')
 INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('CHENNAI', 1, 'N')
 INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('VELLORE', 1, 'N')
-INSERT INTO Branch (BranchCode, Branch, BranchName, compcode, Active) VALUES (1, 1, 'MAIN', 'ALNOZA', 'Y')
 INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES (1, 'COUNTER 1', '1', 1, 'Y')
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('TRAVELSORDERCODE', 9001)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('CREDITCODE', 9003)
@@ -84,7 +83,6 @@ INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('OPERPICTPATH
 INSERT INTO VehicleMilage (SubCode, Pieces, FrDate, Active) VALUES (42, 4.5, '01/Apr/2026', 'Y')
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, RemainderIntervel, NextDue, Charges, De, Active) VALUES (1, 'ENGINE OIL', 'KILO METER', 'OIL FILTER', 42, 5000, 500, 0, 800, 'N', 'Y')
 INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCode, Intervel, RemainderIntervel, StartDate, CurrentDate, NextDueDate, Charges, De, Active) VALUES (2, 'INSURANCE', 'DATE', 'POLICY', 42, 365, 30, '20/Dec/2025', '20/Dec/2025', '20/Dec/2026', 15000, 'N', 'Y')
-INSERT INTO SecurityMast (ControlCode, Oper_Code, Visible, Access) VALUES ('MnuVehicleDetails', 1, 'Y', 'Y')
 GO
 USE ALNOZATRAN2627
 GO

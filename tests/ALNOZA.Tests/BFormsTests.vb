@@ -6,21 +6,11 @@ Imports System.Reflection
 ''' </summary>
 Public Class BFormsTests
     Implements IDisposable
-    ''' <summary>Texts typed into the InputBox prompts (the Interaction.InputBox form: one TextBox, OK and Cancel).</summary>
-    Private Shared ReadOnly Typed As New Queue(Of String)
-    <ThreadStatic> Private Shared Typist As Timer
 
     Public Sub New()
         Login()
-        App.frmSKSUNMAIN.lblusercode.Text = "1"
         App.MainForm.DtpServerDate.Value = Now
         App.MainForm.Show()
-        Typed.Clear()
-        If Typist Is Nothing Then
-            Typist = New Timer With {.Interval = 5}
-            AddHandler Typist.Tick, AddressOf Typist_Tick
-            Typist.Start()
-        End If
     End Sub
 
     ''' <summary>Each test closes the group's forms it opened, as a user closes them, so the next test opens them anew.</summary>
@@ -29,19 +19,6 @@ Public Class BFormsTests
                               GetType(FrmVehicleMilage), GetType(FrmVehicleRemainder), GetType(frmCustomerForm)}
         For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If mine.Contains(f.GetType) Then f.Close()
-        Next
-    End Sub
-
-    Private Shared Sub Typist_Tick(ByVal sender As Object, ByVal e As EventArgs)
-        If Typed.Count = 0 Then Return
-        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
-            If Not (f.Visible And f.Modal) OrElse TypeOf f Is FrmMsgBox Then Continue For
-            Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault
-            Dim ok As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
-            If box Is Nothing Or ok Is Nothing Then Continue For
-            box.Text = Typed.Dequeue()
-            ok.PerformClick()
-            Exit For
         Next
     End Sub
 
@@ -348,7 +325,7 @@ Public Class BFormsTests
     Public Sub LogBookPostsClosingKm()
         Dim f As FrmVehicleLogBook = OpenLogBook()
         f.MsfReport.Row = 2
-        Typed.Enqueue("1080")
+        Answer("1080")
         Press(f.MsfReport, Keys.C)
         Assert.Equal(1080.0, CDbl(Tran("select ToKm from TravelsBill where BillNo='LB2'")))
         Assert.Equal(35.0, CDbl(Tran("select KM from TravelsBill where BillNo='LB2'")))
@@ -359,7 +336,7 @@ Public Class BFormsTests
     Public Sub LogBookRefusesZeroKm()
         Dim f As FrmVehicleLogBook = OpenLogBook()
         f.MsfReport.Row = 2
-        Typed.Enqueue("0")
+        Answer("0")
         Press(f.MsfReport, Keys.C)
         Assert.Contains("Invalid KM", Dialogs.Seen)
     End Sub
@@ -369,7 +346,7 @@ Public Class BFormsTests
         Dim f As FrmVehicleLogBook = OpenLogBook()
         Dim toll As Double = Tran("select isnull(TollGateAmt,0) from TravelsBill where BillNo='LB2'")
         SelectTrip(f, 2)
-        Typed.Enqueue("75")
+        Answer("75")
         Press(f.MsfReport, Keys.T)
         Assert.Equal(toll + 75, CDbl(Tran("select TollGateAmt from TravelsBill where BillNo='LB2'")))
         Assert.True(CInt(Tran("select count(*) from VehicleExpenses where BillNo='LB2' and Amount=75")) >= 1)
