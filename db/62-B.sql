@@ -1,45 +1,13 @@
 -- Group B (issue 8): FrmTravelsOrder, FrmTravelsSlip, FrmVehicleLogBook (+FrmLoadBook), FrmVehicleMilage, FrmVehicleRemainder.
--- Tables and columns their SQL uses, and the least seed data their jobs need. Tables that db/10-start.sql or another group's
--- file already creates get only the columns these forms add (ALTER TABLE ADD); their seed rows are updated, not repeated.
+-- The columns their SQL uses that db/20-schema.sql does not have yet (ALTER TABLE ADD), the tables it lacks, and the least
+-- seed data their jobs need (own codes: scheme 9, product 11, vehicles 41-43, bills LB1/LB2, order OR1-A1).
 USE ALNOZAMAIN
 GO
 ALTER TABLE Customer ADD PictPath varchar(200)
-GO
-ALTER TABLE Operator ADD OperType varchar(30)
 ALTER TABLE Operator ADD Cell varchar(30)
 ALTER TABLE Operator ADD PictPath varchar(200)
-ALTER TABLE Operator ADD De varchar(1)
-GO
 ALTER TABLE SubProduct ADD DefaultWeight numeric(18,3)
-ALTER TABLE SubProduct ADD Sorder numeric(18,0)
-GO
-ALTER TABLE Product ADD Pieces numeric(18,0)
-GO
-CREATE TABLE LinkProduct (ProCode numeric(18,0), ProjectCode numeric(18,0))
-GO
 ALTER TABLE PCounter ADD ProjectCode numeric(18,0)
-GO
-CREATE TABLE VehicleMaster (SubCode numeric(18,0), VehiclePictPath varchar(200))
-GO
-CREATE TABLE VehicleScheme (SchemeCode numeric(18,0), SchemeName varchar(50), SchemeOrder numeric(18,0), Active varchar(1))
-GO
-CREATE TABLE Scheme (SchemeCode numeric(18,0), SchemeName varchar(50))
-GO
-CREATE TABLE VehicleRateMaster (Rno int IDENTITY(1,1), RateCode numeric(18,0), RateSchemeCode numeric(18,0), ProCode numeric(18,0), SchemeCode numeric(18,0),
-  AmountAc numeric(18,2), AmountNonAc numeric(18,2), DriverBata numeric(18,2), OilKm numeric(18,2), RatePerKMAc numeric(18,2), RatePerKMNonAc numeric(18,2),
-  ExAmtAcPerKM numeric(18,2), ExAmtNonAcPerKM numeric(18,2), ExAmtAcPerHrs numeric(18,2), ExAmtNonAcPerHrs numeric(18,2), StartAmt numeric(18,2),
-  WaitingAmtPerHrs numeric(18,2), FreeHours numeric(18,2), Km numeric(18,2), De varchar(1))
-GO
-CREATE TABLE RatePlaces (Rno int IDENTITY(1,1), Places varchar(100), SchemeCode numeric(18,0), De varchar(1))
-GO
-ALTER TABLE Branch ADD BranchCode numeric(18,0)
-ALTER TABLE Branch ADD Active varchar(1)
-GO
-ALTER TABLE CashCounter ADD CashCounterCode numeric(18,0)
-ALTER TABLE CashCounter ADD CashCounter varchar(100)
-ALTER TABLE CashCounter ADD BranchCode numeric(18,0)
-ALTER TABLE CashCounter ADD Active varchar(1)
-GO
 ALTER TABLE VehicleMilage ADD updated datetime
 ALTER TABLE VehicleMilage ADD uptime varchar(20)
 ALTER TABLE VehicleMilage ADD upstaff numeric(18,0)
@@ -47,11 +15,9 @@ ALTER TABLE VehicleMilage ADD De varchar(1)
 ALTER TABLE VehicleMilage ADD DeStaff numeric(18,0)
 ALTER TABLE VehicleMilage ADD DeDated datetime
 ALTER TABLE VehicleMilage ADD DeTime varchar(20)
-GO
 ALTER TABLE VehicleMaintain ADD RemainderIntervel numeric(18,2)
 GO
-CREATE TABLE SMSTable (Rno int IDENTITY(1,1), Message varchar(1000), InsertDate datetime, InsertTime datetime, Send varchar(1), PortNo varchar(50), Node_Id varchar(30),
-  CusCode numeric(18,5), Mobile varchar(20))
+CREATE TABLE Scheme (SchemeCode numeric(18,0), SchemeName varchar(50))
 GO
 INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Add2, Add3, Area, City, PinCode, Phone, Cell, Category, De) VALUES (1, 'RAVI KUMAR', '12', 'GANDHI STREET', 'NEAR BUS STAND', '', 'ANNA NAGAR', 'CHENNAI', '600040', '0442222333', '9876543210', 'CUSTOMER', 'N')
 INSERT INTO Customer (CusCode, CusName, Cell, Category, De) VALUES (2, 'MURUGAN', '9000011111', 'DRIVER', 'N')
@@ -68,13 +34,12 @@ INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, PCounter, DivisionCode, DefaultWeight, Sorder, Active) VALUES (43, 'TN30TP3333', 'TIPPER', 2, 12, 2, 1, 10, 3, 'Y')
 INSERT INTO Division (DivisionCode, Division) VALUES (1, 'NORTH')
 INSERT INTO VehicleMaster (SubCode, VehiclePictPath) VALUES (41, '')
-INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (1, 'LOCAL', 1, 'Y')
-INSERT INTO Scheme (SchemeCode, SchemeName) VALUES (1, 'LOCAL')
-INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, AmountAc, AmountNonAc, DriverBata, OilKm, RatePerKMAc, RatePerKMNonAc, ExAmtAcPerKM, ExAmtNonAcPerKM, ExAmtAcPerHrs, ExAmtNonAcPerHrs, StartAmt, WaitingAmtPerHrs, FreeHours, Km, De)
-  VALUES (1, 1, 11, 1, 2000, 1500, 300, 0, 15, 12, 16, 13, 150, 120, 100, 50, 8, 100, 'N')
-INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('CHENNAI', 1, 'N')
-INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('VELLORE', 1, 'N')
-INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, BranchCode, Active) VALUES (1, 'COUNTER 1', '1', 1, 'Y')
+INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (9, 'LOCAL', 9, 'Y')
+INSERT INTO Scheme (SchemeCode, SchemeName) VALUES (9, 'LOCAL')
+INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, AmountAc, AmountNonAc, DriverBata, OilKm, RatePerKMAc, RatePerKMNonAc, ExAmtAcPerKM, ExAmtNonAcPerKM, ExAmtAcPerHrs, ExAmtNonAcPerHrs, StartAmt, WaitingAmtPerHrs, FreeHours, KM, De)
+  VALUES (1, 9, 11, 9, 2000, 1500, 300, 0, 15, 12, 16, 13, 150, 120, 100, 50, 8, 100, 'N')
+INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('CHENNAI', 9, 'N')
+INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('VELLORE', 9, 'N')
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('TRAVELSORDERCODE', 9001)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('CREDITCODE', 9003)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('VEHICLEEXPENSESCODE', 9004)
@@ -87,41 +52,19 @@ GO
 USE ALNOZATRAN2627
 GO
 ALTER TABLE BControl ADD TravelsOrderNo numeric(18,0)
-ALTER TABLE BControl ADD PaymentNo numeric(18,0)
 ALTER TABLE BControl ADD OutStandReceiptNo numeric(18,0)
 ALTER TABLE BControl ADD OutStandIssueNo numeric(18,0)
-GO
-CREATE TABLE TravelsOrder (CusCode numeric(18,5), RDate datetime, OrderDate datetime, OrderNo varchar(30), ProCode numeric(18,0), SubCode numeric(18,0),
-  DriverCode numeric(18,0), DriverMsg1 varchar(100), DriverMsg2 varchar(100), DriverMsg3 varchar(100), StartPlace varchar(100), EndPlace varchar(100),
-  StartDate datetime, EndDate datetime, StartTime datetime, EndTime datetime, RefNo numeric(18,0), YearControl varchar(10), Branch numeric(18,0),
-  Node_Id varchar(30), CashCounterCode varchar(10), Passengers numeric(18,0), OilKM numeric(18,2), WaitingAmtPerHrs numeric(18,2), DriverBata numeric(18,2),
-  ProjectCode numeric(18,0), SchemeCode numeric(18,0), KM numeric(18,2), RatePerKM numeric(18,2), Amount numeric(18,2), StartAmt numeric(18,2),
-  FreeHours numeric(18,2), ExAmtPerKM numeric(18,2), ExAmtPerHrs numeric(18,2), Total numeric(18,2), Halt numeric(18,2), RateCode numeric(18,0),
-  AcNonAc varchar(1), TotalAmt numeric(18,2), RecIssNo numeric(18,0), Remarks varchar(200), Delivered varchar(1),
-  updated datetime, upstaff numeric(18,0), uptime varchar(20), Edi varchar(1), De varchar(1), DeDated datetime, DeTime varchar(20), DeStaff numeric(18,0))
-GO
 ALTER TABLE Collection ADD AgainstCusCode numeric(18,5)
 ALTER TABLE Collection ADD OrderNo varchar(30)
 ALTER TABLE Collection ADD RecPay varchar(1)
-GO
 ALTER TABLE OutStanding ADD AgainstCusCode numeric(18,5)
 ALTER TABLE OutStanding ADD BillDate datetime
-ALTER TABLE OutStanding ADD BillNo varchar(30)
 ALTER TABLE OutStanding ADD OrderNo varchar(30)
-ALTER TABLE OutStanding ADD RefNo numeric(18,0)
-ALTER TABLE OutStanding ADD RecIssNo numeric(18,0)
-ALTER TABLE OutStanding ADD YearControl varchar(10)
-ALTER TABLE OutStanding ADD Node_Id varchar(30)
-ALTER TABLE OutStanding ADD CashCounterCode varchar(10)
-ALTER TABLE OutStanding ADD Branch numeric(18,0)
 ALTER TABLE OutStanding ADD EntryPoint varchar(50)
 ALTER TABLE OutStanding ADD updated datetime
 ALTER TABLE OutStanding ADD upstaff numeric(18,0)
 ALTER TABLE OutStanding ADD uptime varchar(20)
 ALTER TABLE OutStanding ADD Edi varchar(1)
-GO
-ALTER TABLE TravelsBill ADD CusCode numeric(18,5)
-ALTER TABLE TravelsBill ADD KM numeric(18,3)
 ALTER TABLE TravelsBill ADD ExKM numeric(18,3)
 ALTER TABLE TravelsBill ADD RatePerKM numeric(18,2)
 ALTER TABLE TravelsBill ADD EndDate datetime
@@ -132,22 +75,21 @@ ALTER TABLE TravelsBill ADD EdiStaff numeric(18,0)
 ALTER TABLE TravelsBill ADD EdiDated datetime
 ALTER TABLE TravelsBill ADD EdiTime varchar(20)
 GO
-CREATE TABLE VehicleExpenses (Rno int IDENTITY(1,1), RDate datetime, BillDate datetime, BillNo varchar(30), RecIssNo numeric(18,0), RefNo numeric(18,0),
-  YearControl varchar(10), Node_Id varchar(30), CashCounterCode varchar(10), Branch numeric(18,0), CusCode numeric(18,5), TCusCode numeric(18,5),
-  DriverCode numeric(18,5), SubCode numeric(18,0), MaintainCode numeric(18,0), MaintainType varchar(30), MeterialCode numeric(18,0), PartsName varchar(100),
-  EanCode varchar(50), DOP varchar(20), FullTank varchar(1), CurrFix numeric(18,2), NextFix numeric(18,2), RunningKM numeric(18,2), Amount numeric(18,2),
-  Flag varchar(5), RecIss varchar(1), RecPay varchar(1), ProjectCode numeric(18,0), Remarks varchar(200), Transfered varchar(1),
-  Adjt varchar(1), AdjtStaff numeric(18,0), AdjtDate datetime, AdjtTime varchar(20),
-  updated datetime, upstaff numeric(18,0), uptime varchar(20), Edi varchar(1), De varchar(1))
-GO
-CREATE TABLE CardTrans (Rno int, RefNo numeric(18,0))
+CREATE TABLE TravelsOrder (CusCode numeric(18,5), RDate datetime, OrderDate datetime, OrderNo varchar(30), ProCode numeric(18,0), SubCode numeric(18,0),
+  DriverCode numeric(18,0), DriverMsg1 varchar(100), DriverMsg2 varchar(100), DriverMsg3 varchar(100), StartPlace varchar(100), EndPlace varchar(100),
+  StartDate datetime, EndDate datetime, StartTime datetime, EndTime datetime, RefNo numeric(18,0), YearControl varchar(10), Branch numeric(18,0),
+  Node_Id varchar(30), CashCounterCode varchar(10), Passengers numeric(18,0), OilKM numeric(18,2), WaitingAmtPerHrs numeric(18,2), DriverBata numeric(18,2),
+  ProjectCode numeric(18,0), SchemeCode numeric(18,0), KM numeric(18,2), RatePerKM numeric(18,2), Amount numeric(18,2), StartAmt numeric(18,2),
+  FreeHours numeric(18,2), ExAmtPerKM numeric(18,2), ExAmtPerHrs numeric(18,2), Total numeric(18,2), Halt numeric(18,2), RateCode numeric(18,0),
+  AcNonAc varchar(1), TotalAmt numeric(18,2), RecIssNo numeric(18,0), Remarks varchar(200), Delivered varchar(1),
+  updated datetime, upstaff numeric(18,0), uptime varchar(20), Edi varchar(1), De varchar(1), DeDated datetime, DeTime varchar(20), DeStaff numeric(18,0))
 GO
 UPDATE BControl SET RefNo=10, TravelsOrderNo=1, PaymentNo=0, OutStandReceiptNo=0, OutStandIssueNo=0
 INSERT INTO TravelsOrder (CusCode, RDate, OrderDate, OrderNo, ProCode, SubCode, DriverCode, StartPlace, EndPlace, StartDate, EndDate, StartTime, EndTime,
   RefNo, YearControl, Branch, Node_Id, CashCounterCode, Passengers, DriverBata, ProjectCode, SchemeCode, KM, RatePerKM, Amount, StartAmt, FreeHours,
   ExAmtPerKM, ExAmtPerHrs, Total, Halt, RateCode, AcNonAc, TotalAmt, RecIssNo, Delivered, Edi, De)
   VALUES (1, '01/Dec/2026', '01/Dec/2026', 'OR1-A1', 11, 41, 5, 'CHENNAI', 'VELLORE', '20/Dec/2026', '20/Dec/2026', '20/Dec/2026 06:00', '20/Dec/2026 20:00',
-  9, 'A', 1, '1', '1', 4, 300, 9, 1, 100, 15, 2000, 100, 8, 16, 150, 2400, 0, 1, 'Y', 2400, 1, 'N', 'N', 'N')
+  9, 'A', 1, '1', '1', 4, 300, 9, 9, 100, 15, 2000, 100, 8, 16, 150, 2400, 0, 1, 'Y', 2400, 1, 'N', 'N', 'N')
 INSERT INTO OutStanding (CusCode, AgainstCusCode, RDate, BillDate, BillNo, OrderNo, Amount, RefNo, RecIssNo, YearControl, Node_Id, CashCounterCode, Branch, ProjectCode, EntryPoint, RecIss, Edi, De)
   VALUES (1, 9001, '01/Dec/2026', '01/Dec/2026', 'OR1-A1', 'OR1-A1', 500, 9, 1, 'A', '1', '1', 1, 9, 'TravelsBooking', 'R', 'N', 'N')
 INSERT INTO TravelsBill (RDate, BillNo, RecIssNo, RefNo, YearControl, SubCode, DriverCode, CusCode, FrKm, ToKm, KM, ExKM, RatePerKM, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, De)

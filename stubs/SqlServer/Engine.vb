@@ -13,6 +13,9 @@ Public Class Engine
     Private conn As SqliteConnection
     Public CurrentDb As String = ""
     Private ReadOnly attached As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    ' SQLite attaches at most 10 databases: the least recently named one not named by the running batch makes room
+    Private ReadOnly useOrder As New List(Of String)
+    Private ReadOnly batchDbs As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Public InTran As Boolean
     Private tranDepth As Integer
     Private rw As Rewriter
@@ -20,7 +23,11 @@ Public Class Engine
     Private fmtOnly As Boolean
     Private keyInfo As Boolean
     Private seenDdl As Integer = -1
-    Private ReadOnly tableCache As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly tableCache As New Dictionary(Of String, List(Of String()))(StringComparer.OrdinalIgnoreCase)
+    ' the decimal scale of the running SELECT's result columns, by position and by name (see ExecSelect)
+    Private resultScales As List(Of Integer?)
+    Private resultScaleByName As Dictionary(Of String, Integer)
+    Private resultStar As Boolean
 
     Public Shared Sub Init()
         SqliteFunction.RegisterFunction(GetType(TsqlFunction))
@@ -57,11 +64,24 @@ Public Class Engine
         conn = New SqliteConnection("Data Source=" & f & ";Version=3;")
         conn.Open()
         CurrentDb = DbName(f)
-        attached.Clear()
+        attached.Clear() : useOrder.Clear()
         Run("PRAGMA busy_timeout=15000")
-        For Each other In Directory.GetFiles(folder, "*.db")
-            If other <> f AndAlso attached.Count < 9 Then Attach(other)
+        ' the databases of the conventions (the company's prefix) first; three places stay free for the ones a
+        ' statement names, which a transaction (BEGIN IMMEDIATE holds every attached database) cannot make room for
+        Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
+        For Each other In Directory.GetFiles(folder, "*.db").OrderBy(Function(x) If(DbName(x).StartsWith(pre, StringComparison.OrdinalIgnoreCase), 0, 1)).ThenBy(Function(x) DbName(x), StringComparer.OrdinalIgnoreCase)
+            If other <> f AndAlso attached.Count < 6 Then Attach(other)
         Next
+        SyncViews()
+        tableCache.Clear()
+    End Sub
+
+    ' views over other databases live as this connection's temporary views, recorded in __views: when any
+    ' connection made or dropped one, a batch first takes the current set, as SQL Server's views are everyone's
+    Private Shared viewVersion As Integer = 0
+    Private seenViews As Integer = -1
+    Private Sub SyncViews()
+        seenViews = viewVersion
         Dim tv = New List(Of String())
         Try
             Using c As New SqliteCommand("SELECT name, sql FROM main.__views", conn)
@@ -71,16 +91,54 @@ Public Class Engine
             End Using
         Catch
         End Try
+        Dim have As New List(Of String())
+        Using c As New SqliteCommand("SELECT name, sql FROM sqlite_temp_master WHERE type = 'view'", conn)
+            Using r = c.ExecuteReader()
+                While r.Read() : have.Add({r.GetString(0), r.GetString(1)}) : End While
+            End Using
+        End Using
+        For Each h In have
+            Dim keep = tv.Any(Function(v) v(0).Equals(h(0), StringComparison.OrdinalIgnoreCase) AndAlso h(1).EndsWith(" AS " & v(1)))
+            If Not keep Then Try : Run("DROP VIEW temp." & Rewriter.Q(h(0))) : Catch : End Try
+        Next
         For Each v In tv
             Try : Run("CREATE TEMP VIEW IF NOT EXISTS " & Rewriter.Q(v(0)) & " AS " & v(1)) : Catch : End Try
         Next
-        tableCache.Clear()
     End Sub
 
     Private Sub Attach(f As String)
         Dim n = DbName(f)
+        If attached.Count >= 9 Then
+            For Each victim In useOrder.Where(Function(x) Not batchDbs.Contains(x)).ToList()
+                Try
+                    Run("DETACH DATABASE " & Rewriter.Q(victim))
+                    attached.Remove(victim) : useOrder.Remove(victim)
+                    Exit For
+                Catch ex As SqliteException
+                    ' in the transaction: try the next
+                End Try
+            Next
+            If attached.Count >= 9 Then Throw New SqlError(50000, "Database '" & n & "' cannot be opened beside the " & attached.Count & " others this connection uses.")
+        End If
         Run("ATTACH DATABASE '" & f.Replace("'", "''") & "' AS " & Rewriter.Q(n))
         attached(n) = n
+        useOrder.Add(n)
+    End Sub
+
+    ' attaches, before a batch runs outside a transaction, the databases its db.dbo.name / db..name parts name
+    Private Sub AttachNamed(t As List(Of Tok))
+        batchDbs.Clear()
+        For i = 0 To t.Count - 3
+            If (t(i).Kind = TK.Ident OrElse t(i).Kind = TK.QIdent) AndAlso t(i + 1).Kind = TK.Dot AndAlso
+               (t(i + 2).Kind = TK.Dot OrElse (t(i + 2).Text.Equals("dbo", StringComparison.OrdinalIgnoreCase) AndAlso i + 3 < t.Count AndAlso t(i + 3).Kind = TK.Dot)) Then
+                Dim db = t(i).Text
+                If db.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) OrElse DbFile(db) Is Nothing Then Continue For
+                batchDbs.Add(db)
+            End If
+        Next
+        For Each db In batchDbs.ToList()
+            Try : SchemaFor(db) : Catch : End Try
+        Next
     End Sub
 
     Private Sub CreateDbFile(f As String)
@@ -128,10 +186,13 @@ Public Class Engine
     ' the SQLite schema name for a database named in a statement
     Public Function SchemaFor(db As String) As String
         If db.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) Then Return "main"
-        If attached.ContainsKey(db) Then Return Rewriter.Q(attached(db))
+        batchDbs.Add(db)
+        If attached.ContainsKey(db) Then
+            useOrder.Remove(attached(db)) : useOrder.Add(attached(db))
+            Return Rewriter.Q(attached(db))
+        End If
         Dim f = DbFile(db)
         If f Is Nothing Then Throw New SqlError(911, "Database '" & db & "' does not exist. Make sure that the name is entered correctly.")
-        If InTran Then Throw New SqlError(50000, "Database '" & db & "' was created after this connection's transaction began.")
         Attach(f)
         Return Rewriter.Q(attached(db))
     End Function
@@ -160,7 +221,7 @@ Public Class Engine
 
     ' ---------------- catalog ----------------
     Private Function Schemas() As List(Of String)
-        Dim l As New List(Of String) From {"main"}
+        Dim l As New List(Of String) From {"temp", "main"}
         For Each a In attached.Values : l.Add(Rewriter.Q(a)) : Next
         Return l
     End Function
@@ -178,22 +239,62 @@ Public Class Engine
         Return l
     End Function
 
-    Private Function DateColsOf(table As String) As List(Of String)
+    ' the declared columns {name, type} of a table named in a statement (in the first database that has it)
+    Private Function ColsOf(table As String) As List(Of String())
         If seenDdl <> ddlVersion Then tableCache.Clear() : seenDdl = ddlVersion
-        Dim r As List(Of String) = Nothing
+        Dim r As List(Of String()) = Nothing
         If tableCache.TryGetValue(table, r) Then Return r
-        r = New List(Of String)
+        r = New List(Of String())
         For Each sc In Schemas()
             Dim cols = TableInfo(sc, table)
             If cols.Count > 0 Then
-                For Each c In cols
-                    If IsDateType(c(1)) Then r.Add(c(0))
-                Next
+                r = cols
+                ' a view's decimal expressions: the scale recorded when it was made
+                Try
+                    Using c As New SqliteCommand("SELECT col, scale FROM " & If(sc = "temp", "main", sc) & ".__viewcols WHERE view = @v AND EXISTS (SELECT 1 FROM " & sc & ".sqlite_master WHERE type = 'view' AND name = @v COLLATE NOCASE)", conn)
+                        c.Parameters.Add(New SqliteParameter("@v", table))
+                        Using rd = c.ExecuteReader()
+                            While rd.Read()
+                                Dim cn = rd.GetString(0), scale = rd.GetInt32(1)
+                                For Each x In r
+                                    If x(0).Equals(cn, StringComparison.OrdinalIgnoreCase) AndAlso TypeScale(x(1)) < 0 Then x(1) = "numeric(38," & scale & ")"
+                                Next
+                            End While
+                        End Using
+                    End Using
+                Catch ex As SqliteException
+                End Try
                 Exit For
             End If
         Next
         tableCache(table) = r
         Return r
+    End Function
+
+    ' records the scales of a view's decimal expressions (SQLite gives a view's expressions no type)
+    Private Sub ViewScales(schema As String, view As String, t As List(Of Tok), s As Integer, e As Integer)
+        Run("CREATE TABLE IF NOT EXISTS " & schema & ".__viewcols (view TEXT COLLATE NOCASE, col TEXT COLLATE NOCASE, scale INT)")
+        Run("DELETE FROM " & schema & ".__viewcols WHERE view = '" & view.Replace("'", "''") & "'")
+        PrepareDates(t, s, e)
+        PrepareScales(t, s, e)
+        Dim byName = resultScaleByName
+        resultScales = Nothing : resultScaleByName = Nothing
+        For Each kv In byName
+            Run("INSERT INTO " & schema & ".__viewcols (view, col, scale) VALUES ('" & view.Replace("'", "''") & "', '" & kv.Key.Replace("'", "''") & "', " & kv.Value & ")")
+        Next
+    End Sub
+
+    ' a declared type's scale: n for numeric/decimal(p,n), 4 for money, -1 for integers, -2 for the rest
+    Public Shared Function TypeScale(ty As String) As Integer
+        Dim b = BaseType(ty)
+        Select Case b
+            Case "numeric", "decimal"
+                Dim m = System.Text.RegularExpressions.Regex.Match(ty, ",\s*(\d+)")
+                Return If(m.Success, CInt(m.Groups(1).Value), 0)
+            Case "money", "smallmoney" : Return 4
+            Case "int", "integer", "bigint", "smallint", "tinyint", "bit" : Return -1
+        End Select
+        Return -2
     End Function
 
     Private Shared Function BaseType(t As String) As String
@@ -220,6 +321,16 @@ Public Class Engine
     ' ---------------- transactions ----------------
     Public Sub BeginTran()
         If InTran Then tranDepth += 1 : Return
+        ' BEGIN IMMEDIATE holds every attached database: leave places free for the ones the transaction names
+        Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
+        For Each x In useOrder.OrderBy(Function(n) If(n.StartsWith(pre, StringComparison.OrdinalIgnoreCase), 1, 0)).ToList()
+            If attached.Count <= 6 Then Exit For
+            Try
+                Run("DETACH DATABASE " & Rewriter.Q(x))
+                attached.Remove(x) : useOrder.Remove(x)
+            Catch ex As SqliteException
+            End Try
+        Next
         Run("BEGIN IMMEDIATE")
         InTran = True : tranDepth = 1
     End Sub
@@ -248,6 +359,8 @@ Public Class Engine
         pars = parameters
         Try
             Dim t = Rewriter.Tokenize(sql)
+            AttachNamed(t)
+            If seenViews <> viewVersion Then SyncViews()
             ExecRange(t, 0, t.Count, results)
         Catch ex As BatchAbort
         Catch ex As Exception
@@ -390,16 +503,95 @@ Public Class Engine
         Return t.GetRange(s, e - s)
     End Function
 
+    ' the date columns and the numeric columns' scales of the tables a statement names
     Private Sub PrepareDates(t As List(Of Tok), s As Integer, e As Integer)
         rw.DateCols.Clear()
+        rw.ColScale.Clear()
         For i = s To e - 1
             If t(i).Kind = TK.Ident OrElse t(i).Kind = TK.QIdent Then
                 If t(i).Kind = TK.Ident AndAlso Rewriter.Keywords.Contains(t(i).Text) Then Continue For
                 If i + 1 < e AndAlso t(i + 1).Kind = TK.LP Then Continue For
-                For Each c In DateColsOf(t(i).Text) : rw.DateCols.Add(c) : Next
+                For Each c In ColsOf(t(i).Text)
+                    If IsDateType(c(1)) Then rw.DateCols.Add(c(0))
+                    If Not rw.ColScale.ContainsKey(c(0)) Then rw.ColScale(c(0)) = TypeScale(c(1))
+                Next
             End If
         Next
     End Sub
+
+    ' the scales of the select list's decimal expressions (SUM(amount), CAST(x AS numeric(15,2)) ...); in a UNION
+    ' a position is decimal when one member has a decimal there and the others decimals, integers or NULL
+    Private Sub PrepareScales(t As List(Of Tok), s As Integer, e As Integer)
+        resultScales = New List(Of Integer?)
+        resultScaleByName = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+        Dim names As New List(Of String)
+        Dim star = False
+        Dim first = True
+        Dim ms = s, i = s
+        While ms < e
+            i = ms
+            While i < e AndAlso Not t(i).IsKw("UNION", "EXCEPT", "INTERSECT") : i = Rewriter.NextAt(t, i) : End While
+            Dim l = MemberScales(t, ms, i, If(first, names, Nothing), star)
+            If first Then
+                resultScales = l
+            ElseIf l Is Nothing OrElse resultScales Is Nothing OrElse l.Count <> resultScales.Count Then
+                resultScales = Nothing
+            Else
+                For k = 0 To l.Count - 1
+                    Dim x = resultScales(k), y = l(k)
+                    resultScales(k) = If(x.HasValue AndAlso y.HasValue, CType(Math.Max(x.Value, y.Value), Integer?), Nothing)
+                Next
+            End If
+            first = False
+            If resultScales Is Nothing Then Exit While
+            ms = i + 1
+            If ms < e AndAlso t(ms).IsKw("ALL") Then ms += 1
+        End While
+        If resultScales IsNot Nothing Then
+            For k = 0 To resultScales.Count - 1
+                If resultScales(k).HasValue AndAlso resultScales(k).Value < 0 Then resultScales(k) = Nothing
+                If resultScales(k).HasValue AndAlso names(k) IsNot Nothing Then resultScaleByName(names(k)) = resultScales(k).Value
+            Next
+        End If
+        ' a * makes the positions unknown: names only
+        If star Then resultScales = Nothing
+        resultStar = star
+    End Sub
+
+    ' one member's select list: per position the scale (-1 integer), Nothing for other types
+    Private Function MemberScales(t As List(Of Tok), s As Integer, e As Integer, names As List(Of String), ByRef star As Boolean) As List(Of Integer?)
+        Dim r As New List(Of Integer?)
+        Dim sel = Rewriter.FindKw(t, s, e, "SELECT")
+        If sel < 0 Then Return Nothing
+        Dim a = sel + 1
+        If a < e AndAlso t(a).IsKw("DISTINCT", "ALL") Then a += 1
+        If a < e AndAlso t(a).IsKw("TOP") Then
+            a += 1
+            a = Rewriter.NextAt(t, a)
+            If a < e AndAlso t(a).IsKw("PERCENT") Then a += 1
+        End If
+        Dim b = Rewriter.FindKw(t, a, e, "FROM", "INTO", "WHERE", "GROUP", "ORDER")
+        If b < 0 Then b = e
+        For Each it In Rewriter.SplitCommas(t, a, b)
+            Dim x = it(0), y = it(1)
+            Dim nm As String = Nothing
+            If y <= x OrElse (t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" AndAlso (y - 1 = x OrElse t(y - 2).Kind = TK.Dot)) Then
+                If y > x Then star = True
+                r.Add(Nothing)
+                If names IsNot Nothing Then names.Add(Nothing)
+                Continue For
+            End If
+            If y - x > 2 AndAlso (t(x).Kind = TK.Ident OrElse t(x).Kind = TK.QIdent) AndAlso t(x + 1).Kind = TK.Op AndAlso t(x + 1).Text = "=" Then
+                nm = t(x).Text : x += 2
+            ElseIf y - x > 1 AndAlso (t(y - 1).Kind = TK.QIdent OrElse t(y - 1).Kind = TK.Str OrElse (t(y - 1).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(y - 1).Text))) AndAlso t(y - 2).Kind <> TK.Dot AndAlso Not (t(y - 2).Kind = TK.Op) Then
+                nm = t(y - 1).Text : y -= 1
+                If t(y - 1).IsKw("AS") Then y -= 1
+            End If
+            r.Add(rw.ExactScale(t, x, y))
+            If names IsNot Nothing Then names.Add(nm)
+        Next
+        Return r
+    End Function
 
     Private Function RwT(t As List(Of Tok), s As Integer, e As Integer) As String
         PrepareDates(t, s, e)
@@ -518,7 +710,6 @@ Public Class Engine
                 Dim nm = t(s + 2).Text
                 If DbFile(nm) IsNot Nothing Then Throw New SqlError(1801, "Database '" & nm & "' already exists. Choose a different database name.")
                 CreateDbFile(Path.Combine(folder, nm & ".db"))
-                If Not InTran AndAlso attached.Count < 9 Then Attach(Path.Combine(folder, nm & ".db"))
                 Bump()
             Case "TABLE"
                 Dim after As Integer
@@ -550,7 +741,9 @@ Public Class Engine
                     End If
                     Run("CREATE TEMP VIEW " & Rewriter.Q(nm.Item2) & " AS " & body)
                     Run("INSERT OR REPLACE INTO " & nm.Item1 & ".__views (name, sql) VALUES ('" & nm.Item2.Replace("'", "''") & "', '" & body.Replace("'", "''") & "')")
+                    Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                 End Try
+                ViewScales(nm.Item1, nm.Item2, t, asI + 1, e)
                 Bump()
             Case "RULE"
                 Dim nm = t(s + 2).Text
@@ -576,6 +769,8 @@ Public Class Engine
         Dim te = ts + 1
         If te < e AndAlso t(te).Kind = TK.LP Then te = Rewriter.MatchParen(t, te) + 1
         Dim ty = String.Join("", t.Skip(ts).Take(te - ts).Select(Function(x) x.Text))
+        ' (max): SQLite takes only numbers in a type's brackets
+        ty = System.Text.RegularExpressions.Regex.Replace(ty, "\(\s*max\s*\)", "(2147483647)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         Dim rest As New StringBuilder
         Dim i = te
         Dim isIdentity = False, hasDefault = False, notNull = False
@@ -643,6 +838,8 @@ Public Class Engine
                     If CLng(Scalar("SELECT count(*) FROM sqlite_temp_master WHERE type = 'view' AND name = '" & nm.Item2.Replace("'", "''") & "' COLLATE NOCASE")) > 0 Then
                         Run("DROP VIEW temp." & Rewriter.Q(nm.Item2))
                         Run("DELETE FROM main.__views WHERE name = '" & nm.Item2.Replace("'", "''") & "'")
+                        Try : Run("DELETE FROM main.__viewcols WHERE view = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
+                        Threading.Interlocked.Increment(viewVersion) : seenViews = viewVersion
                         Bump()
                         results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
                         Return
@@ -655,6 +852,7 @@ Public Class Engine
                 End If
                 Run("DROP " & what & " " & QName(nm))
                 If what = "TABLE" Then Run("DELETE FROM " & nm.Item1 & ".__rulebind WHERE tbl = '" & nm.Item2.Replace("'", "''") & "'")
+                If what = "VIEW" Then Try : Run("DELETE FROM " & nm.Item1 & ".__viewcols WHERE view = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
                 Bump()
             Case "RULE"
                 Dim nm = t(i).Text
@@ -782,12 +980,15 @@ Public Class Engine
             Dim nt = t.GetRange(s, into - s)
             nt.AddRange(t.GetRange(after, e - after))
             PrepareDates(nt, 0, nt.Count)
+            PrepareScales(nt, 0, nt.Count)
             Dim tbl = Query(rw.Expr(nt, 0, nt.Count))
             CreateFromResult(nm, tbl)
             results.Add(New ExecResult With {.Kind = ResultKind.Count, .CurCmd = &HC3, .Count = tbl.Rows.Count})
             Return
         End If
-        Dim r = Query(RwT(t, s, e))
+        PrepareDates(t, s, e)
+        PrepareScales(t, s, e)
+        Dim r = Query(rw.Expr(t, s, e))
         If fmtOnly Then r.Rows.Clear()
         results.Add(New ExecResult With {.Kind = ResultKind.Rows, .Table = r})
     End Sub
@@ -961,9 +1162,29 @@ Public Class Engine
                 If keyInfo OrElse fmtOnly Then
                     Try
                         Dim st = r.GetSchemaTable()
+                        Dim txt = Function(row As DataRow, cn As String) If(st.Columns.Contains(cn) AndAlso Not IsDBNull(row(cn)), row(cn).ToString(), "")
+                        If keyInfo Then rt.Tables = New List(Of String())
                         For i = 0 To Math.Min(n, st.Rows.Count) - 1
                             Dim row = st.Rows(i)
-                            If st.Columns.Contains("IsAutoIncrement") AndAlso Not IsDBNull(row("IsAutoIncrement")) AndAlso CBool(row("IsAutoIncrement")) Then ident(i) = True
+                            If txt(row, "IsAutoIncrement") = "True" Then ident(i) = True
+                            If Not keyInfo Then Continue For
+                            ' browse mode: the base table (TABNAME) and column (COLINFO) of each column
+                            Dim tbl = txt(row, "BaseTableName"), cat = txt(row, "BaseCatalogName"), bc = txt(row, "BaseColumnName")
+                            Dim col = rt.Columns(i)
+                            If tbl = "" OrElse bc = "" Then col.IsExpression = True : Continue For
+                            Dim parts As String()
+                            If cat = "" OrElse cat.Equals("main", StringComparison.OrdinalIgnoreCase) Then
+                                parts = {"dbo", tbl}
+                            ElseIf cat.Equals("temp", StringComparison.OrdinalIgnoreCase) Then
+                                parts = {"tempdb", "dbo", tbl}
+                            Else
+                                parts = {cat, "dbo", tbl}
+                            End If
+                            Dim k = rt.Tables.FindIndex(Function(x) String.Join(".", x).Equals(String.Join(".", parts), StringComparison.OrdinalIgnoreCase))
+                            If k < 0 Then rt.Tables.Add(parts) : k = rt.Tables.Count - 1
+                            col.TableNum = k + 1
+                            col.BaseName = bc
+                            col.IsKey = txt(row, "IsKey") = "True"
                         Next
                     Catch
                     End Try
@@ -980,9 +1201,20 @@ Public Class Engine
                     rt.Rows.Add(vals)
                 End While
                 For i = 0 To n - 1
+                    ' an expression of decimals (SUM(amount) ...) is a decimal of its scale, as SQL Server types it
+                    If resultScales IsNot Nothing OrElse resultScaleByName IsNot Nothing Then
+                        Dim sc As Integer? = Nothing
+                        If resultScales IsNot Nothing AndAlso resultScales.Count = n Then sc = resultScales(i)
+                        Dim byName As Integer
+                        If Not sc.HasValue AndAlso resultScaleByName IsNot Nothing AndAlso rt.Columns(i).Name <> "" AndAlso resultScaleByName.TryGetValue(rt.Columns(i).Name, byName) Then sc = byName
+                        ' SELECT * from a view: its decimal expressions (they come without a declared type)
+                        If Not sc.HasValue AndAlso resultStar AndAlso rt.Columns(i).DeclType = "" AndAlso rw.ColScale.TryGetValue(rt.Columns(i).Name, byName) AndAlso byName >= 0 Then sc = byName
+                        If sc.HasValue AndAlso TypeScale(rt.Columns(i).DeclType) < 0 Then rt.Columns(i).DeclType = "numeric(38," & sc.Value & ")"
+                    End If
                     TypeColumn(rt, i)
                     rt.Columns(i).IsIdentity = ident(i)
                 Next
+                resultScales = Nothing : resultScaleByName = Nothing : resultStar = False
             End Using
         End Using
         Return rt
