@@ -3,22 +3,6 @@
 -- seed data their jobs need (own codes: scheme 9, product 11, vehicles 41-43, bills LB1/LB2, order OR1-A1).
 USE ALNOZAMAIN
 GO
-ALTER TABLE Customer ADD PictPath varchar(200)
-ALTER TABLE Operator ADD Cell varchar(30)
-ALTER TABLE Operator ADD PictPath varchar(200)
-ALTER TABLE SubProduct ADD DefaultWeight numeric(18,3)
-ALTER TABLE PCounter ADD ProjectCode numeric(18,0)
-ALTER TABLE VehicleMilage ADD updated datetime
-ALTER TABLE VehicleMilage ADD uptime varchar(20)
-ALTER TABLE VehicleMilage ADD upstaff numeric(18,0)
-ALTER TABLE VehicleMilage ADD De varchar(1)
-ALTER TABLE VehicleMilage ADD DeStaff numeric(18,0)
-ALTER TABLE VehicleMilage ADD DeDated datetime
-ALTER TABLE VehicleMilage ADD DeTime varchar(20)
-ALTER TABLE VehicleMaintain ADD RemainderIntervel numeric(18,2)
-GO
-CREATE TABLE Scheme (SchemeCode numeric(18,0), SchemeName varchar(50))
-GO
 INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Add2, Add3, Area, City, PinCode, Phone, Cell, Category, De) VALUES (1, 'RAVI KUMAR', '12', 'GANDHI STREET', 'NEAR BUS STAND', '', 'ANNA NAGAR', 'CHENNAI', '600040', '0442222333', '9876543210', 'CUSTOMER', 'N')
 INSERT INTO Customer (CusCode, CusName, Cell, Category, De) VALUES (2, 'MURUGAN', '9000011111', 'DRIVER', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (9001, 'TRAVELS ADVANCE', 'LEDGER', 'N')
@@ -51,39 +35,6 @@ INSERT INTO VehicleMaintain (Code, MaintainName, MaintainType, PartsName, SubCod
 GO
 USE ALNOZATRAN2627
 GO
-ALTER TABLE BControl ADD TravelsOrderNo numeric(18,0)
-ALTER TABLE BControl ADD OutStandReceiptNo numeric(18,0)
-ALTER TABLE BControl ADD OutStandIssueNo numeric(18,0)
-ALTER TABLE Collection ADD AgainstCusCode numeric(18,5)
-ALTER TABLE Collection ADD OrderNo varchar(30)
-ALTER TABLE Collection ADD RecPay varchar(1)
-ALTER TABLE OutStanding ADD AgainstCusCode numeric(18,5)
-ALTER TABLE OutStanding ADD BillDate datetime
-ALTER TABLE OutStanding ADD OrderNo varchar(30)
-ALTER TABLE OutStanding ADD EntryPoint varchar(50)
-ALTER TABLE OutStanding ADD updated datetime
-ALTER TABLE OutStanding ADD upstaff numeric(18,0)
-ALTER TABLE OutStanding ADD uptime varchar(20)
-ALTER TABLE OutStanding ADD Edi varchar(1)
-ALTER TABLE TravelsBill ADD ExKM numeric(18,3)
-ALTER TABLE TravelsBill ADD RatePerKM numeric(18,2)
-ALTER TABLE TravelsBill ADD EndDate datetime
-ALTER TABLE TravelsBill ADD EndTime datetime
-ALTER TABLE TravelsBill ADD ToHrs datetime
-ALTER TABLE TravelsBill ADD Transfered varchar(1)
-ALTER TABLE TravelsBill ADD EdiStaff numeric(18,0)
-ALTER TABLE TravelsBill ADD EdiDated datetime
-ALTER TABLE TravelsBill ADD EdiTime varchar(20)
-GO
-CREATE TABLE TravelsOrder (CusCode numeric(18,5), RDate datetime, OrderDate datetime, OrderNo varchar(30), ProCode numeric(18,0), SubCode numeric(18,0),
-  DriverCode numeric(18,0), DriverMsg1 varchar(100), DriverMsg2 varchar(100), DriverMsg3 varchar(100), StartPlace varchar(100), EndPlace varchar(100),
-  StartDate datetime, EndDate datetime, StartTime datetime, EndTime datetime, RefNo numeric(18,0), YearControl varchar(10), Branch numeric(18,0),
-  Node_Id varchar(30), CashCounterCode varchar(10), Passengers numeric(18,0), OilKM numeric(18,2), WaitingAmtPerHrs numeric(18,2), DriverBata numeric(18,2),
-  ProjectCode numeric(18,0), SchemeCode numeric(18,0), KM numeric(18,2), RatePerKM numeric(18,2), Amount numeric(18,2), StartAmt numeric(18,2),
-  FreeHours numeric(18,2), ExAmtPerKM numeric(18,2), ExAmtPerHrs numeric(18,2), Total numeric(18,2), Halt numeric(18,2), RateCode numeric(18,0),
-  AcNonAc varchar(1), TotalAmt numeric(18,2), RecIssNo numeric(18,0), Remarks varchar(200), Delivered varchar(1),
-  updated datetime, upstaff numeric(18,0), uptime varchar(20), Edi varchar(1), De varchar(1), DeDated datetime, DeTime varchar(20), DeStaff numeric(18,0))
-GO
 UPDATE BControl SET RefNo=10, TravelsOrderNo=1, PaymentNo=0, OutStandReceiptNo=0, OutStandIssueNo=0
 INSERT INTO TravelsOrder (CusCode, RDate, OrderDate, OrderNo, ProCode, SubCode, DriverCode, StartPlace, EndPlace, StartDate, EndDate, StartTime, EndTime,
   RefNo, YearControl, Branch, Node_Id, CashCounterCode, Passengers, DriverBata, ProjectCode, SchemeCode, KM, RatePerKM, Amount, StartAmt, FreeHours,
@@ -99,3 +50,4 @@ INSERT INTO TravelsBill (RDate, BillNo, RecIssNo, RefNo, YearControl, SubCode, D
 INSERT INTO VehicleExpenses (RDate, SubCode, MaintainCode, MaintainType, PartsName, EanCode, CurrFix, NextFix, RunningKM, Amount, De)
   VALUES ('01/Apr/2026', 42, 1, 'KILO METER', 'OIL FILTER', 'OF-1', 1000, 6000, 5800, 800, 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, Total, RefNo, YearControl, De) VALUES ('LB1', 1, '10/Apr/2026', 1, 1500, 1, 'A', 'N')
+GO

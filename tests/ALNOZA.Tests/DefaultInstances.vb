@@ -22,6 +22,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmCrusherSales
         End Get
     End Property
+    Public ReadOnly Property frmCustomerForm As ALNOZA.frmCustomerForm
+        Get
+            Return ALNOZA.My.MyProject.Forms.frmCustomerForm
+        End Get
+    End Property
     Public ReadOnly Property FrmDayRep As ALNOZA.FrmDayRep
         Get
             Return ALNOZA.My.MyProject.Forms.FrmDayRep
@@ -85,6 +90,11 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmHelp As ALNOZA.FrmHelp
         Get
             Return ALNOZA.My.MyProject.Forms.FrmHelp
+        End Get
+    End Property
+    Public ReadOnly Property FrmLoadBook As ALNOZA.FrmLoadBook
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmLoadBook
         End Get
     End Property
     Public ReadOnly Property FrmLoanReport As ALNOZA.FrmLoanReport
@@ -167,6 +177,26 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmTaxShow
         End Get
     End Property
+    Public ReadOnly Property FrmTravelsOrder As ALNOZA.FrmTravelsOrder
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmTravelsOrder
+        End Get
+    End Property
+    Public ReadOnly Property FrmTravelsSlip As ALNOZA.FrmTravelsSlip
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmTravelsSlip
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleLogBook As ALNOZA.FrmVehicleLogBook
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleLogBook
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleMilage As ALNOZA.FrmVehicleMilage
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleMilage
+        End Get
+    End Property
     Public ReadOnly Property FrmVehiclePaymentReport As ALNOZA.FrmVehiclePaymentReport
         Get
             Return ALNOZA.My.MyProject.Forms.FrmVehiclePaymentReport
@@ -185,6 +215,11 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmVehicleRateMaster As ALNOZA.FrmVehicleRateMaster
         Get
             Return ALNOZA.My.MyProject.Forms.FrmVehicleRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleRemainder As ALNOZA.FrmVehicleRemainder
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleRemainder
         End Get
     End Property
     Public ReadOnly Property FrmVehicleTrans As ALNOZA.FrmVehicleTrans
