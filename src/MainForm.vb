@@ -60,9 +60,9 @@ Public Class MainForm
     '    OpenForm(FrmRateMasterAll, VFrmRateMasterAll)
     'End Sub
 
-    'Public Sub MnuPurchaseRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseRateMaster.Click
-    '    OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
-    'End Sub
+    Public Sub MnuPurchaseRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseRateMaster.Click
+        OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
+    End Sub
 
     'Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
     '    OpenForm(FrmVehicleRateMaster, NoFlag)
@@ -100,9 +100,9 @@ Public Class MainForm
     '    OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
     'End Sub
 
-    'Public Sub MnuMasterImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMasterImport.Click
-    '    OpenForm(FrmMasterImport, VFrmMasterImport)
-    'End Sub
+    Public Sub MnuMasterImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMasterImport.Click
+        OpenForm(FrmMasterImport, VFrmMasterImport)
+    End Sub
 
     'Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
     '    OpenForm(FrmDataReceive, NoFlag)
@@ -116,17 +116,17 @@ Public Class MainForm
         OpenForm(FrmCrusherSales, NoFlag)
     End Sub
 
-    'Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
-    '    OpenForm(FrmPurchase, VFrmPurchase)
-    'End Sub
+    Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
+        OpenForm(FrmPurchase, VFrmPurchase)
+    End Sub
 
-    'Public Sub MnuPurchaseProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseProduction.Click
-    '    OpenForm(FrmPurchaseProduction, VFrmPurchaseProduction)
-    'End Sub
+    Public Sub MnuPurchaseProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseProduction.Click
+        OpenForm(FrmPurchaseProduction, VFrmPurchaseProduction)
+    End Sub
 
-    'Public Sub MnuDailyProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDailyProduction.Click
-    '    OpenForm(FrmDailyProduction, VFrmDailyProduction)
-    'End Sub
+    Public Sub MnuDailyProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDailyProduction.Click
+        OpenForm(FrmDailyProduction, VFrmDailyProduction)
+    End Sub
 
     'Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
     '    OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
@@ -244,9 +244,9 @@ Public Class MainForm
         OpenForm(FrmLoanReport, VFrmLoanReport)
     End Sub
 
-    'Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
-    '    OpenForm(FrmStockReport, VFrmStockReport)
-    'End Sub
+    Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
+        OpenForm(FrmStockReport, VFrmStockReport)
+    End Sub
 
     'Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
     '    OpenForm(FrmDieselReport, VFrmDieselReport)
