@@ -1,0 +1,137 @@
+Imports System.Reflection
+
+''' <summary>Group D (issue 10): purchase, production, purchase rates, stock and master import, opened from MainForm's menu, on the seed of db/64-D.sql.</summary>
+Public Class DFormsTests
+    ' The program's default instances of this group's forms (as DefaultInstances.vb names the others)
+    Private Shared ReadOnly Property FrmPurchase As FrmPurchase
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchase
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmPurchaseProduction As FrmPurchaseProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseProduction
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmDailyProduction As FrmDailyProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmPurchaseRateMaster As FrmPurchaseRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmStockReport As FrmStockReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmStockReport
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmMasterImport As FrmMasterImport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMasterImport
+        End Get
+    End Property
+    Private Shared ReadOnly Property FrmAcHeadMaster As FrmAcHeadMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
+        End Get
+    End Property
+
+    ''' <summary>The login, with MainForm on screen as the program leaves it (its MDI children load only then).</summary>
+    Private Shared Sub LoginShown()
+        Login()
+        If Not MainForm.Visible Then MainForm.Show()
+    End Sub
+
+    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
+    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
+        For Each item As Object In cbo.Items
+            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
+        Next
+        Throw New Exception(cbo.Name & " has no item " & code)
+    End Sub
+
+    Private Shared Function Num(ByVal db As String, ByVal sql As String) As Double
+        Return Val(Scalar(db, sql) & "")
+    End Function
+
+    ' FrmPurchaseRateMaster
+    <Fact>
+    Public Sub PurchaseRateMasterAddsAndEditsARate()
+        LoginShown()
+        MainForm.MnuPurchaseRateMaster_Click(MainForm.MnuPurchaseRateMaster, EventArgs.Empty)
+        Dim f = FrmPurchaseRateMaster
+        Click(f.CmdAdd)
+        Pick(f.CmbParty, "702") : Press(f.CmbParty, Keys.Enter)
+        Pick(f.CboMeterial, "24") : Press(f.CboMeterial, Keys.Enter)
+        f.TxtRate.Text = "350" : Press(f.TxtRate, Keys.Enter)
+        Dialogs.Answers.Enqueue("Yes")
+        Press(f.CboActive, Keys.Enter)
+        Assert.Contains("Saved", Dialogs.Seen)
+        Assert.Equal(350.0, Num(MAINDB, "select Rate from PurRateMaster where CusCode=702 and SubCode=24 and Active='Y'"))
+        Assert.Equal(2.0, Num(MAINDB, "select RateCode from PurRateMaster where CusCode=702"))
+        ' The list: the two vendors' rates under BOULDER, then Enter on the new one to edit it
+        Dim g = f.Msf
+        Dim r As Integer = -1
+        For i As Integer = 1 To g.Rows.Count - 1
+            If Trim(g(i, "PartyName") & "") = "RAJ QUARRY" Then r = i
+        Next
+        Assert.True(r > 0)
+        Assert.StartsWith("750", Trim(g(r, "PurRate") & ""))
+        g.Row = r
+        Press(g, Keys.Enter)
+        f.TxtRate.Text = "375"
+        Dialogs.Answers.Enqueue("Yes")
+        Press(f.CboActive, Keys.Enter)
+        Assert.Contains("Edit Sucessfully", Dialogs.Seen)
+        Assert.Equal(375.0, Num(MAINDB, "select Rate from PurRateMaster where RateCode=2"))
+        Assert.Equal("Y", Scalar(MAINDB, "select Edi from PurRateMaster where RateCode=2"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseRateMasterRefusesADuplicateAndAZeroRate()
+        LoginShown()
+        MainForm.MnuPurchaseRateMaster_Click(MainForm.MnuPurchaseRateMaster, EventArgs.Empty)
+        Dim f = FrmPurchaseRateMaster
+        Click(f.CmdAdd)
+        Pick(f.CmbParty, "701") : Pick(f.CboMeterial, "24")
+        Press(f.CboMeterial, Keys.Enter)
+        Assert.Contains("Already Found this Party and Meteril Name in the Rate Master", Dialogs.Seen)
+        f.TxtRate.Text = "0"
+        Press(f.CboActive, Keys.Enter)
+        Assert.Contains("Invalid Rate", Dialogs.Seen)
+    End Sub
+
+    ' FrmPurchase
+    Private Shared Function OpenPurchase() As FrmPurchase
+        LoginShown()
+        MainForm.MnuPurchase_Click(MainForm.MnuPurchase, EventArgs.Empty)
+        Dim f = FrmPurchase
+        Click(f.CmdAdd)
+        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
+        Pick(f.CboBranch, "1") : Press(f.CboBranch, Keys.Enter)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub PurchaseSavesAMaterialPurchaseWithItsTaxRows()
+        Dim f = OpenPurchase()
+        Dim before As Double = Num(TRANDB, "select count(*) from DPurchase where EntryPoint='METERIAL PURCHASE'")
+        f.CboSubProduct.Text = "BOULDER" : Press(f.CboSubProduct, Keys.Enter)
+        f.TxtPieces.Text = "10"
+        Click(f.CmdSave)
+        Assert.Contains("Success", Dialogs.Seen)
+        Dim no As Double = Num(TRANDB, "select SuperMarketPurNo from BranchBControl where BranchCodes=1")
+        Dim bill As String = Scalar(TRANDB, "select BillNo from DPurchase where Flag='P' and RecIssNo=" & no & " and EntryPoint='METERIAL PURCHASE'")
+        Assert.StartsWith("PUM1" & no & "-", bill)
+        Assert.Equal(before + 4, Num(TRANDB, "select count(*) from DPurchase where EntryPoint='METERIAL PURCHASE'"))
+        Assert.Equal(4000.0, Num(TRANDB, "select Amount from DPurchase where Flag='D' and CusCode=701 and BillNo='" & bill & "'"))
+        Assert.Equal("R", Scalar(TRANDB, "select RecIss from DPurchase where Flag='D' and BillNo='" & bill & "'"))
+        Assert.Equal("I", Scalar(TRANDB, "select RecIss from DPurchase where Flag='P' and CusCode=711 and BillNo='" & bill & "'"))
+        Assert.Equal(2.0, Num(TRANDB, "select count(*) from DPurchase where Flag='T' and BillNo='" & bill & "'"))
+        Assert.Equal(10.0, Num(TRANDB, "select Pieces from InventoryTrans where BType='PU' and BillNo='" & bill & "'"))
+        Assert.Contains("RecIssNo    :PA" & no, File.ReadAllText(Path.Combine(SKCurDir, "Print.txt")))
+    End Sub
+End Class
