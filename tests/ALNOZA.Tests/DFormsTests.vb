@@ -134,4 +134,73 @@ Public Class DFormsTests
         Assert.Equal(10.0, Num(TRANDB, "select Pieces from InventoryTrans where BType='PU' and BillNo='" & bill & "'"))
         Assert.Contains("RecIssNo    :PA" & no, File.ReadAllText(Path.Combine(SKCurDir, "Print.txt")))
     End Sub
+
+    Private Shared ReadOnly Fr As New Date(2026, 12, 1), Tod As New Date(2026, 12, 12)
+
+    Private Shared Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal text As String) As Integer
+        For r As Integer = 1 To g.Rows.Count - 1
+            If UCase(Trim(g(r, col) & "")) = UCase(text) Then Return r
+        Next
+        Return -1
+    End Function
+
+    <Fact>
+    Public Sub PurchaseListsThePurchasesOfARange()
+        Dim f = OpenPurchase()
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Press(f.DtpToDate, Keys.Enter)
+        Dim g = f.MsfReport
+        Dim r As Integer = RowOf(g, "BILLNO", "PUM11-26271")
+        Assert.True(r > 0)
+        Assert.Equal("BOULDER", g(r, "MeterialName") & "")
+        Assert.Equal(50.0, Val(g(r, "Qty") & ""))
+        Assert.Equal(20000.0, Val(g(r, "TotalAmount") & ""))
+        Assert.Equal("Total", g(g.Rows.Count - 1, "MeterialName") & "")
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseDeleteNeedsAReasonOfFiveLetters()
+        Dim f = OpenPurchase()
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfReport
+        g.Row = RowOf(g, "BILLNO", "PUM11-26271")
+        Dialogs.Answers.Enqueue("Yes")
+        Press(g, Keys.Delete)
+        Assert.Contains("Reason Minimum 5 Characters", Dialogs.Seen)
+        Assert.Equal("N", Scalar(TRANDB, "select de from DPurchase where BillNo='PUM11-26271' and Flag='P'"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseRefusesAnUnknownMaterialAndNoQty()
+        Dim f = OpenPurchase()
+        f.CboSubProduct.Text = "GRAVEL"
+        Press(f.CboSubProduct, Keys.Enter)
+        Assert.Contains("Meterial Name Invalid", Dialogs.Seen)
+        f.CboSubProduct.Text = "BOULDER" : f.TxtPieces.Text = ""
+        Click(f.CmdSave)
+        Assert.Contains("Invalid Qty", Dialogs.Seen)
+    End Sub
+
+    ' FrmStockReport
+    <Fact>
+    Public Sub StockReportShowsBoulderAndOtherItems()
+        LoginShown()
+        MainForm.MnuStockReport_Click(MainForm.MnuStockReport, EventArgs.Empty)
+        Dim f = FrmStockReport
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.cmdView)
+        Dim b = f.MsfBoulders
+        Dim r As Integer = RowOf(b, "Meterial", "BOULDER")
+        Assert.Equal(100.0, Val(b(r, "Opening Stock") & ""))
+        Assert.Equal(50.0, Val(b(r, "Quarry To Stock Point") & ""))
+        Assert.Equal(30.0, Val(b(r, "Stock Point To Machine") & ""))
+        Assert.Equal(120.0, Val(b(r, "Closing Stock") & ""))
+        Dim g = f.MsfReport
+        r = RowOf(g, "Meterial", "M SAND")
+        Assert.Equal(40.0, Val(g(r, "Machine Production") & ""))
+        Assert.Equal(15.0, Val(g(r, "Sales") & ""))
+        Assert.Equal(25.0, Val(g(r, "Closing Stock") & ""))
+        Assert.Equal("TOTAL", g(g.Rows.Count - 1, "Meterial") & "")
+    End Sub
 End Class
