@@ -13,7 +13,7 @@ GO
 CREATE TABLE Customer (CusCode numeric(18,0), CusName varchar(100), Category varchar(30), AgentCode numeric(18,0), Add1 varchar(100), City varchar(50),
   Cell varchar(30), de varchar(1))
 GO
-CREATE TABLE Operator (Oper_Code numeric(18,0), OperName varchar(100), CusCode numeric(18,0))
+CREATE TABLE Operator (Oper_Code numeric(18,0), OperName varchar(100), CusCode numeric(18,0), de varchar(1))
 GO
 CREATE TABLE AgentMaster (AgentCode numeric(18,0), AgentName varchar(100), de varchar(1))
 GO
@@ -76,7 +76,7 @@ CREATE TABLE VehicleExpenses (Rno int IDENTITY(1,1), CusCode numeric(18,0), RDat
   RecIssNo numeric(18,0), YearControl varchar(10), SubCode numeric(18,0), MeterialCode numeric(18,0), MaintainCode numeric(18,0),
   CollCode numeric(18,0), DriverCode numeric(18,0), EanCode varchar(50), Pieces numeric(18,3), Rate numeric(18,2), Amount numeric(18,2),
   CurrFixHrs numeric(18,2), NextFixHrs numeric(18,2), RunningHrs numeric(18,2), FullTank varchar(1), Flag varchar(10), RecIss varchar(1),
-  RecPay varchar(5), Remarks varchar(200), Adjt varchar(1), Branch numeric(18,0), CashCounterCode varchar(20), Node_Id varchar(30),
+  RecPay varchar(5), Remarks varchar(200), Adjt varchar(1), AdjtDate datetime, Adjttime varchar(20), Adjtstaff varchar(20), Transfered varchar(1), Branch numeric(18,0), CashCounterCode varchar(20), Node_Id varchar(30),
   ProjectCode numeric(18,0), upstaff numeric(18,0), updated datetime, uptime varchar(20), edi varchar(1), de varchar(1))
 GO
 -- Interim, until the lead merges the tables that earlier db files also define (their CREATE TABLE comes first and
@@ -94,6 +94,8 @@ GO
 ALTER TABLE CashCounter ADD Active varchar(1)
 GO
 ALTER TABLE Operator ADD CusCode numeric(18,0)
+GO
+ALTER TABLE Operator ADD de varchar(1)
 GO
 ALTER TABLE AgentMaster ADD de varchar(1)
 GO
@@ -260,6 +262,11 @@ INSERT INTO PurRateMaster (RateCode, CusCode, SubCode, Rate, Active) VALUES (1, 
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('KATTISUBPROCODE', 0, '24')
 GO
+INSERT INTO Customer (CusCode, CusName, Category, AgentCode, de) VALUES (714, 'CLERK', 'STAFF', 505, 'N')
+GO
+-- a second operator (a crusher supervisor's clerk) whose staff record names the daily production's supervisor
+INSERT INTO Operator (Oper_Code, OperName, CusCode) VALUES (2, 'CLERK', 714)
+GO
 INSERT INTO SecurityMast (Oper_Code, ControlCode, visible, Access, Active) VALUES (1, 'SK20', 'Y', 'Y', 'Y')
 GO
 USE ALNOZATRAN2627
@@ -288,4 +295,7 @@ INSERT INTO DPurchase (CusCode, AgainstCusCode, RDate, BillDate, BillNo, Invoice
 GO
 INSERT INTO InventoryTrans (TranDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, SubCode, Pieces, RecIss, BType, Branch, de)
   VALUES ('05/Dec/2026', 'PUM11-26271', 1, '2627', 1, 0, 24, 0, 'R', 'PU', 1, 'N')
+GO
+-- The DG set's hour meter stood at 100 on 01/Dec/2026 (an open reading)
+INSERT INTO VehicleExpenses (RDate, SubCode, MeterialCode, CurrFixHrs, NextFixHrs, RunningHrs, RecIss, de) VALUES ('01/Dec/2026', 25, 24, 100, 0, 100, 'I', 'N')
 GO

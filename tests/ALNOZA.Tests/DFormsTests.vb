@@ -203,4 +203,58 @@ Public Class DFormsTests
         Assert.Equal(25.0, Val(g(r, "Closing Stock") & ""))
         Assert.Equal("TOTAL", g(g.Rows.Count - 1, "Meterial") & "")
     End Sub
+
+    ' FrmDailyProduction
+    Private Shared Function OpenDailyProduction() As FrmDailyProduction
+        LoginShown()
+        UserCode = 2 ' the clerk, whose staff record names the supervisor
+        MainForm.MnuDailyProduction_Click(MainForm.MnuDailyProduction, EventArgs.Empty)
+        Dim f = FrmDailyProduction
+        Click(f.CmdAdd)
+        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
+        Pick(f.CboBranch, "1")
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub DailyProductionSavesTheShiftWithItsHourMeters()
+        Dim f = OpenDailyProduction()
+        f.CboShift.Text = "DAY" : Press(f.CboShift, Keys.Enter)
+        f.TxtMachineQty.Text = "60" : Press(f.TxtMachineQty, Keys.Enter)
+        f.TxtStockQty.Text = "40" : Press(f.TxtStockQty, Keys.Enter)
+        f.TxtStockToMachine.Text = "20"
+        Dim e = f.MsfEquipment
+        Assert.Equal("DG SET", e(1, 1) & "")
+        Assert.Equal(100.0, Val(e(1, 3) & ""))
+        e(1, 4) = 108 : e(2, 4) = 6
+        Dim s = f.MsfStock
+        Assert.Equal("M SAND", s(2, 1) & "")
+        s(2, 3) = 80 : s(2, 4) = True
+        Click(f.CmdSave)
+        Assert.Contains("Success", Dialogs.Seen)
+        Assert.Equal(40.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='R'"))
+        Assert.Equal(20.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='I'"))
+        Assert.Equal(80.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=621 and RecIss='R'"))
+        Assert.Equal(108.0, Num(TRANDB, "select NextFixHrs from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
+        Assert.Equal("Y", Scalar(TRANDB, "select Adjt from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
+        Assert.Equal(1.0, Num(TRANDB, "select count(*) from VehicleExpenses where SubCode=25 and CurrFixHrs=108 and RecIss='I'"))
+        Assert.Equal(1.0, Num(TRANDB, "select count(*) from VehicleExpenses where SubCode=26 and CurrFixHrs=6"))
+    End Sub
+
+    <Fact>
+    Public Sub DailyProductionRefusesUntallyStockAndLongHours()
+        Dim f = OpenDailyProduction()
+        Click(f.CmdSave)
+        Assert.Contains("Invalid Shift", Dialogs.Seen)
+        f.CboShift.Text = "NIGHT"
+        f.TxtMachineQty.Text = "60"
+        Dim open As Double = Val(f.MsfEquipment(1, 3) & "")
+        f.MsfEquipment(1, 4) = open + 13
+        Click(f.CmdSave)
+        Assert.Contains("This Equiptment DG SET Hrs Increase 12Hrs", Dialogs.Seen)
+        f.MsfEquipment(1, 4) = open + 4
+        f.MsfStock(2, 3) = 50 : f.MsfStock(2, 4) = True
+        Click(f.CmdSave)
+        Assert.Contains("Machine Qty 60 Not Tally To Stock Qty 50", Dialogs.Seen)
+    End Sub
 End Class
