@@ -271,6 +271,8 @@ INSERT INTO SecurityMast (Oper_Code, ControlCode, visible, Access, Active) VALUE
 GO
 USE ALNOZATRAN2627
 GO
+INSERT INTO AcHeadMaster (CusCode, AcSubGroup, de) VALUES (701, 'SUNDRY CREDITORS', 'N')
+GO
 INSERT INTO BranchBControl (BranchCodes, SuperMarketPurNo) VALUES (1, 1)
 GO
 -- Stock movements before today (the stock report's range 01-12/Dec/2026): boulder 100 opening, 50 in, 30 to the machine; M SAND 40 made, 15 sold
@@ -285,9 +287,9 @@ GO
 INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('06/Dec/2026', 621, 15, 'I', 'SA', 1, 'N')
 GO
 -- A material purchase of 05/Dec/2026 (50 boulder from SELVA QUARRY at 400) for the purchase list
-INSERT INTO DPurchase (CusCode, RDate, BillDate, BillNo, InvoiceNo, SubCode, Pieces, TotalAmt, Discount, WDiscAmt, Amount, Flag, RecIss, RefNo, RecIssNo,
+INSERT INTO DPurchase (CusCode, RDate, BillDate, BillNo, InvoiceNo, SubCode, Pieces, Rate, TotalAmt, Discount, WDiscAmt, Amount, Flag, RecIss, RefNo, RecIssNo,
   YearControl, Branch, CashCounterCode, Node_Id, BillType, EntryPoint, Projectcode, de)
-  VALUES (701, '05/Dec/2026', '05/Dec/2026', 'PUM11-26271', '1', 24, 50, 20000, 0, 20000, 20000, 'D', 'R', 1, 1, '2627', 1, '1', '1', 'CR', 'METERIAL PURCHASE', 26, 'N')
+  VALUES (701, '05/Dec/2026', '05/Dec/2026', 'PUM11-26271', '1', 24, 50, 400, 20000, 0, 20000, 20000, 'D', 'R', 1, 1, '2627', 1, '1', '1', 'CR', 'METERIAL PURCHASE', 26, 'N')
 GO
 INSERT INTO DPurchase (CusCode, AgainstCusCode, RDate, BillDate, BillNo, InvoiceNo, SubCode, Pieces, TotalAmt, Discount, WDiscAmt, Amount, Flag, RecIss, RefNo, RecIssNo,
   YearControl, Branch, CashCounterCode, Node_Id, BillType, EntryPoint, Projectcode, de)

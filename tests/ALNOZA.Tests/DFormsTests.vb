@@ -257,4 +257,74 @@ Public Class DFormsTests
         Click(f.CmdSave)
         Assert.Contains("Machine Qty 60 Not Tally To Stock Qty 50", Dialogs.Seen)
     End Sub
+
+    ' FrmPurchaseProduction
+    Private Shared Function OpenPurchaseProduction() As FrmPurchaseProduction
+        LoginShown()
+        MainForm.MnuPurchaseProduction_Click(MainForm.MnuPurchaseProduction, EventArgs.Empty)
+        Dim f = FrmPurchaseProduction
+        Click(f.CmdAdd)
+        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
+        Pick(f.CboBranch, "1")
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub PurchaseProductionSavesAfterTheStockAcknowledgement()
+        Dim f = OpenPurchaseProduction()
+        Pick(f.CboSubProduct, "24") : Press(f.CboSubProduct, Keys.Enter)
+        Assert.True(Val(f.TxtRate.Text) >= 400)
+        f.TxtQty.Text = "12" : Press(f.TxtQty, Keys.Enter)
+        f.TxtRate.Text = "400" : Press(f.TxtRate, Keys.Enter)
+        Assert.Equal("4800.00", f.TxtAmount.Text)
+        f.CboConSup.Text = "VELU" : f.CboSalesMan.Text = "KUMAR AGENT" : f.CboVehicle.Text = "TN59XY0001"
+        f.CboVehicleName.Text = "SRI MURUGAN" : f.CboDriver.Text = "RAMU" : f.CboDriverCellNo.Text = "9800000999"
+        Click(f.CmdSave)
+        Assert.True(f.FrameMsg.Visible)
+        Assert.StartsWith("Available Stock ", f.LblStock.Text)
+        f.CheckBox1.Checked = True
+        Click(f.CmdOk)
+        Assert.Contains("Success", Dialogs.Seen)
+        Dim where As String = " from DPurchase where Flag='D' and CusCode=701 and VehicleNo='TN59XY0001'"
+        Assert.Equal("SRI MURUGAN", Scalar(TRANDB, "select HoldReason" & where))
+        Assert.Equal("RAMU", Scalar(TRANDB, "select Remarks" & where))
+        Assert.Equal("VELU", Scalar(TRANDB, "select OthRemarks" & where))
+        Assert.Equal("9800000999", Scalar(TRANDB, "select DealerTagID" & where))
+        Assert.Equal(505.0, Num(TRANDB, "select SalesMan" & where))
+        Assert.Equal(12.0, Num(TRANDB, "select Pieces" & where))
+        Dim bill As String = Scalar(TRANDB, "select BillNo" & where)
+        Assert.Equal(12.0, Num(TRANDB, "select Pieces from InventoryTrans where BType='PU' and BillNo='" & bill & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionRefusesMissingDetailsAndNeedsOneAnswer()
+        Dim f = OpenPurchaseProduction()
+        Pick(f.CboSubProduct, "24")
+        f.TxtQty.Text = "5" : f.TxtAmount.Text = "2000"
+        Click(f.CmdSave)
+        Assert.Contains("Invalid Contract Supervisor", Dialogs.Seen)
+        f.FrameMsg.Visible = True
+        f.CheckBox1.Checked = False : f.CheckBox2.Checked = False
+        Click(f.CmdOk)
+        Assert.Contains("Kindly Select Any One Option", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionShowsThePartyLedger()
+        Dim f = OpenPurchaseProduction()
+        Dialogs.Answers.Enqueue("No")
+        Press(f.CmbPartyV, Keys.F1)
+        Pick(f.CmbPartyV, "701")
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfView
+        Assert.True(RowOf(g, "Description", "Opening Balance") > 0)
+        Dim r As Integer = RowOf(g, "Description", "BOULDER")
+        Assert.Equal(50.0, Val(g(r, "Qty") & ""))
+        Assert.Equal(400.0, Val(g(r, "Rate") & ""))
+        Assert.Equal(20000.0, Val(g(r, "Credit") & ""))
+        Dim t As Integer = g.Rows.Count - 1
+        Assert.Equal("TOTAL", g(t, 1) & "")
+        Assert.Equal("20000.00", g(t, 9) & "")
+    End Sub
 End Class
