@@ -10,26 +10,47 @@ CREATE TABLE Project (ProjectCode numeric(18,0), ProjectName varchar(100), Activ
 GO
 CREATE TABLE ParamControl (ParamCode varchar(50), ParamLong numeric(18,5), ParamText varchar(200))
 GO
-CREATE TABLE Customer (CusCode numeric(18,0), CusName varchar(100), Category varchar(30), AgentCode numeric(18,0), Add1 varchar(100), City varchar(50),
-  Cell varchar(30), de varchar(1))
+CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName varchar(100), Category varchar(30), AgentCode numeric(18,0), Add1 varchar(100),
+  City varchar(50), Cell varchar(30), de varchar(1), BR1 varchar(1), BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
-CREATE TABLE Operator (Oper_Code numeric(18,0), OperName varchar(100), CusCode numeric(18,0), de varchar(1))
+CREATE TABLE Operator (Rno int IDENTITY(1,1), Oper_Code numeric(18,0), OperName varchar(100), CusCode numeric(18,0), de varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
 CREATE TABLE AgentMaster (AgentCode numeric(18,0), AgentName varchar(100), de varchar(1))
 GO
-CREATE TABLE Product (ProCode numeric(18,0), ProName varchar(100), Category varchar(30), Active varchar(1))
+CREATE TABLE Product (Rno int IDENTITY(1,1), ProCode numeric(18,0), ProName varchar(100), Category varchar(30), TagNo numeric(18,0), Active varchar(1),
+  BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
 CREATE TABLE Category (CategoryCode varchar(30), CategoryName varchar(50), PTax numeric(18,2), PurTaxCGSTCode numeric(18,0), PurTaxSGSTCode numeric(18,0),
-  PurTaxIGSTCode numeric(18,0), PurchaseCode numeric(18,0), Active varchar(1))
+  PurTaxIGSTCode numeric(18,0), PurchaseCode numeric(18,0), Active varchar(1), Rno int IDENTITY(1,1), SaleBillNo numeric(18,0), SaleReturnBillNo numeric(18,0),
+  PurchaseBillNo numeric(18,0), PurchaseReturnBillNo numeric(18,0), ReceiptBillNo numeric(18,0), IssueBillNo numeric(18,0), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
 CREATE TABLE SubProduct (SubCode numeric(18,0), SubProName varchar(100), ProCode numeric(18,0), PDepartmentCode numeric(18,0), SOrder numeric(18,0),
-  DefaultWeight numeric(18,3), Sales varchar(1), PurchaseReturn varchar(1), Active varchar(1))
+  DefaultWeight numeric(18,3), Sales varchar(1), PurchaseReturn varchar(1), Active varchar(1), Rno int IDENTITY(1,1), BR2 varchar(1), Transfered varchar(1),
+  TransferedDate datetime, TransferedTime varchar(20))
 GO
 CREATE TABLE PurRateMaster (Rno int IDENTITY(1,1), RateCode numeric(18,0), CusCode numeric(18,0), SubCode numeric(18,0), Rate numeric(18,2),
   Active varchar(1), Transfered varchar(1), BR1 varchar(1), updated datetime, uptime varchar(20), upstaff varchar(50), Edi varchar(1),
   Edidated datetime, Editime varchar(20), Edistaff varchar(50))
 GO
 CREATE TABLE PitMaster (PitCode numeric(18,0), PitName varchar(100), Active varchar(1))
+GO
+CREATE TABLE Code (ParamCode varchar(50))
+GO
+CREATE TABLE PDepartment (Rno int IDENTITY(1,1), PDepartmentCode numeric(18,0), PDepartment varchar(100), Active varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
+GO
+CREATE TABLE CollectionMaster (Rno int IDENTITY(1,1), Code numeric(18,0), CollectionName varchar(100), de varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
+GO
+CREATE TABLE Params (Area varchar(50), State varchar(50), PinCode varchar(10), Active varchar(1))
+GO
+CREATE TABLE Division (Rno int IDENTITY(1,1), DivisionCode numeric(18,0), Division varchar(100), Active varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
+GO
+CREATE TABLE BankMaster (Rno int IDENTITY(1,1), Code numeric(18,0), BankName varchar(100), Flag varchar(5), Active varchar(1), de varchar(1),
+  BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
 USE ALNOZATRAN2627
 GO
@@ -39,7 +60,8 @@ CREATE TABLE BranchBControl (BranchCodes numeric(18,0), SuperMarketPurNo numeric
 GO
 CREATE TABLE CardTrans (Rno int)
 GO
-CREATE TABLE AcHeadMaster (CusCode numeric(18,0), AcSubGroup varchar(50), de varchar(1))
+CREATE TABLE AcHeadMaster (Rno int IDENTITY(1,1), CusCode numeric(18,0), AcSubGroup varchar(50), de varchar(1), BR1 varchar(1), BR2 varchar(1), Transfered varchar(1),
+  TransferedDate datetime, TransferedTime varchar(20))
 GO
 CREATE TABLE DPurchase (Rno int IDENTITY(1,1), CusCode numeric(18,0), AgainstCusCode numeric(18,0), RDate datetime, BillDate datetime, InvDate datetime,
   BillNo varchar(50), InvoiceNo varchar(50), ProCode numeric(18,0), SubCode numeric(18,0), TaxType varchar(20), Purity numeric(18,3),
@@ -79,6 +101,44 @@ CREATE TABLE VehicleExpenses (Rno int IDENTITY(1,1), CusCode numeric(18,0), RDat
   RecPay varchar(5), Remarks varchar(200), Adjt varchar(1), AdjtDate datetime, Adjttime varchar(20), Adjtstaff varchar(20), Transfered varchar(1), Branch numeric(18,0), CashCounterCode varchar(20), Node_Id varchar(30),
   ProjectCode numeric(18,0), upstaff numeric(18,0), updated datetime, uptime varchar(20), edi varchar(1), de varchar(1))
 GO
+-- The branch's databases (FrmMasterImport run at branch 2: HeadOffice N, its MAINDB/TRANDB these, the head office's the above)
+USE ALNOZABRMAIN
+GO
+CREATE TABLE Code (ParamCode varchar(50))
+GO
+CREATE TABLE Branch (BranchCode numeric(18,0), Branch varchar(100), Active varchar(1))
+GO
+CREATE TABLE Operator (Rno int IDENTITY(1,1), Oper_Code numeric(18,0), OperName varchar(100), de varchar(1), Transfered varchar(1))
+GO
+CREATE TABLE PDepartment (Rno int IDENTITY(1,1), PDepartmentCode numeric(18,0), PDepartment varchar(100), Active varchar(1))
+GO
+CREATE TABLE Params (Area varchar(50), State varchar(50), PinCode varchar(10), Active varchar(1))
+GO
+CREATE TABLE Division (Rno int IDENTITY(1,1), DivisionCode numeric(18,0), Division varchar(100), Active varchar(1))
+GO
+CREATE TABLE BankMaster (Rno int IDENTITY(1,1), Code numeric(18,0), BankName varchar(100), Flag varchar(5), Active varchar(1), de varchar(1))
+GO
+CREATE TABLE CollectionMaster (Rno int IDENTITY(1,1), Code numeric(18,0), CollectionName varchar(100), de varchar(1))
+GO
+CREATE TABLE Product (Rno int IDENTITY(1,1), ProCode numeric(18,0), ProName varchar(100), Category varchar(30), TagNo numeric(18,0), Active varchar(1))
+GO
+CREATE TABLE SubProduct (Rno int IDENTITY(1,1), SubCode numeric(18,0), SubProName varchar(100), ProCode numeric(18,0), Active varchar(1))
+GO
+CREATE TABLE RateMaster (SubCode numeric(18,0), ProCode numeric(18,0))
+GO
+CREATE TABLE Category (Rno int IDENTITY(1,1), CategoryCode varchar(30), CategoryName varchar(50), Active varchar(1), SaleBillNo numeric(18,0),
+  SaleReturnBillNo numeric(18,0), PurchaseBillNo numeric(18,0), PurchaseReturnBillNo numeric(18,0), ReceiptBillNo numeric(18,0), IssueBillNo numeric(18,0))
+GO
+CREATE TABLE Customer (Rno int IDENTITY(1,1), CusCode numeric(18,0), CusName varchar(100), Category varchar(30), de varchar(1), BR1 varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
+GO
+USE ALNOZABRTRAN2627
+GO
+CREATE TABLE BControl (RefNo numeric(18,0), YearControl varchar(10), Lok varchar(1))
+GO
+CREATE TABLE AcHeadMaster (Rno int IDENTITY(1,1), CusCode numeric(18,0), AcSubGroup varchar(50), de varchar(1), BR1 varchar(1), BR2 varchar(1),
+  Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
+GO
 -- Interim, until the lead merges the tables that earlier db files also define (their CREATE TABLE comes first and
 -- wins): the columns this file's forms use that those definitions lack. Harmless once merged (the ALTERs then fail).
 USE ALNOZAMAIN
@@ -93,11 +153,39 @@ ALTER TABLE CashCounter ADD CashCounter varchar(100)
 GO
 ALTER TABLE CashCounter ADD Active varchar(1)
 GO
+ALTER TABLE Customer ADD BR2 varchar(1)
+GO
+ALTER TABLE Customer ADD TransferedDate datetime
+GO
+ALTER TABLE Customer ADD TransferedTime varchar(20)
+GO
+ALTER TABLE Operator ADD Rno int
+GO
 ALTER TABLE Operator ADD CusCode numeric(18,0)
 GO
 ALTER TABLE Operator ADD de varchar(1)
 GO
+ALTER TABLE Operator ADD BR2 varchar(1)
+GO
+ALTER TABLE Operator ADD Transfered varchar(1)
+GO
+ALTER TABLE Operator ADD TransferedDate datetime
+GO
+ALTER TABLE Operator ADD TransferedTime varchar(20)
+GO
 ALTER TABLE AgentMaster ADD de varchar(1)
+GO
+ALTER TABLE Product ADD Rno int
+GO
+ALTER TABLE Product ADD TagNo numeric(18,0)
+GO
+ALTER TABLE Product ADD BR2 varchar(1)
+GO
+ALTER TABLE Product ADD Transfered varchar(1)
+GO
+ALTER TABLE Product ADD TransferedDate datetime
+GO
+ALTER TABLE Product ADD TransferedTime varchar(20)
 GO
 ALTER TABLE Category ADD PTax numeric(18,2)
 GO
@@ -109,13 +197,75 @@ ALTER TABLE Category ADD PurTaxIGSTCode numeric(18,0)
 GO
 ALTER TABLE Category ADD PurchaseCode numeric(18,0)
 GO
+ALTER TABLE Category ADD Rno int
+GO
+ALTER TABLE Category ADD SaleBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD SaleReturnBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD PurchaseBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD PurchaseReturnBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD ReceiptBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD IssueBillNo numeric(18,0)
+GO
+ALTER TABLE Category ADD BR2 varchar(1)
+GO
+ALTER TABLE Category ADD Transfered varchar(1)
+GO
+ALTER TABLE Category ADD TransferedDate datetime
+GO
+ALTER TABLE Category ADD TransferedTime varchar(20)
+GO
 ALTER TABLE SubProduct ADD SOrder numeric(18,0)
 GO
 ALTER TABLE SubProduct ADD DefaultWeight numeric(18,3)
 GO
 ALTER TABLE SubProduct ADD PurchaseReturn varchar(1)
 GO
+ALTER TABLE SubProduct ADD BR2 varchar(1)
+GO
+ALTER TABLE SubProduct ADD Transfered varchar(1)
+GO
+ALTER TABLE SubProduct ADD TransferedDate datetime
+GO
+ALTER TABLE SubProduct ADD TransferedTime varchar(20)
+GO
+ALTER TABLE Code ADD ParamCode varchar(50)
+GO
+ALTER TABLE Division ADD Rno int
+GO
+ALTER TABLE Division ADD Active varchar(1)
+GO
+ALTER TABLE Division ADD BR2 varchar(1)
+GO
+ALTER TABLE Division ADD Transfered varchar(1)
+GO
+ALTER TABLE Division ADD TransferedDate datetime
+GO
+ALTER TABLE Division ADD TransferedTime varchar(20)
+GO
+ALTER TABLE BankMaster ADD Rno int
+GO
+ALTER TABLE BankMaster ADD de varchar(1)
+GO
+ALTER TABLE BankMaster ADD BR2 varchar(1)
+GO
+ALTER TABLE BankMaster ADD Transfered varchar(1)
+GO
+ALTER TABLE BankMaster ADD TransferedDate datetime
+GO
+ALTER TABLE BankMaster ADD TransferedTime varchar(20)
+GO
 USE ALNOZATRAN2627
+GO
+ALTER TABLE AcHeadMaster ADD BR2 varchar(1)
+GO
+ALTER TABLE AcHeadMaster ADD TransferedDate datetime
+GO
+ALTER TABLE AcHeadMaster ADD TransferedTime varchar(20)
 GO
 ALTER TABLE DPurchase ADD BillDate datetime
 GO
@@ -300,4 +450,21 @@ INSERT INTO InventoryTrans (TranDate, BillNo, RefNo, YearControl, RecIssNo, CusC
 GO
 -- The DG set's hour meter stood at 100 on 01/Dec/2026 (an open reading)
 INSERT INTO VehicleExpenses (RDate, SubCode, MeterialCode, CurrFixHrs, NextFixHrs, RunningHrs, RecIss, de) VALUES ('01/Dec/2026', 25, 24, 100, 0, 100, 'I', 'N')
+GO
+-- The branch: its own party (to go up to the head office), the branches it knows
+USE ALNOZABRMAIN
+GO
+INSERT INTO Code (ParamCode) VALUES ('')
+GO
+INSERT INTO Branch (BranchCode, Branch, Active) VALUES (1, 'MAIN BRANCH', 'Y')
+GO
+INSERT INTO Branch (BranchCode, Branch, Active) VALUES (2, 'CITY BRANCH', 'Y')
+GO
+INSERT INTO Customer (CusCode, CusName, Category, de) VALUES (2001, 'CITY BUILDERS', 'CUSTOMER', 'N')
+GO
+USE ALNOZABRTRAN2627
+GO
+INSERT INTO BControl (RefNo, YearControl, Lok) VALUES (0, '2627', 'N')
+GO
+INSERT INTO AcHeadMaster (CusCode, AcSubGroup, de) VALUES (2001, 'SUNDRY DEBTORS', 'N')
 GO

@@ -327,4 +327,38 @@ Public Class DFormsTests
         Assert.Equal("TOTAL", g(t, 1) & "")
         Assert.Equal("20000.00", g(t, 9) & "")
     End Sub
+
+    ' FrmMasterImport
+    <Fact>
+    Public Sub MasterImportIsRefusedAtTheHeadOffice()
+        LoginShown()
+        MainForm.MnuMasterImport_Click(MainForm.MnuMasterImport, EventArgs.Empty)
+        Click(FrmMasterImport.CmdStart)
+        Assert.Contains("Import Not Allowed in Head Office", Dialogs.Seen)
+    End Sub
+
+    <Fact(Skip:="SQL Server stand-in: two sessions' transactions on different databases block each other (BEGIN IMMEDIATE locks every attached database; see the report of issue 10)")>
+    Public Sub MasterImportExchangesTheMastersWithTheHeadOffice()
+        LoginShown()
+        ' the settings of branch 2: its own databases, the head office's on HOServer
+        HeadOffice = False : DefaultBranch = 2
+        MAINDB = "ALNOZABRMAIN" : TRANDB = "ALNOZABRTRAN2627" : HeadMainDB = "ALNOZAMAIN" : HeadTranDB = "ALNOZATRAN2627"
+        Try
+            MainForm.MnuMasterImport_Click(MainForm.MnuMasterImport, EventArgs.Empty)
+            Dim f = FrmMasterImport
+            Assert.Equal(HOServer, f.TxtToDataBase.Text)
+            Click(f.CmdStart)
+            Assert.Contains("Finished", Dialogs.Seen)
+            Assert.Equal("SELVA QUARRY", Scalar("ALNOZABRMAIN", "select CusName from Customer where CusCode=701"))
+            Assert.Equal("Y", Scalar("ALNOZAMAIN", "select BR2 from Customer where CusCode=701"))
+            Assert.Equal("CITY BUILDERS", Scalar("ALNOZAMAIN", "select CusName from Customer where CusCode=2001"))
+            Assert.Equal("Y", Scalar("ALNOZABRMAIN", "select BR2 from Customer where CusCode=2001"))
+            Assert.Equal("BOULDER", Scalar("ALNOZABRMAIN", "select SubProName from SubProduct where SubCode=24"))
+            Assert.Equal(1.0, Num("ALNOZABRMAIN", "select count(*) from Operator where Oper_Code=1"))
+            Assert.Equal(1.0, Num("ALNOZATRAN2627", "select count(*) from AcHeadMaster where CusCode=2001"))
+            Assert.Equal(1.0, Num("ALNOZABRTRAN2627", "select count(*) from AcHeadMaster where CusCode=701"))
+        Finally
+            consett()
+        End Try
+    End Sub
 End Class
