@@ -361,4 +361,16 @@ Public Class DFormsTests
             consett()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PurchaseOpensTheLedgerHeadMasterForANewHead()
+        Dim f = OpenPurchase()
+        Click(f.cmdMaster)
+        Assert.True(VCustomerform)
+        Assert.Equal("CASHREC", ReturnSet)
+        Dim nxt As Double = Num(TRANDB, "select max(CusCode)+1 from AcHeadMaster")
+        Assert.Equal("ACCOUNT HEAD MASTER  New Code " & nxt, FrmAcHeadMaster.Text)
+        FrmAcHeadMaster.Close()
+        Assert.False(VCustomerform)
+    End Sub
 End Class
