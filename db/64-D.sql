@@ -139,19 +139,9 @@ GO
 CREATE TABLE AcHeadMaster (Rno int IDENTITY(1,1), CusCode numeric(18,0), AcSubGroup varchar(50), de varchar(1), BR1 varchar(1), BR2 varchar(1),
   Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20))
 GO
--- Interim, until the lead merges the tables that earlier db files also define (their CREATE TABLE comes first and
--- wins): the columns this file's forms use that those definitions lack. Harmless once merged (the ALTERs then fail).
+-- Interim, until the lead merges these tables into 20-schema.sql (whose CREATE TABLE comes first and wins): the columns
+-- this file's forms use that 20-schema.sql lacks. Harmless once merged (the ALTERs then fail).
 USE ALNOZAMAIN
-GO
-ALTER TABLE Branch ADD BranchCode numeric(18,0)
-GO
-ALTER TABLE Branch ADD Active varchar(1)
-GO
-ALTER TABLE CashCounter ADD CashCounterCode varchar(20)
-GO
-ALTER TABLE CashCounter ADD CashCounter varchar(100)
-GO
-ALTER TABLE CashCounter ADD Active varchar(1)
 GO
 ALTER TABLE Customer ADD BR2 varchar(1)
 GO
@@ -161,10 +151,6 @@ ALTER TABLE Customer ADD TransferedTime varchar(20)
 GO
 ALTER TABLE Operator ADD Rno int
 GO
-ALTER TABLE Operator ADD CusCode numeric(18,0)
-GO
-ALTER TABLE Operator ADD de varchar(1)
-GO
 ALTER TABLE Operator ADD BR2 varchar(1)
 GO
 ALTER TABLE Operator ADD Transfered varchar(1)
@@ -172,8 +158,6 @@ GO
 ALTER TABLE Operator ADD TransferedDate datetime
 GO
 ALTER TABLE Operator ADD TransferedTime varchar(20)
-GO
-ALTER TABLE AgentMaster ADD de varchar(1)
 GO
 ALTER TABLE Product ADD Rno int
 GO
@@ -219,11 +203,7 @@ ALTER TABLE Category ADD TransferedDate datetime
 GO
 ALTER TABLE Category ADD TransferedTime varchar(20)
 GO
-ALTER TABLE SubProduct ADD SOrder numeric(18,0)
-GO
 ALTER TABLE SubProduct ADD DefaultWeight numeric(18,3)
-GO
-ALTER TABLE SubProduct ADD PurchaseReturn varchar(1)
 GO
 ALTER TABLE SubProduct ADD BR2 varchar(1)
 GO
@@ -329,8 +309,6 @@ ALTER TABLE DPurchase ADD HoldReason varchar(100)
 GO
 ALTER TABLE DPurchase ADD SalesMan numeric(18,0)
 GO
-ALTER TABLE DPurchase ADD Remarks varchar(200)
-GO
 ALTER TABLE DPurchase ADD OthRemarks varchar(200)
 GO
 ALTER TABLE DPurchase ADD DealerTagID varchar(50)
@@ -349,39 +327,13 @@ ALTER TABLE DPurchase ADD dedated datetime
 GO
 ALTER TABLE DPurchase ADD DEtime varchar(20)
 GO
-ALTER TABLE OutStanding ADD BillNo varchar(50)
-GO
-ALTER TABLE OutStanding ADD RefNo numeric(18,0)
-GO
-ALTER TABLE OutStanding ADD RecIssNo numeric(18,0)
-GO
-ALTER TABLE OutStanding ADD YearControl varchar(10)
+ALTER TABLE InventoryTrans ADD Rno int
 GO
 ALTER TABLE OutStanding ADD EntryPoint varchar(100)
 GO
-ALTER TABLE OutStanding ADD DelReason varchar(200)
-GO
-ALTER TABLE OutStanding ADD Transfered varchar(1)
-GO
-ALTER TABLE OutStanding ADD DESTAFF numeric(18,0)
-GO
-ALTER TABLE OutStanding ADD dedated datetime
-GO
-ALTER TABLE OutStanding ADD DEtime varchar(20)
-GO
 ALTER TABLE OpeningBal ADD Weight numeric(18,3)
 GO
-ALTER TABLE OpeningBal ADD projectcode numeric(18,0)
-GO
-ALTER TABLE OpeningBal ADD Branch numeric(18,0)
-GO
 ALTER TABLE Collection ADD ConvertString varchar(5)
-GO
-USE ALNOZAMAIN
-GO
-INSERT INTO Branch (BranchCode, Branch, CompCode, Active) VALUES (1, 'MAIN BRANCH', 'ALNOZA', 'Y')
-GO
-INSERT INTO CashCounter (CashCounterCode, CashCounter, Node_Id, Active) VALUES ('1', 'COUNTER 1', '1', 'Y')
 GO
 -- End of interim
 -- Seed: a vendor with a rate for boulder (taxed 5%: CGST/SGST heads), the purchase head, the crusher's products and equipment
@@ -408,6 +360,8 @@ INSERT INTO SubProduct (SubCode, SubProName, ProCode, PDepartmentCode, SOrder, D
 GO
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, PDepartmentCode, SOrder, Sales, Active) VALUES (26, 'JAW CRUSHER', 71, 3, 3, 'N', 'Y')
 GO
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, PDepartmentCode, SOrder, Sales, Active) VALUES (27, 'WET MIX', 71, 1, 4, 'Y', 'Y')
+GO
 INSERT INTO PurRateMaster (RateCode, CusCode, SubCode, Rate, Active) VALUES (1, 701, 24, 400, 'Y')
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('KATTISUBPROCODE', 0, '24')
@@ -425,16 +379,16 @@ INSERT INTO AcHeadMaster (CusCode, AcSubGroup, de) VALUES (701, 'SUNDRY CREDITOR
 GO
 INSERT INTO BranchBControl (BranchCodes, SuperMarketPurNo) VALUES (1, 1)
 GO
--- Stock movements before today (the stock report's range 01-12/Dec/2026): boulder 100 opening, 50 in, 30 to the machine; M SAND 40 made, 15 sold
+-- Stock movements before today (the stock report's range 01-12/Dec/2026): boulder 100 opening, 50 in, 30 to the machine; WET MIX 40 made, 15 sold
 INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('20/Nov/2026', 24, 100, 'R', 'PU', 1, 'N')
 GO
 INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('05/Dec/2026', 24, 50, 'R', 'PU', 1, 'N')
 GO
 INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('06/Dec/2026', 24, 30, 'I', 'PU', 1, 'N')
 GO
-INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('05/Dec/2026', 621, 40, 'R', 'PU', 1, 'N')
+INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('05/Dec/2026', 27, 40, 'R', 'PU', 1, 'N')
 GO
-INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('06/Dec/2026', 621, 15, 'I', 'SA', 1, 'N')
+INSERT INTO InventoryTrans (TranDate, SubCode, Pieces, RecIss, BType, Branch, de) VALUES ('06/Dec/2026', 27, 15, 'I', 'SA', 1, 'N')
 GO
 -- A material purchase of 05/Dec/2026 (50 boulder from SELVA QUARRY at 400) for the purchase list
 INSERT INTO DPurchase (CusCode, RDate, BillDate, BillNo, InvoiceNo, SubCode, Pieces, Rate, TotalAmt, Discount, WDiscAmt, Amount, Flag, RecIss, RefNo, RecIssNo,

@@ -64,17 +64,17 @@ Public Class MainForm
         OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
     End Sub
 
-    'Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
-    '    OpenForm(FrmVehicleRateMaster, NoFlag)
-    'End Sub
+    Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
+        OpenForm(FrmVehicleRateMaster, NoFlag)
+    End Sub
 
-    'Public Sub MnuSubDivisionRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSubDivisionRateMaster.Click
-    '    OpenForm(FrmSubDivisionRateMaster, NoFlag)
-    'End Sub
+    Public Sub MnuSubDivisionRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSubDivisionRateMaster.Click
+        OpenForm(FrmSubDivisionRateMaster, NoFlag)
+    End Sub
 
-    'Public Sub MnuDOPRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDOPRateMaster.Click
-    '    OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
-    'End Sub
+    Public Sub MnuDOPRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDOPRateMaster.Click
+        OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
+    End Sub
 
     'Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
     '    OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
@@ -128,25 +128,25 @@ Public Class MainForm
         OpenForm(FrmDailyProduction, VFrmDailyProduction)
     End Sub
 
-    'Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
-    '    OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
-    'End Sub
+    Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
+        OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
+    End Sub
 
-    'Public Sub MnuDieselOilExpenses_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselOilExpenses.Click
-    '    OpenForm(DieselOilExpenses, NoFlag)
-    'End Sub
+    Public Sub MnuDieselOilExpenses_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselOilExpenses.Click
+        OpenForm(DieselOilExpenses, NoFlag)
+    End Sub
 
-    'Public Sub MnuDieselPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselPurchase.Click
-    '    OpenForm(FrmDieselPurchaseAndDistribution, VFrmDieselPurchaseAndDistribution)
-    'End Sub
+    Public Sub MnuDieselPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselPurchase.Click
+        OpenForm(FrmDieselPurchaseAndDistribution, VFrmDieselPurchaseAndDistribution)
+    End Sub
 
-    'Public Sub MnuDieselIssue_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselIssue.Click
-    '    OpenForm(FrmDieselIssue, VFrmDieselIssue)
-    'End Sub
+    Public Sub MnuDieselIssue_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselIssue.Click
+        OpenForm(FrmDieselIssue, VFrmDieselIssue)
+    End Sub
 
-    'Public Sub MnuBarrelToEquipMent_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBarrelToEquipMent.Click
-    '    OpenForm(FrmBarrelToEquipMent, VFrmBarrelToEquipMent)
-    'End Sub
+    Public Sub MnuBarrelToEquipMent_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBarrelToEquipMent.Click
+        OpenForm(FrmBarrelToEquipMent, VFrmBarrelToEquipMent)
+    End Sub
 
     'Public Sub MnuTravelsOrder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTravelsOrder.Click
     '    OpenForm(FrmTravelsOrder, NoFlag)
@@ -248,33 +248,33 @@ Public Class MainForm
         OpenForm(FrmStockReport, VFrmStockReport)
     End Sub
 
-    'Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
-    '    OpenForm(FrmDieselReport, VFrmDieselReport)
-    'End Sub
+    Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
+        OpenForm(FrmDieselReport, VFrmDieselReport)
+    End Sub
 
-    'Public Sub MnuExplosiveReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuExplosiveReport.Click
-    '    OpenForm(FrmExplosiveReport, VFrmExplosiveReport)
-    'End Sub
+    Public Sub MnuExplosiveReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuExplosiveReport.Click
+        OpenForm(FrmExplosiveReport, VFrmExplosiveReport)
+    End Sub
 
-    'Public Sub MnuEquipmentsReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEquipmentsReport.Click
-    '    If UCase(Trim(compcode)) = "SRR80" Or UCase(Trim(compcode)) = "SRR81" Or UCase(Trim(compcode)) = "SRR82" Or UCase(Trim(compcode)) = "SRRAP" Then
-    '        OpenForm(FrmEquipmentReportS, VFrmEquipmentsReports)
-    '    Else
-    '        OpenForm(FrmEquipmentsReport, VFrmEquipmentsReport)
-    '    End If
-    'End Sub
+    Public Sub MnuEquipmentsReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEquipmentsReport.Click
+        If UCase(Trim(compcode)) = "SRR80" Or UCase(Trim(compcode)) = "SRR81" Or UCase(Trim(compcode)) = "SRR82" Or UCase(Trim(compcode)) = "SRRAP" Then
+            OpenForm(FrmEquipmentReportS, VFrmEquipmentsReports)
+        Else
+            OpenForm(FrmEquipmentsReport, VFrmEquipmentsReport)
+        End If
+    End Sub
 
-    'Public Sub MnuVehicleProfitLoss_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleProfitLoss.Click
-    '    OpenForm(FrmVehicleProfitLoss, NoFlag)
-    'End Sub
+    Public Sub MnuVehicleProfitLoss_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleProfitLoss.Click
+        OpenForm(FrmVehicleProfitLoss, NoFlag)
+    End Sub
 
-    'Public Sub MnuVehiclePL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePL.Click
-    '    OpenForm(FrmVehiclePL, VFrmVehiclePL)
-    'End Sub
+    Public Sub MnuVehiclePL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePL.Click
+        OpenForm(FrmVehiclePL, VFrmVehiclePL)
+    End Sub
 
-    'Public Sub MnuVehiclePaymentReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePaymentReport.Click
-    '    OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
-    'End Sub
+    Public Sub MnuVehiclePaymentReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehiclePaymentReport.Click
+        OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
+    End Sub
 
     Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
         OpenForm(FrmCellActivationReport, NoFlag)

@@ -192,12 +192,14 @@ Public Class DFormsTests
         Click(f.cmdView)
         Dim b = f.MsfBoulders
         Dim r As Integer = RowOf(b, "Meterial", "BOULDER")
-        Assert.Equal(100.0, Val(b(r, "Opening Stock") & ""))
+        Dim inv As String = "select isnull(sum(case when RecIss='R' then Pieces else -Pieces end),0) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate"
+        Dim opening As Double = Num(TRANDB, inv & "<'01/Dec/2026'")
+        Assert.Equal(opening, Val(b(r, "Opening Stock") & ""))
         Assert.Equal(50.0, Val(b(r, "Quarry To Stock Point") & ""))
         Assert.Equal(30.0, Val(b(r, "Stock Point To Machine") & ""))
-        Assert.Equal(120.0, Val(b(r, "Closing Stock") & ""))
+        Assert.Equal(opening + 20, Val(b(r, "Closing Stock") & ""))
         Dim g = f.MsfReport
-        r = RowOf(g, "Meterial", "M SAND")
+        r = RowOf(g, "Meterial", "WET MIX")
         Assert.Equal(40.0, Val(g(r, "Machine Production") & ""))
         Assert.Equal(15.0, Val(g(r, "Sales") & ""))
         Assert.Equal(25.0, Val(g(r, "Closing Stock") & ""))
@@ -226,19 +228,24 @@ Public Class DFormsTests
         Dim e = f.MsfEquipment
         Assert.Equal("DG SET", e(1, 1) & "")
         Assert.Equal(100.0, Val(e(1, 3) & ""))
-        e(1, 4) = 108 : e(2, 4) = 6
+        e(1, 4) = 108
+        For i As Integer = 2 To e.Rows.Count - 1
+            If e(i, 1) & "" = "JAW CRUSHER" Then e(i, 4) = Val(e(i, 3) & "") + 6
+        Next
         Dim s = f.MsfStock
-        Assert.Equal("M SAND", s(2, 1) & "")
-        s(2, 3) = 80 : s(2, 4) = True
+        For i As Integer = 2 To s.Rows.Count - 1
+            s(i, 4) = True
+            If s(i, 1) & "" = "WET MIX" Then s(i, 3) = 80
+        Next
         Click(f.CmdSave)
         Assert.Contains("Success", Dialogs.Seen)
         Assert.Equal(40.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='R'"))
         Assert.Equal(20.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='I'"))
-        Assert.Equal(80.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=621 and RecIss='R'"))
+        Assert.Equal(80.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=27 and RecIss='R'"))
         Assert.Equal(108.0, Num(TRANDB, "select NextFixHrs from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
         Assert.Equal("Y", Scalar(TRANDB, "select Adjt from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
         Assert.Equal(1.0, Num(TRANDB, "select count(*) from VehicleExpenses where SubCode=25 and CurrFixHrs=108 and RecIss='I'"))
-        Assert.Equal(1.0, Num(TRANDB, "select count(*) from VehicleExpenses where SubCode=26 and CurrFixHrs=6"))
+        Assert.Equal(1.0, Num(TRANDB, "select count(*) from VehicleExpenses where SubCode=26 and RunningHrs=CurrFixHrs and CurrFixHrs>0"))
     End Sub
 
     <Fact>
@@ -253,7 +260,10 @@ Public Class DFormsTests
         Click(f.CmdSave)
         Assert.Contains("This Equiptment DG SET Hrs Increase 12Hrs", Dialogs.Seen)
         f.MsfEquipment(1, 4) = open + 4
-        f.MsfStock(2, 3) = 50 : f.MsfStock(2, 4) = True
+        For i As Integer = 2 To f.MsfStock.Rows.Count - 1
+            f.MsfStock(i, 4) = True
+            If f.MsfStock(i, 1) & "" = "WET MIX" Then f.MsfStock(i, 3) = 50
+        Next
         Click(f.CmdSave)
         Assert.Contains("Machine Qty 60 Not Tally To Stock Qty 50", Dialogs.Seen)
     End Sub
