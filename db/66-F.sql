@@ -2,10 +2,6 @@
 -- FrmDaySummary, FrmDayRep, FrmMonthlyReport, FrmMonthlyRegister, FrmSalesCompareReport, FrmSalesRegisterQ,
 -- FrmSalesOTPAdjt, FrmDeliverySalesFile, FrmCellActivationReport, RepStockReport.
 -- Cross-database names the code hard-codes: SRR82<yyyy of TRANDB> (FrmSalesRegisterQ delete), SRR80P<yyyy> and SRR82Main (FrmDeliverySalesFile).
-CREATE DATABASE SRR822627
-CREATE DATABASE SRR80P2627
-CREATE DATABASE SRR82Main
-GO
 USE ALNOZAMAIN
 GO
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (902, 'CASH', 'CASH', 'SALEM', '', '', '', '')

@@ -7,6 +7,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.DieselOilExpenses
         End Get
     End Property
+    Public ReadOnly Property FrmAcHeadMaster As ALNOZA.FrmAcHeadMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
+        End Get
+    End Property
     Public ReadOnly Property FrmBarrelToEquipMent As ALNOZA.FrmBarrelToEquipMent
         Get
             Return ALNOZA.My.MyProject.Forms.FrmBarrelToEquipMent
@@ -25,6 +30,11 @@ Public Module DefaultInstances
     Public ReadOnly Property frmCustomerForm As ALNOZA.frmCustomerForm
         Get
             Return ALNOZA.My.MyProject.Forms.frmCustomerForm
+        End Get
+    End Property
+    Public ReadOnly Property FrmDailyProduction As ALNOZA.FrmDailyProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
         End Get
     End Property
     Public ReadOnly Property FrmDayRep As ALNOZA.FrmDayRep
@@ -107,6 +117,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmMareting
         End Get
     End Property
+    Public ReadOnly Property FrmMasterImport As ALNOZA.FrmMasterImport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMasterImport
+        End Get
+    End Property
     Public ReadOnly Property FrmMonthlyRegister As ALNOZA.FrmMonthlyRegister
         Get
             Return ALNOZA.My.MyProject.Forms.FrmMonthlyRegister
@@ -137,6 +152,21 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmPartyMarketting
         End Get
     End Property
+    Public ReadOnly Property FrmPurchase As ALNOZA.FrmPurchase
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchase
+        End Get
+    End Property
+    Public ReadOnly Property FrmPurchaseProduction As ALNOZA.FrmPurchaseProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseProduction
+        End Get
+    End Property
+    Public ReadOnly Property FrmPurchaseRateMaster As ALNOZA.FrmPurchaseRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
+        End Get
+    End Property
     Public ReadOnly Property FrmSalesCompareReport As ALNOZA.FrmSalesCompareReport
         Get
             Return ALNOZA.My.MyProject.Forms.FrmSalesCompareReport
@@ -165,6 +195,11 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmStatement As ALNOZA.FrmStatement
         Get
             Return ALNOZA.My.MyProject.Forms.FrmStatement
+        End Get
+    End Property
+    Public ReadOnly Property FrmStockReport As ALNOZA.FrmStockReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmStockReport
         End Get
     End Property
     Public ReadOnly Property FrmSubDivisionRateMaster As ALNOZA.FrmSubDivisionRateMaster
@@ -235,6 +270,11 @@ Public Module DefaultInstances
     Public ReadOnly Property MainForm As ALNOZA.MainForm
         Get
             Return ALNOZA.My.MyProject.Forms.MainForm
+        End Get
+    End Property
+    Public ReadOnly Property RepBranchIssueReport As ALNOZA.RepBranchIssueReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.RepBranchIssueReport
         End Get
     End Property
     Public ReadOnly Property RepPurchase As ALNOZA.RepPurchase
