@@ -44,13 +44,13 @@ Public Class MainForm
     '    OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
     'End Sub
 
-    'Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
-    '    OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
-    'End Sub
+    Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
+        OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
+    End Sub
 
-    'Public Sub MnuRateMasterAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterAll.Click
-    '    OpenForm(FrmRateMasterAll, VFrmRateMasterAll)
-    'End Sub
+    Public Sub MnuRateMasterAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterAll.Click
+        OpenForm(FrmRateMasterAll, VFrmRateMasterAll)
+    End Sub
 
     'Public Sub MnuPurchaseRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseRateMaster.Click
     '    OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
@@ -68,21 +68,21 @@ Public Class MainForm
     '    OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
     'End Sub
 
-    'Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
-    '    OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
-    'End Sub
+    Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
+        OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
+    End Sub
 
-    'Public Sub MnuRateMasterDeliverySales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterDeliverySales.Click
-    '    OpenForm(FrmRateCreditControlDeliverySales, VFrmRateCreditControlDeliverySales)
-    'End Sub
+    Public Sub MnuRateMasterDeliverySales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterDeliverySales.Click
+        OpenForm(FrmRateCreditControlDeliverySales, VFrmRateCreditControlDeliverySales)
+    End Sub
 
-    'Public Sub MnuMeterialSalesControl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialSalesControl.Click
-    '    OpenForm(FrmMeterialSalesControl, VFrmMeterialSalesControl)
-    'End Sub
+    Public Sub MnuMeterialSalesControl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialSalesControl.Click
+        OpenForm(FrmMeterialSalesControl, VFrmMeterialSalesControl)
+    End Sub
 
-    'Public Sub MnuOTPSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuOTPSettings.Click
-    '    OpenForm(FrmOTPSettings, VFrmOTPSettings)
-    'End Sub
+    Public Sub MnuOTPSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuOTPSettings.Click
+        OpenForm(FrmOTPSettings, VFrmOTPSettings)
+    End Sub
 
     'Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
     '    OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
@@ -96,13 +96,13 @@ Public Class MainForm
     '    OpenForm(FrmMasterImport, VFrmMasterImport)
     'End Sub
 
-    'Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
-    '    OpenForm(FrmDataReceive, NoFlag)
-    'End Sub
+    Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
+        OpenForm(FrmDataReceive, NoFlag)
+    End Sub
 
-    'Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
-    '    OpenForm(FrmDateChange, NoFlag)
-    'End Sub
+    Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
+        OpenForm(FrmDateChange, NoFlag)
+    End Sub
 
     'Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
     '    OpenForm(FrmCrusherSales, NoFlag)
@@ -156,17 +156,17 @@ Public Class MainForm
     '    OpenForm(FrmLoadBook, NoFlag)
     'End Sub
 
-    'Public Sub MnuEntryPass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEntryPass.Click
-    '    OpenForm(FrmEntryPass, VFrmEntryPass)
-    'End Sub
+    Public Sub MnuEntryPass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEntryPass.Click
+        OpenForm(FrmEntryPass, VFrmEntryPass)
+    End Sub
 
-    'Public Sub MnuGatePass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGatePass.Click
-    '    OpenForm(FrmGatePass, VFrmGatePass)
-    'End Sub
+    Public Sub MnuGatePass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGatePass.Click
+        OpenForm(FrmGatePass, VFrmGatePass)
+    End Sub
 
-    'Public Sub MnuGate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGate.Click
-    '    OpenForm(FrmGate, VFrmGate)
-    'End Sub
+    Public Sub MnuGate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGate.Click
+        OpenForm(FrmGate, VFrmGate)
+    End Sub
 
     'Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
     '    OpenForm(FrmVoucher, VFrmVoucher)
