@@ -97,11 +97,11 @@ Public Class MainForm
     'End Sub
 
     Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
-        OpenForm(FrmDataReceive, NoFlag)
+        OpenForm(FrmDataReceive, False)
     End Sub
 
     Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
-        OpenForm(FrmDateChange, NoFlag)
+        OpenForm(FrmDateChange, False)
     End Sub
 
     'Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click

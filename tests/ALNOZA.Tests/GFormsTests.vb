@@ -1,0 +1,316 @@
+''' <summary>Issue 12 (group G): gate pass, entry pass, data receive, rate masters and controls, OTP settings, date change.</summary>
+Public Class GFormsTests
+    ''' <summary>The login, and the labels and year dates the login leaves on its forms.</summary>
+    Private Sub Begin(Optional ByVal user As String = "1")
+        Login()
+        frmSKSUNMAIN.lblusercode.Text = user : frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
+        MainForm.DtpFinancialYearFrDate.Value = FrDate : MainForm.DtpFinancialYearToDate.Value = ToDate
+    End Sub
+
+    ''' <summary>Picks the list entry that starts with the name, as a user picks it after F1.</summary>
+    Private Sub Pick(ByVal cbo As ComboBox, ByVal name As String)
+        cbo.Text = cbo.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith(name)).ToString
+    End Sub
+
+    Private Function GridRow(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal name As String) As Integer
+        For r As Integer = 1 To grid.Rows.Count - 1
+            If grid.Item(r, 2) & "" = name Then Return r
+        Next
+        Return -1
+    End Function
+
+    ' FrmGatePass
+    <Fact>
+    Public Sub GatePassEntryIsLogged()
+        Begin()
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
+        Dim before As Double = Scalar(TRANDB, "select InOutID from BControl")
+        Click(f.CmdEntry)
+        f.CboEType.Text = "VEHICLE" : Press(f.CboEType, Keys.Enter)
+        f.CboEName.Text = "MURUGAN" : f.CboEVehicleNo.Text = "TN45AB9999"
+        Click(f.CmdEntryOK)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from InOutLog where FromPerson='MURUGAN' and ToPerson='TN45AB9999' and InOut='I' and RecIssType='VEHICLE'"))
+        Assert.Equal(before + 1, Scalar(TRANDB, "select InOutID from BControl"))
+        Assert.Equal("N", Scalar(TRANDB, "select Lok from BControl"))
+        Assert.Contains("InOut ID : " & (before + 1), Seen)
+        Assert.Contains("RecIssNo    :" & (before + 1), File.ReadAllText(Path.Combine(SKCurDir, "Print.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub GatePassExitIsLogged()
+        Begin()
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
+        Click(f.CmdExit)
+        f.CboXType.Text = "STAFF" : f.CboXName.Text = "SELVI" : f.CboXVehicleNo.Text = "CLERK"
+        Click(f.CmdExitSave)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from InOutLog where FromPerson='SELVI' and ToPerson='CLERK' and InOut='O' and RecIssType='STAFF'"))
+    End Sub
+
+    <Fact>
+    Public Sub GatePassReportListsTheRange()
+        Begin()
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
+        Click(f.CmdEntry)
+        f.CboEType.Text = "VEHICLE" : f.CboEName.Text = "RAJA" : f.CboEVehicleNo.Text = "TN01X1"
+        Click(f.CmdEntryOK)
+        Click(f.cmdReport)
+        f.CboVType.Text = "ALL" : f.CboVName.Text = "RAJA" : f.CboVVehicleNo.Text = "ALL"
+        f.ChkEntry.Checked = True : f.ChkExit.Checked = False
+        f.DtpFrTime.Value = Now.Date : f.DtpToTime.Value = Now.Date.AddDays(1)
+        Press(f.DtpToTime, Keys.Enter)
+        Assert.Equal(2, f.MsfReport.Rows.Count)
+        Assert.Equal("RAJA", f.MsfReport.Item(1, 2) & "")
+        Assert.Equal("TN01X1", f.MsfReport.Item(1, 3) & "")
+        Assert.Equal("I", f.MsfReport.Item(1, 5) & "")
+    End Sub
+
+    <Fact>
+    Public Sub GatePassEntryNeedsAName()
+        Begin()
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Click(FrmGatePass.CmdEntry)
+        FrmGatePass.CboEName.Text = ""
+        Click(FrmGatePass.CmdEntryOK)
+        Assert.Contains("Invalid Name", Seen)
+    End Sub
+
+    ' FrmEntryPass
+    <Fact>
+    Public Sub EntryPassClosesTheTrip()
+        Begin()
+        MainForm.MnuEntryPass_Click(MainForm.MnuEntryPass, EventArgs.Empty)
+        Dim f As FrmEntryPass = FrmEntryPass
+        Dim ref As Double = Scalar(TRANDB, "select RefNo from BControl")
+        f.TxtRefNo.Text = "TB-31" : Press(f.TxtRefNo, Keys.Enter)
+        Assert.Equal("TN45AB1234", f.CboVehicle.Text)
+        Assert.Equal("12380", f.TxtFrKM.Text)
+        f.TxtToKM.Text = "12500"
+        Click(f.CmdSave)
+        Assert.Equal(12500.0, Scalar("SRR822627", "select ToKM from TravelsBill where BillNo='TB-31'"))
+        Assert.Equal(120.0, Scalar("SRR822627", "select KM from TravelsBill where BillNo='TB-31'"))
+        Assert.Equal(12500.0, Scalar("SRR822627", "select RunningKM from VehicleExpenses where SubCode=10"))
+        Assert.Equal(ref + 1, Scalar(TRANDB, "select RefNo from BControl"))
+        Assert.Equal("", f.TxtRefNo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub EntryPassRefusesUnknownTripAndLowKM()
+        Begin()
+        MainForm.MnuEntryPass_Click(MainForm.MnuEntryPass, EventArgs.Empty)
+        Dim f As FrmEntryPass = FrmEntryPass
+        f.TxtRefNo.Text = "NO-SUCH" : Press(f.TxtRefNo, Keys.Enter)
+        Assert.Contains("Invalid RefNo", Seen)
+        Scalar("SRR822627", "insert into TravelsBill (BillNo, SubCode, FrKM, ToKM, StartTime, de) values ('TB-32', 10, 500, 0, getdate(), 'N')")
+        f.TxtRefNo.Text = "TB-32" : Press(f.TxtRefNo, Keys.Enter)
+        f.TxtToKM.Text = "400"
+        Click(f.CmdSave)
+        Assert.Contains("Invalid KM", Seen)
+        Assert.Equal(0.0, Scalar("SRR822627", "select ToKM from TravelsBill where BillNo='TB-32'"))
+    End Sub
+
+    ' FrmDataReceive
+    Private Sub OpenDataReceive()
+        Scalar(MAINDB, "update ParamControl set ParamText='" & server & "' where ParamCode='ESTIMATESERVER'")
+        MainForm.MnuDataReceive_Click(MainForm.MnuDataReceive, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub DataReceivePostsTheBranch()
+        Begin()
+        OpenDataReceive()
+        Dim f As FrmDataReceive = FrmDataReceive
+        Assert.Equal("ALNOZABR", f.TxtFromDataBase.Text)
+        Answers.Enqueue("Yes")
+        Click(f.CmdStart)
+        Assert.Contains("Finished", Seen)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from Sales where BillNo='BR2627-1'"))
+        Assert.Equal(0, Scalar(TRANDB, "select count(*) from Sales where BillNo='BR2627-0'"))
+        Assert.Equal("Y", Scalar("ALNOZABR2627", "select BckUp from Sales where BillNo='BR2627-1'"))
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from Lot where LotNo=1"))
+        Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from Lot where LotNo=1"))
+        Assert.Equal(1, Scalar("ALNOZABR2627", "select count(*) from Lot where LotNo=2"))
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from Taged where TagNo=11"))
+        Assert.Equal(1, Scalar("ALNOZABR2627", "select count(*) from Taged where TagNo=12"))
+        Assert.Equal(0.0, Scalar("ALNOZABR2627", "select EstNo from BControl"))
+        ' The branch keeps one net row of its NonTaged stock: 5 pieces in, 3 out.
+        Assert.Equal(2.0, Scalar("ALNOZABR2627", "select sum(Pieces) from NonTaged where BckUp='Y' and RecIss='R'"))
+        Assert.Equal(1, Scalar("ALNOZABR2627", "select count(*) from NonTaged"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=4 and CusName='BRANCH BUILDERS'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=1"))
+        Assert.False(f.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub DataReceiveMovesForTransferSites()
+        Begin()
+        OpenDataReceive()
+        Dim f As FrmDataReceive = FrmDataReceive
+        Answers.Enqueue("Yes")
+        Try
+            compcode = "SRR65"
+            Click(f.CmdStart)
+        Finally
+            compcode = Setting("COMPCODE")
+        End Try
+        Assert.Contains("Finished", Seen)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from SalesTmp where BillNo='BR2627-1'"))
+        Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from SalesTmp"))
+        Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from OutStanding"))
+    End Sub
+
+    ' FrmMeterialRateMaster and FrmRateMasterAll
+    <Fact>
+    Public Sub MeterialRateIsAddedAndReplaced()
+        Begin()
+        MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
+        Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
+        For Each rate As String In {"650", "700"}
+            Click(f.CmdAdd)
+            Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS") : Press(f.CmbParty, Keys.Enter)
+            f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
+            Pick(f.CboProduct, "20MM JELLY") : Press(f.CboProduct, Keys.Enter)
+            f.TxtRate.Text = rate
+            Answers.Enqueue("Yes")
+            Press(f.TxtRate, Keys.Enter)
+        Next
+        Assert.Contains("Rate Master UpDate Success", Seen)
+        Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=1 and Active='Y'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=1 and Active='N' and de='Y' and Rate=650"))
+        ' View, then delete the live rate.
+        Press(f.CmbEParty, Keys.F1) : Pick(f.CmbEParty, "RAMU TRADERS")
+        Click(f.CmdView)
+        Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Equal(700.0, CDbl(f.DataProduct.Item("Rate", 0).Value))
+        f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
+        Answers.Enqueue("Yes")
+        Press(f.DataProduct, Keys.Delete)
+        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=1 and Active='Y'"))
+    End Sub
+
+    <Fact>
+    Public Sub MeterialRateNeedsARate()
+        Begin()
+        MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
+        Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
+        Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS")
+        f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
+        Pick(f.CboProduct, "20MM JELLY")
+        f.TxtRate.Text = ""
+        Press(f.TxtRate, Keys.Enter)
+        Assert.Contains("Invalid Rate", Seen)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralRateIsSavedForAll()
+        Begin()
+        MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
+        Dim f As FrmRateMasterAll = FrmRateMasterAll
+        Click(f.CmdAdd)
+        f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
+        Pick(f.CboProduct, "M SAND") : Press(f.CboProduct, Keys.Enter)
+        f.TxtRate.Text = "540"
+        Answers.Enqueue("Yes")
+        Press(f.TxtRate, Keys.Enter)
+        Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=2 and Active='Y'"))
+        Click(f.CmdView)
+        Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
+    End Sub
+
+    ' FrmMeterialSalesControl
+    <Fact>
+    Public Sub SalesControlPercentagesAreSaved()
+        Begin()
+        MainForm.MnuMeterialSalesControl_Click(MainForm.MnuMeterialSalesControl, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmMeterialSalesControl.MsfReport
+        Assert.Equal("20MM JELLY", g.Item(0, 5) & "")
+        Dim r As Integer = GridRow(g, "RAMU TRADERS")
+        g.Item(r, 5) = "2.5"
+        Answers.Enqueue("Yes")
+        Click(FrmMeterialSalesControl.cmdSave)
+        Assert.Contains("Sales Rate Control Master UpDate Success", Seen)
+        Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=1 and Active='Y'"))
+        Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=2 and Active='Y'"))
+        Assert.Equal(2.5, Val(g.Item(GridRow(g, "RAMU TRADERS"), 5) & ""))
+    End Sub
+
+    ' FrmRateCreditControl and FrmRateCreditControlDeliverySales
+    <Fact>
+    Public Sub RateAndCreditLimitAreSaved()
+        Begin()
+        MainForm.MnuRateMaster_Click(MainForm.MnuRateMaster, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmRateCreditControl.MsfReport
+        Dim r As Integer = GridRow(g, "SIVA STORES")
+        Assert.Equal(20000.0, Val(g.Item(r, 3) & ""))
+        g.Item(r, 3) = "35000" : g.Item(r, 8) = "610" : g.Item(r, 9) = "14/Dec/2026"
+        Answers.Enqueue("Yes")
+        Click(FrmRateCreditControl.cmdSave)
+        Assert.Contains("Rate Master UpDate Success", Seen)
+        Assert.Equal(35000.0, Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=2"))
+        Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=2 and SubCode=2 and Active='Y'"))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryRateIsSaved()
+        Begin()
+        MainForm.MnuRateMasterDeliverySales_Click(MainForm.MnuRateMasterDeliverySales, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmRateCreditControlDeliverySales.MsfReport
+        Dim r As Integer = GridRow(g, "RAMU TRADERS")
+        g.Item(r, 5) = "720" : g.Item(r, 6) = "14/Dec/2026"
+        Answers.Enqueue("Yes")
+        Click(FrmRateCreditControlDeliverySales.cmdSave)
+        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=1 and SubCode=1 and Active='Y'"))
+    End Sub
+
+    <Fact>
+    Public Sub RateControlNeedsPermission()
+        Begin("2")
+        MainForm.MnuRateMaster_Click(MainForm.MnuRateMaster, EventArgs.Empty)
+        Click(FrmRateCreditControl.cmdSave)
+        Assert.Contains("You are not Authorised", Seen)
+        frmSKSUNMAIN.lblusercode.Text = "1"
+    End Sub
+
+    ' FrmOTPSettings
+    <Fact>
+    Public Sub OtpSwitchesAreSaved()
+        Begin()
+        MainForm.MnuOTPSettings_Click(MainForm.MnuOTPSettings, EventArgs.Empty)
+        FrmOTPSettings.ChkSalesOTP.Checked = True : FrmOTPSettings.ChkPaymentOTP.Checked = False
+        Click(FrmOTPSettings.CmdSave)
+        Assert.Contains("Save Success", Seen)
+        Assert.Equal("Y", Scalar(MAINDB, "select Visible from SecurityMast where ControlCode='SALESOTP'"))
+        Assert.Equal("N", Scalar(MAINDB, "select Access from SecurityMast where ControlCode='PAYMENTOTP'"))
+    End Sub
+
+    ' FrmDateChange
+    <Fact>
+    Public Sub NextDaySessionIsOpened()
+        Begin()
+        Dim last As Date = Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")
+        MainForm.MnuDateChange_Click(MainForm.MnuDateChange, EventArgs.Empty)
+        Assert.Equal(last, FrmDateChange.DtpDate.Value.Date)
+        FrmDateChange.DtpDate.Value = last.AddDays(1)
+        Click(FrmDateChange.cmdSave)
+        Assert.Contains("Date Changed", Seen)
+        Assert.Equal(last.AddDays(1), CDate(Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")))
+    End Sub
+
+    <Fact>
+    Public Sub DateSessionRules()
+        Begin()
+        Dim last As Date = Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")
+        MainForm.MnuDateChange_Click(MainForm.MnuDateChange, EventArgs.Empty)
+        Dim f As FrmDateChange = FrmDateChange
+        f.DtpDate.Value = last : Click(f.cmdSave)
+        f.DtpDate.Value = last.AddDays(3) : Click(f.cmdSave)
+        f.DtpDate.Value = ToDate.AddDays(1) : Click(f.cmdSave)
+        Assert.Contains("This Date Session Already Exist", Seen)
+        Assert.Contains("Date Session Not Allowed Excess Date", Seen)
+        Assert.Contains("Date Not Allow Greater then Financial Year Date", Seen)
+        Assert.Equal(last, CDate(Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")))
+        f.Close()
+    End Sub
+End Class
