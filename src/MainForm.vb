@@ -5,7 +5,15 @@ Public Class MainForm
     Public RSS As System.Data.SqlClient.SqlDataReader
     Public StrSql, StrSqlT As System.Data.SqlClient.SqlCommand
     Public rs As DataTable
-    Private NoFlag As Boolean
+
+    ''' <summary>The flag of a form that keeps none of its own: always False.</summary>
+    Private Property NoFlag As Boolean
+        Get
+            Return False
+        End Get
+        Set(ByVal value As Boolean)
+        End Set
+    End Property
 
     ''' <summary>Opens a form as the forms' own VFrm flags do: shown once, brought back to Normal after.</summary>
     Private Sub OpenForm(ByVal frm As Form, ByRef flag As Boolean)
@@ -40,9 +48,9 @@ Public Class MainForm
         frmSKSUNMAIN.cmdexit.PerformClick()
     End Sub
 
-    'Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
-    '    OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
-    'End Sub
+    Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click
+        OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
+    End Sub
 
     Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
         OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
@@ -84,9 +92,9 @@ Public Class MainForm
         OpenForm(FrmOTPSettings, VFrmOTPSettings)
     End Sub
 
-    'Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
-    '    OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
-    'End Sub
+    Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
+        OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
+    End Sub
 
     'Public Sub MnuVehicleDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleDetails.Click
     '    OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
@@ -104,9 +112,9 @@ Public Class MainForm
         OpenForm(FrmDateChange, False)
     End Sub
 
-    'Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
-    '    OpenForm(FrmCrusherSales, NoFlag)
-    'End Sub
+    Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
+        OpenForm(FrmCrusherSales, NoFlag)
+    End Sub
 
     'Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
     '    OpenForm(FrmPurchase, VFrmPurchase)
@@ -168,73 +176,73 @@ Public Class MainForm
         OpenForm(FrmGate, VFrmGate)
     End Sub
 
-    'Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
-    '    OpenForm(FrmVoucher, VFrmVoucher)
-    'End Sub
+    Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
+        OpenForm(FrmVoucher, VFrmVoucher)
+    End Sub
 
-    'Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
-    '    OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
-    'End Sub
+    Public Sub MnuSalesOTPAdjt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesOTPAdjt.Click
+        OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
+    End Sub
 
     'Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
     '    OpenForm(FrmAuthentication, VFrmAuthentication)
     'End Sub
 
-    'Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
-    '    OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
-    'End Sub
+    Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
+        OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
+    End Sub
 
     'Public Sub MnuVehicleRemainder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRemainder.Click
     '    OpenForm(FrmVehicleRemainder, VFrmVehicleRemainder)
     'End Sub
 
-    'Public Sub MnuDaySummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDaySummary.Click
-    '    OpenForm(FrmDaySummary, VFrmDaySummary)
-    'End Sub
+    Public Sub MnuDaySummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDaySummary.Click
+        OpenForm(FrmDaySummary, VFrmDaySummary)
+    End Sub
 
-    'Public Sub MnuDayReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDayReport.Click
-    '    OpenForm(FrmDayRep, VFrmDayRep)
-    'End Sub
+    Public Sub MnuDayReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDayReport.Click
+        OpenForm(FrmDayRep, VFrmDayRep)
+    End Sub
 
-    'Public Sub MnuMonthlyReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyReport.Click
-    '    OpenForm(FrmMonthlyReport, VFrmMonthlyReport)
-    'End Sub
+    Public Sub MnuMonthlyReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyReport.Click
+        OpenForm(FrmMonthlyReport, VFrmMonthlyReport)
+    End Sub
 
-    'Public Sub MnuMonthlyRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyRegister.Click
-    '    OpenForm(FrmMonthlyRegister, VFrmMonthlyRegister)
-    'End Sub
+    Public Sub MnuMonthlyRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMonthlyRegister.Click
+        OpenForm(FrmMonthlyRegister, VFrmMonthlyRegister)
+    End Sub
 
-    'Public Sub MnuSalesRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesRegister.Click
-    '    OpenForm(FrmSalesRegisterQ, VFrmSalesRegister)
-    'End Sub
+    Public Sub MnuSalesRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesRegister.Click
+        OpenForm(FrmSalesRegisterQ, VFrmSalesRegister)
+    End Sub
 
-    'Public Sub MnuSalesCompareReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesCompareReport.Click
-    '    OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
-    'End Sub
+    Public Sub MnuSalesCompareReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesCompareReport.Click
+        OpenForm(FrmSalesCompareReport, VFrmSalesCompareReport)
+    End Sub
 
-    'Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
-    '    OpenForm(FrmStatement, VFrmStatement)
-    'End Sub
+    Public Sub MnuPartyStatement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyStatement.Click
+        OpenForm(FrmStatement, VFrmStatement)
+    End Sub
 
-    'Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
-    '    OpenForm(FrmPartyDetails, VFrmPartyDetails)
-    'End Sub
+    Public Sub MnuPartyDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyDetails.Click
+        OpenForm(FrmPartyDetails, VFrmPartyDetails)
+    End Sub
 
-    'Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
-    '    OpenForm(FrmMareting, VFrmMareting)
-    'End Sub
+    Public Sub MnuMareting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMareting.Click
+        OpenForm(FrmMareting, VFrmMareting)
+    End Sub
 
-    'Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
-    '    OpenForm(FrmTaxShow, VFrmTaxShow)
-    'End Sub
+    Public Sub MnuTaxShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuTaxShow.Click
+        OpenForm(FrmTaxShow, VFrmTaxShow)
+    End Sub
 
-    'Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
-    '    OpenForm(FrmDriversAccount, VFrmDriversAccount)
-    'End Sub
+    Public Sub MnuDriversAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDriversAccount.Click
+        OpenForm(FrmDriversAccount, VFrmDriversAccount)
+    End Sub
 
-    'Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
-    '    OpenForm(FrmLoanReport, VFrmLoanReport)
-    'End Sub
+    Public Sub MnuLoanReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLoanReport.Click
+        OpenForm(FrmLoanReport, VFrmLoanReport)
+    End Sub
 
     'Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
     '    OpenForm(FrmStockReport, VFrmStockReport)
@@ -268,7 +276,7 @@ Public Class MainForm
     '    OpenForm(FrmVehiclePaymentReport, VFrmVehiclePaymentReport)
     'End Sub
 
-    'Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
-    '    OpenForm(FrmCellActivationReport, NoFlag)
-    'End Sub
+    Public Sub MnuCellActivationReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellActivationReport.Click
+        OpenForm(FrmCellActivationReport, NoFlag)
+    End Sub
 End Class
