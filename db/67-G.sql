@@ -1,16 +1,14 @@
 -- Group G (issue 12): gate pass, gate, entry pass, data receive, rate masters, sales/rate/credit controls,
 -- OTP settings, authentication and date change. Only the tables and columns these forms use.
 -- Hard-coded databases of the code: FrmGate reads SRR80/SRR81 + Mid(TRANDB,6,4) = SRR80ATRA / SRR81ATRA,
--- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main.
+-- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-F.sql).
+-- A table an earlier file already makes is defined here too (for the merge) and followed by an ALTER TABLE
+-- that adds the columns these forms need and the earlier definition lacks.
 -- FrmDataReceive's branch: ParamControl ESTIMATECODE 'ALNOZABR' gives ALNOZABR2627 (code + Right(TRANDB,4))
 -- and ALNOZABRMAIN (code + 'MAIN'); ESTIMATESERVER is this machine.
 CREATE DATABASE SRR80ATRA
 GO
 CREATE DATABASE SRR81ATRA
-GO
-CREATE DATABASE SRR82MAIN
-GO
-CREATE DATABASE SRR822627
 GO
 CREATE DATABASE ALNOZABR2627
 GO
@@ -24,10 +22,6 @@ INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 9
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATECODE', 0, 'ALNOZABR')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATESERVER', 0, '127.0.0.1,14330')
 GO
-CREATE TABLE Code (Code int)
-GO
-INSERT INTO Code (Code) VALUES (1)
-GO
 CREATE TABLE Customer (CusCode int, CusName varchar(100), Category varchar(30), Cell varchar(20), CreditAmtLimit float,
   de varchar(1), BckUp varchar(1), Transfered varchar(1))
 GO
@@ -39,13 +33,17 @@ CREATE TABLE CustomerDetails (CusCode int, Details varchar(100), de varchar(1), 
 GO
 CREATE TABLE Product (ProCode int, ProName varchar(100), Active varchar(1), BckUp varchar(1))
 GO
+ALTER TABLE Product ADD BckUp varchar(1)
+GO
 INSERT INTO Product (ProCode, ProName, Active) VALUES (1, 'AGGREGATES', 'Y')
 GO
 CREATE TABLE SubProduct (SubCode int, SubProName varchar(100), ProCode int, Category varchar(30), Sales varchar(1), SOrder int,
   Active varchar(1), BckUp varchar(1))
 GO
+ALTER TABLE SubProduct ADD SOrder int, BckUp varchar(1)
+GO
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (1, '20MM JELLY', 1, 'METERIAL', 'Y', 1, 'Y')
-INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (2, 'M SAND', 1, 'METERIAL', 'Y', 2, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (2, '40MM JELLY', 1, 'METERIAL', 'Y', 2, 'Y')
 GO
 CREATE TABLE RateMaster (Rno int IDENTITY(1,1), ProCode int, SubCode int, CusCode int, Rate float, FrDate datetime,
   Active varchar(1), de varchar(1), Edi varchar(1), upstaff int, updated datetime, uptime varchar(20),
@@ -65,17 +63,27 @@ INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUE
 GO
 CREATE TABLE Operator (Oper_Code int, OperName varchar(50), de varchar(1), Lok varchar(1), Transfered varchar(1))
 GO
+ALTER TABLE Operator ADD de varchar(1), Transfered varchar(1)
+GO
 CREATE TABLE Branch (BranchCode int, CompCode varchar(20))
+GO
+ALTER TABLE Branch ADD BranchCode int
 GO
 INSERT INTO Branch (BranchCode, CompCode) VALUES (2, 'ALNOZ')
 GO
-CREATE TABLE BankMaster (BankCode int, BankName varchar(100), de varchar(1), Transfered varchar(1))
+CREATE TABLE BankMaster (Code int, BankName varchar(100), de varchar(1), Transfered varchar(1))
+GO
+ALTER TABLE BankMaster ADD de varchar(1), Transfered varchar(1)
 GO
 CREATE TABLE CollectionMaster (CollCode int, CollName varchar(100), de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE CashCounter (CashCounterCode varchar(20), CashCounterName varchar(100), Active varchar(1), BckUp varchar(1))
+CREATE TABLE CashCounter (CashCounterCode varchar(20), Active varchar(1), BckUp varchar(1))
 GO
-CREATE TABLE Category (CategoryCode varchar(20), CategoryName varchar(100), Active varchar(1), BckUp varchar(1))
+ALTER TABLE CashCounter ADD CashCounterCode varchar(20), Active varchar(1), BckUp varchar(1)
+GO
+CREATE TABLE Category (CategoryCode varchar(20), Active varchar(1), BckUp varchar(1))
+GO
+ALTER TABLE Category ADD BckUp varchar(1)
 GO
 CREATE TABLE TagType (TagTypeCode int, TagTypeName varchar(100), Active varchar(1))
 GO
@@ -92,7 +100,10 @@ USE ALNOZATRAN2627
 GO
 CREATE TABLE BControl (InOutID float, RefNo float, SuperMarketSalNo float, EstNo float, YearControl varchar(10), Lok varchar(1))
 GO
-INSERT INTO BControl (InOutID, RefNo, SuperMarketSalNo, EstNo, YearControl, Lok) VALUES (0, 0, 0, 0, '2627', 'N')
+ALTER TABLE BControl ADD InOutID float, SuperMarketSalNo float, EstNo float
+GO
+INSERT INTO BControl (RefNo, YearControl, Lok) SELECT 0, '2627', 'N' WHERE NOT EXISTS (SELECT * FROM BControl)
+UPDATE BControl SET InOutID = 0, SuperMarketSalNo = 0, EstNo = 0
 GO
 CREATE TABLE InOutLog (Rno int IDENTITY(1,1), RDate datetime, InOutTime datetime, InOutID varchar(30), FromPerson varchar(100),
   ToPerson varchar(100), RecIssType varchar(20), InOut varchar(1), Remarks varchar(100), RefNo float, RecIssNo float,
@@ -104,6 +115,8 @@ INSERT INTO DateSession (CurDate, ServerDate, ProjectCode, upstaff) VALUES ('01/
 GO
 CREATE TABLE AcHeadMaster (CusCode int, Category varchar(30), de varchar(1), BckUp varchar(1), Transfered varchar(1))
 GO
+ALTER TABLE AcHeadMaster ADD Category varchar(30)
+GO
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (1, 'CUSTOMER', 'N')
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (2, 'CUSTOMER', 'N')
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (3, 'VENDOR', 'N')
@@ -112,13 +125,17 @@ CREATE TABLE Sales (BillNo varchar(30), RecIssNo float, RDate datetime, TCusCode
   YearControl varchar(10), de varchar(1), AdjtDated datetime, AdjtUpDated datetime, AdjtUpTime varchar(20), AdjtStaff int,
   BckUp varchar(1), Transfered varchar(1))
 GO
+ALTER TABLE Sales ADD AdjtDated datetime, AdjtUpDated datetime, AdjtUpTime varchar(20), AdjtStaff int, BckUp varchar(1), Transfered varchar(1)
+GO
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('SA2627-5', 5, '14/Dec/2026', 1, 1, 8500, 5, '2026', 'N')
 GO
 CREATE TABLE SalesTmp (BillNo varchar(30), Total float, de varchar(1), Transfered varchar(1))
 GO
 CREATE TABLE EstSales (BillNo varchar(30), Total float, de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE SalesStone (BillNo varchar(30), Weight float, BckUp varchar(1), Transfered varchar(1))
+CREATE TABLE SalesStone (BckUp varchar(1), Transfered varchar(1))
+GO
+ALTER TABLE SalesStone ADD BckUp varchar(1), Transfered varchar(1)
 GO
 CREATE TABLE Estimate (EstNo float, Total float, Transfered varchar(1))
 GO
@@ -126,11 +143,15 @@ CREATE TABLE EstimateStone (EstNo float, Weight float, Transfered varchar(1))
 GO
 CREATE TABLE Lot (LotNo float, Completed varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE Collection (RecNo float, Amount float, BckUp varchar(1), Transfered varchar(1))
+CREATE TABLE Collection (BillNo varchar(30), Amount float, BckUp varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE CollectionTmp (RecNo float, Amount float, Transfered varchar(1))
+ALTER TABLE Collection ADD BckUp varchar(1), Transfered varchar(1)
+GO
+CREATE TABLE CollectionTmp (BillNo varchar(30), Amount float, Transfered varchar(1))
 GO
 CREATE TABLE DPurchase (BillNo varchar(30), Amount float, BckUp varchar(1), Transfered varchar(1))
+GO
+ALTER TABLE DPurchase ADD BckUp varchar(1), Transfered varchar(1)
 GO
 CREATE TABLE Taged (TagNo float, IDate datetime, Transfered varchar(1))
 GO
@@ -149,7 +170,9 @@ CREATE TABLE NonTagStone (RDate datetime, Counter int, Certificate varchar(10), 
   DiaStnWtGm float, Maker int, RecIss varchar(1), OrderNo varchar(30), DealerTagId varchar(30), BckUp varchar(1), DiaStone varchar(10),
   PCG varchar(10), PRG varchar(10), PurRate float, ITYPE varchar(5), de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE OutStanding (BillNo varchar(30), Balance float, BckUp varchar(1), Transfered varchar(1))
+CREATE TABLE OutStanding (CusCode int, Amount float, BckUp varchar(1), Transfered varchar(1))
+GO
+ALTER TABLE OutStanding ADD BckUp varchar(1), Transfered varchar(1)
 GO
 
 USE ALNOZABACK
@@ -210,14 +233,14 @@ INSERT INTO SalesTmp (BillNo, Total, de) VALUES ('BR2627-1', 4200, 'N')
 INSERT INTO Estimate (EstNo, Total) VALUES (7, 1500)
 INSERT INTO Lot (LotNo, Completed) VALUES (1, 'Y')
 INSERT INTO Lot (LotNo, Completed) VALUES (2, 'N')
-INSERT INTO Collection (RecNo, Amount) VALUES (1, 2000)
+INSERT INTO Collection (BillNo, Amount) VALUES ('BR-C1', 2000)
 INSERT INTO Taged (TagNo, IDate) VALUES (11, '13/Dec/2026')
 INSERT INTO Taged (TagNo) VALUES (12)
 INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeight, RecIss, PurRate, Certificate)
   VALUES ('10/Dec/2026', 1, 1, 'T1', 5, 10, 10, 'R', 300, '')
 INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeight, RecIss, PurRate, Certificate)
   VALUES ('12/Dec/2026', 1, 1, 'T1', 3, 6, 6, 'I', 300, '')
-INSERT INTO OutStanding (BillNo, Balance) VALUES ('BR2627-1', 4200)
+INSERT INTO OutStanding (CusCode, Amount) VALUES (4, 4200)
 GO
 USE ALNOZABRMAIN
 GO
@@ -238,7 +261,7 @@ SELECT * INTO Bullion FROM ALNOZAMAIN.dbo.Bullion
 GO
 UPDATE Customer SET BckUp = 'Y'
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (4, 'BRANCH BUILDERS', 'CUSTOMER', '9840000004', 10000, 'N')
-INSERT INTO BankMaster (BankCode, BankName, de) VALUES (1, 'CITY BANK', 'N')
+INSERT INTO BankMaster (Code, BankName, de) VALUES (1, 'CITY BANK', 'N')
 GO
 
 -- FrmGate: bills whose barcode opens the gate once.
@@ -256,9 +279,11 @@ INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, Total, de) VALUES ('SA81-2
 GO
 
 -- FrmEntryPass: the travels site's vehicles and open trips.
-USE SRR82MAIN
+USE SRR82Main
 GO
 CREATE TABLE SubProduct (SubCode int, SubProName varchar(100), ProCode int, Category varchar(30))
+GO
+ALTER TABLE SubProduct ADD ProCode int, Category varchar(30)
 GO
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category) VALUES (10, 'TN45AB1234', 5, 'VEHICLE')
 GO
@@ -266,6 +291,9 @@ USE SRR822627
 GO
 CREATE TABLE TravelsBill (BillNo varchar(30), SubCode int, FrKM float, ToKM float, KM float, StartTime datetime, EndDate datetime,
   EndTime datetime, ToHrs datetime, Hrs float, EdiStaff int, EdiDated datetime, EdiTime varchar(20), Transfered varchar(1), de varchar(1))
+GO
+ALTER TABLE TravelsBill ADD SubCode int, FrKM float, ToKM float, KM float, StartTime datetime, EndDate datetime, EndTime datetime, ToHrs datetime,
+  Hrs float, EdiStaff int, EdiDated datetime, EdiTime varchar(20)
 GO
 INSERT INTO TravelsBill (BillNo, SubCode, FrKM, ToKM, StartTime, de) VALUES ('TB-31', 10, 12380, 0, '14/Dec/2026 06:00 AM', 'N')
 GO

@@ -105,11 +105,11 @@ Public Class MainForm
     'End Sub
 
     Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
-        OpenForm(FrmDataReceive, False)
+        OpenForm(FrmDataReceive, NoFlag)
     End Sub
 
     Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
-        OpenForm(FrmDateChange, False)
+        OpenForm(FrmDateChange, NoFlag)
     End Sub
 
     Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
@@ -184,9 +184,9 @@ Public Class MainForm
         OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
     End Sub
 
-    'Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
-    '    OpenForm(FrmAuthentication, VFrmAuthentication)
-    'End Sub
+    Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
+        OpenForm(FrmAuthentication, VFrmAuthentication)
+    End Sub
 
     Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
         OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
