@@ -137,4 +137,64 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.RepStockReport
         End Get
     End Property
+    Public ReadOnly Property FrmAuthentication As ALNOZA.FrmAuthentication
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAuthentication
+        End Get
+    End Property
+    Public ReadOnly Property FrmDataReceive As ALNOZA.FrmDataReceive
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDataReceive
+        End Get
+    End Property
+    Public ReadOnly Property FrmDateChange As ALNOZA.FrmDateChange
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDateChange
+        End Get
+    End Property
+    Public ReadOnly Property FrmEntryPass As ALNOZA.FrmEntryPass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmEntryPass
+        End Get
+    End Property
+    Public ReadOnly Property FrmGate As ALNOZA.FrmGate
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGate
+        End Get
+    End Property
+    Public ReadOnly Property FrmGatePass As ALNOZA.FrmGatePass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGatePass
+        End Get
+    End Property
+    Public ReadOnly Property FrmMeterialRateMaster As ALNOZA.FrmMeterialRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmMeterialSalesControl As ALNOZA.FrmMeterialSalesControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialSalesControl
+        End Get
+    End Property
+    Public ReadOnly Property FrmOTPSettings As ALNOZA.FrmOTPSettings
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmOTPSettings
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControl As ALNOZA.FrmRateCreditControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControl
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControlDeliverySales As ALNOZA.FrmRateCreditControlDeliverySales
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControlDeliverySales
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateMasterAll As ALNOZA.FrmRateMasterAll
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateMasterAll
+        End Get
+    End Property
 End Module

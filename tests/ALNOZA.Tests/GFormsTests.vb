@@ -3,8 +3,8 @@ Public Class GFormsTests
     ''' <summary>The login, and the labels and year dates the login leaves on its forms.</summary>
     Private Sub Begin(Optional ByVal user As String = "1")
         Login()
-        Forms.frmSKSUNMAIN.lblusercode.Text = user : Forms.frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
-        Forms.MainForm.DtpFinancialYearFrDate.Value = FrDate : Forms.MainForm.DtpFinancialYearToDate.Value = ToDate
+        frmSKSUNMAIN.lblusercode.Text = user : frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
+        MainForm.DtpFinancialYearFrDate.Value = FrDate : MainForm.DtpFinancialYearToDate.Value = ToDate
     End Sub
 
     ''' <summary>Picks the list entry that starts with the name, as a user picks it after F1.</summary>
@@ -31,8 +31,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub GatePassEntryIsLogged()
         Begin()
-        Forms.MainForm.MnuGatePass_Click(Forms.MainForm.MnuGatePass, EventArgs.Empty)
-        Dim f As FrmGatePass = Forms.FrmGatePass
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
         Dim before As Double = Scalar(TRANDB, "select InOutID from BControl")
         Click(f.CmdEntry)
         f.CboEType.Text = "VEHICLE" : Press(f.CboEType, Keys.Enter)
@@ -48,8 +48,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub GatePassExitIsLogged()
         Begin()
-        Forms.MainForm.MnuGatePass_Click(Forms.MainForm.MnuGatePass, EventArgs.Empty)
-        Dim f As FrmGatePass = Forms.FrmGatePass
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
         Click(f.CmdExit)
         f.CboXType.Text = "STAFF" : f.CboXName.Text = "SELVI" : f.CboXVehicleNo.Text = "CLERK"
         Click(f.CmdExitSave)
@@ -59,8 +59,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub GatePassReportListsTheRange()
         Begin()
-        Forms.MainForm.MnuGatePass_Click(Forms.MainForm.MnuGatePass, EventArgs.Empty)
-        Dim f As FrmGatePass = Forms.FrmGatePass
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
         Click(f.CmdEntry)
         f.CboEType.Text = "VEHICLE" : f.CboEName.Text = "RAJA" : f.CboEVehicleNo.Text = "TN01X1"
         Click(f.CmdEntryOK)
@@ -78,10 +78,10 @@ Public Class GFormsTests
     <Fact>
     Public Sub GatePassEntryNeedsAName()
         Begin()
-        Forms.MainForm.MnuGatePass_Click(Forms.MainForm.MnuGatePass, EventArgs.Empty)
-        Click(Forms.FrmGatePass.CmdEntry)
-        Forms.FrmGatePass.CboEName.Text = ""
-        Click(Forms.FrmGatePass.CmdEntryOK)
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Click(FrmGatePass.CmdEntry)
+        FrmGatePass.CboEName.Text = ""
+        Click(FrmGatePass.CmdEntryOK)
         Assert.Contains("Invalid Name", Seen)
     End Sub
 
@@ -89,8 +89,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub EntryPassClosesTheTrip()
         Begin()
-        Forms.MainForm.MnuEntryPass_Click(Forms.MainForm.MnuEntryPass, EventArgs.Empty)
-        Dim f As FrmEntryPass = Forms.FrmEntryPass
+        MainForm.MnuEntryPass_Click(MainForm.MnuEntryPass, EventArgs.Empty)
+        Dim f As FrmEntryPass = FrmEntryPass
         Dim ref As Double = Scalar(TRANDB, "select RefNo from BControl")
         f.TxtRefNo.Text = "TB-31" : Press(f.TxtRefNo, Keys.Enter)
         Assert.Equal("TN45AB1234", f.CboVehicle.Text)
@@ -107,8 +107,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub EntryPassRefusesUnknownTripAndLowKM()
         Begin()
-        Forms.MainForm.MnuEntryPass_Click(Forms.MainForm.MnuEntryPass, EventArgs.Empty)
-        Dim f As FrmEntryPass = Forms.FrmEntryPass
+        MainForm.MnuEntryPass_Click(MainForm.MnuEntryPass, EventArgs.Empty)
+        Dim f As FrmEntryPass = FrmEntryPass
         f.TxtRefNo.Text = "NO-SUCH" : Press(f.TxtRefNo, Keys.Enter)
         Assert.Contains("Invalid RefNo", Seen)
         Scalar("SRR822627", "insert into TravelsBill (BillNo, SubCode, FrKM, ToKM, StartTime, de) values ('TB-32', 10, 500, 0, getdate(), 'N')")
@@ -122,14 +122,14 @@ Public Class GFormsTests
     ' FrmDataReceive
     Private Sub OpenDataReceive()
         Scalar(MAINDB, "update ParamControl set ParamText='" & server & "' where ParamCode='ESTIMATESERVER'")
-        Forms.MainForm.MnuDataReceive_Click(Forms.MainForm.MnuDataReceive, EventArgs.Empty)
+        MainForm.MnuDataReceive_Click(MainForm.MnuDataReceive, EventArgs.Empty)
     End Sub
 
     <Fact>
     Public Sub DataReceivePostsTheBranch()
         Begin()
         OpenDataReceive()
-        Dim f As FrmDataReceive = Forms.FrmDataReceive
+        Dim f As FrmDataReceive = FrmDataReceive
         Assert.Equal("ALNOZABR", f.TxtFromDataBase.Text)
         Answers.Enqueue("Yes")
         Click(f.CmdStart)
@@ -155,7 +155,7 @@ Public Class GFormsTests
     Public Sub DataReceiveMovesForTransferSites()
         Begin()
         OpenDataReceive()
-        Dim f As FrmDataReceive = Forms.FrmDataReceive
+        Dim f As FrmDataReceive = FrmDataReceive
         Answers.Enqueue("Yes")
         Try
             compcode = "SRR65"
@@ -173,8 +173,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub MeterialRateIsAddedAndReplaced()
         Begin()
-        Forms.MainForm.MnuMeterialRateMaster_Click(Forms.MainForm.MnuMeterialRateMaster, EventArgs.Empty)
-        Dim f As FrmMeterialRateMaster = Forms.FrmMeterialRateMaster
+        MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
+        Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
         For Each rate As String In {"650", "700"}
             Click(f.CmdAdd)
             Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS") : Press(f.CmbParty, Keys.Enter)
@@ -201,8 +201,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub MeterialRateNeedsARate()
         Begin()
-        Forms.MainForm.MnuMeterialRateMaster_Click(Forms.MainForm.MnuMeterialRateMaster, EventArgs.Empty)
-        Dim f As FrmMeterialRateMaster = Forms.FrmMeterialRateMaster
+        MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
+        Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
         Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS")
         f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
         Pick(f.CboProduct, "20MM JELLY")
@@ -214,8 +214,8 @@ Public Class GFormsTests
     <Fact>
     Public Sub GeneralRateIsSavedForAll()
         Begin()
-        Forms.MainForm.MnuRateMasterAll_Click(Forms.MainForm.MnuRateMasterAll, EventArgs.Empty)
-        Dim f As FrmRateMasterAll = Forms.FrmRateMasterAll
+        MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
+        Dim f As FrmRateMasterAll = FrmRateMasterAll
         Click(f.CmdAdd)
         f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
         Pick(f.CboProduct, "40MM JELLY") : Press(f.CboProduct, Keys.Enter)
@@ -231,13 +231,13 @@ Public Class GFormsTests
     <Fact>
     Public Sub SalesControlPercentagesAreSaved()
         Begin()
-        Forms.MainForm.MnuMeterialSalesControl_Click(Forms.MainForm.MnuMeterialSalesControl, EventArgs.Empty)
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Forms.FrmMeterialSalesControl.MsfReport
+        MainForm.MnuMeterialSalesControl_Click(MainForm.MnuMeterialSalesControl, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmMeterialSalesControl.MsfReport
         Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "20MM JELLY")
         Assert.Equal(1.0, Val(g.Item(0, c - 1) & ""))
         g.Item(r, c) = "2.5"
         Answers.Enqueue("Yes")
-        Click(Forms.FrmMeterialSalesControl.cmdSave)
+        Click(FrmMeterialSalesControl.cmdSave)
         Assert.Contains("Sales Rate Control Master UpDate Success", Seen)
         Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=1 and Active='Y'"))
         Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=2 and Active='Y'"))
@@ -248,13 +248,13 @@ Public Class GFormsTests
     <Fact>
     Public Sub RateAndCreditLimitAreSaved()
         Begin()
-        Forms.MainForm.MnuRateMaster_Click(Forms.MainForm.MnuRateMaster, EventArgs.Empty)
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Forms.FrmRateCreditControl.MsfReport
+        MainForm.MnuRateMaster_Click(MainForm.MnuRateMaster, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmRateCreditControl.MsfReport
         Dim r As Integer = GridRow(g, "SIVA STORES"), c As Integer = GridCol(g, "40MM JELLY")
         Assert.Equal(20000.0, Val(g.Item(r, 3) & ""))
         g.Item(r, 3) = "35000" : g.Item(r, c) = "610" : g.Item(r, c + 1) = "14/Dec/2026"
         Answers.Enqueue("Yes")
-        Click(Forms.FrmRateCreditControl.cmdSave)
+        Click(FrmRateCreditControl.cmdSave)
         Assert.Contains("Rate Master UpDate Success", Seen)
         Assert.Equal(35000.0, Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=2"))
         Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=2 and SubCode=2 and Active='Y'"))
@@ -263,31 +263,31 @@ Public Class GFormsTests
     <Fact>
     Public Sub DeliveryRateIsSaved()
         Begin()
-        Forms.MainForm.MnuRateMasterDeliverySales_Click(Forms.MainForm.MnuRateMasterDeliverySales, EventArgs.Empty)
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Forms.FrmRateCreditControlDeliverySales.MsfReport
+        MainForm.MnuRateMasterDeliverySales_Click(MainForm.MnuRateMasterDeliverySales, EventArgs.Empty)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmRateCreditControlDeliverySales.MsfReport
         Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "20MM JELLY")
         g.Item(r, c) = "720" : g.Item(r, c + 1) = "14/Dec/2026"
         Answers.Enqueue("Yes")
-        Click(Forms.FrmRateCreditControlDeliverySales.cmdSave)
+        Click(FrmRateCreditControlDeliverySales.cmdSave)
         Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=1 and SubCode=1 and Active='Y'"))
     End Sub
 
     <Fact>
     Public Sub RateControlNeedsPermission()
         Begin("2")
-        Forms.MainForm.MnuRateMaster_Click(Forms.MainForm.MnuRateMaster, EventArgs.Empty)
-        Click(Forms.FrmRateCreditControl.cmdSave)
+        MainForm.MnuRateMaster_Click(MainForm.MnuRateMaster, EventArgs.Empty)
+        Click(FrmRateCreditControl.cmdSave)
         Assert.Contains("You are not Authorised", Seen)
-        Forms.frmSKSUNMAIN.lblusercode.Text = "1"
+        frmSKSUNMAIN.lblusercode.Text = "1"
     End Sub
 
     ' FrmOTPSettings
     <Fact>
     Public Sub OtpSwitchesAreSaved()
         Begin()
-        Forms.MainForm.MnuOTPSettings_Click(Forms.MainForm.MnuOTPSettings, EventArgs.Empty)
-        Forms.FrmOTPSettings.ChkSalesOTP.Checked = True : Forms.FrmOTPSettings.ChkPaymentOTP.Checked = False
-        Click(Forms.FrmOTPSettings.CmdSave)
+        MainForm.MnuOTPSettings_Click(MainForm.MnuOTPSettings, EventArgs.Empty)
+        FrmOTPSettings.ChkSalesOTP.Checked = True : FrmOTPSettings.ChkPaymentOTP.Checked = False
+        Click(FrmOTPSettings.CmdSave)
         Assert.Contains("Save Success", Seen)
         Assert.Equal("Y", Scalar(MAINDB, "select Visible from SecurityMast where ControlCode='SALESOTP'"))
         Assert.Equal("N", Scalar(MAINDB, "select Access from SecurityMast where ControlCode='PAYMENTOTP'"))
@@ -298,10 +298,10 @@ Public Class GFormsTests
     Public Sub NextDaySessionIsOpened()
         Begin()
         Dim last As Date = Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")
-        Forms.MainForm.MnuDateChange_Click(Forms.MainForm.MnuDateChange, EventArgs.Empty)
-        Assert.Equal(last, Forms.FrmDateChange.DtpDate.Value.Date)
-        Forms.FrmDateChange.DtpDate.Value = last.AddDays(1)
-        Click(Forms.FrmDateChange.cmdSave)
+        MainForm.MnuDateChange_Click(MainForm.MnuDateChange, EventArgs.Empty)
+        Assert.Equal(last, FrmDateChange.DtpDate.Value.Date)
+        FrmDateChange.DtpDate.Value = last.AddDays(1)
+        Click(FrmDateChange.cmdSave)
         Assert.Contains("Date Changed", Seen)
         Assert.Equal(last.AddDays(1), CDate(Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")))
     End Sub
@@ -310,8 +310,8 @@ Public Class GFormsTests
     Public Sub DateSessionRules()
         Begin()
         Dim last As Date = Scalar(TRANDB, "select max(CurDate) from DateSession where ProjectCode=1")
-        Forms.MainForm.MnuDateChange_Click(Forms.MainForm.MnuDateChange, EventArgs.Empty)
-        Dim f As FrmDateChange = Forms.FrmDateChange
+        MainForm.MnuDateChange_Click(MainForm.MnuDateChange, EventArgs.Empty)
+        Dim f As FrmDateChange = FrmDateChange
         f.DtpDate.Value = last : Click(f.cmdSave)
         f.DtpDate.Value = last.AddDays(3) : Click(f.cmdSave)
         f.DtpDate.Value = ToDate.AddDays(1) : Click(f.cmdSave)
