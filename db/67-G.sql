@@ -2,8 +2,8 @@
 -- OTP settings, authentication and date change. Only the tables and columns these forms use.
 -- Hard-coded databases of the code: FrmGate reads SRR80/SRR81 + Mid(TRANDB,6,4) = SRR80ATRA / SRR81ATRA,
 -- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-F.sql).
--- A table an earlier file already makes is defined here too (for the merge) and followed by an ALTER TABLE
--- that adds the columns these forms need and the earlier definition lacks.
+-- A table an earlier file already makes is not made again: ALTER TABLE adds (one column a batch) the columns
+-- these forms use that the earlier definition lacks.
 -- FrmDataReceive's branch: ParamControl ESTIMATECODE 'ALNOZABR' gives ALNOZABR2627 (code + Right(TRANDB,4))
 -- and ALNOZABRMAIN (code + 'MAIN'); ESTIMATESERVER is this machine.
 CREATE DATABASE SRR80ATRA
@@ -15,35 +15,29 @@ GO
 
 USE ALNOZAMAIN
 GO
-CREATE TABLE ParamControl (ParamCode varchar(50), ParamLong float, ParamText varchar(100))
-GO
+-- ParamControl: made by an earlier file, with every column these forms use.
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ROUNDOFFCODE', 90, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 91, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATECODE', 0, 'ALNOZABR')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATESERVER', 0, '127.0.0.1,14330')
 GO
-CREATE TABLE Customer (CusCode int, CusName varchar(100), Category varchar(30), Cell varchar(20), CreditAmtLimit float,
-  de varchar(1), BckUp varchar(1), Transfered varchar(1))
-GO
+-- Customer: made by an earlier file, with every column these forms use.
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (1, 'RAMU TRADERS', 'CUSTOMER', '9840000001', 50000, 'N')
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (2, 'SIVA STORES', 'CUSTOMER', '9840000002', 20000, 'N')
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (3, 'KANNAN QUARRY', 'VENDOR', '9840000003', 0, 'N')
 GO
 CREATE TABLE CustomerDetails (CusCode int, Details varchar(100), de varchar(1), BckUp varchar(1))
 GO
-CREATE TABLE Product (ProCode int, ProName varchar(100), Active varchar(1), BckUp varchar(1))
-GO
+-- Product: made by an earlier file; the columns these forms add:
 ALTER TABLE Product ADD BckUp varchar(1)
 GO
 INSERT INTO Product (ProCode, ProName, Active) VALUES (1, 'AGGREGATES', 'Y')
 GO
-CREATE TABLE SubProduct (SubCode int, SubProName varchar(100), ProCode int, Category varchar(30), Sales varchar(1), SOrder int,
-  Active varchar(1), BckUp varchar(1))
+-- SubProduct: made by an earlier file; the columns these forms add:
+ALTER TABLE SubProduct ADD BckUp varchar(1)
 GO
-ALTER TABLE SubProduct ADD SOrder int, BckUp varchar(1)
-GO
-INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (1, '20MM JELLY', 1, 'METERIAL', 'Y', 1, 'Y')
-INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (2, '40MM JELLY', 1, 'METERIAL', 'Y', 2, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (41, '40MM JELLY', 1, 'METERIAL', 'Y', 41, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (42, 'GRAVEL', 1, 'METERIAL', 'Y', 42, 'Y')
 GO
 CREATE TABLE RateMaster (Rno int IDENTITY(1,1), ProCode int, SubCode int, CusCode int, Rate float, FrDate datetime,
   Active varchar(1), de varchar(1), Edi varchar(1), upstaff int, updated datetime, uptime varchar(20),
@@ -55,34 +49,33 @@ GO
 CREATE TABLE MeterialSalesControl (Rno int IDENTITY(1,1), ProCode int, SubCode int, CusCode int, SalRatePer float,
   Active varchar(1), de varchar(1), upstaff int, updated datetime, uptime varchar(20), destaff int, dedated datetime, detime varchar(20))
 GO
-CREATE TABLE SecurityMast (Oper_Code int, ControlCode varchar(50), Visible varchar(1), Access varchar(1), Active varchar(1),
-  FrDate datetime, ToDate datetime, upstaff int, updated datetime, uptime varchar(20), edi varchar(1), de varchar(1))
-GO
+-- SecurityMast: made by an earlier file, with every column these forms use.
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES (1, 'MnuRateMaster', 'Y', 'Y', 'Y')
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES (1, 'MnuRateMasterDeliverySales', 'Y', 'Y', 'Y')
 GO
-CREATE TABLE Operator (Oper_Code int, OperName varchar(50), de varchar(1), Lok varchar(1), Transfered varchar(1))
+-- Operator: made by an earlier file; the columns these forms add:
+ALTER TABLE Operator ADD de varchar(1)
 GO
-ALTER TABLE Operator ADD de varchar(1), Transfered varchar(1)
+ALTER TABLE Operator ADD Transfered varchar(1)
 GO
-CREATE TABLE Branch (BranchCode int, CompCode varchar(20))
-GO
-ALTER TABLE Branch ADD BranchCode int
-GO
+-- Branch: made by an earlier file, with every column these forms use.
 INSERT INTO Branch (BranchCode, CompCode) VALUES (2, 'ALNOZ')
 GO
-CREATE TABLE BankMaster (Code int, BankName varchar(100), de varchar(1), Transfered varchar(1))
+-- BankMaster: made by an earlier file; the columns these forms add:
+ALTER TABLE BankMaster ADD de varchar(1)
 GO
-ALTER TABLE BankMaster ADD de varchar(1), Transfered varchar(1)
+ALTER TABLE BankMaster ADD Transfered varchar(1)
 GO
 CREATE TABLE CollectionMaster (CollCode int, CollName varchar(100), de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE CashCounter (CashCounterCode varchar(20), Active varchar(1), BckUp varchar(1))
+-- CashCounter: made by an earlier file; the columns these forms add:
+ALTER TABLE CashCounter ADD CashCounterCode varchar(20)
 GO
-ALTER TABLE CashCounter ADD CashCounterCode varchar(20), Active varchar(1), BckUp varchar(1)
+ALTER TABLE CashCounter ADD Active varchar(1)
 GO
-CREATE TABLE Category (CategoryCode varchar(20), Active varchar(1), BckUp varchar(1))
+ALTER TABLE CashCounter ADD BckUp varchar(1)
 GO
+-- Category: made by an earlier file; the columns these forms add:
 ALTER TABLE Category ADD BckUp varchar(1)
 GO
 CREATE TABLE TagType (TagTypeCode int, TagTypeName varchar(100), Active varchar(1))
@@ -98,9 +91,12 @@ GO
 
 USE ALNOZATRAN2627
 GO
-CREATE TABLE BControl (InOutID float, RefNo float, SuperMarketSalNo float, EstNo float, YearControl varchar(10), Lok varchar(1))
+-- BControl: made by an earlier file; the columns these forms add:
+ALTER TABLE BControl ADD InOutID float
 GO
-ALTER TABLE BControl ADD InOutID float, SuperMarketSalNo float, EstNo float
+ALTER TABLE BControl ADD SuperMarketSalNo float
+GO
+ALTER TABLE BControl ADD EstNo float
 GO
 INSERT INTO BControl (RefNo, YearControl, Lok) SELECT 0, '2627', 'N' WHERE NOT EXISTS (SELECT * FROM BControl)
 UPDATE BControl SET InOutID = 0, SuperMarketSalNo = 0, EstNo = 0
@@ -113,29 +109,32 @@ CREATE TABLE DateSession (CurDate datetime, ServerDate datetime, ProjectCode int
 GO
 INSERT INTO DateSession (CurDate, ServerDate, ProjectCode, upstaff) VALUES ('01/Apr/2026', '01/Apr/2026', 1, 'ADMIN')
 GO
-CREATE TABLE AcHeadMaster (CusCode int, Category varchar(30), de varchar(1), BckUp varchar(1), Transfered varchar(1))
-GO
+-- AcHeadMaster: made by an earlier file; the columns these forms add:
 ALTER TABLE AcHeadMaster ADD Category varchar(30)
 GO
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (1, 'CUSTOMER', 'N')
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (2, 'CUSTOMER', 'N')
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (3, 'VENDOR', 'N')
 GO
-CREATE TABLE Sales (BillNo varchar(30), RecIssNo float, RDate datetime, TCusCode int, SubCode int, Total float, RefNo float,
-  YearControl varchar(10), de varchar(1), AdjtDated datetime, AdjtUpDated datetime, AdjtUpTime varchar(20), AdjtStaff int,
-  BckUp varchar(1), Transfered varchar(1))
+-- Sales: made by an earlier file; the columns these forms add:
+ALTER TABLE Sales ADD AdjtDated datetime
 GO
-ALTER TABLE Sales ADD AdjtDated datetime, AdjtUpDated datetime, AdjtUpTime varchar(20), AdjtStaff int, BckUp varchar(1), Transfered varchar(1)
+ALTER TABLE Sales ADD AdjtUpDated datetime
+GO
+ALTER TABLE Sales ADD AdjtUpTime varchar(20)
+GO
+ALTER TABLE Sales ADD AdjtStaff int
+GO
+ALTER TABLE Sales ADD BckUp varchar(1)
 GO
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('SA2627-5', 5, '14/Dec/2026', 1, 1, 8500, 5, '2026', 'N')
 GO
 CREATE TABLE SalesTmp (BillNo varchar(30), Total float, de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE EstSales (BillNo varchar(30), Total float, de varchar(1), Transfered varchar(1))
+-- SalesStone: made by an earlier file; the columns these forms add:
+ALTER TABLE SalesStone ADD BckUp varchar(1)
 GO
-CREATE TABLE SalesStone (BckUp varchar(1), Transfered varchar(1))
-GO
-ALTER TABLE SalesStone ADD BckUp varchar(1), Transfered varchar(1)
+ALTER TABLE SalesStone ADD Transfered varchar(1)
 GO
 CREATE TABLE Estimate (EstNo float, Total float, Transfered varchar(1))
 GO
@@ -143,15 +142,15 @@ CREATE TABLE EstimateStone (EstNo float, Weight float, Transfered varchar(1))
 GO
 CREATE TABLE Lot (LotNo float, Completed varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE Collection (BillNo varchar(30), Amount float, BckUp varchar(1), Transfered varchar(1))
-GO
-ALTER TABLE Collection ADD BckUp varchar(1), Transfered varchar(1)
+-- Collection: made by an earlier file; the columns these forms add:
+ALTER TABLE Collection ADD BckUp varchar(1)
 GO
 CREATE TABLE CollectionTmp (BillNo varchar(30), Amount float, Transfered varchar(1))
 GO
-CREATE TABLE DPurchase (BillNo varchar(30), Amount float, BckUp varchar(1), Transfered varchar(1))
+-- DPurchase: made by an earlier file; the columns these forms add:
+ALTER TABLE DPurchase ADD BckUp varchar(1)
 GO
-ALTER TABLE DPurchase ADD BckUp varchar(1), Transfered varchar(1)
+ALTER TABLE DPurchase ADD Transfered varchar(1)
 GO
 CREATE TABLE Taged (TagNo float, IDate datetime, Transfered varchar(1))
 GO
@@ -170,9 +169,10 @@ CREATE TABLE NonTagStone (RDate datetime, Counter int, Certificate varchar(10), 
   DiaStnWtGm float, Maker int, RecIss varchar(1), OrderNo varchar(30), DealerTagId varchar(30), BckUp varchar(1), DiaStone varchar(10),
   PCG varchar(10), PRG varchar(10), PurRate float, ITYPE varchar(5), de varchar(1), Transfered varchar(1))
 GO
-CREATE TABLE OutStanding (CusCode int, Amount float, BckUp varchar(1), Transfered varchar(1))
+-- OutStanding: made by an earlier file; the columns these forms add:
+ALTER TABLE OutStanding ADD BckUp varchar(1)
 GO
-ALTER TABLE OutStanding ADD BckUp varchar(1), Transfered varchar(1)
+ALTER TABLE OutStanding ADD Transfered varchar(1)
 GO
 
 USE ALNOZABACK
@@ -186,11 +186,19 @@ INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, 
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'CREDIT LIMIT EXCEEDED FOR SIVA STORES', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:20 AM', 'SALES', '')
 GO
+-- EstSales: made here by 10-start.sql; the move variant's columns, and this site's TRANDB copy of it.
+ALTER TABLE EstSales ADD BillNo varchar(30)
+GO
+ALTER TABLE EstSales ADD Total float
+GO
+ALTER TABLE EstSales ADD Transfered varchar(1)
+GO
+SELECT * INTO ALNOZATRAN2627.dbo.EstSales FROM ALNOZABACK.dbo.EstSales WHERE 1=2
+GO
 -- FrmDataReceive takes the column lists of the transaction tables from BACKDB's copies.
 SELECT * INTO ALNOZABACK.dbo.AcHeadMaster FROM ALNOZATRAN2627.dbo.AcHeadMaster WHERE 1=2
 SELECT * INTO ALNOZABACK.dbo.Sales FROM ALNOZATRAN2627.dbo.Sales WHERE 1=2
 SELECT * INTO ALNOZABACK.dbo.SalesTmp FROM ALNOZATRAN2627.dbo.SalesTmp WHERE 1=2
-SELECT * INTO ALNOZABACK.dbo.EstSales FROM ALNOZATRAN2627.dbo.EstSales WHERE 1=2
 SELECT * INTO ALNOZABACK.dbo.SalesStone FROM ALNOZATRAN2627.dbo.SalesStone WHERE 1=2
 SELECT * INTO ALNOZABACK.dbo.Estimate FROM ALNOZATRAN2627.dbo.Estimate WHERE 1=2
 SELECT * INTO ALNOZABACK.dbo.EstimateStone FROM ALNOZATRAN2627.dbo.EstimateStone WHERE 1=2
@@ -281,19 +289,39 @@ GO
 -- FrmEntryPass: the travels site's vehicles and open trips.
 USE SRR82Main
 GO
-CREATE TABLE SubProduct (SubCode int, SubProName varchar(100), ProCode int, Category varchar(30))
+-- SubProduct: made by an earlier file; the columns these forms add:
+ALTER TABLE SubProduct ADD ProCode int
 GO
-ALTER TABLE SubProduct ADD ProCode int, Category varchar(30)
+ALTER TABLE SubProduct ADD Category varchar(30)
 GO
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category) VALUES (10, 'TN45AB1234', 5, 'VEHICLE')
 GO
 USE SRR822627
 GO
-CREATE TABLE TravelsBill (BillNo varchar(30), SubCode int, FrKM float, ToKM float, KM float, StartTime datetime, EndDate datetime,
-  EndTime datetime, ToHrs datetime, Hrs float, EdiStaff int, EdiDated datetime, EdiTime varchar(20), Transfered varchar(1), de varchar(1))
+-- TravelsBill: made by an earlier file; the columns these forms add:
+ALTER TABLE TravelsBill ADD SubCode int
 GO
-ALTER TABLE TravelsBill ADD SubCode int, FrKM float, ToKM float, KM float, StartTime datetime, EndDate datetime, EndTime datetime, ToHrs datetime,
-  Hrs float, EdiStaff int, EdiDated datetime, EdiTime varchar(20)
+ALTER TABLE TravelsBill ADD FrKM float
+GO
+ALTER TABLE TravelsBill ADD ToKM float
+GO
+ALTER TABLE TravelsBill ADD KM float
+GO
+ALTER TABLE TravelsBill ADD StartTime datetime
+GO
+ALTER TABLE TravelsBill ADD EndDate datetime
+GO
+ALTER TABLE TravelsBill ADD EndTime datetime
+GO
+ALTER TABLE TravelsBill ADD ToHrs datetime
+GO
+ALTER TABLE TravelsBill ADD Hrs float
+GO
+ALTER TABLE TravelsBill ADD EdiStaff int
+GO
+ALTER TABLE TravelsBill ADD EdiDated datetime
+GO
+ALTER TABLE TravelsBill ADD EdiTime varchar(20)
 GO
 INSERT INTO TravelsBill (BillNo, SubCode, FrKM, ToKM, StartTime, de) VALUES ('TB-31', 10, 12380, 0, '14/Dec/2026 06:00 AM', 'N')
 GO

@@ -220,7 +220,7 @@ ERR1:
                             StrColumn = "ProCode,"
                             StrInsert = Val(Trim(.Item(0, c) & "")) & ","
                             StrColumn = StrColumn + "Rate,"
-                            StrInsert = StrInsert + Val(.Item(r, c + 1) & "") & ","
+                            StrInsert = StrInsert & Val(.Item(r, c + 1) & "") & ","
                             StrColumn = StrColumn + "FrDate,"
                             Dim Refdate As String = ""
                             ' With no date entered, today's date is used both as the inserted
@@ -233,9 +233,9 @@ ERR1:
                                 Refdate = Trim(.Item(r, c + 2) & "")
                             End If
                             StrColumn = StrColumn + "CusCode,"
-                            StrInsert = StrInsert + Val(Trim(.Item(r, 1) & "")) & ","
+                            StrInsert = StrInsert & Val(Trim(.Item(r, 1) & "")) & ","
                             StrColumn = StrColumn + "SubCode,"
-                            StrInsert = StrInsert + Val(Trim(.Item(0, c) & "")) & ","
+                            StrInsert = StrInsert & Val(Trim(.Item(0, c) & "")) & ","
                             StrColumn = StrColumn + "Active,"
                             StrInsert = StrInsert + "'Y',"
                             StrColumn = StrColumn + "updated,"

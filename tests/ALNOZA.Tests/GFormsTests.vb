@@ -1,10 +1,11 @@
 ''' <summary>Issue 12 (group G): gate pass, entry pass, data receive, rate masters and controls, OTP settings, date change.</summary>
 Public Class GFormsTests
-    ''' <summary>The login, and the labels and year dates the login leaves on its forms.</summary>
+    ''' <summary>The login, the year dates it leaves on MainForm, and MainForm shown (its MDI children load only then).</summary>
     Private Sub Begin(Optional ByVal user As String = "1")
         Login()
-        frmSKSUNMAIN.lblusercode.Text = user : frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
+        frmSKSUNMAIN.lblusercode.Text = user
         MainForm.DtpFinancialYearFrDate.Value = FrDate : MainForm.DtpFinancialYearToDate.Value = ToDate
+        MainForm.Show()
     End Sub
 
     ''' <summary>Picks the list entry that starts with the name, as a user picks it after F1.</summary>
@@ -178,15 +179,15 @@ Public Class GFormsTests
         For Each rate As String In {"650", "700"}
             Click(f.CmdAdd)
             Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS") : Press(f.CmbParty, Keys.Enter)
-            f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
-            Pick(f.CboProduct, "20MM JELLY") : Press(f.CboProduct, Keys.Enter)
+            Press(f.CboProduct, Keys.F1)
+            Pick(f.CboProduct, "GRAVEL") : Press(f.CboProduct, Keys.Enter)
             f.TxtRate.Text = rate
             Answers.Enqueue("Yes")
             Press(f.TxtRate, Keys.Enter)
         Next
         Assert.Contains("Rate Master UpDate Success", Seen)
-        Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=1 and Active='Y'"))
-        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=1 and Active='N' and de='Y' and Rate=650"))
+        Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='N' and de='Y' and Rate=650"))
         ' View, then delete the live rate.
         Press(f.CmbEParty, Keys.F1) : Pick(f.CmbEParty, "RAMU TRADERS")
         Click(f.CmdView)
@@ -195,7 +196,7 @@ Public Class GFormsTests
         f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
         Answers.Enqueue("Yes")
         Press(f.DataProduct, Keys.Delete)
-        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=1 and Active='Y'"))
+        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
     End Sub
 
     <Fact>
@@ -204,8 +205,8 @@ Public Class GFormsTests
         MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
         Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
         Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS")
-        f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
-        Pick(f.CboProduct, "20MM JELLY")
+        Press(f.CboProduct, Keys.F1)
+        Pick(f.CboProduct, "GRAVEL")
         f.TxtRate.Text = ""
         Press(f.TxtRate, Keys.Enter)
         Assert.Contains("Invalid Rate", Seen)
@@ -217,12 +218,12 @@ Public Class GFormsTests
         MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
         Dim f As FrmRateMasterAll = FrmRateMasterAll
         Click(f.CmdAdd)
-        f.CboProduct = FillComboBox1(f.CboProduct, "select SubProName Name,SubCode Code from SubProduct", HeadMainCon, "", 1)
+        Press(f.CboProduct, Keys.F1)
         Pick(f.CboProduct, "40MM JELLY") : Press(f.CboProduct, Keys.Enter)
         f.TxtRate.Text = "540"
         Answers.Enqueue("Yes")
         Press(f.TxtRate, Keys.Enter)
-        Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=2 and Active='Y'"))
+        Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=41 and Active='Y'"))
         Click(f.CmdView)
         Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
     End Sub
@@ -233,14 +234,14 @@ Public Class GFormsTests
         Begin()
         MainForm.MnuMeterialSalesControl_Click(MainForm.MnuMeterialSalesControl, EventArgs.Empty)
         Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmMeterialSalesControl.MsfReport
-        Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "20MM JELLY")
-        Assert.Equal(1.0, Val(g.Item(0, c - 1) & ""))
+        Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "GRAVEL")
+        Assert.Equal(42.0, Val(g.Item(0, c - 1) & ""))
         g.Item(r, c) = "2.5"
         Answers.Enqueue("Yes")
         Click(FrmMeterialSalesControl.cmdSave)
         Assert.Contains("Sales Rate Control Master UpDate Success", Seen)
-        Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=1 and Active='Y'"))
-        Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=2 and Active='Y'"))
+        Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=42 and Active='Y'"))
+        Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=41 and Active='Y'"))
         Assert.Equal(2.5, Val(g.Item(GridRow(g, "RAMU TRADERS"), c) & ""))
     End Sub
 
@@ -256,8 +257,8 @@ Public Class GFormsTests
         Answers.Enqueue("Yes")
         Click(FrmRateCreditControl.cmdSave)
         Assert.Contains("Rate Master UpDate Success", Seen)
-        Assert.Equal(35000.0, Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=2"))
-        Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=2 and SubCode=2 and Active='Y'"))
+        Assert.Equal(35000.0, CDbl(Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=2")))
+        Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=2 and SubCode=41 and Active='Y'"))
     End Sub
 
     <Fact>
@@ -265,11 +266,11 @@ Public Class GFormsTests
         Begin()
         MainForm.MnuRateMasterDeliverySales_Click(MainForm.MnuRateMasterDeliverySales, EventArgs.Empty)
         Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmRateCreditControlDeliverySales.MsfReport
-        Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "20MM JELLY")
+        Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "GRAVEL")
         g.Item(r, c) = "720" : g.Item(r, c + 1) = "14/Dec/2026"
         Answers.Enqueue("Yes")
         Click(FrmRateCreditControlDeliverySales.cmdSave)
-        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=1 and SubCode=1 and Active='Y'"))
+        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=1 and SubCode=42 and Active='Y'"))
     End Sub
 
     <Fact>
