@@ -185,6 +185,8 @@ INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, 
   VALUES (1, 'BILLNO:5 DATE: 14/Dec/2026 RATE BELOW LIMIT', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:15 AM', 'SALES', 'N')
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'CREDIT LIMIT EXCEEDED FOR SIVA STORES', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:20 AM', 'SALES', '')
+INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
+  VALUES (1, 'DISCOUNT ABOVE LIMIT FOR RAMU TRADERS', 'COUNTER2', '2', '14/Dec/2026', '14/Dec/2026 10:25 AM', 'SALES', 'N')
 GO
 -- EstSales: made here by 10-start.sql; the move variant's columns, and this site's TRANDB copy of it.
 ALTER TABLE EstSales ADD BillNo varchar(30)

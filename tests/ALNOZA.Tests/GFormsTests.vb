@@ -188,12 +188,15 @@ Public Class GFormsTests
         Assert.Contains("Rate Master UpDate Success", Seen)
         Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
         Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='N' and de='Y' and Rate=650"))
-        ' View, then delete the live rate.
+        ' View, edit (R) and delete the live rate.
         Press(f.CmbEParty, Keys.F1) : Pick(f.CmbEParty, "RAMU TRADERS")
         Click(f.CmdView)
         Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.Equal(700.0, CDbl(f.DataProduct.Item("Rate", 0).Value))
         f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
+        Answers.Enqueue("720")
+        Press(f.DataProduct, Keys.R)
+        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=42 and Active='Y' and Edi='Y'"))
         Answers.Enqueue("Yes")
         Press(f.DataProduct, Keys.Delete)
         Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
@@ -292,6 +295,61 @@ Public Class GFormsTests
         Assert.Contains("Save Success", Seen)
         Assert.Equal("Y", Scalar(MAINDB, "select Visible from SecurityMast where ControlCode='SALESOTP'"))
         Assert.Equal("N", Scalar(MAINDB, "select Access from SecurityMast where ControlCode='PAYMENTOTP'"))
+    End Sub
+
+    ' FrmAuthentication
+    Private Function OpenRequests() As DataGridView
+        MainForm.MnuAuthentication_Click(MainForm.MnuAuthentication, EventArgs.Empty)
+        Click(FrmAuthentication.CmdGenerate)
+        Return FrmAuthentication.DataProduct
+    End Function
+
+    ''' <summary>Puts the cursor on the request whose Details start with the text.</summary>
+    Private Sub SelectRequest(ByVal grid As DataGridView, ByVal details As String)
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) (r.Cells("Details").Value & "").StartsWith(details))
+        grid.CurrentCell = row.Cells("Details")
+    End Sub
+
+    <Fact>
+    Public Sub PendingRequestsAreListedAndApproved()
+        Begin()
+        Dim g As DataGridView = OpenRequests()
+        Dim pending As Integer = Scalar(BACKDB, "select count(*) from Authentication where isnull(AcceptYN,'') in ('N','')")
+        Assert.Equal(pending, g.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Equal("ADMIN", g.Item("OperName", 0).Value & "")
+        SelectRequest(g, "CREDIT LIMIT EXCEEDED")
+        Press(g, Keys.Y)
+        Assert.Equal("Y", Scalar(BACKDB, "select AcceptYN from Authentication where Details like 'CREDIT LIMIT%'"))
+        Assert.Equal(1.0, CDbl(Scalar(BACKDB, "select AcceptOper_Code from Authentication where Details like 'CREDIT LIMIT%'")))
+        Assert.Equal(pending - 1, g.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+    End Sub
+
+    <Fact>
+    Public Sub RequestIsRejectedWithAReason()
+        Begin()
+        Dim g As DataGridView = OpenRequests()
+        SelectRequest(g, "DISCOUNT ABOVE LIMIT")
+        Answers.Enqueue("")
+        Press(g, Keys.R)
+        Assert.Contains("Invalid Reason", Seen)
+        Answers.Enqueue("RATE TOO LOW")
+        Press(g, Keys.R)
+        Assert.Equal("R", Scalar(BACKDB, "select AcceptYN from Authentication where Details like 'DISCOUNT ABOVE%'"))
+        Assert.Equal("RATE TOO LOW", Scalar(BACKDB, "select RejectReason from Authentication where Details like 'DISCOUNT ABOVE%'"))
+    End Sub
+
+    <Fact>
+    Public Sub RequestOpensItsBill()
+        Begin()
+        Dim g As DataGridView = OpenRequests()
+        SelectRequest(g, "BILLNO:5")
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {EventArgs.Empty})
+        Assert.Equal("AUTHENTICATION", ReturnSet)
+        Assert.True(FrmCrusherSales.ViewDate)
+        Assert.Equal("SA2627-5", FrmCrusherSales.MsfView.Item(1, 0) & "")
+        Assert.Equal("RAMU TRADERS", FrmCrusherSales.MsfView.Item(1, 4) & "")
+        Assert.Equal(8500.0, Val(FrmCrusherSales.MsfView.Item(1, 7) & ""))
+        ReturnSet = ""
     End Sub
 
     ' FrmDateChange
