@@ -2,6 +2,16 @@
 ''' The program's default form instances (My.Forms of ALNOZA), so that tests name a form as the program does.
 ''' </summary>
 Public Module DefaultInstances
+    Public ReadOnly Property DieselOilExpenses As ALNOZA.DieselOilExpenses
+        Get
+            Return ALNOZA.My.MyProject.Forms.DieselOilExpenses
+        End Get
+    End Property
+    Public ReadOnly Property FrmBarrelToEquipMent As ALNOZA.FrmBarrelToEquipMent
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmBarrelToEquipMent
+        End Get
+    End Property
     Public ReadOnly Property FrmCellActivationReport As ALNOZA.FrmCellActivationReport
         Get
             Return ALNOZA.My.MyProject.Forms.FrmCellActivationReport
@@ -27,9 +37,44 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmDeliverySalesFile
         End Get
     End Property
+    Public ReadOnly Property FrmDieselIssue As ALNOZA.FrmDieselIssue
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDieselIssue
+        End Get
+    End Property
+    Public ReadOnly Property FrmDieselPurchaseAndDistribution As ALNOZA.FrmDieselPurchaseAndDistribution
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDieselPurchaseAndDistribution
+        End Get
+    End Property
+    Public ReadOnly Property FrmDieselReport As ALNOZA.FrmDieselReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDieselReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmDOPRateMaster As ALNOZA.FrmDOPRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDOPRateMaster
+        End Get
+    End Property
     Public ReadOnly Property FrmDriversAccount As ALNOZA.FrmDriversAccount
         Get
             Return ALNOZA.My.MyProject.Forms.FrmDriversAccount
+        End Get
+    End Property
+    Public ReadOnly Property FrmEquipmentReportS As ALNOZA.FrmEquipmentReportS
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmEquipmentReportS
+        End Get
+    End Property
+    Public ReadOnly Property FrmEquipmentsReport As ALNOZA.FrmEquipmentsReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmEquipmentsReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmExplosiveReport As ALNOZA.FrmExplosiveReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmExplosiveReport
         End Get
     End Property
     Public ReadOnly Property FrmFinanceLoanMaster As ALNOZA.FrmFinanceLoanMaster
@@ -112,9 +157,39 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmStatement
         End Get
     End Property
+    Public ReadOnly Property FrmSubDivisionRateMaster As ALNOZA.FrmSubDivisionRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmSubDivisionRateMaster
+        End Get
+    End Property
     Public ReadOnly Property FrmTaxShow As ALNOZA.FrmTaxShow
         Get
             Return ALNOZA.My.MyProject.Forms.FrmTaxShow
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehiclePaymentReport As ALNOZA.FrmVehiclePaymentReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehiclePaymentReport
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehiclePL As ALNOZA.FrmVehiclePL
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehiclePL
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleProfitLoss As ALNOZA.FrmVehicleProfitLoss
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleProfitLoss
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleRateMaster As ALNOZA.FrmVehicleRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmVehicleTrans As ALNOZA.FrmVehicleTrans
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmVehicleTrans
         End Get
     End Property
     Public ReadOnly Property FrmVoucher As ALNOZA.FrmVoucher
