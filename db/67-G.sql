@@ -39,9 +39,32 @@ GO
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (41, '40MM JELLY', 1, 'METERIAL', 'Y', 41, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (42, 'GRAVEL', 1, 'METERIAL', 'Y', 42, 'Y')
 GO
-CREATE TABLE RateMaster (Rno int IDENTITY(1,1), ProCode int, SubCode int, CusCode int, Rate float, FrDate datetime,
-  Active varchar(1), de varchar(1), Edi varchar(1), upstaff int, updated datetime, uptime varchar(20),
-  EdiStaff int, EdiDated datetime, EdiTime varchar(20), destaff int, dedated datetime, detime varchar(20))
+-- RateMaster: made by an earlier file; the columns these forms add:
+ALTER TABLE RateMaster ADD CusCode int
+GO
+ALTER TABLE RateMaster ADD Rate float
+GO
+ALTER TABLE RateMaster ADD FrDate datetime
+GO
+ALTER TABLE RateMaster ADD Edi varchar(1)
+GO
+ALTER TABLE RateMaster ADD upstaff int
+GO
+ALTER TABLE RateMaster ADD updated datetime
+GO
+ALTER TABLE RateMaster ADD uptime varchar(20)
+GO
+ALTER TABLE RateMaster ADD EdiStaff int
+GO
+ALTER TABLE RateMaster ADD EdiDated datetime
+GO
+ALTER TABLE RateMaster ADD EdiTime varchar(20)
+GO
+ALTER TABLE RateMaster ADD destaff int
+GO
+ALTER TABLE RateMaster ADD dedated datetime
+GO
+ALTER TABLE RateMaster ADD detime varchar(20)
 GO
 CREATE TABLE RateMasterDeliverySales (Rno int IDENTITY(1,1), ProCode int, SubCode int, CusCode int, Rate float, FrDate datetime,
   Active varchar(1), de varchar(1), upstaff int, updated datetime, uptime varchar(20), destaff int, dedated datetime, detime varchar(20))
@@ -54,8 +77,6 @@ INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUE
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES (1, 'MnuRateMasterDeliverySales', 'Y', 'Y', 'Y')
 GO
 -- Operator: made by an earlier file; the columns these forms add:
-ALTER TABLE Operator ADD de varchar(1)
-GO
 ALTER TABLE Operator ADD Transfered varchar(1)
 GO
 -- Branch: made by an earlier file, with every column these forms use.
@@ -69,10 +90,6 @@ GO
 CREATE TABLE CollectionMaster (CollCode int, CollName varchar(100), de varchar(1), Transfered varchar(1))
 GO
 -- CashCounter: made by an earlier file; the columns these forms add:
-ALTER TABLE CashCounter ADD CashCounterCode varchar(20)
-GO
-ALTER TABLE CashCounter ADD Active varchar(1)
-GO
 ALTER TABLE CashCounter ADD BckUp varchar(1)
 GO
 -- Category: made by an earlier file; the columns these forms add:
@@ -82,7 +99,10 @@ CREATE TABLE TagType (TagTypeCode int, TagTypeName varchar(100), Active varchar(
 GO
 CREATE TABLE SizeMaster (SizeCode int, SizeName varchar(100), Active varchar(1), BckUp varchar(1))
 GO
-CREATE TABLE LinkProduct (ProCode int, LinkName varchar(100), Active varchar(1), BckUp varchar(1))
+-- LinkProduct: made by an earlier file; the columns these forms add:
+ALTER TABLE LinkProduct ADD Active varchar(1)
+GO
+ALTER TABLE LinkProduct ADD BckUp varchar(1)
 GO
 CREATE TABLE LinkAcHead (CusCode int, LinkName varchar(100), Active varchar(1), BckUp varchar(1))
 GO
@@ -171,8 +191,6 @@ CREATE TABLE NonTagStone (RDate datetime, Counter int, Certificate varchar(10), 
 GO
 -- OutStanding: made by an earlier file; the columns these forms add:
 ALTER TABLE OutStanding ADD BckUp varchar(1)
-GO
-ALTER TABLE OutStanding ADD Transfered varchar(1)
 GO
 
 USE ALNOZABACK
