@@ -77,6 +77,17 @@ Public Class GFormsTests
     End Sub
 
     <Fact>
+    Public Sub GatePassExportNeedsAFile()
+        Begin()
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Click(FrmGatePass.cmdReport)
+        Click(FrmGatePass.CmdView)
+        Press(FrmGatePass.MsfReport, Keys.F4)
+        Assert.Contains("Save As", Seen)
+        Assert.Contains("InValid File", Seen)
+    End Sub
+
+    <Fact>
     Public Sub GatePassEntryNeedsAName()
         Begin()
         MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
