@@ -12,6 +12,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
         End Get
     End Property
+    Public ReadOnly Property FrmAuthentication As ALNOZA.FrmAuthentication
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAuthentication
+        End Get
+    End Property
     Public ReadOnly Property FrmBarrelToEquipMent As ALNOZA.FrmBarrelToEquipMent
         Get
             Return ALNOZA.My.MyProject.Forms.FrmBarrelToEquipMent
@@ -35,6 +40,16 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmDailyProduction As ALNOZA.FrmDailyProduction
         Get
             Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
+        End Get
+    End Property
+    Public ReadOnly Property FrmDataReceive As ALNOZA.FrmDataReceive
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDataReceive
+        End Get
+    End Property
+    Public ReadOnly Property FrmDateChange As ALNOZA.FrmDateChange
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDateChange
         End Get
     End Property
     Public ReadOnly Property FrmDayRep As ALNOZA.FrmDayRep
@@ -77,6 +92,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmDriversAccount
         End Get
     End Property
+    Public ReadOnly Property FrmEntryPass As ALNOZA.FrmEntryPass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmEntryPass
+        End Get
+    End Property
     Public ReadOnly Property FrmEquipmentReportS As ALNOZA.FrmEquipmentReportS
         Get
             Return ALNOZA.My.MyProject.Forms.FrmEquipmentReportS
@@ -95,6 +115,16 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmFinanceLoanMaster As ALNOZA.FrmFinanceLoanMaster
         Get
             Return ALNOZA.My.MyProject.Forms.FrmFinanceLoanMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmGate As ALNOZA.FrmGate
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGate
+        End Get
+    End Property
+    Public ReadOnly Property FrmGatePass As ALNOZA.FrmGatePass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGatePass
         End Get
     End Property
     Public ReadOnly Property FrmHelp As ALNOZA.FrmHelp
@@ -122,6 +152,16 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmMasterImport
         End Get
     End Property
+    Public ReadOnly Property FrmMeterialRateMaster As ALNOZA.FrmMeterialRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmMeterialSalesControl As ALNOZA.FrmMeterialSalesControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialSalesControl
+        End Get
+    End Property
     Public ReadOnly Property FrmMonthlyRegister As ALNOZA.FrmMonthlyRegister
         Get
             Return ALNOZA.My.MyProject.Forms.FrmMonthlyRegister
@@ -140,6 +180,11 @@ Public Module DefaultInstances
     Public ReadOnly Property frmOperator As ALNOZA.frmOperator
         Get
             Return ALNOZA.My.MyProject.Forms.frmOperator
+        End Get
+    End Property
+    Public ReadOnly Property FrmOTPSettings As ALNOZA.FrmOTPSettings
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmOTPSettings
         End Get
     End Property
     Public ReadOnly Property FrmPartyDetails As ALNOZA.FrmPartyDetails
@@ -165,6 +210,21 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmPurchaseRateMaster As ALNOZA.FrmPurchaseRateMaster
         Get
             Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControl As ALNOZA.FrmRateCreditControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControl
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControlDeliverySales As ALNOZA.FrmRateCreditControlDeliverySales
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControlDeliverySales
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateMasterAll As ALNOZA.FrmRateMasterAll
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateMasterAll
         End Get
     End Property
     Public ReadOnly Property FrmSalesCompareReport As ALNOZA.FrmSalesCompareReport
