@@ -61,13 +61,15 @@ Public Class Engine
         End If
         If InTran Then RollbackTran()
         Close()
-        conn = New SqliteConnection("Data Source=" & f & ";Version=3;")
+        ' WAL (Mono.Data.Sqlite sets the connection string's journal mode on open, Delete unless told): readers and
+        ' the writer of a database do not wait on each other, as under SQL Server's row locks
+        conn = New SqliteConnection("Data Source=" & f & ";Version=3;Journal Mode=WAL;")
         conn.Open()
         CurrentDb = DbName(f)
         attached.Clear() : useOrder.Clear()
         Run("PRAGMA busy_timeout=15000")
         ' the databases of the conventions (the company's prefix) first; three places stay free for the ones a
-        ' statement names, which a transaction (BEGIN IMMEDIATE holds every attached database) cannot make room for
+        ' statement names, which a transaction (it holds the databases it used) may not be able to make room for
         Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
         For Each other In Directory.GetFiles(folder, "*.db").OrderBy(Function(x) If(DbName(x).StartsWith(pre, StringComparison.OrdinalIgnoreCase), 0, 1)).ThenBy(Function(x) DbName(x), StringComparer.OrdinalIgnoreCase)
             If other <> f AndAlso attached.Count < 6 Then Attach(other)
@@ -121,6 +123,7 @@ Public Class Engine
             If attached.Count >= 9 Then Throw New SqlError(50000, "Database '" & n & "' cannot be opened beside the " & attached.Count & " others this connection uses.")
         End If
         Run("ATTACH DATABASE '" & f.Replace("'", "''") & "' AS " & Rewriter.Q(n))
+        Try : Run("PRAGMA " & Rewriter.Q(n) & ".journal_mode=WAL") : Catch : End Try
         attached(n) = n
         useOrder.Add(n)
     End Sub
@@ -142,7 +145,7 @@ Public Class Engine
     End Sub
 
     Private Sub CreateDbFile(f As String)
-        Using c As New SqliteConnection("Data Source=" & f & ";Version=3;")
+        Using c As New SqliteConnection("Data Source=" & f & ";Version=3;Journal Mode=WAL;")
             c.Open()
             For Each s In {"PRAGMA journal_mode=WAL",
                            "CREATE TABLE IF NOT EXISTS __rules (name TEXT PRIMARY KEY COLLATE NOCASE, cond TEXT)",
@@ -322,7 +325,7 @@ Public Class Engine
     ' ---------------- transactions ----------------
     Public Sub BeginTran()
         If InTran Then tranDepth += 1 : Return
-        ' BEGIN IMMEDIATE holds every attached database: leave places free for the ones the transaction names
+        ' a database the transaction has read or written cannot be let go: leave places free for the ones it names
         Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
         For Each x In useOrder.OrderBy(Function(n) If(n.StartsWith(pre, StringComparison.OrdinalIgnoreCase), 1, 0)).ToList()
             If attached.Count <= 6 Then Exit For
@@ -332,7 +335,15 @@ Public Class Engine
             Catch ex As SqliteException
             End Try
         Next
-        Run("BEGIN IMMEDIATE")
+        ' the connection's own database is locked for writing at once, the others only when a statement writes
+        ' them, so two connections' transactions on different databases do not wait on each other
+        Run("BEGIN")
+        Try
+            Run("UPDATE main.__rules SET name = name WHERE 0")
+        Catch
+            Try : Run("ROLLBACK") : Catch : End Try
+            Throw
+        End Try
         InTran = True : tranDepth = 1
     End Sub
     Public Sub CommitTran()
