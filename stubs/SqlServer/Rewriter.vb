@@ -246,6 +246,7 @@ Public Class Rewriter
     ' ---------------- expressions ----------------
     ' rewrites [s,e) of one level: compound members, TOP, then the token run
     Public Function Expr(t As List(Of Tok), s As Integer, e As Integer) As String
+        OrderByPositions(t, s, e)
         ' members of a compound select
         Dim seps As New List(Of Integer())
         Dim i = s
@@ -269,6 +270,44 @@ Public Class Rewriter
         sb.Append(Member(t, st, e, True))
         Return sb.ToString()
     End Function
+
+    ' ORDER BY name: SQL Server takes a select-list column of that name (S.SubCode) before the tables' columns
+    ' (SQLite finds SubCode ambiguous in S, V and T): the name becomes the column's position
+    Private Sub OrderByPositions(t As List(Of Tok), s As Integer, e As Integer)
+        Dim ob = FindKw(t, s, e, "ORDER")
+        If ob < 0 OrElse ob + 1 >= e OrElse Not t(ob + 1).IsKw("BY") Then Return
+        Dim sel = FindKw(t, s, ob, "SELECT")
+        If sel < 0 Then Return
+        Dim a = sel + 1
+        If a < ob AndAlso t(a).IsKw("DISTINCT", "ALL") Then a += 1
+        If a < ob AndAlso t(a).IsKw("TOP") Then
+            a = NextAt(t, a + 1)
+            If a < ob AndAlso t(a).IsKw("PERCENT") Then a += 1
+            If a + 1 < ob AndAlso t(a).IsKw("WITH") AndAlso t(a + 1).IsKw("TIES") Then a += 2
+        End If
+        Dim b = FindKw(t, a, ob, "FROM", "INTO", "WHERE", "GROUP", "UNION", "EXCEPT", "INTERSECT")
+        If b < 0 Then b = ob
+        Dim names As New List(Of String)
+        For Each it In SplitCommas(t, a, b)
+            Dim x = it(0), y = it(1)
+            If y <= x Then Return
+            If t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" Then Return
+            Dim nm As String = Nothing
+            If y - x >= 2 AndAlso (t(y - 1).Kind = TK.Ident OrElse t(y - 1).Kind = TK.QIdent OrElse t(y - 1).Kind = TK.Str) AndAlso t(y - 2).Kind <> TK.Dot AndAlso t(y - 2).Kind <> TK.Op AndAlso Not (t(y - 1).Kind = TK.Ident AndAlso Keywords.Contains(t(y - 1).Text)) Then
+                nm = t(y - 1).Text
+            ElseIf (t(y - 1).Kind = TK.Ident OrElse t(y - 1).Kind = TK.QIdent) AndAlso (y - x = 1 OrElse t(y - 2).Kind = TK.Dot) Then
+                nm = t(y - 1).Text
+            End If
+            names.Add(nm)
+        Next
+        For Each it In SplitCommas(t, ob + 2, e)
+            Dim x = it(0), y = it(1)
+            If y > x AndAlso t(y - 1).IsKw("ASC", "DESC") Then y -= 1
+            If y - x <> 1 OrElse Not (t(x).Kind = TK.Ident OrElse t(x).Kind = TK.QIdent) OrElse (t(x).Kind = TK.Ident AndAlso Keywords.Contains(t(x).Text)) Then Continue For
+            Dim hits = Enumerable.Range(0, names.Count).Where(Function(k) names(k) IsNot Nothing AndAlso names(k).Equals(t(x).Text, StringComparison.OrdinalIgnoreCase)).ToList()
+            If hits.Count = 1 Then t(x) = New Tok(TK.Num, (hits(0) + 1).ToString())
+        Next
+    End Sub
 
     Private Function Member(t As List(Of Tok), s As Integer, e As Integer, compound As Boolean) As String
         Dim skip As New HashSet(Of Integer)
