@@ -469,6 +469,10 @@ Public Class Rewriter
                     Dim d = ParseDate(k.Text)
                     If d.HasValue Then Return "'" & Iso(d.Value) & "'"
                 End If
+                ' compared, a string is case-insensitive as under SQL Server's default collation (also against
+                ' ISNULL(...) or a view's expression, which carry no collation in SQLite)
+                If (s > 0 AndAlso t(s - 1).Kind = TK.Op AndAlso CmpOps.Contains(t(s - 1).Text)) OrElse
+                   (s + 1 < t.Count AndAlso t(s + 1).Kind = TK.Op AndAlso CmpOps.Contains(t(s + 1).Text)) Then Return k.ToString() & " COLLATE NOCASE"
                 Return k.ToString()
             Case TK.Num
                 Return k.Text
@@ -603,7 +607,7 @@ Public Class Rewriter
         End Select
         Dim a = Args(t, lp, rp)
         Select Case f
-            Case "isnull" : Return "ifnull(" & String.Join(", ", a) & ")"
+            Case "isnull" : Return "(ifnull(" & String.Join(", ", a) & ") COLLATE NOCASE)"
             Case "getdate", "sysdatetime", "current_timestamp" : Return "strftime('%Y-%m-%d %H:%M:%f','now','localtime')"
             Case "getutcdate" : Return "strftime('%Y-%m-%d %H:%M:%f','now')"
             Case "len" : Return "tsql('len', " & a(0) & ")"
