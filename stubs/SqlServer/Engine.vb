@@ -31,6 +31,7 @@ Public Class Engine
 
     Public Shared Sub Init()
         SqliteFunction.RegisterFunction(GetType(TsqlFunction))
+        SqliteFunction.RegisterFunction(GetType(TsqlCollation))
     End Sub
 
     Public Sub New(dataFolder As String)

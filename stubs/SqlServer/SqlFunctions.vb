@@ -384,3 +384,21 @@ Public Class TsqlFunction
         End Try
     End Function
 End Class
+
+' NOCASE, as SQL Server's default collation compares: case-insensitive (ASCII letters, as SQLite's own NOCASE)
+' and blind to trailing spaces ('TRANS ' = 'trans'); it replaces SQLite's NOCASE on every connection.
+<SqliteFunction(Name:="NOCASE", FuncType:=FunctionType.Collation)>
+Public Class TsqlCollation
+    Inherits SqliteFunction
+    Public Overrides Function Compare(param1 As String, param2 As String) As Integer
+        Return String.CompareOrdinal(Fold(param1), Fold(param2))
+    End Function
+    Private Shared Function Fold(s As String) As String
+        If s Is Nothing Then Return ""
+        Dim b As New StringBuilder(s.TrimEnd(" "c))
+        For i = 0 To b.Length - 1
+            If b(i) >= "A"c AndAlso b(i) <= "Z"c Then b(i) = ChrW(AscW(b(i)) + 32)
+        Next
+        Return b.ToString()
+    End Function
+End Class
