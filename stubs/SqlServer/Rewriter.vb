@@ -497,6 +497,11 @@ Public Class Rewriter
                 parts.Add(New Tok(TK.Ident, ""))
             End If
         End While
+        ' INSERT [INTO] db.dbo.Table(cols): a table and its column list, not a function call
+        If i < e AndAlso t(i).Kind = TK.LP AndAlso s > 0 AndAlso t(s - 1).IsKw("INTO", "INSERT") Then
+            Dim rp = MatchParen(t, i)
+            Return Name(parts, t, i) & " (" & Expr(t, i + 1, rp) & ")"
+        End If
         If i < e AndAlso t(i).Kind = TK.LP Then
             Dim fname = parts(parts.Count - 1).Text
             Return FuncCall(fname, t, i, MatchParen(t, i))
