@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports ALNOZA.My.MyProject
 
 ''' <summary>Group C (issue 9): vehicle rates, sub-division rates and the vehicle reports, opened from MainForm's menu, on the seed of db/63-C.sql.</summary>
@@ -143,7 +145,7 @@ Public Class CFormsTests
         Assert.False(f.DataGridView1.Columns("SAL %").Visible)
     End Sub
 
-    <Fact(Skip:="The SQL Server stand-in attaches at most 9 other databases to a connection and cannot attach one inside a transaction: the save's INSERT INTO ALNOZAMAIN.dbo.SubRateMaster on TranCon fails with ""Database 'ALNOZAMAIN' was created after this connection's transaction began""")>
+    <Fact>
     Public Sub SubDivisionRateSavesRates()
         Dim f = SubDivision()
         Tick(f.CboProduct, "632")
@@ -238,9 +240,9 @@ Public Class CFormsTests
         Assert.Equal(2540.0, CDbl(g(r, 9)))
     End Sub
     ' FrmVehicleProfitLoss
-    Private Shared Function ProfitLoss(ByVal kind As RadioButton) As C1.Win.C1FlexGrid.C1FlexGrid
+    Private Shared Function ProfitLoss(ByVal kind As RadioButton, Optional ByVal month As Integer = 5) As C1.Win.C1FlexGrid.C1FlexGrid
         Dim f = Forms.FrmVehicleProfitLoss
-        f.DtpFrDate.Value = New Date(2026, 5, 1) : f.DtpToDate.Value = New Date(2026, 5, 31)
+        f.DtpFrDate.Value = New Date(2026, month, 1) : f.DtpToDate.Value = New Date(2026, month, Date.DaysInMonth(2026, month))
         f.CboCategory.Text = "" : f.CboProduct.Text = "" : f.CboSubProduct.Text = "TN63 T 1001`6331"
         kind.Checked = True
         Click(f.CmdView)
@@ -282,6 +284,100 @@ Public Class CFormsTests
             Scalar(MAINDB, "update ParamControl set ParamLong=6391 where ParamCode='DRIVERBATACODE'")
         End Try
         Assert.Contains("Please Fill ParamControl Set DRIVERBATACODE Account Code", Dialogs.Seen)
+    End Sub
+    <Fact>
+    Public Sub VehicleProfitLossGivesKmPerLitreOfDiesel()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioDiesel, 6)
+        Assert.Equal("DIESEL", g(0, 7) & "")
+        Dim r As Integer = RowOf(g, 0, "15/Jun/2026") ' full tank again: 400 km on the 20 + 20 litres since the last
+        Assert.Equal("200.00", g(r, 5) & "")
+        Assert.Equal("10400.00", g(r, 8) & "")
+        Assert.Equal("10.00", g(r, 9) & "")
+        r = RowOf(g, 1, "Total")
+        Assert.Equal("400.00", g(r, 5) & "")
+        Assert.Equal("90.00", g(r, 7) & "")
+        Assert.Equal("4.44", g(r, 8) & "")
+        Assert.Equal("10.00", g(r, 9) & "")
+    End Sub
+
+    <Fact>
+    Public Sub VehicleProfitLossShowsTheVehiclesPhoto()
+        Login()
+        Dim photos As String = Path.Combine(Folder, "VehiclePhotos")
+        IO.Directory.CreateDirectory(photos)
+        Using b As New Bitmap(40, 30)
+            b.Save(Path.Combine(photos, "TN63T1001.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Scalar(MAINDB, "update ParamControl set ParamText='" & photos & "' where ParamCode='VEHICLEPICTPATH'")
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim f = Forms.FrmVehicleProfitLoss
+        f.CboProduct.Text = "TIPPER`633" : f.CboSubProduct.Text = "TN63 T 1001`6331"
+        Press(f.CboSubProduct, Keys.Enter)
+        Assert.Equal(40, f.PhotoPicture.Image.Width)
+        Assert.EndsWith("TN63T1001.jpg", f.PhotoPicture.ImageLocation)
+    End Sub
+
+    ''' <summary>Runs the action while answer(box) answers the modal boxes it knows (True); Dialogs the rest.</summary>
+    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
+    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
+        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
+        If b Is Nothing Then Return False
+        b.PerformClick() : Return True
+    End Function
+
+    ' Print and export, once for the group's reports: the vehicle P&L grid
+    <Fact>
+    Public Sub VehicleProfitLossPrintsToThePdfPrinter()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
+        Answering(Function(box) PressButton(box, "OK"), Sub() Press(g, Keys.Control Or Keys.P)) ' the page setup box: OK
+        Dim waited As Integer = 0
+        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
+            Threading.Thread.Sleep(100) : waited += 1
+        End While
+        Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleProfitLossExportsTheGrid()
+        Login()
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
+        Dim file As String = Path.Combine(Folder, "vehicle-pl-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box)
+                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                      If name Is Nothing Then Return False
+                      name.Text = file
+                      Return PressButton(box, "Save")
+                  End Function, Sub() Press(g, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("CURRENT PERIOD", text)
+        Assert.Contains(">12000<", text)
     End Sub
     ' FrmVehicleTrans
     Private Shared Function VehicleTrans() As FrmVehicleTrans
@@ -332,4 +428,118 @@ Public Class CFormsTests
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from StaffAttnd where Oper_Code=631 and isnull(de,'')<>'Y'")))
         Assert.True(Val(Scalar(BACKDB, "select RefNo from EstProductionTran where RecIssNo=" & no & " and Remarks='POSTED'") & "") > 0)
     End Sub
+
+    ''' <summary>The posted sheet's rows in the day's view (DataView), the new row left out.</summary>
+    Private Shared Function Posted(ByVal f As FrmVehicleTrans, ByVal sheet As Integer) As List(Of DataGridViewRow)
+        Return f.DataView.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso Val(x.Cells("RecIssNo").Value & "") = sheet).ToList
+    End Function
+
+    <Fact>
+    Public Sub VehicleTransShowsTheDaysPostedProduction()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 10)
+        Click(f.CmdView)
+        Assert.True(f.DataView.Visible)
+        Dim r = Posted(f, 6301).Single
+        Assert.Equal("EXCAVATOR EX1", r.Cells("Details").Value & "")
+        Assert.Equal(30.0, CDbl(r.Cells("TotTon").Value))
+        Assert.Equal(150.0, CDbl(r.Cells("Amount").Value))
+        Assert.Empty(Posted(f, 6302)) ' the next day's sheet
+        Press(f.DataView, Keys.Escape)
+        Assert.False(f.DataView.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleTransDeletesAPostedSheetOnlyWithThePassword()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 11)
+        Click(f.CmdView)
+        f.DataView.CurrentCell = Posted(f, 6302).Single.Cells("Details")
+        Dialogs.Answers.Enqueue("123")
+        Press(f.DataView, Keys.Delete)
+        Assert.Contains("Enter Password", Dialogs.Seen)
+        Assert.Equal(0, CInt(Scalar(TRANDB, "select count(*) from Production where RecIssNo=6302 and de='Y'")))
+        Dialogs.Answers.Enqueue("***123")
+        Press(f.DataView, Keys.Delete)
+        Assert.Contains("Delete Over", Dialogs.Seen)
+        Assert.Equal("Y", Scalar(TRANDB, "select de from Production where RecIssNo=6302"))
+        Assert.Equal("Y", Scalar(TRANDB, "select de from ProductionTran where RecIssNo=6302"))
+        Assert.Equal("N", Scalar(TRANDB, "select de from Production where RecIssNo=6301"))
+        Assert.Empty(Posted(f, 6302))
+    End Sub
+
+    <Fact>
+    Public Sub VehicleTransAddsAMachineHoursLine()
+        Dim f = VehicleTrans()
+        Click(f.CmdAdd)
+        Press(f.CboMachine, Keys.F1) : Pick(f.CboMachine, "6333")
+        Press(f.CboOperator, Keys.F1) : Pick(f.CboOperator, "631")
+        Pick(f.CboShift, "2")
+        f.TxtStartHrs.Text = "300" : f.TxtEndHrs.Text = "330" : f.TxtHrs.Text = "30" : f.TxtRemark1.Text = "LOADER"
+        Press(f.TxtRemark2, Keys.Enter)
+        Assert.Contains("Invalid Machine Hours", Dialogs.Seen)
+        Dim sheet As String = " from EstProductionTran where RecIssNo=" & f.TxtBillNo.Text & " and isnull(de,'')<>'Y'"
+        Assert.Equal(0, CInt(Scalar(BACKDB, "select count(*)" & sheet)))
+        f.TxtEndHrs.Text = "308" : f.TxtHrs.Text = "8"
+        Dialogs.Answers.Enqueue("No") ' the save that follows the line is declined: the line stays on the sheet
+        Press(f.TxtRemark2, Keys.Enter)
+        Assert.Contains("No Record Save", Dialogs.Seen)
+        Assert.Equal("NONE", Scalar(BACKDB, "select Meterials" & sheet))
+        Assert.Equal(6333.0, CDbl(Scalar(BACKDB, "select MachineCode" & sheet)))
+        Assert.Equal(8.0, CDbl(Scalar(BACKDB, "select Hrs" & sheet)))
+        Assert.Equal(631.0, CDbl(Scalar(BACKDB, "select Oper_Code" & sheet)))
+        Assert.Equal(0, CInt(Scalar(TRANDB, "select count(*) from ProductionTran where Remarks='LOADER'")))
+    End Sub
+
+    ' The e-mail job ends the program (End), so it runs in a process of its own (tests/ChildRunner), on this
+    ' run's SQL Server stand-in, and sends to the mail server stand-in on smtp.gmail.com:587 (scripts/mail-host.sh).
+    <Fact(Skip:="The C1FlexGrid stand-in's CellStyle.Font is Nothing for a style made by Styles.Add (C1 gives the Normal style's font): VehPL's New Font(CE.Font.Name, 14, FontStyle.Bold) (FrmVehicleTrans.9.vb) throws. Passes when the getter returns the grid's font")>
+    Public Sub VehicleTransMailsTheProductionReport()
+        Login()
+        Const pfx As String = "/etc/alnoza-smtp/smtp.pfx"
+        Assert.True(IO.File.Exists(pfx), "run scripts/mail-host.sh as root first (smtp.gmail.com on this machine, the certificate)")
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim box As String = Path.Combine(Folder, "mail")
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "MailServer.exe") & """ 587 """ & box & """ " & pfx)
+        info.UseShellExecute = False : info.RedirectStandardOutput = True
+        Dim server As Process = Process.Start(info)
+        Dim err As String, code As Integer
+        Try
+            Assert.Equal("READY 587", server.StandardOutput.ReadLine())
+            info = New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(CFormsTests).Assembly.Location & """ " & GetType(CFormsTests).FullName & " MailReportInChild " & Port & " """ & Folder & """")
+            info.UseShellExecute = False : info.RedirectStandardError = True
+            Dim child As Process = Process.Start(info)
+            err = child.StandardError.ReadToEnd()
+            child.WaitForExit() : code = child.ExitCode
+        Finally
+            server.Kill()
+        End Try
+        Assert.True(code = 0, "the job did not end (" & code & "): " & err)
+        Dim text As String = File.ReadAllText(Directory.GetFiles(box, "*.eml").Single)
+        Assert.Contains("Subject: PRODUCTION REPORT ON 10/May/2026", text)
+        Assert.Contains("To: production.reports@mail.example", text)
+        Assert.Contains("X-Authenticated-User: alnoza.reports@mail.example", text)
+        ' the day's loader and tipper: 4 vehicle hours at 500 and 6 machine hours at 1200 for 30 tons
+        Assert.Contains(">9200<", Attached(text, "Email.Xls"))
+        Assert.Contains(">306.67<", Attached(text, "Email.Xls"))
+        Assert.Contains(">1450<", Attached(text, "EmailPL.Xls")) ' the tipper's May expenses
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from EmailTable where Message like '% 10/May/2026 Day 3 Trips 30.000 Cub.M   By ADMIN' and PORTNO='0' and ProjectCode=10 and SEND='Y' and EmailID='production.reports@mail.example'")))
+    End Sub
+
+    ''' <summary>The child's part: the form as MainForm opens it, the day set, the (hidden) mail button's click.</summary>
+    Public Shared Sub MailReportInChild(ByVal args() As String)
+        Port = CInt(args(0)) : Folder = args(1)
+        GetType(Session).GetField("Server", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Process.GetCurrentProcess()) ' the parent's server
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 10)
+        Click(f.CmdSMS)
+        Console.Error.WriteLine("boxes: " & String.Join(" | ", Dialogs.Seen))
+    End Sub
+
+    ''' <summary>The text of a message's base64 attachment.</summary>
+    Private Shared Function Attached(ByVal message As String, ByVal name As String) As String
+        Dim m As Match = Regex.Match(message, "filename=""?" & Regex.Escape(name) & """?\r\n\r\n(?<b>[A-Za-z0-9+/=\r\n]+?)\r\n\r\n")
+        Assert.True(m.Success, name & " is not attached")
+        Return Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups("b").Value.Replace(vbCrLf, "")))
+    End Function
 End Class
