@@ -479,6 +479,8 @@ Public Class Rewriter
             Case TK.Var
                 If k.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then Return "last_insert_rowid()"
                 If k.Text.StartsWith("@@") Then Return "NULL"
+                ' a string parameter compared with a datetime column is a date, as SQL Server converts it
+                If DateContext(t, s) Then Return "tsql('todate', " & k.Text & ")"
                 Return k.Text
         End Select
         If k.IsKw("CASE") Then
@@ -522,6 +524,12 @@ Public Class Rewriter
         ' col BETWEEN 'x' AND 'y'
         If i >= 2 AndAlso t(i - 1).IsKw("BETWEEN") AndAlso IsDateName(t(i - 2)) Then Return True
         If i >= 4 AndAlso t(i - 1).IsKw("AND") AndAlso t(i - 3).IsKw("BETWEEN") AndAlso IsDateName(t(i - 4)) Then Return True
+        ' 'x' BETWEEN col AND col
+        If i + 2 < t.Count AndAlso t(i + 1).IsKw("BETWEEN") Then
+            Dim j = i + 2
+            While j + 2 < t.Count AndAlso t(j + 1).Kind = TK.Dot : j += 2 : End While
+            If IsDateName(t(j)) Then Return True
+        End If
         Return False
     End Function
 
