@@ -246,6 +246,7 @@ Public Class Rewriter
     ' ---------------- expressions ----------------
     ' rewrites [s,e) of one level: compound members, TOP, then the token run
     Public Function Expr(t As List(Of Tok), s As Integer, e As Integer) As String
+        OrderByPositions(t, s, e)
         ' members of a compound select
         Dim seps As New List(Of Integer())
         Dim i = s
@@ -270,8 +271,61 @@ Public Class Rewriter
         Return sb.ToString()
     End Function
 
+    ' ORDER BY name: SQL Server takes a select-list column of that name (S.SubCode) before the tables' columns
+    ' (SQLite finds SubCode ambiguous in S, V and T): the name becomes the column's position
+    Private Sub OrderByPositions(t As List(Of Tok), s As Integer, e As Integer)
+        Dim ob = FindKw(t, s, e, "ORDER")
+        If ob < 0 OrElse ob + 1 >= e OrElse Not t(ob + 1).IsKw("BY") Then Return
+        Dim sel = FindKw(t, s, ob, "SELECT")
+        If sel < 0 Then Return
+        Dim a = sel + 1
+        If a < ob AndAlso t(a).IsKw("DISTINCT", "ALL") Then a += 1
+        If a < ob AndAlso t(a).IsKw("TOP") Then
+            a = NextAt(t, a + 1)
+            If a < ob AndAlso t(a).IsKw("PERCENT") Then a += 1
+            If a + 1 < ob AndAlso t(a).IsKw("WITH") AndAlso t(a + 1).IsKw("TIES") Then a += 2
+        End If
+        Dim b = FindKw(t, a, ob, "FROM", "INTO", "WHERE", "GROUP", "UNION", "EXCEPT", "INTERSECT")
+        If b < 0 Then b = ob
+        Dim names As New List(Of String)
+        For Each it In SplitCommas(t, a, b)
+            Dim x = it(0), y = it(1)
+            If y <= x Then Return
+            If t(y - 1).Kind = TK.Op AndAlso t(y - 1).Text = "*" Then Return
+            Dim nm As String = Nothing
+            If y - x >= 2 AndAlso (t(y - 1).Kind = TK.Ident OrElse t(y - 1).Kind = TK.QIdent OrElse t(y - 1).Kind = TK.Str) AndAlso t(y - 2).Kind <> TK.Dot AndAlso t(y - 2).Kind <> TK.Op AndAlso Not (t(y - 1).Kind = TK.Ident AndAlso Keywords.Contains(t(y - 1).Text)) Then
+                nm = t(y - 1).Text
+            ElseIf (t(y - 1).Kind = TK.Ident OrElse t(y - 1).Kind = TK.QIdent) AndAlso (y - x = 1 OrElse t(y - 2).Kind = TK.Dot) Then
+                nm = t(y - 1).Text
+            End If
+            names.Add(nm)
+        Next
+        For Each it In SplitCommas(t, ob + 2, e)
+            Dim x = it(0), y = it(1)
+            If y > x AndAlso t(y - 1).IsKw("ASC", "DESC") Then y -= 1
+            If y - x <> 1 OrElse Not (t(x).Kind = TK.Ident OrElse t(x).Kind = TK.QIdent) OrElse (t(x).Kind = TK.Ident AndAlso Keywords.Contains(t(x).Text)) Then Continue For
+            Dim hits = Enumerable.Range(0, names.Count).Where(Function(k) names(k) IsNot Nothing AndAlso names(k).Equals(t(x).Text, StringComparison.OrdinalIgnoreCase)).ToList()
+            If hits.Count = 1 Then t(x) = New Tok(TK.Num, (hits(0) + 1).ToString())
+        Next
+    End Sub
+
+    Private Shared Function IsPlainName(t As List(Of Tok), x As Integer, y As Integer) As Boolean
+        If y <= x OrElse (y - x) Mod 2 = 0 Then Return False
+        For k = x To y - 1
+            If (k - x) Mod 2 = 1 Then
+                If t(k).Kind <> TK.Dot Then Return False
+            ElseIf t(k).Kind = TK.Ident Then
+                If Keywords.Contains(t(k).Text) OrElse t(k).IsKw("NULL") Then Return False
+            ElseIf t(k).Kind <> TK.QIdent Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
     Private Function Member(t As List(Of Tok), s As Integer, e As Integer, compound As Boolean) As String
         Dim skip As New HashSet(Of Integer)
+        Dim names As New Dictionary(Of Integer, String)
         Dim limit As String = Nothing
         Dim sel = FindKw(t, s, e, "SELECT")
         If sel >= 0 Then
@@ -295,15 +349,22 @@ Public Class Rewriter
                 End If
                 If k < e AndAlso t(k).IsKw("WITH") AndAlso k + 1 < e AndAlso t(k + 1).IsKw("TIES") Then skip.Add(k) : skip.Add(k + 1)
                 limit = nTxt
+                j = k
             End If
+            ' a plain column in the select list is named as written (select km: "km"), SQLite would name it as declared
+            Dim b = FindKw(t, j, e, "FROM", "INTO", "WHERE", "GROUP", "ORDER", "HAVING")
+            If b < 0 Then b = e
+            For Each it In SplitCommas(t, j, b)
+                If IsPlainName(t, it(0), it(1)) Then names(it(1) - 1) = t(it(1) - 1).Text
+            Next
         End If
-        Dim body = Seq(t, s, e, skip)
+        Dim body = Seq(t, s, e, skip, names)
         If limit Is Nothing Then Return body
         If compound Then Return "SELECT * FROM (" & body & " LIMIT " & limit & ")"
         Return body & " LIMIT " & limit
     End Function
 
-    Public Function Seq(t As List(Of Tok), s As Integer, e As Integer, Optional skip As HashSet(Of Integer) = Nothing) As String
+    Public Function Seq(t As List(Of Tok), s As Integer, e As Integer, Optional skip As HashSet(Of Integer) = Nothing, Optional names As Dictionary(Of Integer, String) = Nothing) As String
         Dim sb As New StringBuilder
         Dim i = s
         Dim prevUnit = False
@@ -322,6 +383,7 @@ Public Class Rewriter
                 Dim j As Integer
                 Dim txt = Chain(t, i, e, j)
                 sb.Append(txt).Append(" ")
+                If names IsNot Nothing AndAlso names.ContainsKey(j - 1) Then sb.Append("AS ").Append(Q(names(j - 1))).Append(" ")
                 i = j
                 prevUnit = True
                 Continue While
@@ -430,12 +492,18 @@ Public Class Rewriter
                     Dim d = ParseDate(k.Text)
                     If d.HasValue Then Return "'" & Iso(d.Value) & "'"
                 End If
+                ' compared, a string is case-insensitive as under SQL Server's default collation (also against
+                ' ISNULL(...) or a view's expression, which carry no collation in SQLite)
+                If (s > 0 AndAlso t(s - 1).Kind = TK.Op AndAlso CmpOps.Contains(t(s - 1).Text)) OrElse
+                   (s + 1 < t.Count AndAlso t(s + 1).Kind = TK.Op AndAlso CmpOps.Contains(t(s + 1).Text)) Then Return k.ToString() & " COLLATE NOCASE"
                 Return k.ToString()
             Case TK.Num
                 Return k.Text
             Case TK.Var
                 If k.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then Return "last_insert_rowid()"
                 If k.Text.StartsWith("@@") Then Return "NULL"
+                ' a string parameter compared with a datetime column is a date, as SQL Server converts it
+                If DateContext(t, s) Then Return "tsql('todate', " & k.Text & ")"
                 Return k.Text
         End Select
         If k.IsKw("CASE") Then
@@ -454,6 +522,11 @@ Public Class Rewriter
                 parts.Add(New Tok(TK.Ident, ""))
             End If
         End While
+        ' INSERT [INTO] db.dbo.Table(cols): a table and its column list, not a function call
+        If i < e AndAlso t(i).Kind = TK.LP AndAlso s > 0 AndAlso t(s - 1).IsKw("INTO", "INSERT") Then
+            Dim rp = MatchParen(t, i)
+            Return Name(parts, t, i) & " (" & Expr(t, i + 1, rp) & ")"
+        End If
         If i < e AndAlso t(i).Kind = TK.LP Then
             Dim fname = parts(parts.Count - 1).Text
             Return FuncCall(fname, t, i, MatchParen(t, i))
@@ -474,6 +547,12 @@ Public Class Rewriter
         ' col BETWEEN 'x' AND 'y'
         If i >= 2 AndAlso t(i - 1).IsKw("BETWEEN") AndAlso IsDateName(t(i - 2)) Then Return True
         If i >= 4 AndAlso t(i - 1).IsKw("AND") AndAlso t(i - 3).IsKw("BETWEEN") AndAlso IsDateName(t(i - 4)) Then Return True
+        ' 'x' BETWEEN col AND col
+        If i + 2 < t.Count AndAlso t(i + 1).IsKw("BETWEEN") Then
+            Dim j = i + 2
+            While j + 2 < t.Count AndAlso t(j + 1).Kind = TK.Dot : j += 2 : End While
+            If IsDateName(t(j)) Then Return True
+        End If
         Return False
     End Function
 
@@ -564,7 +643,7 @@ Public Class Rewriter
         End Select
         Dim a = Args(t, lp, rp)
         Select Case f
-            Case "isnull" : Return "ifnull(" & String.Join(", ", a) & ")"
+            Case "isnull" : Return "(ifnull(" & String.Join(", ", a) & ") COLLATE NOCASE)"
             Case "getdate", "sysdatetime", "current_timestamp" : Return "strftime('%Y-%m-%d %H:%M:%f','now','localtime')"
             Case "getutcdate" : Return "strftime('%Y-%m-%d %H:%M:%f','now')"
             Case "len" : Return "tsql('len', " & a(0) & ")"
