@@ -284,11 +284,11 @@ Namespace Global.C1.Win.C1FlexGrid
 
         Friend Function CellFont(ByVal r As Integer, ByVal c As Integer) As Font
             For Each s As CellStyle In StyleChain(r, c)
-                If s.Font IsNot Nothing Then Return s.Font
+                If s.OwnFont IsNot Nothing Then Return s.OwnFont
             Next
             Dim baseStyle As CellStyle = If(IsFixed(r, c), _styles.Fixed, _styles.Normal)
-            If baseStyle.Font IsNot Nothing Then Return baseStyle.Font
-            If _styles.Normal.Font IsNot Nothing Then Return _styles.Normal.Font
+            If baseStyle.OwnFont IsNot Nothing Then Return baseStyle.OwnFont
+            If _styles.Normal.OwnFont IsNot Nothing Then Return _styles.Normal.OwnFont
             Return Font
         End Function
 

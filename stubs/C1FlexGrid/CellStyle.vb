@@ -42,13 +42,24 @@ Namespace Global.C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ' A style without a font of its own shows the grid's Normal style's font, else the grid's font.
         Public Property Font() As Font
             Get
-                Return _font
+                If _font IsNot Nothing OrElse Owner Is Nothing Then Return _font
+                Dim n As CellStyle = Owner.Styles.Normal
+                If n IsNot Nothing AndAlso n IsNot Me AndAlso n.OwnFont IsNot Nothing Then Return n.OwnFont
+                Return Owner.Font
             End Get
             Set(ByVal value As Font)
                 _font = value : Changed()
             End Set
+        End Property
+
+        ' The font set on this style itself (Nothing: none), for the grid's own lookups.
+        Friend ReadOnly Property OwnFont() As Font
+            Get
+                Return _font
+            End Get
         End Property
 
         Public Property TextAlign() As TextAlignEnum

@@ -493,7 +493,7 @@ Public Class CFormsTests
 
     ' The e-mail job ends the program (End), so it runs in a process of its own (tests/ChildRunner), on this
     ' run's SQL Server stand-in, and sends to the mail server stand-in on smtp.gmail.com:587 (scripts/mail-host.sh).
-    <Fact(Skip:="The C1FlexGrid stand-in's CellStyle.Font is Nothing for a style made by Styles.Add (C1 gives the Normal style's font): VehPL's New Font(CE.Font.Name, 14, FontStyle.Bold) (FrmVehicleTrans.9.vb) throws. Passes when the getter returns the grid's font")>
+    <Fact(Skip:="The child's Login restarts the SQL Server stand-in since each test got a fresh server (Session.StartServer closes Server.StandardInput, and the child's stand-in Server, its own process, has none): the child needs the parent's server. The job itself runs and mails (VehPL's CE.Font is the grid's font now)")>
     Public Sub VehicleTransMailsTheProductionReport()
         Login()
         Const pfx As String = "/etc/alnoza-smtp/smtp.pfx"
