@@ -320,45 +320,61 @@ Namespace Global.C1.Win.C1FlexGrid
             _pPage = 0
         End Sub
 
+        ' From the paper's size: Mono's PageSettings.Bounds is the area inside the margins already.
         Private Shared Function MarginArea(ByVal ps As PageSettings) As Rectangle
-            Dim b As Rectangle = ps.Bounds
+            Dim w As Integer = ps.PaperSize.Width, h As Integer = ps.PaperSize.Height
+            If ps.Landscape Then
+                Dim t As Integer = w : w = h : h = t
+            End If
             Dim m As Margins = ps.Margins
-            Return New Rectangle(b.Left + m.Left, b.Top + m.Top, Math.Max(10, b.Width - m.Left - m.Right), Math.Max(10, b.Height - m.Top - m.Bottom))
+            Return New Rectangle(m.Left, m.Top, Math.Max(10, w - m.Left - m.Right), Math.Max(10, h - m.Top - m.Bottom))
         End Function
 
-        Private Sub DrawHeaderLine(ByVal g As Graphics, ByVal text As String, ByVal y As Single, ByVal bounds As Rectangle, ByVal f As Font)
+        Private Sub DrawHeaderLine(ByVal g As Graphics, ByVal text As String, ByVal y As Single, ByVal bounds As RectangleF, ByVal f As Font)
             Dim parts() As String = text.Replace("{0}", CStr(_pPage + 1)).Replace("{1}", CStr(_pPages.Count)).Split(ControlChars.Tab)
             Dim aligns() As StringAlignment = {StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}
             For i As Integer = 0 To Math.Min(parts.Length, 3) - 1
                 If parts(i) = "" Then Continue For
-                Using sf As New StringFormat()
-                    sf.Alignment = aligns(i)
-                    g.DrawString(parts(i), f, Brushes.Black, New RectangleF(bounds.Left, y, bounds.Width, f.GetHeight(g) + 2), sf)
+                ' One line: a text wider than the page gets a smaller font.
+                Dim wide As Single = g.MeasureString(parts(i), f).Width
+                Using pf As New Font(f.FontFamily, If(wide > bounds.Width, Math.Max(1.0F, f.SizeInPoints * bounds.Width / wide), f.SizeInPoints), f.Style, GraphicsUnit.Point)
+                    Using sf As New StringFormat(StringFormatFlags.NoWrap)
+                        sf.Alignment = aligns(i)
+                        g.DrawString(parts(i), pf, Brushes.Black, New RectangleF(bounds.Left, y, bounds.Width, f.GetHeight(g) + 2), sf)
+                    End Using
                 End Using
             Next
         End Sub
 
+        ' Points in 1/100 inch, the printer's unit.
+        Private Const PointsPerUnit As Single = 0.72F
+
+        ' The page is drawn in points (PageUnit Point): Mono's printer Graphics in its default unit (1/100 inch) puts
+        ' text where points would be and drops text drawn into a rectangle, while its lines and fills are right;
+        ' in points text, lines and fills all land in place, as on .NET.
         Private Sub DocPrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
             Dim g As Graphics = e.Graphics
-            Dim bounds As Rectangle = e.MarginBounds
+            g.PageUnit = GraphicsUnit.Point
+            Dim mb As Rectangle = e.MarginBounds
+            Dim bounds As New RectangleF(mb.X * PointsPerUnit, mb.Y * PointsPerUnit, mb.Width * PointsPerUnit, mb.Height * PointsPerUnit)
             Dim page As KeyValuePair(Of List(Of Integer), List(Of Integer)) = _pPages(_pPage)
             Dim y As Single = bounds.Top
             If _pHeader <> "" Then
                 DrawHeaderLine(g, _pHeader, y, bounds, Font)
-                y += Font.GetHeight(g) + 10
+                y += Font.GetHeight(g) + 10 * PointsPerUnit
             End If
             Dim rows As New List(Of Integer)(_pFixedRows) : rows.AddRange(page.Key)
             Dim cols As New List(Of Integer)(_pFixedCols) : cols.AddRange(page.Value)
             ' Widths on paper; ExtendLastCol stretches the last column to the right margin.
             Dim widths As New List(Of Single)
-            For Each c As Integer In cols : widths.Add(PxToUnits(ColList(c).WidthDisplay) * _pScale) : Next
+            For Each c As Integer In cols : widths.Add(PxToUnits(ColList(c).WidthDisplay) * _pScale * PointsPerUnit) : Next
             If (_pFlags And PrintGridFlags.ExtendLastCol) <> 0 AndAlso widths.Count > 0 Then
                 Dim sum As Single = 0
                 For Each w As Single In widths : sum += w : Next
                 If sum < bounds.Width Then widths(widths.Count - 1) += bounds.Width - sum
             End If
             For Each r As Integer In rows
-                Dim h As Single = PxToUnits(RowList(r).HeightDisplay) * _pScale
+                Dim h As Single = PxToUnits(RowList(r).HeightDisplay) * _pScale * PointsPerUnit
                 Dim x As Single = bounds.Left
                 For j As Integer = 0 To cols.Count - 1
                     Dim c As Integer = cols(j)
