@@ -339,6 +339,37 @@ Namespace Global.C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ' Bound, the grid's columns are Cols.Fixed unbound columns and then the data's columns, so data column k is
+        ' grid column Cols.Fixed + k: Cols.Fixed set after binding adds or drops leading unbound columns (with
+        ' Cols.Fixed = 0 column 0 is the first data column, as the forms index their bound grids).
+        Friend Sub FixedColsChanged(ByVal n As Integer)
+            If _view Is Nothing Then Return
+            Dim lead As Integer = 0
+            While lead < ColList.Count AndAlso ColList(lead).BoundColumn Is Nothing
+                lead += 1
+            End While
+            If lead = n Then Return
+            EndEdit(True)
+            Dim delta As Integer = n - lead
+            While lead > n
+                Dim c As Column = ColList(0)
+                For Each r As Row In RowList
+                    r.Values.Remove(c) : r.CellStyles.Remove(c)
+                Next
+                c.Grid = Nothing
+                ColList.RemoveAt(0)
+                lead -= 1
+            End While
+            While lead < n
+                ColList.Insert(0, New Column(Me))
+                lead += 1
+            End While
+            ' The cursor and the scroll place stay on the same columns.
+            If _col >= 0 Then _col = Math.Max(-1, _col + delta)
+            If _colSel >= 0 Then _colSel = Math.Max(-1, _colSel + delta)
+            _leftCol = Math.Max(0, _leftCol + delta)
+        End Sub
+
         Private Sub LoadRows()
             Dim fixedRows As Integer = _rows.Fixed
             Dim was As Boolean = _loading

@@ -289,6 +289,7 @@ Namespace Global.C1.Win.C1FlexGrid
             Set(ByVal value As Integer)
                 If value < 0 Then value = 0
                 _fixed = value
+                _grid.FixedColsChanged(value)
                 If Count < value Then Count = value
                 _grid.CursorCheck()
                 _grid.LayoutChanged()
