@@ -10,18 +10,13 @@ CREATE DATABASE SRR82Main
 GO
 USE ALNOZAMAIN
 GO
--- Tables the start (10-start.sql) or group A (61-A.sql) already make get only the columns they lack here.
-ALTER TABLE Branch ADD BranchCode float, Active varchar(1)
-GO
+-- Tables the start (10-start.sql) or groups A and E (61-A.sql, 65-E.sql: Branch, SubProduct, SMSTable) already make get
+-- only the columns they lack here.
 ALTER TABLE Customer ADD BadDebts varchar(1)
-GO
-ALTER TABLE SubProduct ADD SOrder float
 GO
 ALTER TABLE AgentMaster ADD de varchar(1)
 GO
 CREATE TABLE Flag (Flag varchar(10), FlagDetail varchar(100))
-GO
-CREATE TABLE SMSTable (Rno int identity(1,1), Mobile varchar(20), Message varchar(500), InsertDate datetime, InsertTime datetime, Send varchar(1), PortNo varchar(50), Node_Id varchar(10), CusCode float)
 GO
 -- The cash account is 902, the CASHCODE that 61-A.sql seeds
 INSERT INTO Branch (BranchCode, Branch, compcode, Active) VALUES (1, 'MAIN BRANCH', 'ALNOZA', 'Y')
@@ -41,23 +36,17 @@ INSERT INTO ParamControl (ParamCode, ParamText) VALUES ('MULTYBRANCHCODE', '')
 GO
 USE ALNOZATRAN2627
 GO
-ALTER TABLE OutStanding ADD Branch float
-GO
 ALTER TABLE DPurchase ADD Remarks varchar(200)
 GO
 ALTER TABLE OpeningBal ADD projectcode float, Branch float
 GO
-ALTER TABLE Collection ADD CashCounterReport varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
+ALTER TABLE Collection ADD CashCounterReport varchar(1), AgainstCusCode numeric(18,0)
 GO
 ALTER TABLE Sales ADD VehCode float, PONO varchar(30), DeliveryPlace varchar(100), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
 GO
 ALTER TABLE MemoTrans ADD Rno int identity(1,1), RDate datetime, RefNo float, YearControl varchar(10), RecIssNo float, CusCode float, AuditDate varchar(20), AuditTime varchar(30), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
 GO
-ALTER TABLE TravelsBill ADD KM float
-GO
-CREATE TABLE InventoryTrans (TranDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, CusCode float, SubCode float, Pieces float, MRP float, RecIss varchar(1), BType varchar(5), OrderNo varchar(30), Branch float, RDate datetime, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
-GO
-CREATE TABLE CardTrans (Rno int)
+ALTER TABLE InventoryTrans ADD OrderNo varchar(30), RDate datetime, DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20)
 GO
 CREATE TABLE CellActivation (Rno int identity(1,1), RefNo float, RecIssNo float, Branch float, YearControl float, CustomerMobile varchar(20), RetailerMobile varchar(20), RetailerName varchar(100), Area float, CustomerName varchar(100), ActivationDate datetime, LcsDate datetime, EndDate datetime, de varchar(1))
 GO
