@@ -1,6 +1,18 @@
 #!/usr/bin/env bash
-# Builds the program, the stand-ins and the tests, and runs every test under Mono and Xvfb.
-set -euo pipefail
+# Builds the program, the stand-ins and the tests, and runs every test under Mono and Xvfb: each test class in its own
+# test process (the program keeps its state in globals and default form instances, as it does for its one user).
+set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --logger "console;verbosity=normal"
+dotnet build tests/ALNOZA.Tests/ALNOZA.Tests.vbproj -nologo -v q || exit 1
+passed=0; failed=0; skipped=0
+for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/ALNOZA.Tests/*.vb | awk '{print $3}' | sort); do
+  out=$(xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
+  echo "$out" | grep -E "^\s+Failed |Error Message|^\s+(Assert|System\.)|Passed!|Failed!" | head -60
+  line=$(echo "$out" | grep -E "(Passed|Failed)! +- " | tail -1)
+  if [ -z "$line" ]; then echo "$class: no result"; failed=$((failed + 1)); continue; fi
+  f=$(echo "$line" | sed -E 's/.*Failed: *([0-9]+).*/\1/'); p=$(echo "$line" | sed -E 's/.*Passed: *([0-9]+).*/\1/'); s=$(echo "$line" | sed -E 's/.*Skipped: *([0-9]+).*/\1/')
+  passed=$((passed + p)); failed=$((failed + f)); skipped=$((skipped + s))
+done
+echo "$passed passed, $failed failed, $skipped skipped"
+[ "$failed" -eq 0 ]
