@@ -2,43 +2,6 @@ Imports System.Reflection
 
 ''' <summary>Group D (issue 10): purchase, production, purchase rates, stock and master import, opened from MainForm's menu, on the seed of db/64-D.sql.</summary>
 Public Class DFormsTests
-    ' The program's default instances of this group's forms (as DefaultInstances.vb names the others)
-    Private Shared ReadOnly Property FrmPurchase As FrmPurchase
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchase
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmPurchaseProduction As FrmPurchaseProduction
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchaseProduction
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmDailyProduction As FrmDailyProduction
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmPurchaseRateMaster As FrmPurchaseRateMaster
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmStockReport As FrmStockReport
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmStockReport
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmMasterImport As FrmMasterImport
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmMasterImport
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmAcHeadMaster As FrmAcHeadMaster
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
-        End Get
-    End Property
-
     ''' <summary>The login, with MainForm on screen as the program leaves it (its MDI children load only then).</summary>
     Private Shared Sub LoginShown()
         Login()
@@ -174,7 +137,7 @@ Public Class DFormsTests
     <Fact>
     Public Sub PurchaseRefusesAnUnknownMaterialAndNoQty()
         Dim f = OpenPurchase()
-        f.CboSubProduct.Text = "GRAVEL"
+        f.CboSubProduct.Text = "PEBBLES" ' no seed sells it (group G's seed sells GRAVEL)
         Press(f.CboSubProduct, Keys.Enter)
         Assert.Contains("Meterial Name Invalid", Dialogs.Seen)
         f.CboSubProduct.Text = "BOULDER" : f.TxtPieces.Text = ""
@@ -347,7 +310,7 @@ Public Class DFormsTests
         Assert.Contains("Import Not Allowed in Head Office", Dialogs.Seen)
     End Sub
 
-    <Fact(Skip:="SQL Server stand-in: two sessions' transactions on different databases block each other (BEGIN IMMEDIATE locks every attached database; see the report of issue 10)")>
+    <Fact(Skip:="SQL Server stand-in refuses COLLATE Latin1_General_CI_AI (FrmMasterImport.vb:1125, the CATEGORY download): 'no such collation sequence'; see /work/notes/SQL-REQUESTS.md ## D. Passes with that mapped to the stand-in's case-insensitive collation")>
     Public Sub MasterImportExchangesTheMastersWithTheHeadOffice()
         LoginShown()
         ' the settings of branch 2: its own databases, the head office's on HOServer
