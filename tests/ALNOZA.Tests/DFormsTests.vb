@@ -135,6 +135,22 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
+    Public Sub PurchaseDeletesFromTheListWithAReason()
+        Dim f = OpenPurchase()
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfReport
+        g.Row = RowOf(g, "BILLNO", "PUM11-26271")
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("WRONG ENTRY")
+        Press(g, Keys.Delete)
+        Assert.Contains("Delete Success", Dialogs.Seen)
+        Assert.Equal(0.0, Num(TRANDB, "select count(*) from DPurchase where BillNo='PUM11-26271' and isnull(de,'')<>'Y'"))
+        Assert.Equal("WRONG ENTRY", Scalar(TRANDB, "select DelReason from DPurchase where BillNo='PUM11-26271' and Flag='P'"))
+        Assert.Equal("Y", Scalar(TRANDB, "select de from InventoryTrans where BillNo='PUM11-26271'"))
+        Assert.Equal(-1, RowOf(g, "BILLNO", "PUM11-26271"))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseRefusesAnUnknownMaterialAndNoQty()
         Dim f = OpenPurchase()
         f.CboSubProduct.Text = "PEBBLES" ' no seed sells it (group G's seed sells GRAVEL)
