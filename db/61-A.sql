@@ -15,7 +15,7 @@ INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Area, City, State, PinCode
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (502, 'CITY FINANCE', 'BANK STREET', 'MADURAI', '9800000502', 'FINANCIER', 'N')
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (503, 'SAFE INSURANCE', 'EAST STREET', 'MADURAI', '9800000503', 'INSURANCE', 'N')
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (504, 'MURUGAN', 'NORTH STREET', 'MADURAI', '9800000504', 'DRIVER', 'N')
-INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (505, 'KUMAR AGENT', 'WEST STREET', 'MADURAI', '9800000505', 'AGENT', 'N')
+INSERT INTO Customer (CusCode, CusName, Add1, Area, City, Cell, Category, De) VALUES (505, 'KUMAR AGENT', 'WEST STREET', 'ANNA NAGAR', 'MADURAI', '9800000505', 'AGENT', 'N')
 INSERT INTO Customer (CusCode, CusName, Add1, City, Cell, Category, De) VALUES (506, 'TOWN FINANCE', 'SOUTH STREET', 'MADURAI', '9800000506', 'FINANCIER', 'N')
 INSERT INTO AgentMaster (AgentCode, AgentName) VALUES (505, 'KUMAR AGENT')
 INSERT INTO AreaMaster (AreaCode, AreaName, AreaOrder, Active) VALUES ('R1', 'NORTH ROUTE', 1, 'Y')
@@ -78,4 +78,90 @@ GO
 USE LANVALIO80ATRA
 GO
 INSERT INTO AcHeadMaster (CusCode, AcGroup, AcSubGroup, Branch, De) VALUES (801, 'ASSETS', 'SUNDRY DEBTORS', 1, 'N')
+GO
+-- FrmPartyMarketting's CmdImport reads the column list of this company's tables and copies those columns between the
+-- other companies' databases: theirs have the same columns.
+USE LANVALIO80MAIN
+GO
+ALTER TABLE Customer ADD BadDebts varchar(1)
+GO
+ALTER TABLE Customer ADD PictPath varchar(200)
+GO
+ALTER TABLE Customer ADD BR2 varchar(1)
+GO
+ALTER TABLE Customer ADD TransferedDate datetime
+GO
+ALTER TABLE Customer ADD TransferedTime varchar(20)
+GO
+ALTER TABLE AgentMaster ADD de varchar(1)
+GO
+ALTER TABLE Operator ADD OperLevel char(1)
+GO
+ALTER TABLE Operator ADD Lok char(1)
+GO
+ALTER TABLE Operator ADD de varchar(100)
+GO
+ALTER TABLE Operator ADD Cell varchar(30)
+GO
+ALTER TABLE Operator ADD PictPath varchar(200)
+GO
+ALTER TABLE Operator ADD BR2 varchar(1)
+GO
+ALTER TABLE Operator ADD Transfered varchar(1)
+GO
+ALTER TABLE Operator ADD TransferedDate datetime
+GO
+ALTER TABLE Operator ADD TransferedTime varchar(20)
+GO
+USE SRRAPMAIN
+GO
+ALTER TABLE Customer ADD BadDebts varchar(1)
+GO
+ALTER TABLE Customer ADD PictPath varchar(200)
+GO
+ALTER TABLE Customer ADD BR2 varchar(1)
+GO
+ALTER TABLE Customer ADD TransferedDate datetime
+GO
+ALTER TABLE Customer ADD TransferedTime varchar(20)
+GO
+ALTER TABLE AgentMaster ADD de varchar(1)
+GO
+ALTER TABLE Operator ADD OperLevel char(1)
+GO
+ALTER TABLE Operator ADD Lok char(1)
+GO
+ALTER TABLE Operator ADD de varchar(100)
+GO
+ALTER TABLE Operator ADD Cell varchar(30)
+GO
+ALTER TABLE Operator ADD PictPath varchar(200)
+GO
+ALTER TABLE Operator ADD BR2 varchar(1)
+GO
+ALTER TABLE Operator ADD Transfered varchar(1)
+GO
+ALTER TABLE Operator ADD TransferedDate datetime
+GO
+ALTER TABLE Operator ADD TransferedTime varchar(20)
+GO
+USE LANVALIO80ATRA
+GO
+ALTER TABLE AcHeadMaster ADD BR2 varchar(1)
+GO
+ALTER TABLE AcHeadMaster ADD TransferedDate datetime
+GO
+ALTER TABLE AcHeadMaster ADD TransferedTime varchar(20)
+GO
+ALTER TABLE AcHeadMaster ADD Category varchar(30)
+GO
+USE SRRAPATRA
+GO
+ALTER TABLE AcHeadMaster ADD BR2 varchar(1)
+GO
+ALTER TABLE AcHeadMaster ADD TransferedDate datetime
+GO
+ALTER TABLE AcHeadMaster ADD TransferedTime varchar(20)
+GO
+ALTER TABLE AcHeadMaster ADD Category varchar(30)
 GO

@@ -339,7 +339,7 @@ Partial Public Class FrmPartyMarketting
         ' Deleted customers are ignored here, so their numbers can be reused. The trimmed number
         ' must match exactly. On a match the owner's name is shown and nothing is saved.
         RS = SKDATA("Select * from Customer where Cell='" & Replace(Trim(TxtCellNo.Text), "'", "''") & "' and isnull(de,'')<>'Y' ", MainCon)
-        If RS.Read = True Then
+        If RS.Read = True AndAlso Not (ad = 2 And Val(RS.Item("CusCode") & "") = Val(Ecuscode)) Then
             MsgBox("This CellNo Already Exist at the Name of " & Trim(RS.Item("CusName") & ""))
             RS.Close()
         Else

@@ -251,10 +251,11 @@ Public Class AFormsTests
         Press(FrmVoucher.TxtRemarks, Keys.Enter)
         Assert.Contains("Saved", Dialogs.Seen)
         Assert.Equal(2, CInt(Scalar(TRANDB, "select count(*) from VoucherTrans where TCusCode=501 and Amount=500")))
-        Assert.Equal("VO1100-26271", Scalar(TRANDB, "select BillNo from VoucherTrans where VoucherNo=100"))
+        ' Code.VoucherCode 100 (30-seed): CmdAdd starts at 101; Code keeps the next candidate after the last voucher
+        Assert.Equal("VO1101-26271", Scalar(TRANDB, "select BillNo from VoucherTrans where VoucherNo=101"))
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='R' and CusCode=903")))
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='I' and CusCode=902")))
-        Assert.Equal(102.0, CDbl(Scalar(MAINDB, "select VoucherCode from Code")))
+        Assert.Equal(103.0, CDbl(Scalar(MAINDB, "select VoucherCode from Code")))
         Dim f = FrmVoucher
         f.DtpFrDateV.Value = Fr : f.DtpToDateV.Value = Tod
         Click(f.cmdRun)
