@@ -34,6 +34,59 @@ Public Class AFormsTests
         Throw New Exception(cbo.Name & " has no item " & code)
     End Sub
 
+    ''' <summary>
+    ''' Runs action while the print boxes are answered as a user does (page setup and print boxes: their accept button;
+    ''' the preview: its Print button, then closed; a save box: the file name typed, then Save), other boxes by Dialogs.
+    ''' </summary>
+    Private Shared Sub Answering(ByVal action As Action, Optional ByVal saveAs As String = "")
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box Is Nothing Then Return
+                                 Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).FirstOrDefault
+                                 Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                 If TypeOf box Is PrintPreviewDialog And bar IsNot Nothing Then
+                                     GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                                     box.Close()
+                                 ElseIf saveAs <> "" And name IsNot Nothing Then
+                                     name.Text = saveAs
+                                     Inside(box).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                                 ElseIf box.GetType.Name <> "MessageBoxForm" And box.AcceptButton IsNot Nothing Then
+                                     box.AcceptButton.PerformClick()
+                                 Else
+                                     tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                                 End If
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    ''' <summary>The PDF that printing in action lands in the PDF printer's folder (scripts/pdf-printer.sh); Nothing if none.</summary>
+    Private Shared Function NewPdf(ByVal action As Action) As String
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
+        Answering(action)
+        For waited As Integer = 1 To 300
+            Dim fresh As String = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).FirstOrDefault(Function(x) Not before.Contains(x)), Nothing)
+            If fresh IsNot Nothing Then
+                Threading.Thread.Sleep(500) ' cups-pdf finishes writing it
+                Return fresh
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
+
     ' FrmMareting
     <Fact>
     Public Sub MaretingShowsItsHeadings()
@@ -244,11 +297,19 @@ Public Class AFormsTests
         If party Then Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
     End Sub
 
-    <Fact>
-    Public Sub VoucherIssuesAndLists()
+    ''' <summary>Two vouchers of 500 issued to RAVI BUILDERS, then listed for January.</summary>
+    Private Shared Function IssueAndList() As FrmVoucher
         VoucherEntry(True)
         Dialogs.Answers.Enqueue("Yes")
         Press(FrmVoucher.TxtRemarks, Keys.Enter)
+        FrmVoucher.DtpFrDateV.Value = Fr : FrmVoucher.DtpToDateV.Value = Tod
+        Click(FrmVoucher.cmdRun)
+        Return FrmVoucher
+    End Function
+
+    <Fact>
+    Public Sub VoucherIssuesAndLists()
+        Dim f = IssueAndList()
         Assert.Contains("Saved", Dialogs.Seen)
         Assert.Equal(2, CInt(Scalar(TRANDB, "select count(*) from VoucherTrans where TCusCode=501 and Amount=500")))
         ' Code.VoucherCode 100 (30-seed): CmdAdd starts at 101; Code keeps the next candidate after the last voucher
@@ -256,12 +317,37 @@ Public Class AFormsTests
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='R' and CusCode=903")))
         Assert.Equal(1000.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Collection where BType='VPAY' and RecIss='I' and CusCode=902")))
         Assert.Equal(103.0, CDbl(Scalar(MAINDB, "select VoucherCode from Code")))
-        Dim f = FrmVoucher
-        f.DtpFrDateV.Value = Fr : f.DtpToDateV.Value = Tod
-        Click(f.cmdRun)
         Assert.Equal(3, f.Msf.Rows.Count)
         Assert.Equal("RAVI BUILDERS", f.Msf(1, "CusName"))
         Assert.Equal("GIFT VOUCHER", f.Msf(1, "VoucherName"))
+    End Sub
+
+    <Fact>
+    Public Sub VoucherListIsPrinted()
+        Dim f = IssueAndList()
+        Assert.NotNull(NewPdf(Sub() Press(f.Msf, Keys.Control Or Keys.P)))
+    End Sub
+
+    <Fact>
+    Public Sub VoucherBulkPrintWritesTheAmountInWords()
+        Dim f = IssueAndList()
+        Dim pdf As String = NewPdf(Sub() Press(f.Msf, Keys.B))
+        Dim text As String = Path.Combine(Folder, Guid.NewGuid.ToString("N") & ".txt")
+        Process.Start("pdftotext", "'" & pdf & "' '" & text & "'").WaitForExit()
+        Assert.Contains("Rupees Five Hundred", IO.File.ReadAllText(text))
+    End Sub
+
+    <Fact>
+    Public Sub VoucherIsDeletedFromTheList()
+        Dim f = IssueAndList()
+        Dim rno As Integer = Val(f.Msf(1, "Rno") & "")
+        f.Msf.Row = 1
+        Dialogs.Answers.Enqueue("Yes")
+        Press(f.Msf, Keys.Delete)
+        Assert.Contains("Confirm Delete", Dialogs.Seen)
+        Assert.Equal("Y", Scalar(TRANDB, "select De from VoucherTrans where Rno=" & rno))
+        Assert.Equal(1, CInt(Scalar(TRANDB, "select count(*) from VoucherTrans where isnull(De,'')<>'Y'")))
+        Assert.Equal(2, f.Msf.Rows.Count)
     End Sub
 
     <Fact>
@@ -354,5 +440,50 @@ Public Class AFormsTests
         Assert.Equal("VehicleNo", g(0, 3))
         Assert.Equal("RAVI BUILDERS", g(RowOf(g, 3, "TN59CD5678"), 4))
         Assert.True(RowOf(g, 3, "TRANSPORT VEHICLE") > 0)
+    End Sub
+
+    <Fact(Skip:="Mono's DataGridView makes no column for a byte() (image) field, which .NET shows as an image column: DataProduct has no VehicleImage column and its Enter handler's .Item(""VehicleImage"", i) throws (Mono also finds columns by name case-sensitively: handled below)")>
+    Public Sub LoanAccountIsEdited()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
+        Click(f.CmdView)
+        f.TxtVehNoV.Text = "TN59CD"
+        Press(f.TxtVehNoV, Keys.Enter) ' the search with every loan column
+        Dim d = f.DataProduct
+        ' Mono's DataGridView finds a column by name case-sensitively (.NET ignores case): the columns take the
+        ' spelling the Enter handler asks for ('category', 'ProCode', 'Own' for the select list's Category, Procode, OWN)
+        For Each c As DataGridViewColumn In d.Columns
+            c.Name = If(c.Name = "Category", "category", If(c.Name = "Procode", "ProCode", If(c.Name = "OWN", "Own", c.Name)))
+        Next
+        d.CurrentCell = d.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells("VehicleNo").Value & "" = "TN59CD5678").Cells("VehicleNo")
+        Press(d, Keys.Enter)
+        Assert.Equal("ENG612", f.TxtEngineNo.Text)
+        f.TxtEngineNo.Text = "ENG612B"
+        Dialogs.Answers.Enqueue("Yes")
+        Press(f.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Assert.Contains("Edit Sucessfully", Dialogs.Seen)
+        Assert.Equal("ENG612B", Scalar(MAINDB, "select EngineNo from FinanceLoanMaster where SubCode=612"))
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=612")))
+    End Sub
+
+    <Fact>
+    Public Sub LoanVehicleReportIsPrinted()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Raise(FrmFinanceLoanMaster.LblReport, "OnClick")
+        Assert.NotNull(NewPdf(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.P)))
+    End Sub
+
+    <Fact>
+    Public Sub LoanVehicleReportIsExported()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Raise(FrmFinanceLoanMaster.LblReport, "OnClick")
+        Dim file As String = Path.Combine(Folder, "vehicles-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.F4), file)
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains(">VehicleNo<", text)
+        Assert.Contains(">TN59CD5678<", text)
     End Sub
 End Class
