@@ -8,7 +8,7 @@ INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (28, 'BARREL', 'BRL', 1, 1, 1, 1, 0, 2, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Sales, Active) VALUES (12, 'GELATIN', 'GEL', 1, 1, 1, 1, 0, 3, 'Y', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Sales, Active) VALUES (13, 'DETONATOR', 'DET', 1, 1, 1, 1, 0, 4, 'Y', 'Y')
-INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (31, 'EXCAVATOR EX1', 'EX1', 3, 2, 2, 2, 10, 5, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (31, 'EXCAVATOR PC31', 'PC31', 3, 2, 2, 2, 10, 5, 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SubShName, PDepartmentCode, ProCode, Category, PCounter, Pieces, Sorder, Active) VALUES (32, 'TN30AB1234', 'LRY', 2, 3, 3, 2, 4, 6, 'Y')
 INSERT INTO Category (CategoryCode, Category) VALUES (1, 'STORES')
 INSERT INTO Category (CategoryCode, Category) VALUES (2, 'EQUIPMENT')

@@ -439,7 +439,7 @@ ExitSub:
         If e.KeyCode = Keys.Escape Then
             DataProduct.Visible = False
         ElseIf e.KeyCode = Keys.Delete Then
-            If SKCREATE("Update DOPRateMaster set de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where RateGroup=" & Val(DataProduct.Item("RateGroup", DataProduct.CurrentRow.Index).Value) & " and IDate='" & Format(DataProduct.Item("IDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' ", MainCon) Then
+            If SKCREATE("Update DOPRateMaster set de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where RateGroup=" & Val(DataProduct.Item("RateGroup", DataProduct.CurrentRow.Index).Value) & " and IDate='" & Format(DataProduct.Item("Idate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' ", MainCon) Then
                 MsgBox("Delete Success")
             Else
                 MsgBox("Failure")

@@ -293,7 +293,7 @@ Public Class EFormsTests
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-77" : f.TxtQty.Text = "100" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "60", "1200")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "60", "1200")
         Answer("Yes", "Yes")
         Click(f.CmdSave)
         Assert.Equal(9000D, CDec(Tran("select Amount from Collection where RecIss='R' and Flag='CR' and RefNo=" & ref)))
@@ -312,7 +312,7 @@ Public Class EFormsTests
             f.CmbParty.Text = "DIESEL BUNK`101"
             f.TxtBillNo.Text = "B-99" : f.TxtQty.Text = "30" : f.TxtRate.Text = "90"
             Press(f.TxtRate, Keys.Enter)
-            AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "30", "1250")
+            AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "30", "1250")
             Answer("Yes")
             ' The outside sender sends the queued SMS (Send='Y'); the user types the code it carried.
             WithAnswerer(Function(box)
@@ -337,7 +337,7 @@ Public Class EFormsTests
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-66" : f.TxtQty.Text = "10" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "10", "1260")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "10", "1260")
         Answer("Yes")
         Click(f.CmdSave)
         Click(f.CmdView)
@@ -348,7 +348,7 @@ Public Class EFormsTests
         f.MsfDetails.Row = Enumerable.Range(1, f.MsfDetails.Rows.Count - 1).First(Function(i) Val(f.MsfDetails.Item(i, "SubCode") & "") = 31)
         GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.MsfDetails, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
         Dim g = Forms.FrmEquipmentsReport.MsfReport
-        Assert.Equal("EXCAVATOR EX1", Forms.FrmEquipmentsReport.CboSubProduct.Text)
+        Assert.Equal("EXCAVATOR PC31", Forms.FrmEquipmentsReport.CboSubProduct.Text)
         Assert.Equal("Total", g.Item(g.Rows.Count - 1, 1) & "")
         Assert.Contains(Enumerable.Range(1, g.Rows.Count - 2), Function(i) Val(g.Item(i, 2) & "") = 1260)
     End Sub
@@ -359,7 +359,7 @@ Public Class EFormsTests
         f.TxtQty.Text = ""
         Press(f.TxtQty, Keys.Enter)
         Assert.Contains("Invalid LTR", Seen)
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "10", "")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "10", "")
         Assert.Contains("Invalid HRS", Seen)
         f.CmbParty.Text = ""
         f.TxtQty.Text = "" : f.TxtAmount.Text = ""
@@ -374,7 +374,7 @@ Public Class EFormsTests
         f.CmbParty.Text = "DIESEL BUNK`101"
         f.TxtBillNo.Text = "B-88" : f.TxtQty.Text = "20" : f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "20", "1201")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "20", "1201")
         Answer("Yes")
         Click(f.CmdSave)
         Click(f.CmdView)
@@ -399,7 +399,7 @@ Public Class EFormsTests
         Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.TxtRate.Text = "90"
         Press(f.TxtRate, Keys.Enter)
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "15", "1300")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "15", "1300")
         Answer("Yes", "Yes")
         Click(f.CmdSave)
         Assert.Equal(15D, CDec(Tran("select Pieces from VehicleExpenses where RecPay='LI' and RecIss='I' and RefNo=" & ref)))
@@ -443,7 +443,7 @@ Public Class EFormsTests
         Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
         f.CmbParty.Text = "DIESEL EXPENSES`336.00001"
         f.TxtRate.Text = "90"
-        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR EX1`31", "25", "1400")
+        AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "25", "1400")
         Answer("Yes")
         Click(f.CmdSave)
         Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='R' and SubCode=28 and RefNo=" & ref)))
@@ -469,7 +469,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentOpeningReadingAndReport()
         Dim f As FrmEquipmentsReport = OpenEquipment()
-        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
         f.TxtHRS.Text = "1500" : f.TxtLtrs.Text = "30"
         Click(f.cmdSave)
         Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where Remarks='EQUIPMENT REPORT' and CurrFixHrs=1500")))
@@ -484,7 +484,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentCorrectAndDeleteARow()
         Dim f As FrmEquipmentsReport = OpenEquipment()
-        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
         f.TxtHRS.Text = "1600" : f.TxtLtrs.Text = "12"
         Click(f.cmdSave)
         Dim rno As Integer = Tran("select max(RNo) from VehicleExpenses where CurrFixHrs=1600")
@@ -506,7 +506,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentReportExport()
         Dim f As FrmEquipmentsReport = OpenEquipment()
-        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
         f.DtpFrDate.Value = Now.Date.AddDays(-30) : f.DtpToDate.Value = Now.Date
         f.CmdView_Click(f.CmdView, EventArgs.Empty)
         Dim text As String = Export(f.MsfReport)
@@ -517,7 +517,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentOpeningNeedsHours()
         Dim f As FrmEquipmentsReport = OpenEquipment()
-        f.CboSubProduct.Text = "EXCAVATOR EX1"
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
         f.TxtHRS.Text = ""
         Click(f.cmdSave)
         Assert.Contains("Invalid Hours", Seen)
@@ -532,7 +532,7 @@ Public Class EFormsTests
         Try
             Forms.MainForm.MnuEquipmentsReport_Click(Forms.MainForm.MnuEquipmentsReport, EventArgs.Empty)
             Dim f As FrmEquipmentReportS = Forms.FrmEquipmentReportS
-            f.CboSubProduct.Text = "EXCAVATOR EX1"
+            f.CboSubProduct.Text = "EXCAVATOR PC31"
             f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
             f.CmdView_Click(f.CmdView, EventArgs.Empty)
             Dim g = f.MsfReport
@@ -556,10 +556,12 @@ Public Class EFormsTests
         Dim open As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<'" & Today() & "'")
         Dim close As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<='" & Today() & "'")
         Dim g = f.MsfReport
-        Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "DIESEL")
+        ' The row of SubCode 24 (the code the report forces); its name is SubProduct's first row of code 24, and the merged
+        ' seed has two (group D's BOULDER before this group's DIESEL).
+        Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) Val(g.Item(i, "SubCode") & "") = 24)
         Assert.Equal(open, CDec(Val(g.Item(r, "Opening Stock") & "")))
         Assert.Equal(close, CDec(Val(g.Item(r, "Closing Stock") & "")))
-        Assert.Contains("DIESEL", Export(g))
+        Assert.Contains(g.Item(r, "Meterial") & "", Export(g))
     End Sub
 
     <Fact>
