@@ -5,12 +5,23 @@ Imports ALNOZA.My.MyProject
 ''' Group E (issue 13): the diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
 ''' </summary>
 Public Class EFormsTests
+    Implements IDisposable
+
     Public Sub New()
         Login()
         Forms.MainForm.DtpServerDate.Value = Now
         ' The start's seed row of Branch has no BranchCode (its Branch column holds the code); the forms list
         ' branches by BranchCode and take the only one, so that row is set aside (a seed conflict for the lead).
         Main("update Branch set Active='N' where BranchCode is null")
+    End Sub
+
+    ''' <summary>
+    ''' A voucher print that fails between DieselOilExpenses' FileOpen(1) and FileClose(1) leaves the program's file number 1
+    ''' open for the rest of the test process (the login's year select then gets "File already open"): the program's own
+    ''' SKFileClose closes it after each test (VB file numbers belong to the assembly that opened them).
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SKFileClose(1)
     End Sub
 
     Private Shared Function Tran(ByVal sql As String) As Object
@@ -33,7 +44,9 @@ Public Class EFormsTests
 
     ''' <summary>Runs the action with an answerer in front of Dialogs: answer(box) takes the boxes it knows (True), Dialogs the rest.</summary>
     Private Shared Sub WithAnswerer(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        ' Dialogs' Clock is <ThreadStatic>: GetValue reads this thread's timer, the one Watch started for this test.
         Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Assert.NotNull(clock)
         Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim own As New Timer With {.Interval = 50}
         AddHandler own.Tick, Sub()
