@@ -4,18 +4,18 @@
 -- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-F.sql).
 -- A table an earlier file already makes is not made again: ALTER TABLE adds (one column a batch) the columns
 -- these forms use that the earlier definition lacks.
+-- Codes of this file's own parties and products are 67xx (6701.., 6741..): codes 1, 2, 41, 42 are other groups' rows.
 USE ALNOZAMAIN
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ROUNDOFFCODE', 90, '')
-INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 91, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATECODE', 0, 'ALNOZABR')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ESTIMATESERVER', 0, '127.0.0.1,14330')
-INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (1, 'RAMU TRADERS', 'CUSTOMER', '9840000001', 50000, 'N')
-INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (2, 'SIVA STORES', 'CUSTOMER', '9840000002', 20000, 'N')
-INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (3, 'KANNAN QUARRY', 'VENDOR', '9840000003', 0, 'N')
+INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6701, 'RAMU TRADERS', 'CUSTOMER', '9840000001', 50000, 'N')
+INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6702, 'SIVA STORES', 'CUSTOMER', '9840000002', 20000, 'N')
+INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6703, 'KANNAN QUARRY', 'VENDOR', '9840000003', 0, 'N')
 INSERT INTO Product (ProCode, ProName, Active) VALUES (1, 'AGGREGATES', 'Y')
-INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (41, '40MM JELLY', 1, 'METERIAL', 'Y', 41, 'Y')
-INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (42, 'GRAVEL', 1, 'METERIAL', 'Y', 42, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (6741, '40MM JELLY', 1, 'METERIAL', 'Y', 6741, 'Y')
+INSERT INTO SubProduct (SubCode, SubProName, ProCode, Category, Sales, SOrder, Active) VALUES (6742, 'GRAVEL', 1, 'METERIAL', 'Y', 6742, 'Y')
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES (1, 'MnuRateMaster', 'Y', 'Y', 'Y')
 INSERT INTO SecurityMast (Oper_Code, ControlCode, Visible, Access, Active) VALUES (1, 'MnuRateMasterDeliverySales', 'Y', 'Y', 'Y')
 GO
@@ -24,19 +24,20 @@ GO
 INSERT INTO BControl (RefNo, YearControl, Lok) SELECT 0, '2627', 'N' WHERE NOT EXISTS (SELECT * FROM BControl)
 UPDATE BControl SET InOutID = 0, SuperMarketSalNo = 0, EstNo = 0
 INSERT INTO DateSession (CurDate, ServerDate, ProjectCode, upstaff) VALUES ('01/Apr/2026', '01/Apr/2026', 1, 'ADMIN')
-INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (1, 'CUSTOMER', 'N')
-INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (2, 'CUSTOMER', 'N')
-INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (3, 'VENDOR', 'N')
-INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('SA2627-5', 5, '14/Dec/2026', 1, 1, 8500, 5, '2026', 'N')
+INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (6701, 'CUSTOMER', 'N')
+INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (6702, 'CUSTOMER', 'N')
+INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (6703, 'VENDOR', 'N')
+INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('SA2627-5', 5, '14/Dec/2026', 6701, 1, 8500, 5, '2026', 'N')
 GO
 USE ALNOZABACK
 GO
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
-  VALUES (1, 'BILLNO:5 DATE: 14/Dec/2026 RATE BELOW LIMIT', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:15 AM', 'SALES', 'N')
+  VALUES (1, 'BILLNO: 5 DATE: 14/Dec/2026 RATE BELOW LIMIT', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:15 AM', 'SALES', 'N')
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'CREDIT LIMIT EXCEEDED FOR SIVA STORES', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:20 AM', 'SALES', '')
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'DISCOUNT ABOVE LIMIT FOR RAMU TRADERS', 'COUNTER2', '2', '14/Dec/2026', '14/Dec/2026 10:25 AM', 'SALES', 'N')
+GO
 SELECT * INTO ALNOZATRAN2627.dbo.EstSales FROM ALNOZABACK.dbo.EstSales WHERE 1=2
 GO
 USE ALNOZABR2627
@@ -59,9 +60,9 @@ SELECT * INTO NonTaged FROM ALNOZATRAN2627.dbo.NonTaged WHERE 1=2
 SELECT * INTO NonTagStone FROM ALNOZATRAN2627.dbo.NonTagStone WHERE 1=2
 SELECT * INTO OutStanding FROM ALNOZATRAN2627.dbo.OutStanding WHERE 1=2
 UPDATE BControl SET EstNo = 7
-INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (4, 'CUSTOMER', 'N')
-INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('BR2627-1', 1, '13/Dec/2026', 4, 1, 4200, 1, '2026', 'N')
-INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de, BckUp) VALUES ('BR2627-0', 0, '12/Dec/2026', 4, 1, 100, 0, '2026', 'N', 'Y')
+INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (6704, 'CUSTOMER', 'N')
+INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('BR2627-1', 1, '13/Dec/2026', 6704, 1, 4200, 1, '2026', 'N')
+INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de, BckUp) VALUES ('BR2627-0', 0, '12/Dec/2026', 6704, 1, 100, 0, '2026', 'N', 'Y')
 INSERT INTO SalesTmp (BillNo, Total, de) VALUES ('BR2627-1', 4200, 'N')
 INSERT INTO Estimate (EstNo, Total) VALUES (7, 1500)
 INSERT INTO Lot (LotNo, Completed) VALUES (1, 'Y')
@@ -73,9 +74,20 @@ INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeig
   VALUES ('10/Dec/2026', 1, 1, 'T1', 5, 10, 10, 'R', 300, '')
 INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeight, RecIss, PurRate, Certificate)
   VALUES ('12/Dec/2026', 1, 1, 'T1', 3, 6, 6, 'I', 300, '')
-INSERT INTO OutStanding (CusCode, Amount) VALUES (4, 4200)
+INSERT INTO OutStanding (CusCode, Amount) VALUES (6704, 4200)
 GO
 USE ALNOZABRMAIN
+GO
+-- The branch's masters have the head office's columns (FetchColADODB takes MAINDB's list for both sides): the
+-- shorter tables db/20-schema.sql makes here are made again from MAINDB's, the rows seeded in them kept.
+SELECT * INTO CustomerHold FROM Customer
+DROP TABLE Customer
+DROP TABLE Operator
+DROP TABLE BankMaster
+DROP TABLE CollectionMaster
+DROP TABLE Category
+DROP TABLE Product
+DROP TABLE SubProduct
 GO
 SELECT * INTO Customer FROM ALNOZAMAIN.dbo.Customer
 SELECT * INTO CustomerDetails FROM ALNOZAMAIN.dbo.CustomerDetails
@@ -92,7 +104,10 @@ SELECT * INTO LinkProduct FROM ALNOZAMAIN.dbo.LinkProduct
 SELECT * INTO LinkAcHead FROM ALNOZAMAIN.dbo.LinkAcHead
 SELECT * INTO Bullion FROM ALNOZAMAIN.dbo.Bullion
 UPDATE Customer SET BckUp = 'Y'
-INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (4, 'BRANCH BUILDERS', 'CUSTOMER', '9840000004', 10000, 'N')
+INSERT INTO Customer (CusCode, CusName, Category, de, BR1, BR2, Transfered, TransferedDate, TransferedTime)
+  SELECT CusCode, CusName, Category, de, BR1, BR2, Transfered, TransferedDate, TransferedTime FROM CustomerHold
+DROP TABLE CustomerHold
+INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6704, 'BRANCH BUILDERS', 'CUSTOMER', '9840000004', 10000, 'N')
 INSERT INTO BankMaster (Code, BankName, de) VALUES (1, 'CITY BANK', 'N')
 GO
 USE SRR80ATRA

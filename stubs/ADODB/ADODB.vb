@@ -121,9 +121,8 @@ Namespace Global.ADODB
 
         Public Sub CommitTrans()
             If _trans Is Nothing Then Throw New InvalidOperationException("No transaction is active.")
-            Dim t As SqlTransaction = _trans
+            _trans.Commit()
             _trans = Nothing
-            t.Commit()
         End Sub
 
         Public Sub RollbackTrans()

@@ -158,8 +158,8 @@ Public Class GFormsTests
         ' The branch keeps one net row of its NonTaged stock: 5 pieces in, 3 out.
         Assert.Equal(2.0, Scalar("ALNOZABR2627", "select sum(Pieces) from NonTaged where BckUp='Y' and RecIss='R'"))
         Assert.Equal(1, Scalar("ALNOZABR2627", "select count(*) from NonTaged"))
-        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=4 and CusName='BRANCH BUILDERS'"))
-        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=1"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=6704 and CusName='BRANCH BUILDERS'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from Customer where CusCode=6701"))
         Assert.False(f.Visible)
     End Sub
 
@@ -197,8 +197,8 @@ Public Class GFormsTests
             Press(f.TxtRate, Keys.Enter)
         Next
         Assert.Contains("Rate Master UpDate Success", Seen)
-        Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
-        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='N' and de='Y' and Rate=650"))
+        Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=6701 and SubCode=6742 and Active='Y'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=6701 and SubCode=6742 and Active='N' and de='Y' and Rate=650"))
         ' View, edit (R) and delete the live rate.
         Press(f.CmbEParty, Keys.F1) : Pick(f.CmbEParty, "RAMU TRADERS")
         Click(f.CmdView)
@@ -207,10 +207,10 @@ Public Class GFormsTests
         f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
         Answers.Enqueue("720")
         Press(f.DataProduct, Keys.R)
-        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=1 and SubCode=42 and Active='Y' and Edi='Y'"))
+        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=6701 and SubCode=6742 and Active='Y' and Edi='Y'"))
         Answers.Enqueue("Yes")
         Press(f.DataProduct, Keys.Delete)
-        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=1 and SubCode=42 and Active='Y'"))
+        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=6701 and SubCode=6742 and Active='Y'"))
     End Sub
 
     <Fact>
@@ -237,7 +237,7 @@ Public Class GFormsTests
         f.TxtRate.Text = "540"
         Answers.Enqueue("Yes")
         Press(f.TxtRate, Keys.Enter)
-        Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=41 and Active='Y'"))
+        Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=6741 and Active='Y'"))
         Click(f.CmdView)
         Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
     End Sub
@@ -249,13 +249,13 @@ Public Class GFormsTests
         MainForm.MnuMeterialSalesControl_Click(MainForm.MnuMeterialSalesControl, EventArgs.Empty)
         Dim g As C1.Win.C1FlexGrid.C1FlexGrid = FrmMeterialSalesControl.MsfReport
         Dim r As Integer = GridRow(g, "RAMU TRADERS"), c As Integer = GridCol(g, "GRAVEL")
-        Assert.Equal(42.0, Val(g.Item(0, c - 1) & ""))
+        Assert.Equal(6742.0, Val(g.Item(0, c - 1) & ""))
         g.Item(r, c) = "2.5"
         Answers.Enqueue("Yes")
         Click(FrmMeterialSalesControl.cmdSave)
         Assert.Contains("Sales Rate Control Master UpDate Success", Seen)
-        Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=42 and Active='Y'"))
-        Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=1 and SubCode=41 and Active='Y'"))
+        Assert.Equal(2.5, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=6701 and SubCode=6742 and Active='Y'"))
+        Assert.Equal(0.0, Scalar(MAINDB, "select SalRatePer from MeterialSalesControl where CusCode=6701 and SubCode=6741 and Active='Y'"))
         Assert.Equal(2.5, Val(g.Item(GridRow(g, "RAMU TRADERS"), c) & ""))
     End Sub
 
@@ -271,8 +271,8 @@ Public Class GFormsTests
         Answers.Enqueue("Yes")
         Click(FrmRateCreditControl.cmdSave)
         Assert.Contains("Rate Master UpDate Success", Seen)
-        Assert.Equal(35000.0, CDbl(Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=2")))
-        Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=2 and SubCode=41 and Active='Y'"))
+        Assert.Equal(35000.0, CDbl(Scalar(MAINDB, "select CreditAmtLimit from Customer where CusCode=6702")))
+        Assert.Equal(610.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=6702 and SubCode=6741 and Active='Y'"))
     End Sub
 
     <Fact>
@@ -284,7 +284,7 @@ Public Class GFormsTests
         g.Item(r, c) = "720" : g.Item(r, c + 1) = "14/Dec/2026"
         Answers.Enqueue("Yes")
         Click(FrmRateCreditControlDeliverySales.cmdSave)
-        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=1 and SubCode=42 and Active='Y'"))
+        Assert.Equal(720.0, Scalar(MAINDB, "select Rate from RateMasterDeliverySales where CusCode=6701 and SubCode=6742 and Active='Y'"))
     End Sub
 
     <Fact>
@@ -353,7 +353,7 @@ Public Class GFormsTests
     Public Sub RequestOpensItsBill()
         Begin()
         Dim g As DataGridView = OpenRequests()
-        SelectRequest(g, "BILLNO:5")
+        SelectRequest(g, "BILLNO: 5")
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {EventArgs.Empty})
         Assert.Equal("AUTHENTICATION", ReturnSet)
         Assert.True(FrmCrusherSales.ViewDate)
