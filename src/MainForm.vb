@@ -52,17 +52,17 @@ Public Class MainForm
         OpenForm(FrmPartyMarketting, VFrmPartyMarketting)
     End Sub
 
-    'Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
-    '    OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
-    'End Sub
+    Public Sub MnuMeterialRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialRateMaster.Click
+        OpenForm(FrmMeterialRateMaster, VFrmMeterialRateMaster)
+    End Sub
 
-    'Public Sub MnuRateMasterAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterAll.Click
-    '    OpenForm(FrmRateMasterAll, VFrmRateMasterAll)
-    'End Sub
+    Public Sub MnuRateMasterAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterAll.Click
+        OpenForm(FrmRateMasterAll, VFrmRateMasterAll)
+    End Sub
 
-    'Public Sub MnuPurchaseRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseRateMaster.Click
-    '    OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
-    'End Sub
+    Public Sub MnuPurchaseRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseRateMaster.Click
+        OpenForm(FrmPurchaseRateMaster, VFrmPurchaseRateMaster)
+    End Sub
 
     Public Sub MnuVehicleRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleRateMaster.Click
         OpenForm(FrmVehicleRateMaster, NoFlag)
@@ -76,21 +76,21 @@ Public Class MainForm
         OpenForm(FrmDOPRateMaster, VFrmDOPRateMaster)
     End Sub
 
-    'Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
-    '    OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
-    'End Sub
+    Public Sub MnuRateMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMaster.Click
+        OpenForm(FrmRateCreditControl, VFrmRateCreditControl)
+    End Sub
 
-    'Public Sub MnuRateMasterDeliverySales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterDeliverySales.Click
-    '    OpenForm(FrmRateCreditControlDeliverySales, VFrmRateCreditControlDeliverySales)
-    'End Sub
+    Public Sub MnuRateMasterDeliverySales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuRateMasterDeliverySales.Click
+        OpenForm(FrmRateCreditControlDeliverySales, VFrmRateCreditControlDeliverySales)
+    End Sub
 
-    'Public Sub MnuMeterialSalesControl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialSalesControl.Click
-    '    OpenForm(FrmMeterialSalesControl, VFrmMeterialSalesControl)
-    'End Sub
+    Public Sub MnuMeterialSalesControl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMeterialSalesControl.Click
+        OpenForm(FrmMeterialSalesControl, VFrmMeterialSalesControl)
+    End Sub
 
-    'Public Sub MnuOTPSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuOTPSettings.Click
-    '    OpenForm(FrmOTPSettings, VFrmOTPSettings)
-    'End Sub
+    Public Sub MnuOTPSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuOTPSettings.Click
+        OpenForm(FrmOTPSettings, VFrmOTPSettings)
+    End Sub
 
     Public Sub MnuFinanceLoanMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuFinanceLoanMaster.Click
         OpenForm(FrmFinanceLoanMaster, VFrmFinanceLoanMaster)
@@ -100,33 +100,33 @@ Public Class MainForm
         OpenForm(FrmVehicleMilage, VFrmVehicleMilage)
     End Sub
 
-    'Public Sub MnuMasterImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMasterImport.Click
-    '    OpenForm(FrmMasterImport, VFrmMasterImport)
-    'End Sub
+    Public Sub MnuMasterImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuMasterImport.Click
+        OpenForm(FrmMasterImport, VFrmMasterImport)
+    End Sub
 
-    'Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
-    '    OpenForm(FrmDataReceive, NoFlag)
-    'End Sub
+    Public Sub MnuDataReceive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDataReceive.Click
+        OpenForm(FrmDataReceive, NoFlag)
+    End Sub
 
-    'Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
-    '    OpenForm(FrmDateChange, NoFlag)
-    'End Sub
+    Public Sub MnuDateChange_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDateChange.Click
+        OpenForm(FrmDateChange, NoFlag)
+    End Sub
 
     Public Sub MnuSuperSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSuperSales.Click
         OpenForm(FrmCrusherSales, NoFlag)
     End Sub
 
-    'Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
-    '    OpenForm(FrmPurchase, VFrmPurchase)
-    'End Sub
+    Public Sub MnuPurchase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchase.Click
+        OpenForm(FrmPurchase, VFrmPurchase)
+    End Sub
 
-    'Public Sub MnuPurchaseProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseProduction.Click
-    '    OpenForm(FrmPurchaseProduction, VFrmPurchaseProduction)
-    'End Sub
+    Public Sub MnuPurchaseProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPurchaseProduction.Click
+        OpenForm(FrmPurchaseProduction, VFrmPurchaseProduction)
+    End Sub
 
-    'Public Sub MnuDailyProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDailyProduction.Click
-    '    OpenForm(FrmDailyProduction, VFrmDailyProduction)
-    'End Sub
+    Public Sub MnuDailyProduction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDailyProduction.Click
+        OpenForm(FrmDailyProduction, VFrmDailyProduction)
+    End Sub
 
     Public Sub MnuVehicleTrans_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVehicleTrans.Click
         OpenForm(FrmVehicleTrans, VFrmVehicleTrans)
@@ -164,17 +164,17 @@ Public Class MainForm
         OpenForm(FrmLoadBook, NoFlag)
     End Sub
 
-    'Public Sub MnuEntryPass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEntryPass.Click
-    '    OpenForm(FrmEntryPass, VFrmEntryPass)
-    'End Sub
+    Public Sub MnuEntryPass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuEntryPass.Click
+        OpenForm(FrmEntryPass, VFrmEntryPass)
+    End Sub
 
-    'Public Sub MnuGatePass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGatePass.Click
-    '    OpenForm(FrmGatePass, VFrmGatePass)
-    'End Sub
+    Public Sub MnuGatePass_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGatePass.Click
+        OpenForm(FrmGatePass, VFrmGatePass)
+    End Sub
 
-    'Public Sub MnuGate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGate.Click
-    '    OpenForm(FrmGate, VFrmGate)
-    'End Sub
+    Public Sub MnuGate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuGate.Click
+        OpenForm(FrmGate, VFrmGate)
+    End Sub
 
     Public Sub MnuVoucher_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuVoucher.Click
         OpenForm(FrmVoucher, VFrmVoucher)
@@ -184,9 +184,9 @@ Public Class MainForm
         OpenForm(FrmSalesOTPAdjt, VFrmSalesOTPAdjt)
     End Sub
 
-    'Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
-    '    OpenForm(FrmAuthentication, VFrmAuthentication)
-    'End Sub
+    Public Sub MnuAuthentication_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAuthentication.Click
+        OpenForm(FrmAuthentication, VFrmAuthentication)
+    End Sub
 
     Public Sub MnuDeliverySalesFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDeliverySalesFile.Click
         OpenForm(FrmDeliverySalesFile, VFrmDeliverySalesFile)
@@ -244,9 +244,9 @@ Public Class MainForm
         OpenForm(FrmLoanReport, VFrmLoanReport)
     End Sub
 
-    'Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
-    '    OpenForm(FrmStockReport, VFrmStockReport)
-    'End Sub
+    Public Sub MnuStockReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuStockReport.Click
+        OpenForm(FrmStockReport, VFrmStockReport)
+    End Sub
 
     Public Sub MnuDieselReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDieselReport.Click
         OpenForm(FrmDieselReport, VFrmDieselReport)

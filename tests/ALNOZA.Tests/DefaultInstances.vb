@@ -7,6 +7,16 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.DieselOilExpenses
         End Get
     End Property
+    Public ReadOnly Property FrmAcHeadMaster As ALNOZA.FrmAcHeadMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmAuthentication As ALNOZA.FrmAuthentication
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmAuthentication
+        End Get
+    End Property
     Public ReadOnly Property FrmBarrelToEquipMent As ALNOZA.FrmBarrelToEquipMent
         Get
             Return ALNOZA.My.MyProject.Forms.FrmBarrelToEquipMent
@@ -25,6 +35,21 @@ Public Module DefaultInstances
     Public ReadOnly Property frmCustomerForm As ALNOZA.frmCustomerForm
         Get
             Return ALNOZA.My.MyProject.Forms.frmCustomerForm
+        End Get
+    End Property
+    Public ReadOnly Property FrmDailyProduction As ALNOZA.FrmDailyProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
+        End Get
+    End Property
+    Public ReadOnly Property FrmDataReceive As ALNOZA.FrmDataReceive
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDataReceive
+        End Get
+    End Property
+    Public ReadOnly Property FrmDateChange As ALNOZA.FrmDateChange
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmDateChange
         End Get
     End Property
     Public ReadOnly Property FrmDayRep As ALNOZA.FrmDayRep
@@ -67,6 +92,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmDriversAccount
         End Get
     End Property
+    Public ReadOnly Property FrmEntryPass As ALNOZA.FrmEntryPass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmEntryPass
+        End Get
+    End Property
     Public ReadOnly Property FrmEquipmentReportS As ALNOZA.FrmEquipmentReportS
         Get
             Return ALNOZA.My.MyProject.Forms.FrmEquipmentReportS
@@ -85,6 +115,16 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmFinanceLoanMaster As ALNOZA.FrmFinanceLoanMaster
         Get
             Return ALNOZA.My.MyProject.Forms.FrmFinanceLoanMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmGate As ALNOZA.FrmGate
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGate
+        End Get
+    End Property
+    Public ReadOnly Property FrmGatePass As ALNOZA.FrmGatePass
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmGatePass
         End Get
     End Property
     Public ReadOnly Property FrmHelp As ALNOZA.FrmHelp
@@ -107,6 +147,21 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.FrmMareting
         End Get
     End Property
+    Public ReadOnly Property FrmMasterImport As ALNOZA.FrmMasterImport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMasterImport
+        End Get
+    End Property
+    Public ReadOnly Property FrmMeterialRateMaster As ALNOZA.FrmMeterialRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmMeterialSalesControl As ALNOZA.FrmMeterialSalesControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmMeterialSalesControl
+        End Get
+    End Property
     Public ReadOnly Property FrmMonthlyRegister As ALNOZA.FrmMonthlyRegister
         Get
             Return ALNOZA.My.MyProject.Forms.FrmMonthlyRegister
@@ -127,6 +182,11 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.frmOperator
         End Get
     End Property
+    Public ReadOnly Property FrmOTPSettings As ALNOZA.FrmOTPSettings
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmOTPSettings
+        End Get
+    End Property
     Public ReadOnly Property FrmPartyDetails As ALNOZA.FrmPartyDetails
         Get
             Return ALNOZA.My.MyProject.Forms.FrmPartyDetails
@@ -135,6 +195,36 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmPartyMarketting As ALNOZA.FrmPartyMarketting
         Get
             Return ALNOZA.My.MyProject.Forms.FrmPartyMarketting
+        End Get
+    End Property
+    Public ReadOnly Property FrmPurchase As ALNOZA.FrmPurchase
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchase
+        End Get
+    End Property
+    Public ReadOnly Property FrmPurchaseProduction As ALNOZA.FrmPurchaseProduction
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseProduction
+        End Get
+    End Property
+    Public ReadOnly Property FrmPurchaseRateMaster As ALNOZA.FrmPurchaseRateMaster
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControl As ALNOZA.FrmRateCreditControl
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControl
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateCreditControlDeliverySales As ALNOZA.FrmRateCreditControlDeliverySales
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateCreditControlDeliverySales
+        End Get
+    End Property
+    Public ReadOnly Property FrmRateMasterAll As ALNOZA.FrmRateMasterAll
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmRateMasterAll
         End Get
     End Property
     Public ReadOnly Property FrmSalesCompareReport As ALNOZA.FrmSalesCompareReport
@@ -165,6 +255,11 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmStatement As ALNOZA.FrmStatement
         Get
             Return ALNOZA.My.MyProject.Forms.FrmStatement
+        End Get
+    End Property
+    Public ReadOnly Property FrmStockReport As ALNOZA.FrmStockReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.FrmStockReport
         End Get
     End Property
     Public ReadOnly Property FrmSubDivisionRateMaster As ALNOZA.FrmSubDivisionRateMaster
@@ -235,6 +330,11 @@ Public Module DefaultInstances
     Public ReadOnly Property MainForm As ALNOZA.MainForm
         Get
             Return ALNOZA.My.MyProject.Forms.MainForm
+        End Get
+    End Property
+    Public ReadOnly Property RepBranchIssueReport As ALNOZA.RepBranchIssueReport
+        Get
+            Return ALNOZA.My.MyProject.Forms.RepBranchIssueReport
         End Get
     End Property
     Public ReadOnly Property RepPurchase As ALNOZA.RepPurchase
