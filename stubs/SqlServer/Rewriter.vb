@@ -356,6 +356,14 @@ Public Class Rewriter
             If k.Kind = TK.LP AndAlso IsHintGroup(t, i) Then
                 i = MatchParen(t, i) + 1 : Continue While
             End If
+            ' COLLATE <SQL Server collation>: case-insensitive ones (_CI_) are NOCASE, the others BINARY
+            If k.IsKw("COLLATE") AndAlso i + 1 < e AndAlso (t(i + 1).Kind = TK.Ident OrElse t(i + 1).Kind = TK.QIdent) Then
+                Dim cn = t(i + 1).Text.ToUpperInvariant()
+                sb.Append(If(cn.Contains("_CS") OrElse cn.Contains("_BIN") OrElse cn = "BINARY", "COLLATE BINARY ", "COLLATE NOCASE "))
+                i += 2
+                prevUnit = True
+                Continue While
+            End If
             Dim startChain = IsUnitStart(t, i, e) OrElse (k.Kind = TK.Op AndAlso (k.Text = "-" OrElse k.Text = "+") AndAlso Not prevUnit AndAlso IsUnitStart(t, i + 1, e))
             If startChain Then
                 Dim j As Integer
