@@ -2,43 +2,6 @@ Imports System.Reflection
 
 ''' <summary>Group D (issue 10): purchase, production, purchase rates, stock and master import, opened from MainForm's menu, on the seed of db/64-D.sql.</summary>
 Public Class DFormsTests
-    ' The program's default instances of this group's forms (as DefaultInstances.vb names the others)
-    Private Shared ReadOnly Property FrmPurchase As FrmPurchase
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchase
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmPurchaseProduction As FrmPurchaseProduction
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchaseProduction
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmDailyProduction As FrmDailyProduction
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmDailyProduction
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmPurchaseRateMaster As FrmPurchaseRateMaster
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmPurchaseRateMaster
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmStockReport As FrmStockReport
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmStockReport
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmMasterImport As FrmMasterImport
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmMasterImport
-        End Get
-    End Property
-    Private Shared ReadOnly Property FrmAcHeadMaster As FrmAcHeadMaster
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
-        End Get
-    End Property
-
     ''' <summary>The login, with MainForm on screen as the program leaves it (its MDI children load only then).</summary>
     Private Shared Sub LoginShown()
         Login()
@@ -172,9 +135,25 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
+    Public Sub PurchaseDeletesFromTheListWithAReason()
+        Dim f = OpenPurchase()
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfReport
+        g.Row = RowOf(g, "BILLNO", "PUM11-26271")
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("WRONG ENTRY")
+        Press(g, Keys.Delete)
+        Assert.Contains("Delete Success", Dialogs.Seen)
+        Assert.Equal(0.0, Num(TRANDB, "select count(*) from DPurchase where BillNo='PUM11-26271' and isnull(de,'')<>'Y'"))
+        Assert.Equal("WRONG ENTRY", Scalar(TRANDB, "select DelReason from DPurchase where BillNo='PUM11-26271' and Flag='P'"))
+        Assert.Equal("Y", Scalar(TRANDB, "select de from InventoryTrans where BillNo='PUM11-26271'"))
+        Assert.Equal(-1, RowOf(g, "BILLNO", "PUM11-26271"))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseRefusesAnUnknownMaterialAndNoQty()
         Dim f = OpenPurchase()
-        f.CboSubProduct.Text = "GRAVEL"
+        f.CboSubProduct.Text = "PEBBLES" ' no seed sells it (group G's seed sells GRAVEL)
         Press(f.CboSubProduct, Keys.Enter)
         Assert.Contains("Meterial Name Invalid", Dialogs.Seen)
         f.CboSubProduct.Text = "BOULDER" : f.TxtPieces.Text = ""
@@ -204,6 +183,78 @@ Public Class DFormsTests
         Assert.Equal(15.0, Val(g(r, "Sales") & ""))
         Assert.Equal(25.0, Val(g(r, "Closing Stock") & ""))
         Assert.Equal("TOTAL", g(g.Rows.Count - 1, "Meterial") & "")
+    End Sub
+
+    ''' <summary>Runs the action while answer(box) answers the modal boxes it knows (True); Dialogs the rest.</summary>
+    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
+    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
+        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
+        If b Is Nothing Then Return False
+        b.PerformClick() : Return True
+    End Function
+
+    ' Print and export, once for the group's reports: the stock report
+    Private Shared Function StockReport() As FrmStockReport
+        LoginShown()
+        MainForm.MnuStockReport_Click(MainForm.MnuStockReport, EventArgs.Empty)
+        FrmStockReport.DtpFrDate.Value = Fr : FrmStockReport.DtpToDate.Value = Tod
+        Click(FrmStockReport.cmdView)
+        Return FrmStockReport
+    End Function
+
+    <Fact>
+    Public Sub StockReportPrintsToThePdfPrinter()
+        Dim g = StockReport().MsfReport
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
+        ' the page setup box: OK; the preview: its toolbar's Print button, then closed
+        Answering(Function(box)
+                      Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).FirstOrDefault
+                      If bar Is Nothing Then Return PressButton(box, "OK")
+                      GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                      box.Close() : Return True
+                  End Function, Sub() Press(g, Keys.Control Or Keys.P))
+        Dim waited As Integer = 0
+        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
+            Threading.Thread.Sleep(100) : waited += 1
+        End While
+        Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
+    End Sub
+
+    <Fact>
+    Public Sub StockReportExportsTheBoulderGrid()
+        Dim g = StockReport().MsfBoulders
+        Dim file As String = Path.Combine(Folder, "stock-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box)
+                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                      If name Is Nothing Then Return False
+                      name.Text = file
+                      Return PressButton(box, "Save")
+                  End Function, Sub() Press(g, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("Quarry To Stock Point", text)
+        Assert.Contains(">BOULDER<", text)
+        Assert.Contains(">50<", text)
     End Sub
 
     ' FrmDailyProduction
@@ -347,7 +398,7 @@ Public Class DFormsTests
         Assert.Contains("Import Not Allowed in Head Office", Dialogs.Seen)
     End Sub
 
-    <Fact(Skip:="SQL Server stand-in: two sessions' transactions on different databases block each other (BEGIN IMMEDIATE locks every attached database; see the report of issue 10)")>
+    <Fact(Skip:="SQL Server stand-in refuses COLLATE Latin1_General_CI_AI (FrmMasterImport.vb:1125, the CATEGORY download): 'no such collation sequence'; see /work/notes/SQL-REQUESTS.md ## D. Passes with that mapped to the stand-in's case-insensitive collation")>
     Public Sub MasterImportExchangesTheMastersWithTheHeadOffice()
         LoginShown()
         ' the settings of branch 2: its own databases, the head office's on HOServer
