@@ -4,7 +4,6 @@
 -- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-F.sql).
 -- A table an earlier file already makes is not made again: ALTER TABLE adds (one column a batch) the columns
 -- these forms use that the earlier definition lacks.
--- Codes of this file's own parties and products are 67xx (6701.., 6741..): codes 1, 2, 41, 42 are other groups' rows.
 USE ALNOZAMAIN
 GO
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('ROUNDOFFCODE', 90, '')
@@ -37,7 +36,6 @@ INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, 
   VALUES (1, 'CREDIT LIMIT EXCEEDED FOR SIVA STORES', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:20 AM', 'SALES', '')
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'DISCOUNT ABOVE LIMIT FOR RAMU TRADERS', 'COUNTER2', '2', '14/Dec/2026', '14/Dec/2026 10:25 AM', 'SALES', 'N')
-GO
 SELECT * INTO ALNOZATRAN2627.dbo.EstSales FROM ALNOZABACK.dbo.EstSales WHERE 1=2
 GO
 USE ALNOZABR2627
@@ -78,22 +76,6 @@ INSERT INTO OutStanding (CusCode, Amount, Transfered) VALUES (6704, 4200, 'Y')
 GO
 USE ALNOZABRMAIN
 GO
--- The branch's masters need the head office's columns (FetchColADODB takes MAINDB's list for both sides): the columns
--- db/20-schema.sql gives these tables here for FrmMasterImport lack are added, one statement a table.
-ALTER TABLE Customer ADD DoorNo varchar(50), Add1 varchar(100), Add2 varchar(100), Add3 varchar(100), Area varchar(50), City varchar(50), State varchar(50), PinCode varchar(10), Phone varchar(30), Cell varchar(30), Email varchar(100), Cof varchar(50), Sof varchar(50), TinNo varchar(30), PanNo varchar(30), GstNos varchar(30), BankName varchar(100), BankAcNo varchar(50), IFSCCode varchar(30), MemberClass varchar(50), MemberOrganisation varchar(100), OtherRemarks varchar(200), LastEntryDate datetime, KYCAppDateTime datetime, LastVisitTime datetime, KYCApproved varchar(1), PB varchar(1), Itc varchar(1), ITCPer numeric(18,2), CusOrder numeric(18,0), NameT varchar(100), AreaCode varchar(30), AgentCode numeric(18,0), LocalOutState varchar(10), TnGSTNo varchar(30), LicenceName1 varchar(50), LicenceName2 varchar(50), LicenceNo1 varchar(50), LicenceNo2 varchar(50), LicenceNo3 varchar(50), LicenceNo4 varchar(50), LicenceNo5 varchar(50), LicenceNo6 varchar(50), LicenceNo1ExpDate datetime, LicenceNo2ExpDate datetime, LicenceNo3ExpDate datetime, LicenceNo4ExpDate datetime, LicenceNo5ExpDate datetime, LicenceNo6ExpDate datetime, ContactPersonCell varchar(30), ContactPerson varchar(100), CSTNo varchar(30), ServiceTaxNo varchar(30), CreditDays numeric(18,0), Salutation varchar(10), Purity numeric(18,3), CreditAmtLimit numeric(18,2), AadharNo varchar(20), Branch numeric(18,0), Accounts varchar(1), updated datetime, upstaff numeric(18,0), uptime varchar(20), edi varchar(1), Edidated datetime, Edistaff numeric(18,0), editime varchar(20), BckUp varchar(1), dedated datetime, detime varchar(20), destaff numeric(18,0), BadDebts varchar(1), YC varchar(1), PictPath varchar(200)
-GO
-ALTER TABLE Operator ADD OperPass nvarchar(50), Active varchar(1), Retd varchar(100), OperLevel char(1), Lok char(1), OperType varchar(100), CusCode numeric(18,0), Cell varchar(30), PictPath varchar(200), BR2 varchar(1), TransferedDate datetime, TransferedTime varchar(20)
-GO
-ALTER TABLE BankMaster ADD BankAcCode numeric(18,0), BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20)
-GO
-ALTER TABLE CollectionMaster ADD BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20), CollCode numeric(18,0), CollName varchar(100)
-GO
-ALTER TABLE Category ADD Vehicle varchar(100), Category varchar(50), PTax numeric(18,2), PurTaxCGSTCode numeric(18,0), PurTaxSGSTCode numeric(18,0), PurTaxIGSTCode numeric(18,0), PurchaseCode numeric(18,0), BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20), BckUp varchar(1)
-GO
-ALTER TABLE Product ADD Pieces float, BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20), BckUp varchar(1)
-GO
-ALTER TABLE SubProduct ADD SubShName varchar(100), PDepartmentCode numeric(18,0), DivisionCode numeric(18,0), Category varchar(100), PCounter numeric(18,0), Passengers numeric(18,0), OilChangeKM numeric(18,2), RegisterNo varchar(50), Metal varchar(5), Taged varchar(100), Sales varchar(1), Pieces numeric(18,3), Sorder float, PurchaseReturn varchar(1), DefaultWeight numeric(18,3), BR2 varchar(1), Transfered varchar(1), TransferedDate datetime, TransferedTime varchar(20), BckUp varchar(1)
-GO
 SELECT * INTO CustomerDetails FROM ALNOZAMAIN.dbo.CustomerDetails WHERE 1=2
 SELECT * INTO CashCounter FROM ALNOZAMAIN.dbo.CashCounter WHERE 1=2
 SELECT * INTO TagType FROM ALNOZAMAIN.dbo.TagType WHERE 1=2
@@ -101,13 +83,9 @@ SELECT * INTO SizeMaster FROM ALNOZAMAIN.dbo.SizeMaster WHERE 1=2
 SELECT * INTO LinkProduct FROM ALNOZAMAIN.dbo.LinkProduct WHERE 1=2
 SELECT * INTO LinkAcHead FROM ALNOZAMAIN.dbo.LinkAcHead WHERE 1=2
 SELECT * INTO Bullion FROM ALNOZAMAIN.dbo.Bullion WHERE 1=2
-GO
--- RAMU TRADERS came from the head office and went back already (BckUp='Y'); the branch has the head office's operators.
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de, BckUp, BR1) VALUES (6701, 'RAMU TRADERS', 'CUSTOMER', '9840000001', 50000, 'N', 'Y', 'Y')
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6704, 'BRANCH BUILDERS', 'CUSTOMER', '9840000004', 10000, 'N')
-GO
 INSERT INTO Operator (Oper_Code, OperName, OperPass, Active, de) SELECT Oper_Code, OperName, OperPass, Active, de FROM ALNOZAMAIN.dbo.Operator
-GO
 INSERT INTO BankMaster (Code, BankName, de) VALUES (1, 'CITY BANK', 'N')
 GO
 USE SRR80ATRA
