@@ -309,8 +309,23 @@ Public Class Rewriter
         Next
     End Sub
 
+    Private Shared Function IsPlainName(t As List(Of Tok), x As Integer, y As Integer) As Boolean
+        If y <= x OrElse (y - x) Mod 2 = 0 Then Return False
+        For k = x To y - 1
+            If (k - x) Mod 2 = 1 Then
+                If t(k).Kind <> TK.Dot Then Return False
+            ElseIf t(k).Kind = TK.Ident Then
+                If Keywords.Contains(t(k).Text) OrElse t(k).IsKw("NULL") Then Return False
+            ElseIf t(k).Kind <> TK.QIdent Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
     Private Function Member(t As List(Of Tok), s As Integer, e As Integer, compound As Boolean) As String
         Dim skip As New HashSet(Of Integer)
+        Dim names As New Dictionary(Of Integer, String)
         Dim limit As String = Nothing
         Dim sel = FindKw(t, s, e, "SELECT")
         If sel >= 0 Then
@@ -334,15 +349,22 @@ Public Class Rewriter
                 End If
                 If k < e AndAlso t(k).IsKw("WITH") AndAlso k + 1 < e AndAlso t(k + 1).IsKw("TIES") Then skip.Add(k) : skip.Add(k + 1)
                 limit = nTxt
+                j = k
             End If
+            ' a plain column in the select list is named as written (select km: "km"), SQLite would name it as declared
+            Dim b = FindKw(t, j, e, "FROM", "INTO", "WHERE", "GROUP", "ORDER", "HAVING")
+            If b < 0 Then b = e
+            For Each it In SplitCommas(t, j, b)
+                If IsPlainName(t, it(0), it(1)) Then names(it(1) - 1) = t(it(1) - 1).Text
+            Next
         End If
-        Dim body = Seq(t, s, e, skip)
+        Dim body = Seq(t, s, e, skip, names)
         If limit Is Nothing Then Return body
         If compound Then Return "SELECT * FROM (" & body & " LIMIT " & limit & ")"
         Return body & " LIMIT " & limit
     End Function
 
-    Public Function Seq(t As List(Of Tok), s As Integer, e As Integer, Optional skip As HashSet(Of Integer) = Nothing) As String
+    Public Function Seq(t As List(Of Tok), s As Integer, e As Integer, Optional skip As HashSet(Of Integer) = Nothing, Optional names As Dictionary(Of Integer, String) = Nothing) As String
         Dim sb As New StringBuilder
         Dim i = s
         Dim prevUnit = False
@@ -369,6 +391,7 @@ Public Class Rewriter
                 Dim j As Integer
                 Dim txt = Chain(t, i, e, j)
                 sb.Append(txt).Append(" ")
+                If names IsNot Nothing AndAlso names.ContainsKey(j - 1) Then sb.Append("AS ").Append(Q(names(j - 1))).Append(" ")
                 i = j
                 prevUnit = True
                 Continue While
