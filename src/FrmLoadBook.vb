@@ -9,6 +9,7 @@ Public Class FrmLoadBook
 
     Public Sub New()
         Controls.Add(MsfView)
+        MsfView.Cols.Fixed = 0 ' the caller indexes the bound bills from column 0 (BillNo) to 9 (YearControl)
         ClientSize = New Size(590, 540)
         Text = "Load Book"
     End Sub

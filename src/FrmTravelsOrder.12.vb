@@ -38,7 +38,7 @@ Partial Public Class FrmTravelsOrder
                 TxtStartAmt.Text = Val(Trim(.Item("StartAmt", .CurrentRow.Index).Value & ""))
                 TxtWaitAmtHrs.Text = Val(Trim(.Item("WaitingAmtPerHrs", .CurrentRow.Index).Value & ""))
                 TxtFreeHrs.Text = Val(Trim(.Item("FreeHours", .CurrentRow.Index).Value & ""))
-                TxtKM.Text = Val(Trim(.Item("Km", .CurrentRow.Index).Value & ""))
+                TxtKM.Text = Val(Trim(.Item("KM", .CurrentRow.Index).Value & ""))
                 ' TxtTime and TxtFreeHrs both come from FreeHours, so they always start out equal.
                 TxtTime.Text = Val(Trim(.Item("FreeHours", .CurrentRow.Index).Value & ""))
                 RateCode = Val(Trim(.Item("RateCode", .CurrentRow.Index).Value & ""))
@@ -88,7 +88,7 @@ Partial Public Class FrmTravelsOrder
             TxtStartAmt.Text = Val(Trim(.Item("StartAmt", RowSet).Value & ""))
             TxtWaitAmtHrs.Text = Val(Trim(.Item("WaitingAmtPerHrs", RowSet).Value & ""))
             TxtFreeHrs.Text = Val(Trim(.Item("FreeHours", RowSet).Value & ""))
-            TxtKM.Text = Val(Trim(.Item("Km", RowSet).Value & ""))
+            TxtKM.Text = Val(Trim(.Item("KM", RowSet).Value & ""))
             TxtTime.Text = Val(Trim(.Item("FreeHours", RowSet).Value & ""))
             RateCode = Val(Trim(.Item("RateCode", RowSet).Value & ""))
             ' The total is amount + driver allowance + start amount + halt amount. For example,
