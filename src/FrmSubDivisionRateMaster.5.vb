@@ -83,7 +83,7 @@ Partial Public Class FrmSubDivisionRateMaster
 
             If UCase(Trim(CboType.Text)) = "AMOUNT" Then
 
-                TxtMRP.Text = Trim(.Item("MRPAmt", e.RowIndex).Value & "")
+                TxtMRP.Text = Trim(.Item("MRPAMT", e.RowIndex).Value & "")
                 TxtSalRate.Text = Trim(.Item("SalRateAmt", e.RowIndex).Value & "")
                 TxtWholeSaleRate1.Text = Trim(.Item("WholeSale1Amt", e.RowIndex).Value & "")
                 TxtWholeSaleRate2.Text = Trim(.Item("WholeSale2Amt", e.RowIndex).Value & "")
@@ -93,7 +93,7 @@ Partial Public Class FrmSubDivisionRateMaster
 
             Else
 
-                TxtMRP.Text = Trim(.Item("MRPPer", e.RowIndex).Value & "")
+                TxtMRP.Text = Trim(.Item("MrpPer", e.RowIndex).Value & "")
                 TxtSalRate.Text = Trim(.Item("SalRatePer", e.RowIndex).Value & "")
                 TxtWholeSaleRate1.Text = Trim(.Item("WholeSale1Per", e.RowIndex).Value & "")
                 TxtWholeSaleRate2.Text = Trim(.Item("WholeSale2Per", e.RowIndex).Value & "")

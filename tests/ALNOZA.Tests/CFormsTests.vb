@@ -415,7 +415,7 @@ Public Class CFormsTests
         Assert.Equal("Y", Scalar(BACKDB, "select de from EstProductionTran where RecIssNo=" & f.TxtBillNo.Text & " and Remarks='SECOND'"))
     End Sub
 
-    <Fact(Skip:="The SQL Server stand-in begins every transaction with SQLite's BEGIN IMMEDIATE, which reserves every attached database: save()'s two transactions (MAIN and TRAN) then wait on each other until the lock times out")>
+    <Fact>
     Public Sub VehicleTransPostsTheSheet()
         Dim f = VehicleTrans()
         Click(f.CmdAdd)
@@ -424,7 +424,8 @@ Public Class CFormsTests
         Dialogs.Answers.Enqueue("Yes")
         Press(f.CboVehicle, Keys.Escape)
         Assert.Equal(1, CInt(Scalar(TRANDB, "select count(*) from ProductionTran where Remarks='POSTED' and isnull(de,'')<>'Y'")))
-        Assert.Equal(150.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Production where VehicleCode=6331 and isnull(de,'')<>'Y'")))
+        ' the vehicle's total row: save() writes the vehicle into Production.MachineCode under CategoryCode TRANS
+        Assert.Equal(150.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Production where MachineCode=6331 and CategoryCode='TRANS' and isnull(de,'')<>'Y'")))
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from StaffAttnd where Oper_Code=631 and isnull(de,'')<>'Y'")))
         Assert.True(Val(Scalar(BACKDB, "select RefNo from EstProductionTran where RecIssNo=" & no & " and Remarks='POSTED'") & "") > 0)
     End Sub
@@ -493,7 +494,7 @@ Public Class CFormsTests
 
     ' The e-mail job ends the program (End), so it runs in a process of its own (tests/ChildRunner), on this
     ' run's SQL Server stand-in, and sends to the mail server stand-in on smtp.gmail.com:587 (scripts/mail-host.sh).
-    <Fact(Skip:="The child's Login restarts the SQL Server stand-in since each test got a fresh server (Session.StartServer closes Server.StandardInput, and the child's stand-in Server, its own process, has none): the child needs the parent's server. The job itself runs and mails (VehPL's CE.Font is the grid's font now)")>
+    <Fact>
     Public Sub VehicleTransMailsTheProductionReport()
         Login()
         Const pfx As String = "/etc/alnoza-smtp/smtp.pfx"
@@ -529,7 +530,6 @@ Public Class CFormsTests
     ''' <summary>The child's part: the form as MainForm opens it, the day set, the (hidden) mail button's click.</summary>
     Public Shared Sub MailReportInChild(ByVal args() As String)
         Port = CInt(args(0)) : Folder = args(1)
-        GetType(Session).GetField("Server", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Process.GetCurrentProcess()) ' the parent's server
         Dim f = VehicleTrans()
         f.DtpTranDate.Value = New Date(2026, 5, 10)
         Click(f.CmdSMS)

@@ -26,6 +26,7 @@ Public Module Session
     ''' program folder: each test begins from the seed.
     ''' </summary>
     Public Sub StartServer()
+        If Server Is Nothing And Port <> 0 Then Return ' a child process (tests/ChildRunner), told its parent's Port and Folder: the parent's server
         If Server IsNot Nothing Then
             Server.StandardInput.Close()
             Server.WaitForExit(10000)
