@@ -34,8 +34,9 @@ Public Class FFormsTests
         Assert.Equal("1000.00", g.Item(RowOf(g, 1, "PAYMENT"), 2))
         Assert.Equal("500.00", g.Item(RowOf(g, 1, "Closing Balance"), 3))
         ' Outstanding comes from Collection/DPurchase/OpeningBal: RAVI TRADERS 5000 issued less 3000 received, SIVA 700 opening
-        ' + 4000 issued, and group A's RAVI BUILDERS 1000 opening less 2000 received and 500 purchased: 2000 + 4700 - 1500
-        Assert.Equal("5200.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
+        ' + 4000 issued, and group A's RAVI BUILDERS 1000 opening (its receipt and purchase of Jan 2027 fall after the to date,
+        ' RDate being datetime): 2000 + 4700 + 1000
+        Assert.Equal("7700.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
         Assert.Equal("6000.00", g.Item(RowOf(g, 1, "TODAY Outstanding"), 3))
         Dim chart As Object = FrmDaySummary.Controls.Find("ChartSales", True)(0)
         Assert.Equal(2, chart.Series(0).Points.Count)
@@ -49,7 +50,7 @@ Public Class FFormsTests
         Raise(g, "OnDoubleClick")
         Dim p = FrmDaySummary.MsfPayments
         Assert.True(p.Visible)
-        Assert.Equal(5200.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
+        Assert.Equal(7700.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
         p.Row = RowOf(p, 1, "SIVA BUILDERS")
         Dialogs.Answers.Enqueue("Yes")
         Press(p, Keys.F3)
@@ -185,7 +186,33 @@ Public Class FFormsTests
         Assert.Equal("", Scalar(TRANDB, "select isnull(de,'') from Sales where BillNo='C2'"))
     End Sub
 
-    <Fact(Skip:="cmdFile_Click's SKOpenFileDialog.ShowDialog never returns under Mono once the form loads (nothing visible to answer); see the report of issue 11")>
+    ''' <summary>Runs the action while a file dialog (Mono's FileDialog is a modal form) gets the file's name and Open;
+    ''' Dialogs answers the boxes before and after it.</summary>
+    Private Shared Sub PickFile(ByVal file As String, ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box Is Nothing Then Return
+                                 Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                 Dim open As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                                 If name Is Nothing Or open Is Nothing Then Return
+                                 own.Stop() : clock.Start()
+                                 name.Text = file : open.PerformClick()
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
     Public Sub DeliveryMemoPhotoIsSaved()
         Login()
         frmSKSUNMAIN.lblusercode.Text = "1"
@@ -200,10 +227,8 @@ Public Class FFormsTests
         FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
         Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
         Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
-        ' the photo is picked in the file dialog
-        FrmDeliverySalesFile.SKOpenFileDialog.FileName = photo
-        Dialogs.Answers.Enqueue("Open")
-        Click(FrmDeliverySalesFile.cmdFile)
+        ' the photo is picked in the file dialog (Mono's is a modal form): its name typed into the file name box, then Open
+        PickFile(photo, Sub() Click(FrmDeliverySalesFile.cmdFile))
         ' The picture share's DS folder is there (Mono makes Directory.CreateDirectory("Pictures\DS") one folder of that name)
         Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
         IO.Directory.CreateDirectory(Path.GetDirectoryName(saved))
