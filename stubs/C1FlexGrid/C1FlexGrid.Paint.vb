@@ -301,7 +301,13 @@ Namespace Global.C1.Win.C1FlexGrid
             Return If(_styles.Normal.BackColor.IsEmpty, BackColor, _styles.Normal.BackColor)
         End Function
 
+        ' The grid draws cell text through GDI, where a colour's alpha plays no part: a fore colour of alpha 0 (as the
+        ' converted designers' FromArgb(0, 0, 0, 8) inherited from a container) shows as its colour, not invisible.
         Private Function CellForeColor(ByVal r As Integer, ByVal c As Integer, ByVal selected As Boolean) As Color
+            Return Color.FromArgb(255, StyleForeColor(r, c, selected))
+        End Function
+
+        Private Function StyleForeColor(ByVal r As Integer, ByVal c As Integer, ByVal selected As Boolean) As Color
             If selected Then Return If(_styles.Highlight.ForeColor.IsEmpty, SystemColors.HighlightText, _styles.Highlight.ForeColor)
             For Each s As CellStyle In StyleChain(r, c)
                 If Not s.ForeColor.IsEmpty Then Return s.ForeColor

@@ -70,6 +70,41 @@ Public Class FFormsTests
         Assert.Equal(1000.0, Val(p.Item(RowOf(p, 2, "TOTAL"), 3) & "") + Val(p.Item(RowOf(p, 2, "TOTAL"), 4) & ""))
     End Sub
 
+    ' Print and export, once for the group's reports: the cash book
+    <Fact>
+    Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
+        DaySummary()
+        ' The default printer is the PDF printer (scripts/pdf-printer.sh): the printout lands in ~/PDF
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim start As Date = Now.AddSeconds(-2), printed As Boolean = False
+        ' Ctrl+P: the page setup box (OK), the preview (its Print button, then closed) and between them the print dialog (OK)
+        Answering(Function(box)
+                      If TypeOf box Is PrintPreviewDialog Then
+                          If printed Then Return AddressOf box.Close
+                          printed = True
+                          Dim bar As ToolBar = box.Controls.OfType(Of ToolBar).First
+                          Return Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                      End If
+                      Dim ok As Button = ButtonOf(box, "OK")
+                      If ok Is Nothing Then Return Nothing
+                      Return AddressOf ok.PerformClick
+                  End Function, Sub() Press(FrmDaySummary.MsfReport, Keys.Control Or Keys.P))
+        ' Other test runs print into the same folder: the cash book is the new PDF with its title (read with pdftotext)
+        Dim printout As String = ""
+        For waited As Integer = 0 To 200
+            For Each pdf As String In Directory.GetFiles(pdfs, "*.pdf").Where(Function(x) File.GetLastWriteTime(x) >= start)
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+                    If System.Text.RegularExpressions.Regex.IsMatch(t, "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026") Then printout = t
+                End Using
+            Next
+            If printout <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Matches("Outstanding +7700\.00", printout)
+        Assert.Contains("Page 1 of 1", printout)
+    End Sub
+
     <Fact>
     Public Sub DayRepShowsPartySalesAndBlasting()
         Login()
@@ -186,19 +221,23 @@ Public Class FFormsTests
         Assert.Equal("", Scalar(TRANDB, "select isnull(de,'') from Sales where BillNo='C2'"))
     End Sub
 
-    ''' <summary>Runs the action while a file dialog (Mono's FileDialog is a modal form) gets the file's name and Open;
-    ''' Dialogs answers the boxes before and after it.</summary>
-    Private Shared Sub PickFile(ByVal file As String, ByVal action As Action)
+    ''' <summary>Runs the action while reply(box) says what to do with each modal box it knows (done after the timer's tick,
+    ''' so that a box it opens is answered too); Dialogs answers the others.</summary>
+    Private Shared Sub Answering(ByVal reply As Func(Of Form, Action), ByVal action As Action)
         Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim busy As New HashSet(Of Form)
         Dim own As New Timer With {.Interval = 50}
         AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box Is Nothing Then Return
-                                 Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                 Dim open As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
-                                 If name Is Nothing Or open Is Nothing Then Return
-                                 own.Stop() : clock.Start()
-                                 name.Text = file : open.PerformClick()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box Is Nothing OrElse busy.Contains(box) Then Return
+                                 Dim act As Action = reply(box)
+                                 If act Is Nothing Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty}) : Return
+                                 busy.Add(box)
+                                 box.BeginInvoke(Sub()
+                                                     act()
+                                                     busy.Remove(box)
+                                                 End Sub)
                              End Sub
         clock.Stop() : own.Start()
         Try
@@ -207,6 +246,21 @@ Public Class FFormsTests
             own.Dispose() : clock.Start()
         End Try
     End Sub
+
+    ''' <summary>The box's button of that caption (Nothing when it has none).</summary>
+    Private Shared Function ButtonOf(ByVal box As Form, ByVal caption As String) As Button
+        Return AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Visible And b.Text.Replace("&", "") = caption)
+    End Function
+
+    ''' <summary>A file dialog (Mono's FileDialog is a modal form) gets the file's name typed in, then its button.</summary>
+    Private Shared Function FileBox(ByVal box As Form, ByVal file As String, ByVal caption As String) As Action
+        Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+        Dim button As Button = ButtonOf(box, caption)
+        If name Is Nothing Or button Is Nothing Then Return Nothing
+        Return Sub()
+                   name.Text = file : button.PerformClick()
+               End Sub
+    End Function
 
     Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
@@ -228,7 +282,7 @@ Public Class FFormsTests
         Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
         Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
         ' the photo is picked in the file dialog (Mono's is a modal form): its name typed into the file name box, then Open
-        PickFile(photo, Sub() Click(FrmDeliverySalesFile.cmdFile))
+        Answering(Function(box) FileBox(box, photo, "Open"), Sub() Click(FrmDeliverySalesFile.cmdFile))
         ' The picture share's DS folder is there (Mono makes Directory.CreateDirectory("Pictures\DS") one folder of that name)
         Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
         IO.Directory.CreateDirectory(Path.GetDirectoryName(saved))
