@@ -106,6 +106,18 @@ Public Class FFormsTests
     End Sub
 
     <Fact>
+    Public Sub DaySummaryExportsTheCashBook()
+        DaySummary()
+        ' F4: the save dialog gets a new file name and Save; the grid is written there and Excel (its stand-in) opens it
+        Dim file As String = Path.Combine(Folder, "cashbook-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box) FileBox(box, file, "Save"), Sub() Press(FrmDaySummary.MsfReport, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains(">Total Sales ( Qty 18.000 )<", text)
+        Assert.Matches(">Outstanding</Data>.*>7700</Data>", text)
+        Assert.DoesNotContain("InValid File", Dialogs.Seen)
+    End Sub
+
+    <Fact>
     Public Sub DayRepShowsPartySalesAndBlasting()
         Login()
         MainForm.MnuDayReport_Click(MainForm.MnuDayReport, EventArgs.Empty)
