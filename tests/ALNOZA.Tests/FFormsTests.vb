@@ -34,8 +34,9 @@ Public Class FFormsTests
         Assert.Equal("1000.00", g.Item(RowOf(g, 1, "PAYMENT"), 2))
         Assert.Equal("500.00", g.Item(RowOf(g, 1, "Closing Balance"), 3))
         ' Outstanding comes from Collection/DPurchase/OpeningBal: RAVI TRADERS 5000 issued less 3000 received, SIVA 700 opening
-        ' + 4000 issued, and group A's RAVI BUILDERS 1000 opening less 2000 received and 500 purchased: 2000 + 4700 - 1500
-        Assert.Equal("5200.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
+        ' + 4000 issued, and group A's RAVI BUILDERS 1000 opening (its receipt and purchase of Jan 2027 fall after the to date,
+        ' RDate being datetime): 2000 + 4700 + 1000
+        Assert.Equal("7700.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
         Assert.Equal("6000.00", g.Item(RowOf(g, 1, "TODAY Outstanding"), 3))
         Dim chart As Object = FrmDaySummary.Controls.Find("ChartSales", True)(0)
         Assert.Equal(2, chart.Series(0).Points.Count)
@@ -49,7 +50,7 @@ Public Class FFormsTests
         Raise(g, "OnDoubleClick")
         Dim p = FrmDaySummary.MsfPayments
         Assert.True(p.Visible)
-        Assert.Equal(5200.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
+        Assert.Equal(7700.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 6) & ""))
         p.Row = RowOf(p, 1, "SIVA BUILDERS")
         Dialogs.Answers.Enqueue("Yes")
         Press(p, Keys.F3)
@@ -67,6 +68,53 @@ Public Class FFormsTests
         Assert.Equal(6000.0, Val(p.Item(RowOf(p, 1, "TOTAL"), 5) & ""))
         g.Row = RowOf(g, 1, "PAYMENT") : Raise(g, "OnDoubleClick")
         Assert.Equal(1000.0, Val(p.Item(RowOf(p, 2, "TOTAL"), 3) & "") + Val(p.Item(RowOf(p, 2, "TOTAL"), 4) & ""))
+    End Sub
+
+    ' Print and export, once for the group's reports: the cash book
+    <Fact>
+    Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
+        DaySummary()
+        ' The default printer is the PDF printer (scripts/pdf-printer.sh): the printout lands in ~/PDF
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim start As Date = Now.AddSeconds(-2), printed As Boolean = False
+        ' Ctrl+P: the page setup box (OK), the preview (its Print button, then closed) and between them the print dialog (OK)
+        Answering(Function(box)
+                      If TypeOf box Is PrintPreviewDialog Then
+                          If printed Then Return AddressOf box.Close
+                          printed = True
+                          Dim bar As ToolBar = box.Controls.OfType(Of ToolBar).First
+                          Return Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                      End If
+                      Dim ok As Button = ButtonOf(box, "OK")
+                      If ok Is Nothing Then Return Nothing
+                      Return AddressOf ok.PerformClick
+                  End Function, Sub() Press(FrmDaySummary.MsfReport, Keys.Control Or Keys.P))
+        ' Other test runs print into the same folder: the cash book is the new PDF with its title (read with pdftotext)
+        Dim printout As String = ""
+        For waited As Integer = 0 To 200
+            For Each pdf As String In Directory.GetFiles(pdfs, "*.pdf").Where(Function(x) File.GetLastWriteTime(x) >= start)
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+                    If System.Text.RegularExpressions.Regex.IsMatch(t, "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026") Then printout = t
+                End Using
+            Next
+            If printout <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Matches("Outstanding +7700\.00", printout)
+        Assert.Contains("Page 1 of 1", printout)
+    End Sub
+
+    <Fact>
+    Public Sub DaySummaryExportsTheCashBook()
+        DaySummary()
+        ' F4: the save dialog gets a new file name and Save; the grid is written there and Excel (its stand-in) opens it
+        Dim file As String = Path.Combine(Folder, "cashbook-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box) FileBox(box, file, "Save"), Sub() Press(FrmDaySummary.MsfReport, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains(">Total Sales ( Qty 18.000 )<", text)
+        Assert.Matches(">Outstanding</Data>.*>7700</Data>", text)
+        Assert.DoesNotContain("InValid File", Dialogs.Seen)
     End Sub
 
     <Fact>
@@ -185,7 +233,52 @@ Public Class FFormsTests
         Assert.Equal("", Scalar(TRANDB, "select isnull(de,'') from Sales where BillNo='C2'"))
     End Sub
 
-    <Fact(Skip:="cmdFile_Click's SKOpenFileDialog.ShowDialog never returns under Mono once the form loads (nothing visible to answer); see the report of issue 11")>
+    ''' <summary>Runs the action while reply(box) says what to do with each modal box it knows (done after the timer's tick,
+    ''' so that a box it opens is answered too); Dialogs answers the others.</summary>
+    Private Shared Sub Answering(ByVal reply As Func(Of Form, Action), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim busy As New HashSet(Of Form)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box Is Nothing OrElse busy.Contains(box) Then Return
+                                 Dim act As Action = reply(box)
+                                 If act Is Nothing Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty}) : Return
+                                 busy.Add(box)
+                                 box.BeginInvoke(Sub()
+                                                     act()
+                                                     busy.Remove(box)
+                                                 End Sub)
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    ''' <summary>The box's button of that caption (Nothing when it has none).</summary>
+    Private Shared Function ButtonOf(ByVal box As Form, ByVal caption As String) As Button
+        Return AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Visible And b.Text.Replace("&", "") = caption)
+    End Function
+
+    ''' <summary>A file dialog (Mono's FileDialog is a modal form) gets the file's name typed in, then its button.</summary>
+    Private Shared Function FileBox(ByVal box As Form, ByVal file As String, ByVal caption As String) As Action
+        Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+        Dim button As Button = ButtonOf(box, caption)
+        If name Is Nothing Or button Is Nothing Then Return Nothing
+        Return Sub()
+                   name.Text = file : button.PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
     Public Sub DeliveryMemoPhotoIsSaved()
         Login()
         frmSKSUNMAIN.lblusercode.Text = "1"
@@ -200,10 +293,8 @@ Public Class FFormsTests
         FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
         Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
         Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
-        ' the photo is picked in the file dialog
-        FrmDeliverySalesFile.SKOpenFileDialog.FileName = photo
-        Dialogs.Answers.Enqueue("Open")
-        Click(FrmDeliverySalesFile.cmdFile)
+        ' the photo is picked in the file dialog (Mono's is a modal form): its name typed into the file name box, then Open
+        Answering(Function(box) FileBox(box, photo, "Open"), Sub() Click(FrmDeliverySalesFile.cmdFile))
         ' The picture share's DS folder is there (Mono makes Directory.CreateDirectory("Pictures\DS") one folder of that name)
         Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
         IO.Directory.CreateDirectory(Path.GetDirectoryName(saved))
