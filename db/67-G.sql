@@ -36,6 +36,7 @@ INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, 
   VALUES (1, 'CREDIT LIMIT EXCEEDED FOR SIVA STORES', 'COUNTER1', '1', '14/Dec/2026', '14/Dec/2026 10:20 AM', 'SALES', '')
 INSERT INTO Authentication (Oper_Code, Details, AgentName, Node_Id, InsertDate, InsertTime, ModuleName, AcceptYN)
   VALUES (1, 'DISCOUNT ABOVE LIMIT FOR RAMU TRADERS', 'COUNTER2', '2', '14/Dec/2026', '14/Dec/2026 10:25 AM', 'SALES', 'N')
+GO
 SELECT * INTO ALNOZATRAN2627.dbo.EstSales FROM ALNOZABACK.dbo.EstSales WHERE 1=2
 GO
 USE ALNOZABR2627
@@ -83,9 +84,12 @@ SELECT * INTO SizeMaster FROM ALNOZAMAIN.dbo.SizeMaster WHERE 1=2
 SELECT * INTO LinkProduct FROM ALNOZAMAIN.dbo.LinkProduct WHERE 1=2
 SELECT * INTO LinkAcHead FROM ALNOZAMAIN.dbo.LinkAcHead WHERE 1=2
 SELECT * INTO Bullion FROM ALNOZAMAIN.dbo.Bullion WHERE 1=2
+GO
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de, BckUp, BR1) VALUES (6701, 'RAMU TRADERS', 'CUSTOMER', '9840000001', 50000, 'N', 'Y', 'Y')
 INSERT INTO Customer (CusCode, CusName, Category, Cell, CreditAmtLimit, de) VALUES (6704, 'BRANCH BUILDERS', 'CUSTOMER', '9840000004', 10000, 'N')
+GO
 INSERT INTO Operator (Oper_Code, OperName, OperPass, Active, de) SELECT Oper_Code, OperName, OperPass, Active, de FROM ALNOZAMAIN.dbo.Operator
+GO
 INSERT INTO BankMaster (Code, BankName, de) VALUES (1, 'CITY BANK', 'N')
 GO
 USE SRR80ATRA
