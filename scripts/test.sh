@@ -7,7 +7,7 @@ export MONO_IOMAP=all
 dotnet build tests/ALNOZA.Tests/ALNOZA.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; skipped=0
 for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/ALNOZA.Tests/*.vb | awk '{print $3}' | sort); do
-  out=$(xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
+  out=$(xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --blame-hang-timeout 180s --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
   echo "$out" | grep -E "^\s+Failed |Error Message|^\s+(Assert|System\.)|Passed!|Failed!" | head -60
   line=$(echo "$out" | grep -E "(Passed|Failed)! +- " | tail -1)
   if [ -z "$line" ]; then echo "$class: no result"; failed=$((failed + 1)); continue; fi

@@ -46,4 +46,28 @@ Public Class LoginTests
         Dim lines() As String = File.ReadAllLines(Path.Combine(SKCurDir, "year.txt"))
         Assert.Equal({"From Date  :01/Apr/2026", "To Date    :31/Mar/2027", "Setup file :ALNOZA.ini"}, lines)
     End Sub
+
+    ''' <summary>Exit ends the program (End), so the login and the exit run in a process of their own (tests/ChildRunner).</summary>
+    <Fact>
+    Public Sub ExitLogsOutAndReleasesTheOperator()
+        Start()
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(LoginTests).Assembly.Location & """ " & GetType(LoginTests).FullName & " LoginAndExitInChild " & Port & " """ & Folder & """")
+        info.UseShellExecute = False : info.RedirectStandardError = True
+        Dim child As Process = Process.Start(info)
+        Dim err As String = child.StandardError.ReadToEnd()
+        child.WaitForExit()
+        Assert.True(child.ExitCode = 0, "the exit did not end the program (" & child.ExitCode & "): " & err)
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from OperatorLog where Oper_Code=1 and InOut='O' and Remarks like 'LOGOUT%'")))
+        Assert.Equal("", Scalar(MAINDB, "select Lok from Operator where Oper_Code=1") & "")
+    End Sub
+
+    Public Shared Sub LoginAndExitInChild(ByVal args() As String)
+        Port = CInt(args(0)) : Folder = args(1)
+        Start()
+        MainForm.DtpToDate.Value = ToDate
+        frmSKSUNMAIN.cbouser.Text = "ADMIN"
+        Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Click(frmSKSUNMAIN.cmdexit)
+    End Sub
 End Class
