@@ -434,7 +434,7 @@ L0:
                     MsgBox("Invalid Rate")
                     Exit Sub
                 End If
-                If SKCREATE("Update RateMaster Set Rate=" & Val(StrIndRate) & ",Edi='Y',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",Edidated='" & Now.ToString("dd/MMM/yyyy") & "',Editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(Trim(.Item("Rno", Ro).Value & "")), HeadMainCon) = True Then
+                If SKCREATE("Update RateMaster Set Rate=" & Val(StrIndRate) & ",Edi='Y',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",Edidated='" & Now.ToString("dd/MMM/yyyy") & "',Editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(Trim(.Item("rno", Ro).Value & "")), HeadMainCon) = True Then
                     ' Updates the grid cell in place rather than reloading; index 4 is Rate.
                     .Item(4, Ro).Value = Val(StrIndRate)
                 Else
@@ -453,7 +453,7 @@ L0:
                 ' Soft delete: the row is kept but marked inactive and deleted, so the de and
                 ' Active filters used by every list hide it. Only the head-office table is
                 ' changed.
-                If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("Rno", Ro).Value & "")), HeadMainCon) = True Then
+                If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("rno", Ro).Value & "")), HeadMainCon) = True Then
                     .Rows.RemoveAt(Ro)
                 Else
                     MsgBox("Update Fail Kindly ReTry")
