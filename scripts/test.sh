@@ -10,10 +10,12 @@ for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/ALNOZA.Tests/*.vb |
   out=$(xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --blame-hang-timeout 180s --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
   echo "$out" | grep -E "^\s+Failed |Error Message|^\s+(Assert|System\.)|Passed!|Failed!" | head -60
   line=$(echo "$out" | grep -E "(Passed|Failed)! +- " | tail -1)
-  if echo "$out" | grep -q "Test Run Aborted"; then echo "$class: aborted (a test hung)"; failed=$((failed + 1)); fi
   if [ -z "$line" ]; then echo "$class: no result"; failed=$((failed + 1)); continue; fi
   f=$(echo "$line" | sed -E 's/.*Failed: *([0-9]+).*/\1/'); p=$(echo "$line" | sed -E 's/.*Passed: *([0-9]+).*/\1/'); s=$(echo "$line" | sed -E 's/.*Skipped: *([0-9]+).*/\1/')
   passed=$((passed + p)); failed=$((failed + f)); skipped=$((skipped + s))
+  facts=$(grep -h -c "<Fact" tests/ALNOZA.Tests/$class.vb)
+  # a hang aborts the run: every test the class holds must have reported
+  if [ $((p + f + s)) -lt "$facts" ]; then echo "$class: aborted, $((facts - p - f - s)) test(s) hung"; failed=$((failed + facts - p - f - s)); fi
 done
 echo "$passed passed, $failed failed, $skipped skipped"
 [ "$failed" -eq 0 ]
