@@ -475,7 +475,7 @@ Public Class AFormsTests
         Assert.NotNull(NewPdf(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.P)))
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub LoanVehicleReportIsExported()
         SignIn()
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)

@@ -226,7 +226,7 @@ Public Class BFormsTests
         Return f
     End Function
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub OrderFreeTimeExportsToExcel()
         Dim f As FrmTravelsOrder = OpenFreeTime()
         Dim file As String = Path.Combine(Folder, "free-" & Guid.NewGuid.ToString("N") & ".xls")
@@ -455,7 +455,7 @@ Public Class BFormsTests
         End With
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub LogBookExportsToExcel()
         Dim f As FrmVehicleLogBook = OpenLogBook()
         Dim file As String = Path.Combine(Folder, "logbook-" & Guid.NewGuid.ToString("N") & ".xls")

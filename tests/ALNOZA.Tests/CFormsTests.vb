@@ -363,7 +363,7 @@ Public Class CFormsTests
         Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub VehicleProfitLossExportsTheGrid()
         Login()
         Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)

@@ -241,7 +241,7 @@ Public Class DFormsTests
         Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub StockReportExportsTheBoulderGrid()
         Dim g = StockReport().MsfBoulders
         Dim file As String = Path.Combine(Folder, "stock-" & Guid.NewGuid.ToString("N") & ".xls")
@@ -398,7 +398,7 @@ Public Class DFormsTests
         Assert.Contains("Import Not Allowed in Head Office", Dialogs.Seen)
     End Sub
 
-    <Fact(Skip:="SQL Server stand-in refuses COLLATE Latin1_General_CI_AI (FrmMasterImport.vb:1125, the CATEGORY download): 'no such collation sequence'; see /work/notes/SQL-REQUESTS.md ## D. Passes with that mapped to the stand-in's case-insensitive collation")>
+    <Fact>
     Public Sub MasterImportExchangesTheMastersWithTheHeadOffice()
         LoginShown()
         ' the settings of branch 2: its own databases, the head office's on HOServer

@@ -425,7 +425,7 @@ Public Class EFormsTests
         Assert.Equal(issued, CDec(Val(f.MsfDetails.Item(total, "Issue") & "")))
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub IssueRegisterExport()
         Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
         Dim f As FrmDieselIssue = Forms.FrmDieselIssue
@@ -516,7 +516,7 @@ Public Class EFormsTests
         Assert.Equal("Y", Tran("select de from VehicleExpenses where RNo=" & rno))
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub EquipmentReportExport()
         Dim f As FrmEquipmentsReport = OpenEquipment()
         f.CboSubProduct.Text = "EXCAVATOR PC31"
@@ -558,7 +558,7 @@ Public Class EFormsTests
 
     ' ---------- FrmDieselReport and FrmExplosiveReport ----------
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub DieselStockReport()
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'R', 500, '" & Now.AddDays(-5).ToString("dd/MMM/yyyy") & "')")
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'I', 120, '" & Today() & "')")
@@ -577,7 +577,7 @@ Public Class EFormsTests
         Assert.Contains(g.Item(r, "Meterial") & "", Export(g))
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub ExplosiveStockReport()
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'R', 50, '" & Today() & "', 101, 1, 'E1', 1, 1)")
         Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'I', 20, '" & Today() & "', 101, 2, 'E2', 2, 1)")

@@ -105,7 +105,7 @@ Public Class FFormsTests
         Assert.Contains("Page 1 of 1", printout)
     End Sub
 
-    <Fact(Skip:="Hangs on Mono in the merged run: the answer to F4's save dialog is given inside the answering timer's tick, and a box the export opens then waits, as Mono fires no timer inside its own tick")>
+    <Fact>
     Public Sub DaySummaryExportsTheCashBook()
         DaySummary()
         ' F4: the save dialog gets a new file name and Save; the grid is written there and Excel (its stand-in) opens it
@@ -278,7 +278,7 @@ Public Class FFormsTests
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
-    <Fact(Skip:="Hangs on Mono in the full run: the open-file dialog is answered from the test's timer and then waits (it passes in its class's own run)")>
+    <Fact>
     Public Sub DeliveryMemoPhotoIsSaved()
         Login()
         frmSKSUNMAIN.lblusercode.Text = "1"

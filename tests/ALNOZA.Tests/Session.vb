@@ -80,6 +80,8 @@ Public Module Session
         TimeCaption = "21/Jul/2021      02:35:13 PM" ' the release stamp the login form's Load sets before the licence check
         consett()
         MainForm.Show() ' the login form's constructor shows it, so the menus' forms load as they open
+        ' A user's desktop, where Mono's file dialogs open (they stop on a box when it is missing)
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory, Environment.SpecialFolderOption.DoNotVerify))
         Dialogs.Watch()
     End Sub
 
@@ -136,7 +138,7 @@ Public Module Dialogs
     End Sub
 
     Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList ' the topmost box first
             If Not (f.Visible And f.Modal) Then Continue For
             Dim field As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
             Seen.Add(If(TypeOf f Is FrmMsgBox, MsgMessage, If(field Is Nothing, f.Text, field.GetValue(f) & "")))
