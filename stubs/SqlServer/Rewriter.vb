@@ -267,7 +267,13 @@ Public Class Rewriter
             For k = sp(0) To sp(1) - 1 : sb.Append(t(k).Text.ToUpperInvariant()).Append(" ") : Next
             st = sp(1)
         Next
-        sb.Append(Member(t, st, e, True))
+        ' the ORDER BY after the last member sorts the whole compound (not that member, which a TOP wraps)
+        Dim ob = FindKw(t, st, e, "ORDER")
+        If ob >= 0 AndAlso ob + 1 < e AndAlso t(ob + 1).IsKw("BY") Then
+            sb.Append(Member(t, st, ob, True)).Append(" ").Append(Seq(t, ob, e))
+        Else
+            sb.Append(Member(t, st, e, True))
+        End If
         Return sb.ToString()
     End Function
 
