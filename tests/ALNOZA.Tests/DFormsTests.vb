@@ -123,10 +123,7 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub PurchaseDeleteNeedsAReasonOfFiveLetters()
-        Dim f = OpenPurchase()
-        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
-        Click(f.CmdView)
-        Dim g = f.MsfReport
+        Dim g = PurchaseList().MsfReport
         g.Row = RowOf(g, "BILLNO", "PUM11-26271")
         Dialogs.Answers.Enqueue("Yes")
         Press(g, Keys.Delete)
@@ -136,10 +133,7 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub PurchaseDeletesFromTheListWithAReason()
-        Dim f = OpenPurchase()
-        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
-        Click(f.CmdView)
-        Dim g = f.MsfReport
+        Dim g = PurchaseList().MsfReport
         g.Row = RowOf(g, "BILLNO", "PUM11-26271")
         Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("WRONG ENTRY")
         Press(g, Keys.Delete)
@@ -213,18 +207,8 @@ Public Class DFormsTests
         b.PerformClick() : Return True
     End Function
 
-    ' Print and export, once for the group's reports: the stock report
-    Private Shared Function StockReport() As FrmStockReport
-        LoginShown()
-        MainForm.MnuStockReport_Click(MainForm.MnuStockReport, EventArgs.Empty)
-        FrmStockReport.DtpFrDate.Value = Fr : FrmStockReport.DtpToDate.Value = Tod
-        Click(FrmStockReport.cmdView)
-        Return FrmStockReport
-    End Function
-
-    <Fact>
-    Public Sub StockReportPrintsToThePdfPrinter()
-        Dim g = StockReport().MsfReport
+    ''' <summary>Ctrl+P on the grid: the page setup box OK, the preview's Print button; a new PDF in ~/PDF.</summary>
+    Private Shared Sub PrintsAPdf(ByVal g As Control)
         Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
         ' the page setup box: OK; the preview: its toolbar's Print button, then closed
@@ -241,20 +225,56 @@ Public Class DFormsTests
         Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
     End Sub
 
-    <Fact>
-    Public Sub StockReportExportsTheBoulderGrid()
-        Dim g = StockReport().MsfBoulders
-        Dim file As String = Path.Combine(Folder, "stock-" & Guid.NewGuid.ToString("N") & ".xls")
+    ''' <summary>F4 on the grid, a new file name typed into the save box; the text of the file written.</summary>
+    Private Shared Function Exported(ByVal g As Control) As String
+        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
         Answering(Function(box)
                       Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                       If name Is Nothing Then Return False
                       name.Text = file
                       Return PressButton(box, "Save")
                   End Function, Sub() Press(g, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Return IO.File.ReadAllText(file)
+    End Function
+
+    Private Shared Function StockReport() As FrmStockReport
+        LoginShown()
+        MainForm.MnuStockReport_Click(MainForm.MnuStockReport, EventArgs.Empty)
+        FrmStockReport.DtpFrDate.Value = Fr : FrmStockReport.DtpToDate.Value = Tod
+        Click(FrmStockReport.cmdView)
+        Return FrmStockReport
+    End Function
+
+    <Fact>
+    Public Sub StockReportPrintsToThePdfPrinter()
+        PrintsAPdf(StockReport().MsfReport)
+    End Sub
+
+    <Fact>
+    Public Sub StockReportExportsTheBoulderGrid()
+        Dim text As String = Exported(StockReport().MsfBoulders)
         Assert.Contains("Quarry To Stock Point", text)
         Assert.Contains(">BOULDER<", text)
         Assert.Contains(">50<", text)
+    End Sub
+
+    Private Shared Function PurchaseList() As FrmPurchase
+        Dim f = OpenPurchase()
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub PurchasePrintsTheList()
+        PrintsAPdf(PurchaseList().MsfReport)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseExportsTheList()
+        Dim text As String = Exported(PurchaseList().MsfReport)
+        Assert.Contains(">PUM11-26271<", text)
+        Assert.Contains(">20000", text)
     End Sub
 
     ' FrmDailyProduction
@@ -372,14 +392,8 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub PurchaseProductionShowsThePartyLedger()
-        Dim f = OpenPurchaseProduction()
-        Dialogs.Answers.Enqueue("No")
-        Press(f.CmbPartyV, Keys.F1)
-        Pick(f.CmbPartyV, "701")
-        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
-        Click(f.CmdView)
-        Dim g = f.MsfView
-        Assert.True(RowOf(g, "Description", "Opening Balance") > 0)
+        Dim g = PartyLedger().MsfView
+        Assert.Equal(1, RowOf(g, "Description", "Opening Balance")) ' sorted first (Rno 0)
         Dim r As Integer = RowOf(g, "Description", "BOULDER")
         Assert.Equal(50.0, Val(g(r, "Qty") & ""))
         Assert.Equal(400.0, Val(g(r, "Rate") & ""))
@@ -387,6 +401,56 @@ Public Class DFormsTests
         Dim t As Integer = g.Rows.Count - 1
         Assert.Equal("TOTAL", g(t, 1) & "")
         Assert.Equal("20000.00", g(t, 9) & "")
+    End Sub
+
+    Private Shared Function PartyLedger() As FrmPurchaseProduction
+        Dim f = OpenPurchaseProduction()
+        Dialogs.Answers.Enqueue("No")
+        Press(f.CmbPartyV, Keys.F1)
+        Pick(f.CmbPartyV, "701")
+        f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub PurchaseProductionPrintsTheLedger()
+        PrintsAPdf(PartyLedger().MsfView)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionExportsTheLedger()
+        Dim text As String = Exported(PartyLedger().MsfView)
+        Assert.Contains(">Opening Balance<", text)
+        Assert.Contains(">BOULDER<", text)
+        Assert.Contains(">TOTAL<", text)
+        Assert.Contains(">20000<", text)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionDeleteNeedsThePassword()
+        Dim g = PartyLedger().MsfView
+        g.Row = RowOf(g, "Description", "BOULDER")
+        Dialogs.Answers.Enqueue("YY")
+        Press(g, Keys.Delete)
+        Assert.Contains("Invalid Password", Dialogs.Seen)
+        Assert.Equal(0.0, Num(TRANDB, "select count(*) from DPurchase where BillNo='PUM11-26271' and de='Y'"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionCapsTheDaysPurchase()
+        Dim f = OpenPurchaseProduction()
+        f.DtpDate.Value = New Date(2026, 12, 5) ' the day of one purchase (PUM11-26271)
+        Pick(f.CboSubProduct, "24")
+        f.TxtQty.Text = "1401" : f.TxtAmount.Text = "560400"
+        f.CboConSup.Text = "VELU" : f.CboSalesMan.Text = "KUMAR AGENT" : f.CboVehicle.Text = "TN59XY0001"
+        f.CboVehicleName.Text = "SRI MURUGAN" : f.CboDriver.Text = "RAMU" : f.CboDriverCellNo.Text = "9800000999"
+        Click(f.CmdSave)
+        Assert.Contains("Already PurChase 0 Allowed Maximum Purchase 1400", Dialogs.Seen)
+        Assert.False(f.FrameMsg.Visible)
+        f.TxtQty.Text = "1400"
+        Click(f.CmdSave)
+        Assert.True(f.FrameMsg.Visible)
     End Sub
 
     ' FrmMasterImport
