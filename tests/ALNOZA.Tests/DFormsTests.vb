@@ -122,9 +122,13 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
-    Public Sub PurchaseDeleteNeedsAReasonOfFiveLetters()
+    Public Sub PurchaseDeleteNeedsTheRightAndAReasonOfFiveLetters()
         Dim g = PurchaseList().MsfReport
         g.Row = RowOf(g, "BILLNO", "PUM11-26271")
+        UserCode = 2 ' the clerk: no right SK20
+        Press(g, Keys.Delete)
+        Assert.Contains("You are not Authorised", Dialogs.Seen)
+        UserCode = 1
         Dialogs.Answers.Enqueue("Yes")
         Press(g, Keys.Delete)
         Assert.Contains("Reason Minimum 5 Characters", Dialogs.Seen)
@@ -320,8 +324,12 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
-    Public Sub DailyProductionRefusesUntallyStockAndLongHours()
+    Public Sub DailyProductionRefusesOverProductionUntallyStockAndLongHours()
         Dim f = OpenDailyProduction()
+        f.TxtMachineQty.Text = "1000" : f.TxtStockQty.Text = "600" : Press(f.TxtStockQty, Keys.Enter)
+        Click(f.CmdSave)
+        Assert.Contains("Production Exceed 1500 Ton ", Dialogs.Seen)
+        f.TxtStockQty.Text = "0" : Press(f.TxtStockQty, Keys.Enter)
         Click(f.CmdSave)
         Assert.Contains("Invalid Shift", Dialogs.Seen)
         f.CboShift.Text = "NIGHT"
