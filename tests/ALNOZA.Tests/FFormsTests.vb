@@ -70,6 +70,50 @@ Public Class FFormsTests
         Assert.Equal(1000.0, Val(p.Item(RowOf(p, 2, "TOTAL"), 3) & "") + Val(p.Item(RowOf(p, 2, "TOTAL"), 4) & ""))
     End Sub
 
+    <Fact>
+    Public Sub DaySummaryCashFollowsTheChosenProjects()
+        Login()
+        MainForm.MnuDaySummary_Click(MainForm.MnuDaySummary, EventArgs.Empty)
+        FrmDaySummary.DtpFrDate.Value = Fr : FrmDaySummary.DtpToDate.Value = Tod
+        ' only VEHICLES ticked (not ALL): the receipt and payment of project CRUSHER drop out of the cash rows
+        For Each item As ListViewItem In FrmDaySummary.CboProject.Items
+            item.Checked = item.Text.StartsWith("VEHICLES")
+        Next
+        Click(FrmDaySummary.CmdOk)
+        Dim g = FrmDaySummary.MsfReport
+        Assert.Equal(-1, RowOf(g, 1, "RECEIPTS"))
+        Assert.Equal(-1, RowOf(g, 1, "PAYMENT"))
+        Assert.Equal("1500.00", g.Item(RowOf(g, 1, "Closing Balance"), 2))
+    End Sub
+
+    <Fact>
+    Public Sub DaySummaryReceiptsDrillDown()
+        DaySummary()
+        Dim g = FrmDaySummary.MsfReport
+        g.Row = RowOf(g, 1, "RECEIPTS") : Raise(g, "OnDoubleClick")
+        Dim p = FrmDaySummary.MsfPayments
+        Assert.True(p.Visible)
+        Assert.Equal("RAVI TRADERS", p.Item(1, 2))
+        Assert.Equal("101", p.Item(1, 1) & "")
+        Assert.Equal(3000.0, Val(p.Item(RowOf(p, 2, "TOTAL"), 4) & ""))
+    End Sub
+
+    <Fact>
+    Public Sub DaySummaryDeliverySalesOpensTheRegisterAndComesBack()
+        DaySummary()
+        Dim g = FrmDaySummary.MsfReport
+        g.Row = RowOf(g, 1, "DELIVERY SALES ( Qty 5.000 )") : Raise(g, "OnDoubleClick")
+        Dim r = FrmSalesRegisterQ.MsfReport
+        Assert.Equal("DELIVERY SALES", FrmSalesRegisterQ.CboType.Text)
+        Assert.Equal("SIVA BUILDERS", r.Item(RowOf(r, 15, "D1"), 4))
+        Assert.Equal(-1, RowOf(r, 15, "C1"))
+        Assert.Equal(4000.0, Val(r.Item(RowOf(r, 4, "TOTAL"), 9) & ""))
+        ' closing the register returns to the cash book
+        Click(FrmSalesRegisterQ.CmdExit)
+        Assert.Equal("", ReturnSet1)
+        Assert.Equal(FormWindowState.Normal, FrmDaySummary.WindowState)
+    End Sub
+
     ' Print and export, once for the group's reports: the cash book
     <Fact>
     Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
@@ -133,16 +177,35 @@ Public Class FFormsTests
     End Sub
 
     <Fact>
-    Public Sub MonthlyRegisterAndReportFillTheirGrids()
+    Public Sub MonthlyRegisterShowsEachDaysCash()
         Login()
         MainForm.MnuMonthlyRegister_Click(MainForm.MnuMonthlyRegister, EventArgs.Empty)
         FrmMonthlyRegister.DtpFrDate.Value = Fr : FrmMonthlyRegister.DtpToDate.Value = Tod
         Click(FrmMonthlyRegister.CmdOk)
-        Assert.True(FrmMonthlyRegister.MsfReport.Rows.Count > 2)
+        Dim g = FrmMonthlyRegister.MsfReport
+        ' 20/Apr: 15 units for 9000, 3000 received; 21/Apr: 3 units for 2400, 1000 paid to the MD, closing 500
+        Dim d20 As Integer = RowOf(g, 0, "20/04/2026"), d21 As Integer = RowOf(g, 0, "21/04/2026"), tot As Integer = RowOf(g, 0, "TOTAL")
+        Assert.Equal("9000.00", g.Item(d20, 3))
+        Assert.Equal("3000.00", g.Item(d20, 4))
+        Assert.Equal("1000.00", g.Item(d21, 5))
+        Assert.Equal(500.0, Val(g.Item(d21, 7) & ""))
+        Assert.Equal("11400.00", g.Item(tot, 3))
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyReportShowsEachDaysSales()
+        Login()
         MainForm.MnuMonthlyReport_Click(MainForm.MnuMonthlyReport, EventArgs.Empty)
         FrmMonthlyReport.DtpFrDate.Value = Fr : FrmMonthlyReport.DtpToDate.Value = Tod
         Click(FrmMonthlyReport.CmdOk)
-        Assert.True(FrmMonthlyReport.MsfReport.Rows.Count > 2)
+        Dim g = FrmMonthlyReport.MsfReport
+        ' 20/Apr: the crusher bill (day, 10) and the delivery bill (night, 5), 9000 in all; 21/Apr: the crusher bill of 2400
+        Dim d20 As Integer = RowOf(g, 1, "20/Apr/2026")
+        Assert.Equal(10.0, Val(g.Item(d20, 6) & ""))
+        Assert.Equal(5.0, Val(g.Item(d20, 10) & ""))
+        Assert.Equal(15.0, Val(g.Item(d20, 14) & ""))
+        Assert.Equal(9000.0, Val(g.Item(d20, 23) & ""))
+        Assert.Equal(2400.0, Val(g.Item(RowOf(g, 1, "21/Apr/2026"), 23) & ""))
     End Sub
 
     <Fact>
@@ -157,6 +220,26 @@ Public Class FFormsTests
         ' The compare table reads a column (maker) that the work table does not have: the code's own message
         Press(g, Keys.C)
         Assert.Contains("Geberate Problem Kindly Retry", Dialogs.Seen)
+    End Sub
+
+    <Fact>
+    Public Sub SalesCompareChartByPartyAndByMaterial()
+        Login()
+        MainForm.MnuSalesCompareReport_Click(MainForm.MnuSalesCompareReport, EventArgs.Empty)
+        FrmSalesCompareReport.DtpFrDate.Value = Fr : FrmSalesCompareReport.DtpToDate.Value = Tod
+        FrmSalesCompareReport.CmbParty.Text = "ALL"
+        Click(FrmSalesCompareReport.CmdChart)
+        Dim chart As Object = FrmSalesCompareReport.Chart1
+        Assert.True(chart.Visible)
+        ' the amount series is named by the top party's amount, the quantity series by the total quantity
+        Assert.Equal("Amount ( 7400 )", chart.Series(0).Name)
+        Assert.Equal("Qty ( 18 )", chart.Series(1).Name)
+        Assert.Equal("RAVI TRADERS", chart.Series(0).Points(0).AxisLabel)
+        Assert.Equal(4000.0, chart.Series(0).Points(1).YValues(0))
+        FrmSalesCompareReport.chkMeterial.Checked = True
+        Click(FrmSalesCompareReport.CmdChart)
+        Assert.Equal("12MM JELLY", chart.Series(1).Points(0).AxisLabel)
+        Assert.Equal(8.0, chart.Series(1).Points(0).YValues(0))
     End Sub
 
     <Fact>
@@ -193,12 +276,59 @@ Public Class FFormsTests
         Assert.Equal(-1, RowOf(g, 0, "RAVI TRADERS"))
     End Sub
 
+    <Fact>
+    Public Sub OTPAdjustmentResendsTheCodeToTheCustomer()
+        Login()
+        MainForm.MnuSalesOTPAdjt_Click(MainForm.MnuSalesOTPAdjt, EventArgs.Empty)
+        Click(FrmSalesOTPAdjt.CmdView)
+        Dim g = FrmSalesOTPAdjt.MsfReport
+        g.Row = RowOf(g, 0, "RAVI TRADERS")
+        Click(FrmSalesOTPAdjt.cmdReSend)
+        Assert.Contains("ReSend Success", Dialogs.Seen)
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from SMSTable where Mobile='9000000020' and PortNo='C2' and CusCode=20 and isnull(Send,'')='N' and Message='RATE ADJUSTMENT BILL C2  [OTP] 4711'"))
+        ' while that code waits to be sent, another resend is refused
+        Click(FrmSalesOTPAdjt.cmdReSend)
+        Assert.Equal("Wait Code Send to Mobile Shortly...", Dialogs.Seen.Last)
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from SMSTable"))
+    End Sub
+
     Private Shared Sub SalesRegister(ByVal day As Date)
         Login()
         MainForm.MnuSalesRegister_Click(MainForm.MnuSalesRegister, EventArgs.Empty)
         FrmSalesRegisterQ.DtpFrDate.Value = day : FrmSalesRegisterQ.DtpToDate.Value = day
         FrmSalesRegisterQ.CmbParty.Text = "ALL" : FrmSalesRegisterQ.CboType.Text = "ALL"
         Click(FrmSalesRegisterQ.CmdView)
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterOpensTheBill()
+        SalesRegister(Fr)
+        Dim g = FrmSalesRegisterQ.MsfReport
+        ' Enter on a row, or a double-click off the party's column, opens that bill in the sales screen
+        g.Row = RowOf(g, 15, "C1") : g.Col = 2
+        Press(g, Keys.Enter)
+        Dim v = FrmCrusherSales.MsfView
+        Assert.Equal(2, v.Rows.Count)
+        Assert.Equal("C1", v.Item(1, 0) & "")
+        Assert.Equal(5000.0, Val(v.Item(1, 7) & ""))
+        g.Row = RowOf(g, 15, "D1") : Raise(g, "OnDoubleClick")
+        Assert.Equal("D1", v.Item(1, 0) & "")
+        Assert.Equal("SIVA BUILDERS", v.Item(1, 4) & "")
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterOpensThePartysStatement()
+        SalesRegister(Fr)
+        FrmSalesRegisterQ.DtpToDate.Value = Tod : Click(FrmSalesRegisterQ.CmdView)
+        Dim g = FrmSalesRegisterQ.MsfReport
+        g.Row = RowOf(g, 15, "C1") : g.Col = 4
+        Raise(g, "OnDoubleClick")
+        Assert.Equal("RAVI TRADERS`20", FrmStatement.CmbParty.Text)
+        Dim s = FrmStatement.MsfReport
+        ' both of RAVI TRADERS' bills of the dates, and its balance: 5000 billed less 3000 received
+        Assert.True(RowOf(s, 12, "C1") > 0 And RowOf(s, 12, "C2") > 0)
+        Assert.Equal(-1, RowOf(s, 12, "D1"))
+        Assert.Equal("2000.00", s.Item(RowOf(s, 5, "BALANCE"), 9))
     End Sub
 
     <Fact>
@@ -278,16 +408,35 @@ Public Class FFormsTests
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
-    <Fact>
-    Public Sub DeliveryMemoPhotoIsSaved()
+    Private Shared Sub DeliverySalesFile()
         Login()
-        frmSKSUNMAIN.lblusercode.Text = "1"
-        ' The form shows pictures by PictureBox.Load(SKCurDir & "\<file>"): Mono's GDI+ opens that name as it is (MONO_IOMAP=all maps
-        ' backslashes for System.IO only), so the names it opens are linked to the files they mean, as Windows would read them
+        ' The form shows pictures by PictureBox.Load(SKCurDir & "\<file>") (its Load the placeholder): Mono's GDI+ opens that name
+        ' as it is (MONO_IOMAP=all maps backslashes for System.IO only), so the names it opens are linked to the files they mean, as
+        ' Windows would read them (without them the Load fails half-way and leaves a broken form behind)
         For Each f As String In {Node_Id & ".jpg", "lantalor.jpg"}
             Process.Start("ln", "-sf """ & Folder & "/" & f & """ """ & Folder & "\" & f & """").WaitForExit()
         Next
         MainForm.MnuDeliverySalesFile_Click(MainForm.MnuDeliverySalesFile, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryMemosPendingAuditAreListed()
+        DeliverySalesFile()
+        Click(FrmDeliverySalesFile.cmdPending)
+        Dim g = FrmDeliverySalesFile.MsfReport
+        Assert.Equal(2, g.Rows.Count)
+        Assert.Equal("SIVA BUILDERS", g.Item(1, 0) & "")
+        Assert.Equal("D1", g.Item(1, 8) & "")
+        ' an audited memo leaves the list
+        Scalar(TRANDB, "update MemoTrans set AuditDate='21/Apr/2026' where BillNo='D1'")
+        Click(FrmDeliverySalesFile.cmdPending)
+        Assert.Equal(1, g.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryMemoPhotoIsSaved()
+        DeliverySalesFile()
+        frmSKSUNMAIN.lblusercode.Text = "1"
         Dim photo As String = Path.Combine(Folder, "memo-d1.jpg")
         Using b As New Bitmap(8, 8) : b.Save(photo, Imaging.ImageFormat.Jpeg) : End Using
         FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
@@ -314,7 +463,9 @@ Public Class FFormsTests
         FrmCellActivationReport.DtpFrDate.Value = Fr : FrmCellActivationReport.DtpToDate.Value = Tod
         Click(FrmCellActivationReport.CmdOk)
         Dim g = FrmCellActivationReport.C1FlexGrid1
-        Assert.True(g.Rows.Count > 1)
+        Assert.Equal("SHOP ONE", g.Item(1, 3) & "")
+        Assert.Equal("DSE ONE", g.Item(1, 4) & "")
+        Assert.Equal("Pending", g.Item(1, 10) & "")
         g.Row = 1
         Press(g, Keys.E)
         FrmCellActivationReport.DtpLcsDate.Value = Tod
