@@ -75,7 +75,7 @@ Public Class FrmDeliverySalesFile
             Else
                 ' When the displayed file no longer exists, the placeholder is shown again and
                 ' nothing is saved.
-                PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+                PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
                 MsgBox("InValid Image")
                 Exit Sub
             End If
@@ -117,7 +117,7 @@ Public Class FrmDeliverySalesFile
 
     End Sub
     Private Sub CmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
-        PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
         TxtRefNo.Text = ""
         CboVehicle.Text = ""
         CmbParty.Text = ""
@@ -235,13 +235,13 @@ Public Class FrmDeliverySalesFile
     Private Sub CmdImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdImage.Click
         SKOpenFileDialog.ShowDialog()
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
         Else
             ' The chosen file is copied to Node_Id.jpg in SKCurDir, and that copy becomes the
             ' image saved later. Cancelling or picking a missing file shows the placeholder
             ' instead.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
         End If
         PhotoPicture.Visible = True
         PhotoPicture.Refresh()
@@ -259,7 +259,7 @@ Public Class FrmDeliverySalesFile
             Me.Close()
         End If
         TxtPictPath.Text = TxtPictPath.Text & "\" & "DS"
-        PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
     End Sub
 
     Private Sub cmdCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
@@ -305,7 +305,7 @@ Public Class FrmDeliverySalesFile
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0&)
 
 
-        PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
 
 
         ' The camera is closed after each snap, so another shot needs CAMARA again.
@@ -315,17 +315,17 @@ Public Class FrmDeliverySalesFile
 
     Private Sub cmdphotoclear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdphotoclear.Click
 
-        PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+        PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
     End Sub
 
 
     Private Sub cmdFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFile.Click
         SKOpenFileDialog.ShowDialog()
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
         Else
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+            PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

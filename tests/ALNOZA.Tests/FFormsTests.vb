@@ -410,12 +410,6 @@ Public Class FFormsTests
 
     Private Shared Sub DeliverySalesFile()
         Login()
-        ' The form shows pictures by PictureBox.Load(SKCurDir & "\<file>") (its Load the placeholder): Mono's GDI+ opens that name
-        ' as it is (MONO_IOMAP=all maps backslashes for System.IO only), so the names it opens are linked to the files they mean, as
-        ' Windows would read them (without them the Load fails half-way and leaves a broken form behind)
-        For Each f As String In {Node_Id & ".jpg", "lantalor.jpg"}
-            Process.Start("ln", "-sf """ & Folder & "/" & f & """ """ & Folder & "\" & f & """").WaitForExit()
-        Next
         MainForm.MnuDeliverySalesFile_Click(MainForm.MnuDeliverySalesFile, EventArgs.Empty)
     End Sub
 
