@@ -373,7 +373,7 @@ D0:
                     MsgBox("Invalid Rate")
                     Exit Sub
                 End If
-                If SKCREATE("Update RateMaster Set Rate=" & Val(Dblrate) & ",Edi='Y',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",Edidated='" & Now.ToString("dd/MMM/yyyy") & "',Editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(Trim(.Item("Rno", R).Value & "")) & "", HeadMainCon) = True Then
+                If SKCREATE("Update RateMaster Set Rate=" & Val(Dblrate) & ",Edi='Y',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",Edidated='" & Now.ToString("dd/MMM/yyyy") & "',Editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Rno=" & Val(Trim(.Item("rno", R).Value & "")) & "", HeadMainCon) = True Then
                     ' Column 4 is Rate. The cell is changed only after the database update reports
                     ' success.
                     .Item(4, R).Value = Val(Dblrate)
@@ -387,7 +387,7 @@ D0:
                 Dim R As Integer = .CurrentRow.Index
                 ' A delete only marks the row Active='N' and de='Y', the same markers the listing
                 ' query filters out. The grid row is removed only on success.
-                If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("Rno", R).Value & "")) & "", HeadMainCon) = True Then
+                If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("rno", R).Value & "")) & "", HeadMainCon) = True Then
                     .Rows.RemoveAt(R)
                 Else
                     MsgBox("Update Fail Kindly ReTry")

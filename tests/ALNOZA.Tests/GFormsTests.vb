@@ -87,6 +87,62 @@ Public Class GFormsTests
         Assert.Contains("InValid File", Seen)
     End Sub
 
+    ''' <summary>Runs the action while a box it shows is answered by the given answer (the usual answers when it returns False).</summary>
+    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim tick As Reflection.MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+    End Sub
+
+    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
+        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
+        If b Is Nothing Then Return False
+        b.PerformClick() : Return True
+    End Function
+
+    ''' <summary>The gate-pass report of today's entry of RAJA (TN01X1).</summary>
+    Private Function GatePassReport() As FrmGatePass
+        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
+        Dim f As FrmGatePass = FrmGatePass
+        Click(f.CmdEntry)
+        f.CboEType.Text = "VEHICLE" : f.CboEName.Text = "RAJA" : f.CboEVehicleNo.Text = "TN01X1"
+        Click(f.CmdEntryOK)
+        Click(f.cmdReport)
+        f.DtpFrTime.Value = Now.Date : f.DtpToTime.Value = Now.Date.AddDays(1)
+        Click(f.CmdView)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub GatePassReportIsExported()
+        Begin()
+        Dim f As FrmGatePass = GatePassReport()
+        Dim file As String = Path.Combine(Folder, "gatepass-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box)
+                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                      If name Is Nothing Then Return False
+                      name.Text = file
+                      Return PressButton(box, "Save")
+                  End Function, Sub() Press(f.MsfReport, Keys.F4))
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("RAJA", text)
+        Assert.Contains("TN01X1", text)
+    End Sub
+
     <Fact>
     Public Sub GatePassEntryNeedsAName()
         Begin()
@@ -95,6 +151,133 @@ Public Class GFormsTests
         FrmGatePass.CboEName.Text = ""
         Click(FrmGatePass.CmdEntryOK)
         Assert.Contains("Invalid Name", Seen)
+    End Sub
+
+    ' FrmGate. The gate controller and barcode reader on COM4 stand in as a pseudo-terminal: the port name "COM4" in
+    ' the current folder links to its slave end, which the form opens (Mono opens a port name as a path); the test holds
+    ' the master end, writes a bill's barcode onto the line and reads the gate commands back.
+    ' Two limits of Mono 6.8 are bridged, each standing in for what a Windows serial driver does:
+    ' - SerialPort.Open reads the modem lines (ioctl TIOCMGET) to set DTR/RTS and throws "Inappropriate ioctl for device"
+    '   on a pty, which has none. A seccomp filter on this thread has the kernel answer TIOCMGET/TIOCMSET with success.
+    ' - Mono's SerialPort never raises DataReceived; the test raises it (SerialPort.OnDataReceived) once the bytes are there.
+    Private Declare Function posix_openpt Lib "libc" (ByVal flags As Integer) As Integer
+    Private Declare Function grantpt Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Function unlockpt Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Function ptsname Lib "libc" (ByVal fd As Integer) As IntPtr
+    Private Declare Function fcntl Lib "libc" (ByVal fd As Integer, ByVal cmd As Integer, ByVal arg As Integer) As Integer
+    Private Declare Function read Lib "libc" (ByVal fd As Integer, ByVal buf As Byte(), ByVal count As IntPtr) As IntPtr
+    Private Declare Function write Lib "libc" (ByVal fd As Integer, ByVal buf As Byte(), ByVal count As IntPtr) As IntPtr
+    Private Declare Function close Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Ansi Function symlink Lib "libc" (ByVal target As String, ByVal name As String) As Integer
+    Private Declare Function prctl Lib "libc" (ByVal opt As Integer, ByVal a As IntPtr, ByVal b As IntPtr, ByVal c As IntPtr, ByVal d As IntPtr) As Integer
+    Private Line As Integer = -1
+
+    ''' <summary>The gate's line: a pty whose slave end the name COM4 reaches; the master end stays with the test.</summary>
+    Private Sub HoldGateLine()
+        ' BPF (code | jt << 16 | jf << 24, k): on x86_64, ioctl TIOCMGET (&H5415) or TIOCMSET (&H5418) returns 0; all else runs.
+        Dim filter As Integer() = {&H20, 4, &H5000015, &HC000003E, &H20, 0, &H3000015, 16, &H20, 24,
+                                   &H20015, &H5415, &H10015, &H5418, 6, &H7FFF0000, 6, &H50000}
+        Dim prog As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(filter.Length * 4)
+        Runtime.InteropServices.Marshal.Copy(filter, 0, prog, filter.Length)
+        Dim fprog As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(16)
+        Runtime.InteropServices.Marshal.WriteInt16(fprog, 0, CShort(filter.Length \ 2))
+        Runtime.InteropServices.Marshal.WriteIntPtr(fprog, 8, prog)
+        prctl(38, New IntPtr(1), IntPtr.Zero, IntPtr.Zero, IntPtr.Zero) ' PR_SET_NO_NEW_PRIVS
+        Assert.Equal(0, prctl(22, New IntPtr(2), fprog, IntPtr.Zero, IntPtr.Zero)) ' PR_SET_SECCOMP, SECCOMP_MODE_FILTER
+        Line = posix_openpt(&H102) ' O_RDWR | O_NOCTTY
+        grantpt(Line) : unlockpt(Line)
+        fcntl(Line, 4, &H800) ' F_SETFL, O_NONBLOCK
+        File.Delete("COM4")
+        Assert.Equal(0, symlink(Runtime.InteropServices.Marshal.PtrToStringAnsi(ptsname(Line)), "COM4"))
+    End Sub
+
+    Private Sub ReleaseGateLine()
+        If VFrmGate Then FrmGate.Close()
+        File.Delete("COM4")
+        close(Line)
+    End Sub
+
+    ''' <summary>The reader sends a barcode; the port's driver tells the form that data came.</summary>
+    Private Sub Scan(ByVal barcode As String)
+        Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes(barcode)
+        write(Line, bytes, New IntPtr(bytes.Length))
+        Dim port As IO.Ports.SerialPort = FrmGate.SKSerialPort
+        Dim wait As Date = Now.AddSeconds(5)
+        While port.BytesToRead < bytes.Length And Now < wait
+            Threading.Thread.Sleep(20)
+        End While
+        Dim args As Object = Activator.CreateInstance(GetType(IO.Ports.SerialDataReceivedEventArgs), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Object() {IO.Ports.SerialData.Chars}, Nothing)
+        GetType(IO.Ports.SerialPort).GetMethod("OnDataReceived", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(IO.Ports.SerialDataReceivedEventArgs)}, Nothing).Invoke(port, {args})
+    End Sub
+
+    ''' <summary>What the gate controller received on the line since it last looked.</summary>
+    Private Function GateHeard() As String
+        Dim buf(255) As Byte, heard As String = ""
+        Threading.Thread.Sleep(200)
+        Dim n As Integer = read(Line, buf, New IntPtr(buf.Length)).ToInt32
+        While n > 0
+            heard &= Text.Encoding.ASCII.GetString(buf, 0, n)
+            n = read(Line, buf, New IntPtr(buf.Length)).ToInt32
+        End While
+        Return heard
+    End Function
+
+    <Fact>
+    Public Sub GateOpensOnceForABill()
+        Begin()
+        HoldGateLine()
+        Try
+            MainForm.MnuGate_Click(MainForm.MnuGate, EventArgs.Empty)
+            Scan("SA80-101@@")
+            Assert.Equal("GATE OPEN", FrmGate.TxtCheck.Text)
+            Assert.Equal("#OPN-GATE*" & vbCr & "#OPN-GATE*" & vbCr, GateHeard())
+            Assert.Equal(ServerDate, CDate(Scalar("SRR80ATRA", "select AdjtDated from Sales where BillNo='SA80-101'")))
+        Finally
+            ReleaseGateLine()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GateClosesForAUsedOrUnknownBill()
+        Begin()
+        HoldGateLine()
+        Try
+            MainForm.MnuGate_Click(MainForm.MnuGate, EventArgs.Empty)
+            Scan("SA81-202@@") ' found in the second (SRR81) database
+            Assert.Equal("#OPN-GATE*" & vbCr & "#OPN-GATE*" & vbCr, GateHeard())
+            Scan("SA81-202@@")
+            Assert.Equal("GATE CLOSE", FrmGate.TxtCheck.Text)
+            Assert.Equal("#CLS-GATE*" & vbCr, GateHeard())
+            Scan("NO-SUCH-BILL@@")
+            Assert.Equal("#CLS-GATE*" & vbCr, GateHeard())
+            Assert.Equal(1, Scalar("SRR81ATRA", "select count(*) from Sales where AdjtDated is not null"))
+        Finally
+            ReleaseGateLine()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GateClosesAfterItsTicksAndWithTheForm()
+        Begin()
+        HoldGateLine()
+        Try
+            MainForm.MnuGate_Click(MainForm.MnuGate, EventArgs.Empty)
+            Dim tick As Reflection.MethodInfo = GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Scan("SA80-101@@")
+            GateHeard()
+            For i As Integer = 1 To 9
+                tick.Invoke(FrmGate.Timer1, {EventArgs.Empty})
+            Next
+            Assert.Equal("", GateHeard())
+            tick.Invoke(FrmGate.Timer1, {EventArgs.Empty})
+            Assert.Equal("GATE CLOSE", FrmGate.TxtCheck.Text)
+            Assert.Equal("#CLS-GATE*" & vbCr, GateHeard())
+            FrmGate.Close()
+            Assert.Equal("#CLS-GATE*" & vbCr, GateHeard())
+            Assert.False(VFrmGate)
+        Finally
+            ReleaseGateLine()
+        End Try
     End Sub
 
     ' FrmEntryPass
@@ -240,6 +423,31 @@ Public Class GFormsTests
         Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=6741 and Active='Y'"))
         Click(f.CmdView)
         Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralRateIsEditedAndDeleted()
+        Begin()
+        MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
+        Dim f As FrmRateMasterAll = FrmRateMasterAll
+        Click(f.CmdAdd)
+        Press(f.CboProduct, Keys.F1)
+        Pick(f.CboProduct, "GRAVEL") : Press(f.CboProduct, Keys.Enter)
+        f.TxtRate.Text = "560"
+        Answers.Enqueue("Yes")
+        Press(f.TxtRate, Keys.Enter)
+        Press(f.cboEProName, Keys.F1) : Pick(f.cboEProName, "GRAVEL")
+        Click(f.CmdView)
+        Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
+        Answers.Enqueue("580")
+        Press(f.DataProduct, Keys.R)
+        Assert.Equal(580.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=6742 and Active='Y' and Edi='Y'"))
+        Assert.Equal(580.0, Val(f.DataProduct.Item("Rate", 0).Value & ""))
+        Answers.Enqueue("Yes")
+        Press(f.DataProduct, Keys.Delete)
+        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=0 and SubCode=6742 and Active='Y'"))
+        Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=0 and SubCode=6742 and Rate=580 and de='Y'"))
     End Sub
 
     ' FrmMeterialSalesControl
