@@ -158,6 +158,7 @@ Public Class Engine
     End Sub
 
     Public Sub Close()
+        If InTran Then RollbackTran()
         If conn IsNot Nothing Then
             Try : conn.Close() : Catch : End Try
             conn.Dispose()
@@ -166,6 +167,11 @@ Public Class Engine
     End Sub
 
     Public Sub ResetSession(loginDb As String)
+        SyncLock gate
+            ResetSession_(loginDb)
+        End SyncLock
+    End Sub
+    Private Sub ResetSession_(loginDb As String)
         Try
             If InTran Then RollbackTran()
             If Not CurrentDb.Equals(loginDb, StringComparison.OrdinalIgnoreCase) Then OpenDatabase(loginDb)
@@ -182,7 +188,7 @@ Public Class Engine
 
     Private Function Scalar(sql As String) As Object
         Using c As New SqliteCommand(sql, conn)
-            AddParams(c, sql)
+            AddParams(c, sql, pars)
             Return c.ExecuteScalar()
         End Using
     End Function
@@ -325,6 +331,11 @@ Public Class Engine
 
     ' ---------------- transactions ----------------
     Public Sub BeginTran()
+        SyncLock gate
+            BeginTran_()
+        End SyncLock
+    End Sub
+    Private Sub BeginTran_()
         If InTran Then tranDepth += 1 : Return
         ' a database the transaction has read or written cannot be let go: leave places free for the ones it names
         Dim pre = If(CurrentDb.Length >= 6, CurrentDb.Substring(0, 6), CurrentDb)
@@ -336,28 +347,53 @@ Public Class Engine
             Catch ex As SqliteException
             End Try
         Next
-        ' the connection's own database is locked for writing at once, the others only when a statement writes
-        ' them, so two connections' transactions on different databases do not wait on each other
+        ' SQL Server takes no lock at BEGIN TRAN: a deferred BEGIN; the own database is locked at the first statement
+        ' (OwnLock), the others when a statement writes them
         Run("BEGIN")
-        Try
-            Run("UPDATE main.__rules SET name = name WHERE 0")
-        Catch
-            Try : Run("ROLLBACK") : Catch : End Try
-            Throw
-        End Try
-        InTran = True : tranDepth = 1
+        InTran = True : tranDepth = 1 : ownLocked = False
+        SyncLock openTrans : openTrans.Add(Me) : End SyncLock
+    End Sub
+
+    ' the connection's own database is locked for writing at the transaction's first statement (not at BEGIN, so a
+    ' transaction that never runs a statement, e.g. MainTrans in FrmTravelsOrder's save, leaves it to the others):
+    ' taken before the statement reads, so a later write of the transaction never meets a snapshot that another
+    ' connection's commit has made stale (SQLite refuses that write at once); another connection's autocommit write
+    ' meanwhile runs through this transaction (Lend)
+    Private ownLocked As Boolean
+    Private Sub OwnLock()
+        If Not InTran OrElse ownLocked Then Return
+        Run("UPDATE main.__rules SET name = name WHERE 0")
+        ownLocked = True
     End Sub
     Public Sub CommitTran()
+        SyncLock gate
+            CommitTran_()
+        End SyncLock
+    End Sub
+    Private Sub CommitTran_()
         If Not InTran Then Throw New SqlError(3902, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.")
         tranDepth -= 1
         If tranDepth > 0 Then Return
-        InTran = False
+        InTran = False : lentWrites.Clear()
+        SyncLock openTrans : openTrans.Remove(Me) : End SyncLock
         Run("COMMIT")
     End Sub
     Public Sub RollbackTran()
         If Not InTran Then Throw New SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
-        InTran = False : tranDepth = 0
-        Try : Run("ROLLBACK") : Catch : End Try
+        SyncLock gate
+            InTran = False : tranDepth = 0
+            SyncLock openTrans : openTrans.Remove(Me) : End SyncLock
+            Try : Run("ROLLBACK") : Catch : End Try
+            ' the other connections' autocommit writes this transaction ran (Lend) are kept, as SQL Server kept them
+            For Each w In lentWrites
+                Try
+                    RunNonQuery(w.Item1, w.Item2)
+                Catch ex As Exception
+                    Console.Error.WriteLine("another connection's write, run again after the rollback, failed: " & ex.Message)
+                End Try
+            Next
+            lentWrites.Clear()
+        End SyncLock
     End Sub
     Public Sub SaveTran(name As String)
         Run("SAVEPOINT " & Rewriter.Q(name))
@@ -369,16 +405,19 @@ Public Class Engine
     ' ---------------- batches ----------------
     Public Function ExecuteBatch(sql As String, parameters As Dictionary(Of String, Object)) As List(Of ExecResult)
         Dim results As New List(Of ExecResult)
-        pars = parameters
-        Try
-            Dim t = Rewriter.Tokenize(sql)
-            AttachNamed(t)
-            If seenViews <> viewVersion Then SyncViews()
-            ExecRange(t, 0, t.Count, results)
-        Catch ex As BatchAbort
-        Catch ex As Exception
-            results.Add(ToErr(ex))
-        End Try
+        SyncLock gate
+            pars = parameters
+            Try
+                Dim t = Rewriter.Tokenize(sql)
+                If t.Count > 0 AndAlso Not t(0).IsKw("COMMIT", "ROLLBACK", "BEGIN") Then OwnLock()
+                AttachNamed(t)
+                If seenViews <> viewVersion Then SyncViews()
+                ExecRange(t, 0, t.Count, results)
+            Catch ex As BatchAbort
+            Catch ex As Exception
+                results.Add(ToErr(ex))
+            End Try
+        End SyncLock
         Return results
     End Function
 
@@ -613,6 +652,7 @@ Public Class Engine
     Private Sub ExecStatement(t As List(Of Tok), s As Integer, e As Integer, results As List(Of ExecResult))
         Dim k = t(s)
         Dim u = k.Text.ToUpperInvariant()
+        If Not k.IsKw("BEGIN", "COMMIT", "ROLLBACK") Then OwnLock()
         If k.Kind <> TK.Ident Then
             results.Add(New ExecResult With {.Kind = ResultKind.Rows, .Table = Query(RwT(t, s, e))})
             Return
@@ -1138,9 +1178,9 @@ Public Class Engine
     End Function
 
     ' ---------------- running SQL ----------------
-    Private Sub AddParams(c As SqliteCommand, sql As String)
-        If pars Is Nothing Then Return
-        For Each kv In pars
+    Private Sub AddParams(c As SqliteCommand, sql As String, ps As Dictionary(Of String, Object))
+        If ps Is Nothing Then Return
+        For Each kv In ps
             If sql.IndexOf(kv.Key, StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
             Dim v = kv.Value
             If TypeOf v Is Decimal Then v = CDbl(v)
@@ -1148,17 +1188,77 @@ Public Class Engine
         Next
     End Sub
 
-    Private Function NonQuery(sql As String) As Long
+    ' quick: no waiting on a lock (with busy_timeout 0; Mono.Data.Sqlite retries a busy step for CommandTimeout seconds)
+    Private Function RunNonQuery(sql As String, ps As Dictionary(Of String, Object), Optional quick As Boolean = False) As Long
         Using c As New SqliteCommand(sql, conn)
-            AddParams(c, sql)
+            If quick Then c.CommandTimeout = 0
+            AddParams(c, sql, ps)
             Return c.ExecuteNonQuery()
         End Using
+    End Function
+
+    ' ---------------- a write beside another connection's transaction ----------------
+    ' SQLite lets one connection at a time write a database file; SQL Server locks rows. So an autocommit INSERT/UPDATE/
+    ' DELETE that finds its database's write lock held by another connection's open transaction runs through that
+    ' connection, inside its transaction, as SQL Server runs it on the rows the transaction has not locked (FrmTravelsSlip's
+    ' save: SKCREATE marks the old order de='Y' on TranCon while ConT's transaction has written Bcontrol). When that
+    ' transaction commits, the write is committed with it; when it rolls back, the write is run again after the rollback,
+    ' in autocommit (SQL Server kept it; had it needed rows the transaction locked, it would have run after the rollback).
+    ' Limits: until that transaction ends, only its connection sees the write (the writing connection's own reads and the
+    ' others' do not); both connections must be in the same database (unqualified names name the same tables) and the
+    ' holder must have the other databases the statement names attached; a ROLLBACK TO a savepoint undoes the write;
+    ' a transaction (not autocommit) still waits for another transaction's lock; DDL and SELECT INTO wait too.
+    Private Shared ReadOnly openTrans As New List(Of Engine)
+    Private ReadOnly gate As New Object
+    Private ReadOnly lentWrites As New List(Of Tuple(Of String, Dictionary(Of String, Object)))
+
+    Private Function NonQuery(sql As String) As Long
+        Dim others As List(Of Engine)
+        SyncLock openTrans : others = openTrans.Where(Function(x) x IsNot Me).ToList() : End SyncLock
+        If InTran OrElse others.Count = 0 Then Return RunNonQuery(sql, pars)
+        Run("PRAGMA busy_timeout=0")
+        Try
+            Return RunNonQuery(sql, pars, True)
+        Catch ex As SqliteException When IsBusy(ex)
+            For Each h In others
+                Dim n = h.Lend(Me, sql, If(pars Is Nothing, Nothing, New Dictionary(Of String, Object)(pars)))
+                If n >= 0 Then Return n
+            Next
+        Finally
+            Run("PRAGMA busy_timeout=15000")
+        End Try
+        Return RunNonQuery(sql, pars)
+    End Function
+
+    Private Shared Function IsBusy(ex As Exception) As Boolean
+        Return ex.Message.Contains("locked") OrElse ex.Message.Contains("busy")
+    End Function
+
+    ' runs another connection's autocommit write in this transaction when this transaction holds the lock it met; -1 when not
+    Private Function Lend(b As Engine, sql As String, ps As Dictionary(Of String, Object)) As Long
+        If Not Threading.Monitor.TryEnter(gate, 5000) Then Return -1
+        Try
+            If Not InTran OrElse conn Is Nothing OrElse Not CurrentDb.Equals(b.CurrentDb, StringComparison.OrdinalIgnoreCase) Then Return -1
+            If b.batchDbs.Any(Function(d) Not d.Equals(CurrentDb, StringComparison.OrdinalIgnoreCase) AndAlso Not attached.ContainsKey(d)) Then Return -1
+            Run("PRAGMA busy_timeout=0")
+            Try
+                Dim n = RunNonQuery(sql, ps, True)
+                lentWrites.Add(Tuple.Create(sql, ps))
+                Return n
+            Catch ex As SqliteException When IsBusy(ex)
+                Return -1
+            Finally
+                Run("PRAGMA busy_timeout=15000")
+            End Try
+        Finally
+            Threading.Monitor.Exit(gate)
+        End Try
     End Function
 
     Private Function Query(sql As String) As ResultTable
         Dim rt As New ResultTable
         Using c As New SqliteCommand(sql, conn)
-            AddParams(c, sql)
+            AddParams(c, sql, pars)
             Using r = c.ExecuteReader()
                 Dim n = r.FieldCount
                 Dim decl(n - 1) As String

@@ -152,7 +152,7 @@ Public Class BFormsTests
         f.TxtAdvance.Text = "500" : Press(f.TxtAdvance, Keys.Enter)
     End Sub
 
-    <Fact(Skip:="The SQL Server stand-in locks a connection's own database at BEGIN TRAN; the booking's SMS insert into ALNOZAMAIN on the other transaction waits until the lock timeout (SQL Server takes no lock at BEGIN)")>
+    <Fact>
     Public Sub OrderBooksVehicleWithAdvanceAndSms()
         Dim f As FrmTravelsOrder = OpenOrder()
         Dim before As Integer = CInt(Tran("select count(*) from TravelsOrder"))
@@ -170,7 +170,7 @@ Public Class BFormsTests
         Assert.Equal(2, CInt(Main("select count(*) from SMSTable where Send='N' and Message like '%" & no & "%'")))
     End Sub
 
-    <Fact(Skip:="Needs the booking's save, which the SQL Server stand-in's lock at BEGIN TRAN stops (see OrderBooksVehicleWithAdvanceAndSms)")>
+    <Fact>
     Public Sub OrderReceiptPrints40Columns()
         Dim f As FrmTravelsOrder = OpenOrder()
         TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
@@ -290,7 +290,7 @@ Public Class BFormsTests
         Assert.True(Val(f.TxtAdvance.Text) >= 500)
     End Sub
 
-    <Fact(Skip:="SQL Server stand-in (SQLite, one writer per database file): Save's transaction on ConT has written Bcontrol (TRAN) when SKCREATE marks the old row de='Y' on the global TranCon, another connection writing the same database, which waits 15 s and fails (SQL Server locks rows: there it runs); SQL-REQUESTS ## B items 1 and 8")>
+    <Fact>
     Public Sub SlipResavesOrderKeepingItsNumbers()
         Dim f As FrmTravelsSlip = OpenSlipWithOrder()
         Dim deleted As Integer = CInt(Tran("select count(*) from TravelsOrder where OrderNo='OR1-A1' and De='Y'"))
