@@ -121,6 +121,7 @@ Partial Public Class FrmFinanceLoanMaster
                 .ColumnCount = 0
                 .Width = 1000
                 .DataSource = MyDs.Tables("SKVehMaster" & Node_Id)
+                If Not .Columns.Contains("VehicleImage") Then .Columns.Insert(MyDs.Tables("SKVehMaster" & Node_Id).Columns("VehicleImage").Ordinal, New DataGridViewImageColumn With {.Name = "VehicleImage", .DataPropertyName = "VehicleImage"}) ' the image column .NET makes for the byte() field (Mono makes none)
                 ' The positions follow the select list: 0 Code, 1 VehicleNo, 2 S, 3 VehicleType, 4
                 ' HSN, 5 VehName.
                 .Columns(0).Visible = False

@@ -22,7 +22,7 @@ Partial Public Class FrmFinanceLoanMaster
                 ' Category code is compared as quoted text, so single quotes are doubled. The
                 ' other lookups pass the code through Val, so a blank or non-numeric cell becomes
                 ' 0.
-                RF = SKDATA("select * from Category where categorycode='" & Replace(Trim(.Item("category", i).Value), "'", "''") & "'", MainCon)
+                RF = SKDATA("select * from Category where categorycode='" & Replace(Trim(.Item("Category", i).Value), "'", "''") & "'", MainCon)
                 If RF.Read Then
                     ' Combo text is "Name`Code". For example, name CRANE with code 12 gives
                     ' "CRANE`12".
@@ -30,7 +30,7 @@ Partial Public Class FrmFinanceLoanMaster
                 End If
 
                 RF = SKDATA("select * from PCounter where countercode=" & Val(Trim(.Item("PCounter", i).Value & "")) & "", MainCon)
-                RF = SKDATA("select * from Product where Procode=" & Val(Trim(.Item("ProCode", i).Value & "")) & "", MainCon)
+                RF = SKDATA("select * from Product where Procode=" & Val(Trim(.Item("Procode", i).Value & "")) & "", MainCon)
                 If RF.Read Then
                     CboProduct.Text = IIf(RF.Item("ProName") & "" = "", "", Trim(RF.Item("ProName"))) & "`" & IIf(RF.Item("ProCode") & "" = "", "", RF.Item("ProCode"))
                 End If
@@ -87,7 +87,7 @@ Partial Public Class FrmFinanceLoanMaster
                 ChkOwn.Checked = True
                 ' Own defaults to ticked. Only "N", in any case, unticks it, so a blank value
                 ' counts as owned.
-                If UCase(Trim(.Item("Own", i).Value & "")) = "N" Then
+                If UCase(Trim(.Item("OWN", i).Value & "")) = "N" Then
                     ChkOwn.Checked = False
                 End If
 

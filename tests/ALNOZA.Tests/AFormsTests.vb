@@ -442,23 +442,29 @@ Public Class AFormsTests
         Assert.True(RowOf(g, 3, "TRANSPORT VEHICLE") > 0)
     End Sub
 
-    <Fact(Skip:="Mono's DataGridView makes no column for a byte() (image) field, which .NET shows as an image column: DataProduct has no VehicleImage column and its Enter handler's .Item(""VehicleImage"", i) throws (Mono also finds columns by name case-sensitively: handled below)")>
+    <Fact>
     Public Sub LoanAccountIsEdited()
         SignIn()
+        ' the vehicle's photo, as the loan row holds it (the form itself never writes one)
+        Dim photo As New IO.MemoryStream
+        Using b As New Bitmap(8, 6)
+            b.Save(photo, Imaging.ImageFormat.Jpeg)
+        End Using
+        Using con As New SqlConnection(MainStr), cmd As New SqlCommand("update FinanceLoanMaster set VehicleImage=@img where SubCode=612", con)
+            cmd.Parameters.AddWithValue("@img", photo.ToArray())
+            con.Open() : cmd.ExecuteNonQuery()
+        End Using
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
         Dim f = FrmFinanceLoanMaster
         Click(f.CmdView)
         f.TxtVehNoV.Text = "TN59CD"
         Press(f.TxtVehNoV, Keys.Enter) ' the search with every loan column
         Dim d = f.DataProduct
-        ' Mono's DataGridView finds a column by name case-sensitively (.NET ignores case): the columns take the
-        ' spelling the Enter handler asks for ('category', 'ProCode', 'Own' for the select list's Category, Procode, OWN)
-        For Each c As DataGridViewColumn In d.Columns
-            c.Name = If(c.Name = "Category", "category", If(c.Name = "Procode", "ProCode", If(c.Name = "OWN", "Own", c.Name)))
-        Next
         d.CurrentCell = d.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells("VehicleNo").Value & "" = "TN59CD5678").Cells("VehicleNo")
         Press(d, Keys.Enter)
         Assert.Equal("ENG612", f.TxtEngineNo.Text)
+        Assert.Equal(8, f.PhotoPicture.Image.Width)
+        Assert.True(IO.File.Exists(Path.Combine(Folder, Node_Id & ".jpg")))
         f.TxtEngineNo.Text = "ENG612B"
         Dialogs.Answers.Enqueue("Yes")
         Press(f.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
