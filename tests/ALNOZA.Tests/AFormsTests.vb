@@ -36,23 +36,27 @@ Public Class AFormsTests
 
     ''' <summary>
     ''' Runs action while the print boxes are answered as a user does (page setup and print boxes: their accept button;
-    ''' the preview: its Print button, then closed; a save box: the file name typed, then Save), other boxes by Dialogs.
+    ''' the preview: its Print button, then closed; a save or open box: the file name typed, then Save or Open), other boxes by Dialogs.
     ''' </summary>
     Private Shared Sub Answering(ByVal action As Action, Optional ByVal saveAs As String = "")
         Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim own As New Timer With {.Interval = 50}
         AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal) ' the topmost box (a print box opens over the preview)
                                  If box Is Nothing Then Return
                                  Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).FirstOrDefault
                                  Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                  If TypeOf box Is PrintPreviewDialog And bar IsNot Nothing Then
-                                     GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                                     box.Close()
+                                     own.Stop() ' after this tick: the print box it may open is answered by the next ticks
+                                     box.BeginInvoke(Sub()
+                                                         own.Start()
+                                                         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                                                         box.Close()
+                                                     End Sub)
                                  ElseIf saveAs <> "" And name IsNot Nothing Then
                                      name.Text = saveAs
-                                     Inside(box).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                                     Inside(box).OfType(Of Button).First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
                                  ElseIf box.GetType.Name <> "MessageBoxForm" And box.AcceptButton IsNot Nothing Then
                                      box.AcceptButton.PerformClick()
                                  Else
@@ -85,6 +89,31 @@ Public Class AFormsTests
             Threading.Thread.Sleep(100)
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>A small JPEG of width 8, as a scanner or camera leaves one.</summary>
+    Private Shared Function Jpeg() As Byte()
+        Dim photo As New IO.MemoryStream
+        Using b As New Bitmap(8, 6)
+            b.Save(photo, Imaging.ImageFormat.Jpeg)
+        End Using
+        Return photo.ToArray()
+    End Function
+
+    ''' <summary>The text of the PDF that printing in action lands.</summary>
+    Private Shared Function PdfText(ByVal action As Action) As String
+        Dim pdf As String = NewPdf(action)
+        Assert.NotNull(pdf)
+        Dim text As String = Path.Combine(Folder, Guid.NewGuid.ToString("N") & ".txt")
+        Process.Start("pdftotext", "-layout '" & pdf & "' '" & text & "'").WaitForExit()
+        Return IO.File.ReadAllText(text)
+    End Function
+
+    ''' <summary>The file F4 on grid writes when the save box is answered with a new .xls name.</summary>
+    Private Shared Function Exported(ByVal grid As Control) As String
+        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Sub() Press(grid, Keys.F4), file)
+        Return IO.File.ReadAllText(file)
     End Function
 
     ' FrmMareting
@@ -240,6 +269,30 @@ Public Class AFormsTests
     End Sub
 
     <Fact>
+    Public Sub StatementShowsTheBillsSlipAndPrintsIt()
+        Statement()
+        Using con As New SqlConnection(MainStr.Replace(MAINDB, "SRRF0P2627")), cmd As New SqlCommand("insert into MemoTrans (BillNo, PictImage, De) values ('SA2', @img, 'N')", con)
+            cmd.Parameters.AddWithValue("@img", Jpeg())
+            con.Open() : cmd.ExecuteNonQuery()
+        End Using
+        Dim g = FrmStatement.MsfReport
+        g.Row = RowOf(g, 12, "SA2")
+        Assert.Equal(8, FrmStatement.PhotoPicture.Image.Width)
+        Assert.Equal(Node_Id & "OpDr.jpg", Path.GetFileName(FrmStatement.PhotoPicture.ImageLocation))
+        Assert.NotNull(NewPdf(Sub() Click(FrmStatement.Button1)))
+    End Sub
+
+    <Fact>
+    Public Sub StatementIsPrintedAndExported()
+        Statement()
+        Assert.Contains("RAVI BUILDERS", PdfText(Sub() Press(FrmStatement.MsfReport, Keys.Control Or Keys.P)))
+        Dim text As String = Exported(FrmStatement.MsfReport)
+        Assert.Contains(">SA2<", text)
+        Assert.Contains(">BALANCE<", text)
+        Assert.Contains(">1500<", text)
+    End Sub
+
+    <Fact>
     Public Sub StatementAsksForAParty()
         SignIn()
         MainForm.MnuPartyStatement_Click(MainForm.MnuPartyStatement, EventArgs.Empty)
@@ -249,15 +302,19 @@ Public Class AFormsTests
     End Sub
 
     ' FrmDriversAccount
-    <Fact>
-    Public Sub DriversAccountTotalsTheTrips()
+    Private Shared Function DriversAccount() As FrmDriversAccount
         SignIn()
         MainForm.MnuDriversAccount_Click(MainForm.MnuDriversAccount, EventArgs.Empty)
         Dim f = FrmDriversAccount
         Pick(f.CmbParty, "504")
         f.DtpFrDate.Value = New Date(2026, 4, 1) : f.DtpToDate.Value = New Date(2026, 4, 30)
         Click(f.CmdView)
-        Dim g = f.MsfReport
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub DriversAccountTotalsTheTrips()
+        Dim g = DriversAccount().MsfReport
         Dim t As Integer = RowOf(g, 3, "TOTAL")
         Assert.Equal(180.0, Val(g(t, 4) & ""))
         Assert.Equal(45.0, Val(g(t, 6) & ""))
@@ -266,23 +323,45 @@ Public Class AFormsTests
         Assert.Equal(200.0, Val(g(t - 1, 11) & ""))
     End Sub
 
-    ' FrmTaxShow
     <Fact>
-    Public Sub TaxShowSumsSalesAndPurchasesByRate()
+    Public Sub DriversAccountIsPrintedAndExported()
+        Dim f = DriversAccount()
+        Dim pdf As String = PdfText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P))
+        Assert.Contains("VEHICLE REPORT FROM 01/Apr/2026 TO 30/Apr/2026", pdf)
+        Assert.Contains("600.00", pdf)
+        Dim text As String = Exported(f.MsfReport)
+        Assert.Contains(">TOTAL<", text)
+        Assert.Contains(">180<", text)
+    End Sub
+
+    ' FrmTaxShow
+    Private Shared Function TaxShow() As FrmTaxShow
         SignIn()
         MainForm.MnuTaxShow_Click(MainForm.MnuTaxShow, EventArgs.Empty)
         Dim f = FrmTaxShow
         f.CboProject.Items(0).Checked = True
         f.DtpFrDate.Value = Fr : f.DtpToDate.Value = Tod
         Click(f.CmdOk)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub TaxShowSumsSalesAndPurchasesByRate()
+        Dim g = TaxShow().MsfReport
         Assert.Contains("Process Finished", Dialogs.Seen)
-        Dim g = f.MsfReport
         Assert.Equal("5%", Trim(g(1, 1) & "").Replace(".00", ""))
         Assert.Equal(2500.0, Val(g(1, 5) & ""))
         Assert.Equal(125.0, Val(g(1, 6) & ""))
         Assert.Equal(3000.0, Val(g(3, 5) & ""))
         Assert.Equal(540.0, Val(g(3, 6) & ""))
         Assert.Equal(6165.0, Val(g(5, 7) & ""))
+    End Sub
+
+    <Fact>
+    Public Sub TaxShowIsPrintedAndExported()
+        Dim f = TaxShow()
+        Assert.Contains("TAX VIEW", PdfText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P)))
+        Assert.Contains(">6165", Exported(f.MsfReport))
     End Sub
 
     ' FrmVoucher
@@ -335,6 +414,13 @@ Public Class AFormsTests
         Dim text As String = Path.Combine(Folder, Guid.NewGuid.ToString("N") & ".txt")
         Process.Start("pdftotext", "'" & pdf & "' '" & text & "'").WaitForExit()
         Assert.Contains("Rupees Five Hundred", IO.File.ReadAllText(text))
+    End Sub
+
+    <Fact>
+    Public Sub VoucherListIsExported()
+        Dim text As String = Exported(IssueAndList().Msf)
+        Assert.Contains(">RAVI BUILDERS<", text)
+        Assert.Contains(">101<", text)
     End Sub
 
     <Fact>
@@ -430,6 +516,35 @@ Public Class AFormsTests
     End Sub
 
     <Fact>
+    Public Sub LoanVehicleListIsPrinted()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
+        Click(f.CmdView)
+        f.TxtVehNoV.Text = "TN59"
+        Dim text As String = PdfText(Sub()
+                                         Dialogs.Answers.Enqueue("No") ' No: the printed list, not the report
+                                         Press(f.DataProduct, Keys.P)
+                                     End Sub)
+        Assert.Contains("VEHICLE DETAILS REPORT", text)
+        Assert.Contains("TN59AB1234", text)
+        Assert.Contains("TIPPER LORRY", text)
+    End Sub
+
+    <Fact>
+    Public Sub LoanPhotoIsTakenFromAFile()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
+        Click(f.CmdAdd)
+        Dim file As String = Path.Combine(Folder, "photo-" & Guid.NewGuid.ToString("N") & ".jpg")
+        IO.File.WriteAllBytes(file, Jpeg())
+        Answering(Sub() Click(f.cmdFile), file)
+        Assert.Equal(8, f.PhotoPicture.Image.Width)
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(Folder, Node_Id & ".jpg")))
+    End Sub
+
+    <Fact>
     Public Sub LoanVehicleReportShowsTheVehicles()
         SignIn()
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
@@ -446,12 +561,8 @@ Public Class AFormsTests
     Public Sub LoanAccountIsEdited()
         SignIn()
         ' the vehicle's photo, as the loan row holds it (the form itself never writes one)
-        Dim photo As New IO.MemoryStream
-        Using b As New Bitmap(8, 6)
-            b.Save(photo, Imaging.ImageFormat.Jpeg)
-        End Using
         Using con As New SqlConnection(MainStr), cmd As New SqlCommand("update FinanceLoanMaster set VehicleImage=@img where SubCode=612", con)
-            cmd.Parameters.AddWithValue("@img", photo.ToArray())
+            cmd.Parameters.AddWithValue("@img", Jpeg())
             con.Open() : cmd.ExecuteNonQuery()
         End Using
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
