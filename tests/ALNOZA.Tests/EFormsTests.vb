@@ -79,6 +79,62 @@ Public Class EFormsTests
         Return IO.File.ReadAllText(file)
     End Function
 
+    ''' <summary>
+    ''' Runs action while the print boxes are answered as a user does: the page setup and print boxes OK, the preview its Print
+    ''' button and, once printed, closed (each answer posted, so the timer ticks on inside the box it opens); other boxes by
+    ''' Dialogs. The text (pdftotext) of the new PDF in the PDF printer's folder (scripts/pdf-printer.sh) that holds mark,
+    ''' "" if none (other test runs print into the same folder).
+    ''' </summary>
+    Private Shared Function PrintedText(ByVal action As Action, ByVal mark As String) As String
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
+        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim busy As New HashSet(Of Form), printed As Boolean = False
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
+                                 If box Is Nothing OrElse busy.Contains(box) Then Return
+                                 Dim act As Action = Nothing
+                                 Dim ok As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Visible And b.Text.Replace("&", "") = "OK")
+                                 If TypeOf box Is PrintPreviewDialog Then
+                                     If printed Then
+                                         act = AddressOf box.Close
+                                     Else
+                                         printed = True
+                                         Dim bar As ToolBar = AllControls(box).OfType(Of ToolBar).First
+                                         act = Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                                     End If
+                                 ElseIf box.GetType.Name <> "MessageBoxForm" And ok IsNot Nothing Then
+                                     act = AddressOf ok.PerformClick
+                                 End If
+                                 If act Is Nothing Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty}) : Return
+                                 busy.Add(box)
+                                 box.BeginInvoke(Sub()
+                                                     act()
+                                                     busy.Remove(box)
+                                                 End Sub)
+                             End Sub
+        clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : clock.Start()
+        End Try
+        For waited As Integer = 1 To 300
+            For Each pdf As String In If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}).Where(Function(x) Not before.Contains(x))
+                Threading.Thread.Sleep(300) ' cups-pdf finishes writing it
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim text As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+                    If text.Contains(mark) Then Return text
+                End Using
+                before.Add(pdf)
+            Next
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
+
     ' ---------- DieselOilExpenses ----------
 
     Private Function OpenExpenses() As DieselOilExpenses
@@ -212,15 +268,9 @@ Public Class EFormsTests
         Click(f.CmdView)
         f.DataGrid.CurrentCell = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 444).Cells("RecIssNo")
         ' The default printer is the PDF printer (scripts/pdf-printer.sh): the slip lands as a new PDF file.
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
         Answer("Yes", "Yes")
-        Press(f.DataGrid, Keys.D)
-        Dim waited As Integer = 0
-        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
-            Threading.Thread.Sleep(100) : waited += 1
-        End While
-        Assert.True(IO.Directory.GetFiles(pdfs).Length > before)
+        Dim text As String = PrintedText(Sub() Press(f.DataGrid, Keys.D), "TN30AB1234")
+        Assert.Matches("DIESEL +: +40 Ltr", text)
     End Sub
 
     ' ---------- FrmDOPRateMaster ----------
@@ -264,6 +314,17 @@ Public Class EFormsTests
         Dim n As Integer = Main("select count(*) from DOPRateMaster")
         Press(f.TxtUser_Pass, Keys.D9, Keys.D9, Keys.Enter)
         Assert.Contains("Sorry Invalid Password/User ", Seen)
+        Assert.Equal(n, CInt(Main("select count(*) from DOPRateMaster")))
+    End Sub
+
+    <Fact>
+    Public Sub RatesNeedTheSK5Permission()
+        Main("update SecurityMast set Access='N' where ControlCode='SK5'")
+        Dim f As FrmDOPRateMaster = OpenRates()
+        AddRate(f, "DIESEL", "94.5")
+        Dim n As Integer = Main("select count(*) from DOPRateMaster")
+        Press(f.TxtUser_Pass, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        Assert.Contains("Access Not Allow", Seen)
         Assert.Equal(n, CInt(Main("select count(*) from DOPRateMaster")))
     End Sub
 
@@ -437,6 +498,35 @@ Public Class EFormsTests
         Assert.Contains("Closing", text)
     End Sub
 
+    ''' <summary>The stock register of today, with an issue of 37 litres at 1337 hours to the excavator.</summary>
+    Private Function IssueRegister() As FrmDieselIssue
+        Tran("insert into VehicleExpenses (SubCode, MeterialCode, RecIss, RDate, CurrFixHrs, Pieces, RefNo) values (31, 24, 'I', '" & Today() & "', 1337, 37, 0)")
+        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim f As FrmDieselIssue = Forms.FrmDieselIssue
+        Click(f.CmdView)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.Button1)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub IssueRegisterPrints()
+        Dim f As FrmDieselIssue = IssueRegister()
+        Dim text As String = PrintedText(Sub() Press(f.MsfDetails, Keys.Control Or Keys.P), "1337")
+        Assert.Matches("EXCAVATOR PC31 +37\.000 +1337\.00", text)
+        Assert.Contains("Closing", text)
+    End Sub
+
+    <Fact>
+    Public Sub IssueLineOpensTheEquipmentReport()
+        Dim f As FrmDieselIssue = IssueRegister()
+        f.MsfDetails.Row = Enumerable.Range(1, f.MsfDetails.Rows.Count - 1).First(Function(i) Val(f.MsfDetails.Item(i, "SubCode") & "") = 31)
+        GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.MsfDetails, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Dim g = Forms.FrmEquipmentsReport.MsfReport
+        Assert.Equal("EXCAVATOR PC31", Forms.FrmEquipmentsReport.CboSubProduct.Text)
+        Assert.Contains(Enumerable.Range(1, g.Rows.Count - 2), Function(i) Val(g.Item(i, 2) & "") = 1337)
+    End Sub
+
     <Fact>
     Public Sub IssueRefusesNoLitres()
         Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
@@ -517,6 +607,39 @@ Public Class EFormsTests
     End Sub
 
     <Fact>
+    Public Sub EquipmentCorrectOpeningHoursAndInputLitres()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
+        f.TxtHRS.Text = "1700" : f.TxtLtrs.Text = "12"
+        Click(f.cmdSave)
+        Dim rno As Integer = Tran("select max(RNo) from VehicleExpenses where CurrFixHrs=1700")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        f.CmdView_Click(f.CmdView, EventArgs.Empty)
+        f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
+        Answer("1690")
+        Press(f.MsfReport, Keys.O)
+        Assert.Equal(1690D, CDec(Tran("select CurrFixHrs from VehicleExpenses where RNo=" & rno)))
+        Assert.Equal(1690D, CDec(Tran("select RunningHrs from VehicleExpenses where RNo=" & rno)))
+        f.MsfReport.Row = Enumerable.Range(1, f.MsfReport.Rows.Count - 1).First(Function(i) Val(f.MsfReport.Item(i, 10) & "") = rno)
+        Answer("XX", "25")
+        Press(f.MsfReport, Keys.L)
+        Assert.Equal(25D, CDec(Tran("select Pieces from VehicleExpenses where RNo=" & rno)))
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentReportPrints()
+        Dim f As FrmEquipmentsReport = OpenEquipment()
+        f.CboSubProduct.Text = "EXCAVATOR PC31"
+        f.TxtHRS.Text = "1777" : f.TxtLtrs.Text = "33"
+        Click(f.cmdSave)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        f.CmdView_Click(f.CmdView, EventArgs.Empty)
+        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
+        Assert.Contains("1777", text)
+        Assert.Contains("Total", text)
+    End Sub
+
+    <Fact>
     Public Sub EquipmentReportExport()
         Dim f As FrmEquipmentsReport = OpenEquipment()
         f.CboSubProduct.Text = "EXCAVATOR PC31"
@@ -590,5 +713,30 @@ Public Class EFormsTests
         Assert.Equal(50D, CDec(Val(g.Item(r, "Purchase") & "")))
         Assert.Equal(20D, CDec(Val(g.Item(r, "Issue") & "")))
         Assert.Contains("GELATIN", Export(g))
+    End Sub
+
+    <Fact>
+    Public Sub DieselStockReportPrints()
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'R', 4321, '" & Today() & "')")
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate) values (24, 'I', 1234, '" & Today() & "')")
+        Forms.MainForm.MnuDieselReport_Click(Forms.MainForm.MnuDieselReport, EventArgs.Empty)
+        Dim f As FrmDieselReport = Forms.FrmDieselReport
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.cmdView)
+        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "FROM " & Today() & " TO " & Today())
+        Assert.Contains("DIESEL REPORT", text)
+        Assert.Matches("4321\.000 +1234 ", text)
+    End Sub
+
+    <Fact>
+    Public Sub ExplosiveStockReportPrints()
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'R', 765, '" & Today() & "', 101, 1, 'E1', 1, 1)")
+        Tran("insert into InventoryTrans (SubCode, RecIss, Pieces, TranDate, CusCode, RefNo, BillNo, RecIssNo, Branch) values (12, 'I', 321, '" & Today() & "', 101, 2, 'E2', 2, 1)")
+        Forms.MainForm.MnuExplosiveReport_Click(Forms.MainForm.MnuExplosiveReport, EventArgs.Empty)
+        Dim f As FrmExplosiveReport = Forms.FrmExplosiveReport
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.cmdView)
+        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "GELATIN")
+        Assert.Matches("GELATIN .*765\.000 +321 ", text)
     End Sub
 End Class
