@@ -10,9 +10,6 @@ Public Class EFormsTests
     Public Sub New()
         Login()
         Forms.MainForm.DtpServerDate.Value = Now
-        ' The start's seed row of Branch has no BranchCode (its Branch column holds the code); the forms list
-        ' branches by BranchCode and take the only one, so that row is set aside (a seed conflict for the lead).
-        Main("update Branch set Active='N' where BranchCode is null")
     End Sub
 
     ''' <summary>

@@ -87,14 +87,21 @@ Public Class GFormsTests
         Assert.Contains("InValid File", Seen)
     End Sub
 
-    ''' <summary>Runs the action while a box it shows is answered by the given answer (the usual answers when it returns False).</summary>
+    ''' <summary>Runs the action while a box it shows is answered by the given answer (the usual answers when it returns False);
+    ''' each answer is posted, so that the timer ticks on inside a box it opens.</summary>
     Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
         Dim clock As Timer = GetType(Dialogs).GetField("Clock", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
         Dim tick As Reflection.MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim busy As New HashSet(Of Form)
         Dim own As New Timer With {.Interval = 50}
         AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal And Not busy.Contains(x))
+                                 If box Is Nothing Then Return
+                                 busy.Add(box)
+                                 box.BeginInvoke(Sub()
+                                                     If Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
+                                                     busy.Remove(box)
+                                                 End Sub)
                              End Sub
         clock.Stop() : own.Start()
         Try
@@ -141,6 +148,37 @@ Public Class GFormsTests
         Dim text As String = IO.File.ReadAllText(file)
         Assert.Contains("RAJA", text)
         Assert.Contains("TN01X1", text)
+    End Sub
+
+    <Fact>
+    Public Sub GatePassReportIsPrinted()
+        Begin()
+        Dim f As FrmGatePass = GatePassReport()
+        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
+        ' Ctrl+P: the page setup and print boxes OK, the preview its Print button, then closed
+        Dim printed As Boolean = False
+        Answering(Function(box)
+                      If Not TypeOf box Is PrintPreviewDialog Then Return PressButton(box, "OK")
+                      If printed Then box.Close() : Return True
+                      printed = True
+                      Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).First
+                      GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                      Return True
+                  End Function, Sub() Press(f.MsfReport, Keys.Control Or Keys.P))
+        ' other test runs print into the same folder: the report is the new PDF that names the vehicle
+        Dim text As String = ""
+        For waited As Integer = 1 To 300
+            For Each pdf As String In If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}).Where(Function(x) Not before.Contains(x))
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t As String = p.StandardOutput.ReadToEnd()
+                    If t.Contains("TN01X1") Then text = t
+                End Using
+            Next
+            If text <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Contains("RAJA", text)
     End Sub
 
     <Fact>
