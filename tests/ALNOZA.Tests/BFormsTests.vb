@@ -325,7 +325,7 @@ Public Class BFormsTests
         Assert.Contains("Invalid Amount", Dialogs.Seen)
     End Sub
 
-    <Fact(Skip:="Fails in the merged run (all groups' seed and schema together); its cause is not found yet")>
+    <Fact>
     Public Sub SlipViewPrintsDriverSlip80Columns()
         Dim f As FrmTravelsSlip = OpenSlipWithOrder()
         Click(f.CmdView)
