@@ -158,6 +158,13 @@ Partial Public Class FrmTravelsSlip
         FrameView.Visible = False
     End Sub
 
+    ' Empty, as FrmTravelsOrder's handlers of these names are (FrmTravelsOrder.10): the events are joined and do nothing.
+    Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpToDate.ValueChanged
+    End Sub
+
+    Private Sub DataProduct_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataProduct.CellContentClick
+    End Sub
+
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then
             DtpToDate.Focus()
