@@ -51,3 +51,8 @@ INSERT INTO VehicleExpenses (RDate, SubCode, MaintainCode, MaintainType, PartsNa
   VALUES ('01/Apr/2026', 42, 1, 'KILO METER', 'OIL FILTER', 'OF-1', 1000, 6000, 5800, 800, 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, Total, RefNo, YearControl, De) VALUES ('LB1', 1, '10/Apr/2026', 1, 1500, 1, 'A', 'N')
 GO
+USE ALNOZABRMAIN
+GO
+-- A branch's own master database (same schema): FrmVehicleMilage saves there too when HeadOffice is off.
+CREATE TABLE VehicleMilage (SubCode numeric(18,0), Pieces numeric(18,3), FrDate datetime, Active varchar(1), updated datetime, uptime varchar(20), upstaff numeric(18,0), De varchar(1), DeStaff numeric(18,0), DeDated datetime, DeTime varchar(20))
+GO

@@ -122,6 +122,21 @@ Public Class BFormsTests
         Return False
     End Function
 
+    ''' <summary>The text (pdftotext) of a PDF printed since then that holds all the texts (other runs print into the same folder).</summary>
+    Private Shared Function PdfText(ByVal since As Date, ByVal ParamArray texts() As String) As String
+        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        For waited As Integer = 0 To 200
+            For Each pdf As String In If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), {}).Where(Function(x) IO.File.GetLastWriteTime(x) >= since)
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+                    If texts.All(Function(x) t.Contains(x)) Then Return t
+                End Using
+            Next
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
+
     ' ---------- FrmTravelsOrder ----------
 
     Private Function OpenOrder() As FrmTravelsOrder
@@ -181,6 +196,20 @@ Public Class BFormsTests
         Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='08/Jan/2027'")
         Dim text As String = IO.File.ReadAllText(file)
         Assert.Contains(no, text)
+        Assert.Contains("RAVI KUMAR", text)
+    End Sub
+
+    <Fact>
+    Public Sub OrderReceiptPrints80Columns()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
+        Dim since As Date = Now.AddSeconds(-2)
+        Answer("Yes", "Yes", "No") ' save, print, 80 columns ([N]); the print dialog then gets its first button
+        Press(f.TxtBalance, Keys.Enter)
+        Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='08/Jan/2027'")
+        Dim billNo As Integer = CInt(Tran("select RecIssNo from TravelsOrder where OrderNo='" & no & "'"))
+        ' the page printer's receipt (its heading gives the contact number, which the 40-column text has not)
+        Dim text As String = PdfText(since, "Contact No : ", "Billno: " & billNo, "OrdNo: " & no, "RAVI KUMAR")
         Assert.Contains("RAVI KUMAR", text)
     End Sub
 
@@ -288,6 +317,17 @@ Public Class BFormsTests
         Assert.Equal("SELVAM`5", f.CboDriver.Text)
         Assert.Equal("CHENNAI", f.CboStartPlace.Text)
         Assert.True(Val(f.TxtAdvance.Text) >= 500)
+    End Sub
+
+    <Fact>
+    Public Sub SlipRefusesUnknownOrder()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        f.CboOrderNo.Text = "OR99-A1"
+        Press(f.CboOrderNo, Keys.Enter)
+        Assert.Contains("Invalid Order No", Dialogs.Seen)
+        Assert.Equal("", f.CmbParty.Text)
     End Sub
 
     <Fact>
@@ -506,6 +546,23 @@ Public Class BFormsTests
         Click(f.cmdSave)
         Assert.Contains("UpDate Success", Dialogs.Seen)
         Assert.Equal(1, CInt(Main("select count(*) from VehicleMilage where SubCode=43 and Pieces=5 and Active='Y' and FrDate='01/Dec/2026'")))
+    End Sub
+
+    <Fact>
+    Public Sub MilageOnBranchSavesHeadOfficeAndLocal()
+        Dim f As FrmVehicleMilage = OpenMilage()
+        ' A branch (HEADOFFICE N): the head office's MAINDB is written, then the branch's own (ALNOZABRMAIN stands for it here)
+        HeadOffice = False
+        MainStr = "Data Source=127.0.0.1," & Port & ";Initial Catalog=ALNOZABRMAIN;User ID=sa;Password=sa"
+        Dim r As Integer = RowOf(f.MsfReport, 2, "TN30TP3333")
+        f.MsfReport.Item(r, 3) = 6
+        f.MsfReport.Item(r, 4) = "01/Dec/2026"
+        Answer("Yes")
+        Click(f.cmdSave)
+        Assert.Contains("UpDate Success", Dialogs.Seen)
+        Dim sql As String = "select count(*) from VehicleMilage where SubCode=43 and Pieces=6 and Active='Y' and FrDate='01/Dec/2026'"
+        Assert.Equal(1, CInt(Main(sql)))
+        Assert.Equal(1, CInt(Scalar("ALNOZABRMAIN", sql)))
     End Sub
 
     <Fact>
