@@ -656,8 +656,8 @@ Public Class EFormsTests
         Assert.Contains("Invalid Hours", Seen)
     End Sub
 
-    <Fact>
-    Public Sub EquipmentShiftReportForTheSRRCompanies()
+    ''' <summary>An SRR company's shift report (FrmEquipmentReportS) of today for one issue of 40 litres, 2000 to 2008 hours at 09:00, diesel at 95.</summary>
+    Private Sub ShiftReport(ByVal test As Action(Of FrmEquipmentReportS))
         Tran("insert into VehicleExpenses (SubCode, MeterialCode, RecIss, RDate, CurrFixHrs, NextFixHrs, Pieces, uptime, RefNo) values (31, 24, 'I', '" & Today() & "', 2000, 2008, 40, '09:00:00', 0)")
         Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Today() & "', 'DIESEL', 95, 950)")
         Dim saved As String = compcode
@@ -668,12 +668,37 @@ Public Class EFormsTests
             f.CboSubProduct.Text = "EXCAVATOR PC31"
             f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
             f.CmdView_Click(f.CmdView, EventArgs.Empty)
-            Dim g = f.MsfReport
-            Dim r As Integer = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
-            Assert.Equal({2000.0, 2008.0, 8.0, 95.0}, {Val(g.Item(r, 2) & ""), Val(g.Item(r, 3) & ""), Val(g.Item(r, 4) & ""), Val(g.Item(r, 10) & "")})
+            test(f)
         Finally
             compcode = saved
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentShiftReportForTheSRRCompanies()
+        ShiftReport(Sub(f)
+                        Dim g = f.MsfReport
+                        Dim r As Integer = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
+                        Assert.Equal({2000.0, 2008.0, 8.0, 95.0}, {Val(g.Item(r, 2) & ""), Val(g.Item(r, 3) & ""), Val(g.Item(r, 4) & ""), Val(g.Item(r, 10) & "")})
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentShiftReportPrints()
+        ShiftReport(Sub(f)
+                        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
+                        Assert.Contains("Night", text)
+                        Assert.Matches(Today() & " +2000 +2008 +8 ", text)
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentShiftReportExport()
+        ShiftReport(Sub(f)
+                        Dim text As String = Export(f.MsfReport)
+                        Assert.Contains("Diesel Rate", text)
+                        Assert.Contains("2008", text)
+                    End Sub)
     End Sub
 
     ' ---------- FrmDieselReport and FrmExplosiveReport ----------
