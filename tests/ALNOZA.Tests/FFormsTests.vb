@@ -114,14 +114,13 @@ Public Class FFormsTests
         Assert.Equal(FormWindowState.Normal, FrmDaySummary.WindowState)
     End Sub
 
-    ' Print and export, once for the group's reports: the cash book
-    <Fact>
-    Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
-        DaySummary()
-        ' The default printer is the PDF printer (scripts/pdf-printer.sh): the printout lands in ~/PDF
+    ''' <summary>Ctrl+P on the grid, its boxes answered as a user does: the page setup box and the print dialog OK, the
+    ''' preview's Print button, then the preview closed. The default printer is the PDF printer (scripts/pdf-printer.sh),
+    ''' which writes to ~/PDF; other tests print there too: the printout is a PDF new since the key whose text (pdftotext)
+    ''' matches heading ("" when none comes).</summary>
+    Private Shared Function PdfText(ByVal grid As Control, ByVal heading As String) As String
         Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim start As Date = Now.AddSeconds(-2), printed As Boolean = False
-        ' Ctrl+P: the page setup box (OK), the preview (its Print button, then closed) and between them the print dialog (OK)
+        Dim before As New HashSet(Of String)(Directory.GetFiles(pdfs, "*.pdf")), printed As Boolean = False
         Answering(Function(box)
                       If TypeOf box Is PrintPreviewDialog Then
                           If printed Then Return AddressOf box.Close
@@ -132,19 +131,32 @@ Public Class FFormsTests
                       Dim ok As Button = ButtonOf(box, "OK")
                       If ok Is Nothing Then Return Nothing
                       Return AddressOf ok.PerformClick
-                  End Function, Sub() Press(FrmDaySummary.MsfReport, Keys.Control Or Keys.P))
-        ' Other test runs print into the same folder: the cash book is the new PDF with its title (read with pdftotext)
-        Dim printout As String = ""
+                  End Function, Sub() Press(grid, Keys.Control Or Keys.P))
         For waited As Integer = 0 To 200
-            For Each pdf As String In Directory.GetFiles(pdfs, "*.pdf").Where(Function(x) File.GetLastWriteTime(x) >= start)
+            For Each pdf As String In Directory.GetFiles(pdfs, "*.pdf").Where(Function(x) Not before.Contains(x))
                 Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                     Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
-                    If System.Text.RegularExpressions.Regex.IsMatch(t, "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026") Then printout = t
+                    If System.Text.RegularExpressions.Regex.IsMatch(t, heading) Then Return t
                 End Using
             Next
-            If printout <> "" Then Exit For
             Threading.Thread.Sleep(100)
         Next
+        Return ""
+    End Function
+
+    ''' <summary>F4 on the grid: the save dialog gets a new file name and Save; returns the file the grid is written to
+    ''' (Excel, its stand-in, then opens it).</summary>
+    Private Shared Function Exported(ByVal grid As Control) As String
+        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(Function(box) FileBox(box, file, "Save"), Sub() Press(grid, Keys.F4))
+        Assert.DoesNotContain("InValid File", Dialogs.Seen)
+        Return IO.File.ReadAllText(file)
+    End Function
+
+    <Fact>
+    Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
+        DaySummary()
+        Dim printout As String = PdfText(FrmDaySummary.MsfReport, "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
         Assert.Matches("Outstanding +7700\.00", printout)
         Assert.Contains("Page 1 of 1", printout)
     End Sub
@@ -152,21 +164,21 @@ Public Class FFormsTests
     <Fact>
     Public Sub DaySummaryExportsTheCashBook()
         DaySummary()
-        ' F4: the save dialog gets a new file name and Save; the grid is written there and Excel (its stand-in) opens it
-        Dim file As String = Path.Combine(Folder, "cashbook-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Function(box) FileBox(box, file, "Save"), Sub() Press(FrmDaySummary.MsfReport, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(FrmDaySummary.MsfReport)
         Assert.Contains(">Total Sales ( Qty 18.000 )<", text)
         Assert.Matches(">Outstanding</Data>.*>7700</Data>", text)
-        Assert.DoesNotContain("InValid File", Dialogs.Seen)
     End Sub
 
-    <Fact>
-    Public Sub DayRepShowsPartySalesAndBlasting()
+    Private Shared Sub DayRep()
         Login()
         MainForm.MnuDayReport_Click(MainForm.MnuDayReport, EventArgs.Empty)
         FrmDayRep.DtpFrDate.Value = Fr : FrmDayRep.DtpToDate.Value = Tod
         Click(FrmDayRep.CmdOK)
+    End Sub
+
+    <Fact>
+    Public Sub DayRepShowsPartySalesAndBlasting()
+        DayRep()
         Dim s = FrmDayRep.MsfSales
         Dim ravi As Integer = RowOf(s, 2, "RAVI TRADERS")
         Assert.Equal("3000", s.Item(ravi, 3))
@@ -176,12 +188,16 @@ Public Class FFormsTests
         Assert.Equal(40.0, Val(r.Item(RowOf(r, 1, "Blasting"), 4) & ""))
     End Sub
 
-    <Fact>
-    Public Sub MonthlyRegisterShowsEachDaysCash()
+    Private Shared Sub MonthlyRegister()
         Login()
         MainForm.MnuMonthlyRegister_Click(MainForm.MnuMonthlyRegister, EventArgs.Empty)
         FrmMonthlyRegister.DtpFrDate.Value = Fr : FrmMonthlyRegister.DtpToDate.Value = Tod
         Click(FrmMonthlyRegister.CmdOk)
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyRegisterShowsEachDaysCash()
+        MonthlyRegister()
         Dim g = FrmMonthlyRegister.MsfReport
         ' 20/Apr: 15 units for 9000, 3000 received; 21/Apr: 3 units for 2400, 1000 paid to the MD, closing 500
         Dim d20 As Integer = RowOf(g, 0, "20/04/2026"), d21 As Integer = RowOf(g, 0, "21/04/2026"), tot As Integer = RowOf(g, 0, "TOTAL")
@@ -192,12 +208,16 @@ Public Class FFormsTests
         Assert.Equal("11400.00", g.Item(tot, 3))
     End Sub
 
-    <Fact>
-    Public Sub MonthlyReportShowsEachDaysSales()
+    Private Shared Sub MonthlyReport()
         Login()
         MainForm.MnuMonthlyReport_Click(MainForm.MnuMonthlyReport, EventArgs.Empty)
         FrmMonthlyReport.DtpFrDate.Value = Fr : FrmMonthlyReport.DtpToDate.Value = Tod
         Click(FrmMonthlyReport.CmdOk)
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyReportShowsEachDaysSales()
+        MonthlyReport()
         Dim g = FrmMonthlyReport.MsfReport
         ' 20/Apr: the crusher bill (day, 10) and the delivery bill (night, 5), 9000 in all; 21/Apr: the crusher bill of 2400
         Dim d20 As Integer = RowOf(g, 1, "20/Apr/2026")
@@ -208,13 +228,17 @@ Public Class FFormsTests
         Assert.Equal(2400.0, Val(g.Item(RowOf(g, 1, "21/Apr/2026"), 23) & ""))
     End Sub
 
-    <Fact>
-    Public Sub SalesCompareGridAndVendorReport()
+    Private Shared Sub SalesCompare()
         Login()
         MainForm.MnuSalesCompareReport_Click(MainForm.MnuSalesCompareReport, EventArgs.Empty)
         FrmSalesCompareReport.DtpFrDate.Value = Fr : FrmSalesCompareReport.DtpToDate.Value = Tod
         FrmSalesCompareReport.CmbParty.Text = "ALL"
         Click(FrmSalesCompareReport.CmdView)
+    End Sub
+
+    <Fact>
+    Public Sub SalesCompareGridAndVendorReport()
+        SalesCompare()
         Dim g = FrmSalesCompareReport.Msf
         Assert.Equal(11400.0, Val(g.Item(RowOf(g, 3, "TOTAL"), 8) & ""))
         ' The compare table reads a column (maker) that the work table does not have: the code's own message
@@ -361,6 +385,75 @@ Public Class FFormsTests
         Assert.Equal("You are not Authorised", Dialogs.Seen(1))
         Assert.Equal("Reason Minimum 5 Characters", Dialogs.Seen.Last)
         Assert.Equal("", Scalar(TRANDB, "select isnull(de,'') from Sales where BillNo='C2'"))
+    End Sub
+
+    ' Print (Ctrl+P) and export (F4): each report's grid has its own handler for them
+    <Fact>
+    Public Sub DayRepPrintsThePartySales()
+        DayRep()
+        Dim printout As String = PdfText(FrmDayRep.MsfSales, "DAY REPORT FROM +20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("RAVI TRADERS +3000 +4400", printout)
+    End Sub
+
+    <Fact>
+    Public Sub DayRepExportsTheAccounts()
+        DayRep()
+        Assert.Matches(">Blasting</Data>.*>40</Data>", Exported(FrmDayRep.MsfReport))
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyReportPrints()
+        MonthlyReport()
+        Dim printout As String = PdfText(FrmMonthlyReport.MsfReport, "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
+        ' the totals of the sales amount columns (crusher, delivery, total) for 20/Apr
+        Assert.Matches("5000 +4000 +9000", printout)
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyReportExports()
+        MonthlyReport()
+        Assert.Matches(">20/Apr/2026</Data>.*>9000</Data>", Exported(FrmMonthlyReport.MsfReport))
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyRegisterPrints()
+        MonthlyRegister()
+        Dim printout As String = PdfText(FrmMonthlyRegister.MsfReport, "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("TOTAL .*11400\.00", printout)
+    End Sub
+
+    <Fact>
+    Public Sub MonthlyRegisterExports()
+        MonthlyRegister()
+        Assert.Matches(">TOTAL</Data>.*>11400</Data>", Exported(FrmMonthlyRegister.MsfReport))
+    End Sub
+
+    <Fact>
+    Public Sub SalesComparePrints()
+        SalesCompare()
+        ' the heading names DefaultBranchName, which the login screen sets and Session.Login does not
+        Dim printout As String = PdfText(FrmSalesCompareReport.Msf, "VENDOR PURCHASE SALES REPORT \[.*\] FROM 20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("TOTAL .*11400", printout)
+    End Sub
+
+    <Fact>
+    Public Sub SalesCompareExports()
+        SalesCompare()
+        Assert.Matches(">TOTAL</Data>.*>11400</Data>", Exported(FrmSalesCompareReport.Msf))
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterPrints()
+        SalesRegister(Fr)
+        Dim printout As String = PdfText(FrmSalesRegisterQ.MsfReport, "SALESREPORT REPORT +FROM 20/Apr/2026 TO 20/Apr/2026")
+        Assert.Matches("RAVI TRADERS .*5000\.00", printout)
+        Assert.Matches("TOTAL .*9000\.00", printout)
+    End Sub
+
+    <Fact>
+    Public Sub SalesRegisterExports()
+        SalesRegister(Fr)
+        Assert.Matches(">SIVA BUILDERS</Data>.*>D1</Data>", Exported(FrmSalesRegisterQ.MsfReport))
     End Sub
 
     ''' <summary>Runs the action while reply(box) says what to do with each modal box it knows (done after the timer's tick,
