@@ -5,10 +5,15 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build tests/ALNOZA.Tests/ALNOZA.Tests.vbproj -nologo -v q || exit 1
+# One X server for the run, on a display number it picks itself (xvfb-run -a can pick a number another run takes too)
+coproc XVFB { Xvfb -displayfd 1 -screen 0 1280x1024x24 -nolisten tcp 2>/dev/null; }
+read -r display <&"${XVFB[0]}"
+export DISPLAY=":$display"
+trap 'kill $XVFB_PID 2>/dev/null' EXIT
 passed=0; failed=0; skipped=0
 for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/ALNOZA.Tests/*.vb | awk '{print $3}' | sort); do
-  out=$(xvfb-run -a dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --blame-hang-timeout 180s --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
-  echo "$out" | grep -E "^\s+Failed |Error Message|^\s+(Assert|System\.)|Passed!|Failed!" | head -60
+  out=$(dotnet test tests/ALNOZA.Tests/ALNOZA.Tests.vbproj --no-build --blame-hang-timeout 180s --filter "FullyQualifiedName~ALNOZA.Tests.$class." 2>&1)
+  echo "$out" | grep -E "^\s+Failed |Error Message|^\s+(Assert|System\.)|^\s*-+ [A-Z]|Passed!|Failed!" | head -60
   line=$(echo "$out" | grep -E "(Passed|Failed)! +- " | tail -1)
   if [ -z "$line" ]; then echo "$class: no result"; failed=$((failed + 1)); continue; fi
   f=$(echo "$line" | sed -E 's/.*Failed: *([0-9]+).*/\1/'); p=$(echo "$line" | sed -E 's/.*Passed: *([0-9]+).*/\1/'); s=$(echo "$line" | sed -E 's/.*Skipped: *([0-9]+).*/\1/')

@@ -431,8 +431,7 @@ Public Class FFormsTests
     <Fact>
     Public Sub SalesComparePrints()
         SalesCompare()
-        ' the heading names DefaultBranchName, which the login screen sets and Session.Login does not
-        Dim printout As String = PdfText(FrmSalesCompareReport.Msf, "VENDOR PURCHASE SALES REPORT \[.*\] FROM 20/Apr/2026 TO 21/Apr/2026")
+        Dim printout As String = PdfText(FrmSalesCompareReport.Msf, "VENDOR PURCHASE SALES REPORT \[MAIN BRANCH\] FROM 20/Apr/2026 TO 21/Apr/2026")
         Assert.Matches("TOTAL .*11400", printout)
     End Sub
 

@@ -92,6 +92,7 @@ Public Module Session
         frmSKSUNMAIN.lblusercode.Text = "1" : frmSKSUNMAIN.LBLUSERNAME.Text = "ADMIN"
         DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "ParamLong"))
         company(compcode)
+        DefaultBranchName = Scalar(MAINDB, "select Branch from Branch where compcode='" & compcode & "'") & ""
         MainForm.DtpToDate.Value = ToDate
         MainForm.DtpFrDate.Value = ServerDate
         MenuVisible(UserCode)
