@@ -298,10 +298,10 @@ Public Class FrmDeliverySalesFile
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim objSKWEBCAM As New SKWEBCAMARA.SKWEBCAM
 
-        ' Preview is stopped while the frame is written and resumed before closing. Windows file
-        ' names ignore case, so Node_Id.JPG is the same file that is loaded below as Node_Id.jpg.
+        ' Preview is stopped while the frame is written to Node_Id.jpg, the file loaded below, and
+        ' resumed before closing.
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0&)
-        objSKWEBCAM.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        objSKWEBCAM.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".jpg")
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0&)
 
 

@@ -189,9 +189,9 @@ Partial Public Class FrmFinanceLoanMaster
         Dim capture As New SKWEBCAMARA.SKWEBCAM
 
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
-        ' The snap is written to <SKCurDir>\<Node_Id>.JPG, so each node overwrites only its own
-        ' photo. The load below uses ".jpg", which Windows file names treat as the same file.
-        capture.SKWeb(hCap, WM_CAP_DRIVER_DISCONNECT, 0, SKCurDir & "\" & Node_Id & ".JPG")
+        ' The snap is written to <SKCurDir>\<Node_Id>.jpg, so each node overwrites only its own
+        ' photo, the file the load below reads.
+        capture.SKWeb(hCap, WM_CAP_DRIVER_DISCONNECT, 0, SKCurDir & "\" & Node_Id & ".jpg")
         Call SendMessage(hCap, WM_CAP_SET_PREVIEW, False, 0)
 
         PhotoPicture.Load(IO.Path.Combine(SKCurDir, Node_Id & ".jpg"))

@@ -545,6 +545,19 @@ Public Class AFormsTests
     End Sub
 
     <Fact>
+    Public Sub LoanPhotoIsTakenWithTheWebcam()
+        SignIn()
+        MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
+        Dim f = FrmFinanceLoanMaster
+        Click(f.CmdAdd)
+        ' the webcam's stand-in writes a blank 320x240 frame where SNAP asks
+        Click(f.cmdCamara)
+        Click(f.cmdSnap)
+        Assert.Equal(320, f.PhotoPicture.Image.Width)
+        Assert.True(f.PhotoPicture.Visible)
+    End Sub
+
+    <Fact>
     Public Sub LoanVehicleReportShowsTheVehicles()
         SignIn()
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)

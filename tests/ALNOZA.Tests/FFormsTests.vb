@@ -543,6 +543,18 @@ Public Class FFormsTests
     End Sub
 
     <Fact>
+    Public Sub DeliveryMemoPhotoIsTakenWithTheWebcam()
+        DeliverySalesFile()
+        ' CAMARA opens the capture window over the picture, SNAP writes the frame (the webcam's stand-in: a blank 320x240
+        ' picture) to the node's photo, shows it and closes the camera
+        Click(FrmDeliverySalesFile.cmdCamara)
+        Assert.True(FrmDeliverySalesFile.PhotoPicture1.Visible)
+        Click(FrmDeliverySalesFile.cmdSnap)
+        Assert.Equal(320, FrmDeliverySalesFile.PhotoPicture.Image.Width)
+        Assert.True(File.Exists(Path.Combine(Folder, Node_Id & ".jpg")))
+    End Sub
+
+    <Fact>
     Public Sub CellActivationReportAndLcsDate()
         Login()
         MainForm.MnuCellActivationReport_Click(MainForm.MnuCellActivationReport, EventArgs.Empty)
