@@ -34,63 +34,6 @@ Public Class AFormsTests
         Throw New Exception(cbo.Name & " has no item " & code)
     End Sub
 
-    ''' <summary>
-    ''' Runs action while the print boxes are answered as a user does (page setup and print boxes: their accept button;
-    ''' the preview: its Print button, then closed; a save or open box: the file name typed, then Save or Open), other boxes by Dialogs.
-    ''' </summary>
-    Private Shared Sub Answering(ByVal action As Action, Optional ByVal saveAs As String = "")
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal) ' the topmost box (a print box opens over the preview)
-                                 If box Is Nothing Then Return
-                                 Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).FirstOrDefault
-                                 Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                 If TypeOf box Is PrintPreviewDialog And bar IsNot Nothing Then
-                                     own.Stop() ' after this tick: the print box it may open is answered by the next ticks
-                                     box.BeginInvoke(Sub()
-                                                         own.Start()
-                                                         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                                                         box.Close()
-                                                     End Sub)
-                                 ElseIf saveAs <> "" And name IsNot Nothing Then
-                                     name.Text = saveAs
-                                     Inside(box).OfType(Of Button).First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
-                                 ElseIf box.GetType.Name <> "MessageBoxForm" And box.AcceptButton IsNot Nothing Then
-                                     box.AcceptButton.PerformClick()
-                                 Else
-                                     tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                                 End If
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
-    End Function
-
-    ''' <summary>The PDF that printing in action lands in the PDF printer's folder (scripts/pdf-printer.sh); Nothing if none.</summary>
-    Private Shared Function NewPdf(ByVal action As Action) As String
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
-        Answering(action)
-        For waited As Integer = 1 To 300
-            Dim fresh As String = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).FirstOrDefault(Function(x) Not before.Contains(x)), Nothing)
-            If fresh IsNot Nothing Then
-                Threading.Thread.Sleep(500) ' cups-pdf finishes writing it
-                Return fresh
-            End If
-            Threading.Thread.Sleep(100)
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>A small JPEG of width 8, as a scanner or camera leaves one.</summary>
     Private Shared Function Jpeg() As Byte()
         Dim photo As New IO.MemoryStream
@@ -98,22 +41,6 @@ Public Class AFormsTests
             b.Save(photo, Imaging.ImageFormat.Jpeg)
         End Using
         Return photo.ToArray()
-    End Function
-
-    ''' <summary>The text of the PDF that printing in action lands.</summary>
-    Private Shared Function PdfText(ByVal action As Action) As String
-        Dim pdf As String = NewPdf(action)
-        Assert.NotNull(pdf)
-        Dim text As String = Path.Combine(Folder, Guid.NewGuid.ToString("N") & ".txt")
-        Process.Start("pdftotext", "-layout '" & pdf & "' '" & text & "'").WaitForExit()
-        Return IO.File.ReadAllText(text)
-    End Function
-
-    ''' <summary>The file F4 on grid writes when the save box is answered with a new .xls name.</summary>
-    Private Shared Function Exported(ByVal grid As Control) As String
-        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Sub() Press(grid, Keys.F4), file)
-        Return IO.File.ReadAllText(file)
     End Function
 
     ' FrmMareting
@@ -279,13 +206,13 @@ Public Class AFormsTests
         g.Row = RowOf(g, 12, "SA2")
         Assert.Equal(8, FrmStatement.PhotoPicture.Image.Width)
         Assert.Equal(Node_Id & "OpDr.jpg", Path.GetFileName(FrmStatement.PhotoPicture.ImageLocation))
-        Assert.NotNull(NewPdf(Sub() Click(FrmStatement.Button1)))
+        Assert.NotNull(Printout(Sub() Click(FrmStatement.Button1)))
     End Sub
 
     <Fact>
     Public Sub StatementIsPrintedAndExported()
         Statement()
-        Assert.Contains("RAVI BUILDERS", PdfText(Sub() Press(FrmStatement.MsfReport, Keys.Control Or Keys.P)))
+        Assert.Contains("RAVI BUILDERS", Printout(Sub() Press(FrmStatement.MsfReport, Keys.Control Or Keys.P), "RAVI BUILDERS"))
         Dim text As String = Exported(FrmStatement.MsfReport)
         Assert.Contains(">SA2<", text)
         Assert.Contains(">BALANCE<", text)
@@ -326,7 +253,7 @@ Public Class AFormsTests
     <Fact>
     Public Sub DriversAccountIsPrintedAndExported()
         Dim f = DriversAccount()
-        Dim pdf As String = PdfText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P))
+        Dim pdf As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "VEHICLE REPORT")
         Assert.Contains("VEHICLE REPORT FROM 01/Apr/2026 TO 30/Apr/2026", pdf)
         Assert.Contains("600.00", pdf)
         Dim text As String = Exported(f.MsfReport)
@@ -360,7 +287,7 @@ Public Class AFormsTests
     <Fact>
     Public Sub TaxShowIsPrintedAndExported()
         Dim f = TaxShow()
-        Assert.Contains("TAX VIEW", PdfText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P)))
+        Assert.Contains("TAX VIEW", Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "TAX VIEW"))
         Assert.Contains(">6165", Exported(f.MsfReport))
     End Sub
 
@@ -404,16 +331,13 @@ Public Class AFormsTests
     <Fact>
     Public Sub VoucherListIsPrinted()
         Dim f = IssueAndList()
-        Assert.NotNull(NewPdf(Sub() Press(f.Msf, Keys.Control Or Keys.P)))
+        Assert.NotNull(Printout(Sub() Press(f.Msf, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>
     Public Sub VoucherBulkPrintWritesTheAmountInWords()
         Dim f = IssueAndList()
-        Dim pdf As String = NewPdf(Sub() Press(f.Msf, Keys.B))
-        Dim text As String = Path.Combine(Folder, Guid.NewGuid.ToString("N") & ".txt")
-        Process.Start("pdftotext", "'" & pdf & "' '" & text & "'").WaitForExit()
-        Assert.Contains("Rupees Five Hundred", IO.File.ReadAllText(text))
+        Assert.Contains("Rupees Five Hundred", Printout(Sub() Press(f.Msf, Keys.B), "Rupees"))
     End Sub
 
     <Fact>
@@ -522,10 +446,10 @@ Public Class AFormsTests
         Dim f = FrmFinanceLoanMaster
         Click(f.CmdView)
         f.TxtVehNoV.Text = "TN59"
-        Dim text As String = PdfText(Sub()
-                                         Dialogs.Answers.Enqueue("No") ' No: the printed list, not the report
-                                         Press(f.DataProduct, Keys.P)
-                                     End Sub)
+        Dim text As String = Printout(Sub()
+                                          Dialogs.Answers.Enqueue("No") ' No: the printed list, not the report
+                                          Press(f.DataProduct, Keys.P)
+                                      End Sub, "VEHICLE DETAILS REPORT")
         Assert.Contains("VEHICLE DETAILS REPORT", text)
         Assert.Contains("TN59AB1234", text)
         Assert.Contains("TIPPER LORRY", text)
@@ -539,7 +463,7 @@ Public Class AFormsTests
         Click(f.CmdAdd)
         Dim file As String = Path.Combine(Folder, "photo-" & Guid.NewGuid.ToString("N") & ".jpg")
         IO.File.WriteAllBytes(file, Jpeg())
-        Answering(Sub() Click(f.cmdFile), file)
+        Answering(FileNamed(file), Sub() Click(f.cmdFile))
         Assert.Equal(8, f.PhotoPicture.Image.Width)
         Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(Folder, Node_Id & ".jpg")))
     End Sub
@@ -602,7 +526,7 @@ Public Class AFormsTests
         SignIn()
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
         Raise(FrmFinanceLoanMaster.LblReport, "OnClick")
-        Assert.NotNull(NewPdf(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.P)))
+        Assert.NotNull(Printout(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.P)))
     End Sub
 
     <Fact>
@@ -610,9 +534,7 @@ Public Class AFormsTests
         SignIn()
         MainForm.MnuFinanceLoanMaster_Click(MainForm.MnuFinanceLoanMaster, EventArgs.Empty)
         Raise(FrmFinanceLoanMaster.LblReport, "OnClick")
-        Dim file As String = Path.Combine(Folder, "vehicles-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Sub() Press(FrmFinanceLoanMaster.Msf, Keys.F4), file)
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(FrmFinanceLoanMaster.Msf)
         Assert.Contains(">VehicleNo<", text)
         Assert.Contains(">TN59CD5678<", text)
     End Sub

@@ -61,82 +61,6 @@ Public Class BFormsTests
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs the action while answer() handles each modal box it opens (the session's Dialogs answer the rest).</summary>
-    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
-    End Function
-
-    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
-        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
-        If b Is Nothing Then Return False
-        b.PerformClick() : Return True
-    End Function
-
-    ''' <summary>A user's answer to the save-file box: the file name typed, then Save.</summary>
-    Private Shared Function SaveAs(ByVal file As String) As Func(Of Form, Boolean)
-        Return Function(box)
-                   Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If name Is Nothing Then Return False
-                   name.Text = file
-                   Return PressButton(box, "Save")
-               End Function
-    End Function
-
-    ''' <summary>A user's answer to the page setup box (OK) and the print preview (its Print button, then closed).</summary>
-    Private Shared Function PrintPreviewed(ByVal box As Form) As Boolean
-        If TypeOf box Is PrintPreviewDialog Then
-            Dim bar As ToolBar = box.Controls.OfType(Of ToolBar).First
-            GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-            box.Close() : Return True
-        End If
-        Return PressButton(box, "OK")
-    End Function
-
-    ''' <summary>The PDF printer's files (the default printer writes each job to ~/PDF).</summary>
-    Private Shared Function Pdfs() As Integer
-        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Return If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir).Length, 0)
-    End Function
-
-    Private Shared Function PdfAfter(ByVal before As Integer) As Boolean
-        For waited As Integer = 0 To 200
-            If Pdfs() > before Then Return True
-            Threading.Thread.Sleep(100)
-        Next
-        Return False
-    End Function
-
-    ''' <summary>The text (pdftotext) of a PDF printed since then that holds all the texts (other runs print into the same folder).</summary>
-    Private Shared Function PdfText(ByVal since As Date, ByVal ParamArray texts() As String) As String
-        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        For waited As Integer = 0 To 200
-            For Each pdf As String In If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), {}).Where(Function(x) IO.File.GetLastWriteTime(x) >= since)
-                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                    Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
-                    If texts.All(Function(x) t.Contains(x)) Then Return t
-                End Using
-            Next
-            Threading.Thread.Sleep(100)
-        Next
-        Return ""
-    End Function
-
     ' ---------- FrmTravelsOrder ----------
 
     Private Function OpenOrder() As FrmTravelsOrder
@@ -203,13 +127,13 @@ Public Class BFormsTests
     Public Sub OrderReceiptPrints80Columns()
         Dim f As FrmTravelsOrder = OpenOrder()
         TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
-        Dim since As Date = Now.AddSeconds(-2)
+        Dim before As HashSet(Of String) = Pdfs()
         Answer("Yes", "Yes", "No") ' save, print, 80 columns ([N]); the print dialog then gets its first button
         Press(f.TxtBalance, Keys.Enter)
         Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='08/Jan/2027'")
         Dim billNo As Integer = CInt(Tran("select RecIssNo from TravelsOrder where OrderNo='" & no & "'"))
         ' the page printer's receipt (its heading gives the contact number, which the 40-column text has not)
-        Dim text As String = PdfText(since, "Contact No : ", "Billno: " & billNo, "OrdNo: " & no, "RAVI KUMAR")
+        Dim text As String = PdfText(before, "Contact No : ", "Billno: " & billNo, "OrdNo: " & no, "RAVI KUMAR")
         Assert.Contains("RAVI KUMAR", text)
     End Sub
 
@@ -258,9 +182,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub OrderFreeTimeExportsToExcel()
         Dim f As FrmTravelsOrder = OpenFreeTime()
-        Dim file As String = Path.Combine(Folder, "free-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(SaveAs(file), Sub() Press(f.Msf, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(f.Msf)
         Assert.Contains("Worksheet ss:Name=""TN01AB1111 Free Time Report", text) ' the sheet name, cut to Excel's 31 characters
         Assert.Contains(">20/12/2026 6:00AM<", text) ' free until the seeded booking starts, and again from its end
         Assert.Contains(">20/12/2026 8:00PM<", text)
@@ -269,9 +191,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub OrderFreeTimePrintsToThePdfPrinter()
         Dim f As FrmTravelsOrder = OpenFreeTime()
-        Dim before As Integer = Pdfs()
-        Answering(AddressOf PrintPreviewed, Sub() Press(f.Msf, Keys.Control Or Keys.P))
-        Assert.True(PdfAfter(before), "no PDF printed")
+        Assert.NotNull(Printout(Sub() Press(f.Msf, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>
@@ -498,9 +418,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub LogBookExportsToExcel()
         Dim f As FrmVehicleLogBook = OpenLogBook()
-        Dim file As String = Path.Combine(Folder, "logbook-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(SaveAs(file), Sub() Press(f.MsfReport, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(f.MsfReport)
         Assert.Contains("VEHICLEREPORT", text)
         Assert.Contains("TN30TP2222", text)
     End Sub
@@ -508,9 +426,7 @@ Public Class BFormsTests
     <Fact>
     Public Sub LogBookPrintsToThePdfPrinter()
         Dim f As FrmVehicleLogBook = OpenLogBook()
-        Dim before As Integer = Pdfs()
-        Answering(AddressOf PrintPreviewed, Sub() Press(f.MsfReport, Keys.Control Or Keys.P))
-        Assert.True(PdfAfter(before), "no PDF printed")
+        Assert.NotNull(Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P)))
     End Sub
 
     ' ---------- FrmVehicleMilage ----------

@@ -319,48 +319,13 @@ Public Class CFormsTests
         Assert.EndsWith("TN63T1001.jpg", f.PhotoPicture.ImageLocation)
     End Sub
 
-    ''' <summary>Runs the action while answer(box) answers the modal boxes it knows (True); Dialogs the rest.</summary>
-    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
-    End Function
-
-    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
-    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
-        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
-        If b Is Nothing Then Return False
-        b.PerformClick() : Return True
-    End Function
-
     ' Print and export, once for the group's reports: the vehicle P&L grid
     <Fact>
     Public Sub VehicleProfitLossPrintsToThePdfPrinter()
         Login()
         Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
         Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
-        Answering(Function(box) PressButton(box, "OK"), Sub() Press(g, Keys.Control Or Keys.P)) ' the page setup box: OK
-        Dim waited As Integer = 0
-        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
-            Threading.Thread.Sleep(100) : waited += 1
-        End While
-        Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
+        Assert.NotNull(Printout(Sub() Press(g, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>
@@ -368,14 +333,7 @@ Public Class CFormsTests
         Login()
         Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
         Dim g = ProfitLoss(Forms.FrmVehicleProfitLoss.RadioPL)
-        Dim file As String = Path.Combine(Folder, "vehicle-pl-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Function(box)
-                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                      If name Is Nothing Then Return False
-                      name.Text = file
-                      Return PressButton(box, "Save")
-                  End Function, Sub() Press(g, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(g)
         Assert.Contains("CURRENT PERIOD", text)
         Assert.Contains(">12000<", text)
     End Sub

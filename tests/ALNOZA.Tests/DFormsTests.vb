@@ -183,64 +183,6 @@ Public Class DFormsTests
         Assert.Equal("TOTAL", g(g.Rows.Count - 1, "Meterial") & "")
     End Sub
 
-    ''' <summary>Runs the action while answer(box) answers the modal boxes it knows (True); Dialogs the rest.</summary>
-    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
-    End Function
-
-    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
-    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
-        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
-        If b Is Nothing Then Return False
-        b.PerformClick() : Return True
-    End Function
-
-    ''' <summary>Ctrl+P on the grid: the page setup box OK, the preview's Print button; a new PDF in ~/PDF.</summary>
-    Private Shared Sub PrintsAPdf(ByVal g As Control)
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As Integer = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0)
-        ' the page setup box: OK; the preview: its toolbar's Print button, then closed
-        Answering(Function(box)
-                      Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).FirstOrDefault
-                      If bar Is Nothing Then Return PressButton(box, "OK")
-                      GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                      box.Close() : Return True
-                  End Function, Sub() Press(g, Keys.Control Or Keys.P))
-        Dim waited As Integer = 0
-        While waited < 200 AndAlso If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs).Length, 0) = before
-            Threading.Thread.Sleep(100) : waited += 1
-        End While
-        Assert.True(IO.Directory.GetFiles(pdfs).Length > before, "no PDF in " & pdfs)
-    End Sub
-
-    ''' <summary>F4 on the grid, a new file name typed into the save box; the text of the file written.</summary>
-    Private Shared Function Exported(ByVal g As Control) As String
-        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Function(box)
-                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                      If name Is Nothing Then Return False
-                      name.Text = file
-                      Return PressButton(box, "Save")
-                  End Function, Sub() Press(g, Keys.F4))
-        Return IO.File.ReadAllText(file)
-    End Function
-
     Private Shared Function StockReport() As FrmStockReport
         LoginShown()
         MainForm.MnuStockReport_Click(MainForm.MnuStockReport, EventArgs.Empty)
@@ -251,7 +193,8 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub StockReportPrintsToThePdfPrinter()
-        PrintsAPdf(StockReport().MsfReport)
+        Dim g As Control = StockReport().MsfReport
+        Assert.NotNull(Printout(Sub() Press(g, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>
@@ -271,7 +214,8 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub PurchasePrintsTheList()
-        PrintsAPdf(PurchaseList().MsfReport)
+        Dim g As Control = PurchaseList().MsfReport
+        Assert.NotNull(Printout(Sub() Press(g, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>
@@ -423,7 +367,8 @@ Public Class DFormsTests
 
     <Fact>
     Public Sub PurchaseProductionPrintsTheLedger()
-        PrintsAPdf(PartyLedger().MsfView)
+        Dim g As Control = PartyLedger().MsfView
+        Assert.NotNull(Printout(Sub() Press(g, Keys.Control Or Keys.P)))
     End Sub
 
     <Fact>

@@ -39,99 +39,6 @@ Public Class EFormsTests
         Return Now.ToString("dd/MMM/yyyy")
     End Function
 
-    ''' <summary>Runs the action with an answerer in front of Dialogs: answer(box) takes the boxes it knows (True), Dialogs the rest.</summary>
-    Private Shared Sub WithAnswerer(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
-        ' Dialogs' Clock is <ThreadStatic>: GetValue reads this thread's timer, the one Watch started for this test.
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Assert.NotNull(clock)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box IsNot Nothing AndAlso Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    ''' <summary>F4 on a grid: the save dialog gets a new file name in the program folder and Save; the file's text.</summary>
-    Private Shared Function Export(ByVal grid As Control) As String
-        Dim file As String = Path.Combine(SKCurDir, "export-" & Guid.NewGuid.ToString("N") & ".xls")
-        WithAnswerer(Function(box)
-                         Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                         Dim save As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
-                         If name Is Nothing Or save Is Nothing Then Return False
-                         name.Text = file : save.PerformClick()
-                         Return True
-                     End Function, Sub() Press(grid, Keys.F4))
-        Assert.True(IO.File.Exists(file))
-        Return IO.File.ReadAllText(file)
-    End Function
-
-    ''' <summary>
-    ''' Runs action while the print boxes are answered as a user does: the page setup and print boxes OK, the preview its Print
-    ''' button and, once printed, closed (each answer posted, so the timer ticks on inside the box it opens); other boxes by
-    ''' Dialogs. The text (pdftotext) of the new PDF in the PDF printer's folder (scripts/pdf-printer.sh) that holds mark,
-    ''' "" if none (other test runs print into the same folder).
-    ''' </summary>
-    Private Shared Function PrintedText(ByVal action As Action, ByVal mark As String) As String
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim busy As New HashSet(Of Form), printed As Boolean = False
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box Is Nothing OrElse busy.Contains(box) Then Return
-                                 Dim act As Action = Nothing
-                                 Dim ok As Button = AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Visible And b.Text.Replace("&", "") = "OK")
-                                 If TypeOf box Is PrintPreviewDialog Then
-                                     If printed Then
-                                         act = AddressOf box.Close
-                                     Else
-                                         printed = True
-                                         Dim bar As ToolBar = AllControls(box).OfType(Of ToolBar).First
-                                         act = Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                                     End If
-                                 ElseIf box.GetType.Name <> "MessageBoxForm" And ok IsNot Nothing Then
-                                     act = AddressOf ok.PerformClick
-                                 End If
-                                 If act Is Nothing Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty}) : Return
-                                 busy.Add(box)
-                                 box.BeginInvoke(Sub()
-                                                     act()
-                                                     busy.Remove(box)
-                                                 End Sub)
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-        For waited As Integer = 1 To 300
-            For Each pdf As String In If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}).Where(Function(x) Not before.Contains(x))
-                Threading.Thread.Sleep(300) ' cups-pdf finishes writing it
-                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                    Dim text As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
-                    If text.Contains(mark) Then Return text
-                End Using
-                before.Add(pdf)
-            Next
-            Threading.Thread.Sleep(100)
-        Next
-        Return ""
-    End Function
-
     ' ---------- DieselOilExpenses ----------
 
     Private Function OpenExpenses() As DieselOilExpenses
@@ -266,7 +173,7 @@ Public Class EFormsTests
         f.DataGrid.CurrentCell = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 444).Cells("RecIssNo")
         ' The default printer is the PDF printer (scripts/pdf-printer.sh): the slip lands as a new PDF file.
         Answer("Yes", "Yes")
-        Dim text As String = PrintedText(Sub() Press(f.DataGrid, Keys.D), "TN30AB1234")
+        Dim text As String = Printout(Sub() Press(f.DataGrid, Keys.D), "TN30AB1234")
         Assert.Matches("DIESEL +: +40 Ltr", text)
     End Sub
 
@@ -386,14 +293,14 @@ Public Class EFormsTests
             AddLine(f.CboSubProduct, f.TxtPQty, f.TxtHRS, "EXCAVATOR PC31`31", "30", "1250")
             Answer("Yes")
             ' The outside sender sends the queued SMS (Send='Y'); the user types the code it carried.
-            WithAnswerer(Function(box)
-                             If Not (TypeOf box Is FrmMsgBox AndAlso MsgShow = "3") Then Return False
-                             Dim sms As String = Main("select Message from SMSTable where Mobile='9000000011' and isnull(Send,'')<>'Y'")
-                             Main("update SMSTable set Send='Y' where Mobile='9000000011'")
-                             CType(box, FrmMsgBox).TxtInput.Text = Mid(sms, InStr(sms, "[OTP] ") + 6)
-                             CType(box, FrmMsgBox).CmdYes.PerformClick()
-                             Return True
-                         End Function, Sub() Click(f.CmdSave))
+            Answering(Function(box)
+                          If Not (TypeOf box Is FrmMsgBox AndAlso MsgShow = "3") Then Return False
+                          Dim sms As String = Main("select Message from SMSTable where Mobile='9000000011' and isnull(Send,'')<>'Y'")
+                          Main("update SMSTable set Send='Y' where Mobile='9000000011'")
+                          CType(box, FrmMsgBox).TxtInput.Text = Mid(sms, InStr(sms, "[OTP] ") + 6)
+                          CType(box, FrmMsgBox).CmdYes.PerformClick()
+                          Return True
+                      End Function, Sub() Click(f.CmdSave))
             Assert.StartsWith("Diesel Distribution DIESEL BUNK30 Ltr", CStr(Main("select Message from SMSTable where Mobile='9000000011'")))
             Assert.Equal(30D, CDec(Tran("select Pieces from VehicleExpenses where RecIss='I' and SubCode=31 and RefNo=" & ref)))
         Finally
@@ -490,7 +397,7 @@ Public Class EFormsTests
         Click(f.CmdView)
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         Click(f.Button1)
-        Dim text As String = Export(f.MsfDetails)
+        Dim text As String = Exported(f.MsfDetails)
         Assert.Contains("Opening", text)
         Assert.Contains("Closing", text)
     End Sub
@@ -509,7 +416,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub IssueRegisterPrints()
         Dim f As FrmDieselIssue = IssueRegister()
-        Dim text As String = PrintedText(Sub() Press(f.MsfDetails, Keys.Control Or Keys.P), "1337")
+        Dim text As String = Printout(Sub() Press(f.MsfDetails, Keys.Control Or Keys.P), "1337")
         Assert.Matches("EXCAVATOR PC31 +37\.000 +1337\.00", text)
         Assert.Contains("Closing", text)
     End Sub
@@ -631,7 +538,7 @@ Public Class EFormsTests
         Click(f.cmdSave)
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         f.CmdView_Click(f.CmdView, EventArgs.Empty)
-        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
+        Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
         Assert.Contains("1777", text)
         Assert.Contains("Total", text)
     End Sub
@@ -642,7 +549,7 @@ Public Class EFormsTests
         f.CboSubProduct.Text = "EXCAVATOR PC31"
         f.DtpFrDate.Value = Now.Date.AddDays(-30) : f.DtpToDate.Value = Now.Date
         f.CmdView_Click(f.CmdView, EventArgs.Empty)
-        Dim text As String = Export(f.MsfReport)
+        Dim text As String = Exported(f.MsfReport)
         Assert.Contains("AVG/LPH", text)
         Assert.Contains("Total", text)
     End Sub
@@ -686,7 +593,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentShiftReportPrints()
         ShiftReport(Sub(f)
-                        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
+                        Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
                         Assert.Contains("Night", text)
                         Assert.Matches(Today() & " +2000 +2008 +8 ", text)
                     End Sub)
@@ -695,7 +602,7 @@ Public Class EFormsTests
     <Fact>
     Public Sub EquipmentShiftReportExport()
         ShiftReport(Sub(f)
-                        Dim text As String = Export(f.MsfReport)
+                        Dim text As String = Exported(f.MsfReport)
                         Assert.Contains("Diesel Rate", text)
                         Assert.Contains("2008", text)
                     End Sub)
@@ -719,7 +626,7 @@ Public Class EFormsTests
         Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) Val(g.Item(i, "SubCode") & "") = 24)
         Assert.Equal(open, CDec(Val(g.Item(r, "Opening Stock") & "")))
         Assert.Equal(close, CDec(Val(g.Item(r, "Closing Stock") & "")))
-        Assert.Contains(g.Item(r, "Meterial") & "", Export(g))
+        Assert.Contains(g.Item(r, "Meterial") & "", Exported(g))
     End Sub
 
     <Fact>
@@ -734,7 +641,7 @@ Public Class EFormsTests
         Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) g.Item(i, "Meterial") & "" = "GELATIN")
         Assert.Equal(50D, CDec(Val(g.Item(r, "Purchase") & "")))
         Assert.Equal(20D, CDec(Val(g.Item(r, "Issue") & "")))
-        Assert.Contains("GELATIN", Export(g))
+        Assert.Contains("GELATIN", Exported(g))
     End Sub
 
     <Fact>
@@ -745,7 +652,7 @@ Public Class EFormsTests
         Dim f As FrmDieselReport = Forms.FrmDieselReport
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         Click(f.cmdView)
-        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "FROM " & Today() & " TO " & Today())
+        Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "FROM " & Today() & " TO " & Today())
         Assert.Contains("DIESEL REPORT", text)
         Assert.Matches("4321\.000 +1234 ", text)
     End Sub
@@ -758,7 +665,7 @@ Public Class EFormsTests
         Dim f As FrmExplosiveReport = Forms.FrmExplosiveReport
         f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
         Click(f.cmdView)
-        Dim text As String = PrintedText(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "GELATIN")
+        Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "GELATIN")
         Assert.Matches("GELATIN .*765\.000 +321 ", text)
     End Sub
 End Class

@@ -114,51 +114,12 @@ Public Class FFormsTests
         Assert.Equal(FormWindowState.Normal, FrmDaySummary.WindowState)
     End Sub
 
-    ''' <summary>Ctrl+P on the grid, its boxes answered as a user does: the page setup box and the print dialog OK, the
-    ''' preview's Print button, then the preview closed. The default printer is the PDF printer (scripts/pdf-printer.sh),
-    ''' which writes to ~/PDF; other tests print there too: the printout is a PDF new since the key whose text (pdftotext)
-    ''' matches heading ("" when none comes).</summary>
-    Private Shared Function PdfText(ByVal grid As Control, ByVal heading As String) As String
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As New HashSet(Of String)(Directory.GetFiles(pdfs, "*.pdf")), printed As Boolean = False
-        Answering(Function(box)
-                      If TypeOf box Is PrintPreviewDialog Then
-                          If printed Then Return AddressOf box.Close
-                          printed = True
-                          Dim bar As ToolBar = box.Controls.OfType(Of ToolBar).First
-                          Return Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                      End If
-                      Dim ok As Button = ButtonOf(box, "OK")
-                      If ok Is Nothing Then Return Nothing
-                      Return AddressOf ok.PerformClick
-                  End Function, Sub() Press(grid, Keys.Control Or Keys.P))
-        For waited As Integer = 0 To 200
-            For Each pdf As String In Directory.GetFiles(pdfs, "*.pdf").Where(Function(x) Not before.Contains(x))
-                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                    Dim t As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
-                    If System.Text.RegularExpressions.Regex.IsMatch(t, heading) Then Return t
-                End Using
-            Next
-            Threading.Thread.Sleep(100)
-        Next
-        Return ""
-    End Function
-
-    ''' <summary>F4 on the grid: the save dialog gets a new file name and Save; returns the file the grid is written to
-    ''' (Excel, its stand-in, then opens it).</summary>
-    Private Shared Function Exported(ByVal grid As Control) As String
-        Dim file As String = Path.Combine(Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Function(box) FileBox(box, file, "Save"), Sub() Press(grid, Keys.F4))
-        Assert.DoesNotContain("InValid File", Dialogs.Seen)
-        Return IO.File.ReadAllText(file)
-    End Function
-
     <Fact>
     Public Sub DaySummaryPrintsTheCashBookToThePdfPrinter()
         DaySummary()
-        Dim printout As String = PdfText(FrmDaySummary.MsfReport, "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
-        Assert.Matches("Outstanding +7700\.00", printout)
-        Assert.Contains("Page 1 of 1", printout)
+        Dim printed As String = Printout(Sub() Press(FrmDaySummary.MsfReport, Keys.Control Or Keys.P), "CASH BOOK \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("Outstanding +7700\.00", printed)
+        Assert.Contains("Page 1 of 1", printed)
     End Sub
 
     <Fact>
@@ -391,8 +352,8 @@ Public Class FFormsTests
     <Fact>
     Public Sub DayRepPrintsThePartySales()
         DayRep()
-        Dim printout As String = PdfText(FrmDayRep.MsfSales, "DAY REPORT FROM +20/Apr/2026 TO 21/Apr/2026")
-        Assert.Matches("RAVI TRADERS +3000 +4400", printout)
+        Dim printed As String = Printout(Sub() Press(FrmDayRep.MsfSales, Keys.Control Or Keys.P), "DAY REPORT FROM +20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("RAVI TRADERS +3000 +4400", printed)
     End Sub
 
     <Fact>
@@ -404,9 +365,9 @@ Public Class FFormsTests
     <Fact>
     Public Sub MonthlyReportPrints()
         MonthlyReport()
-        Dim printout As String = PdfText(FrmMonthlyReport.MsfReport, "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
+        Dim printed As String = Printout(Sub() Press(FrmMonthlyReport.MsfReport, Keys.Control Or Keys.P), "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
         ' the totals of the sales amount columns (crusher, delivery, total) for 20/Apr
-        Assert.Matches("5000 +4000 +9000", printout)
+        Assert.Matches("5000 +4000 +9000", printed)
     End Sub
 
     <Fact>
@@ -418,8 +379,8 @@ Public Class FFormsTests
     <Fact>
     Public Sub MonthlyRegisterPrints()
         MonthlyRegister()
-        Dim printout As String = PdfText(FrmMonthlyRegister.MsfReport, "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
-        Assert.Matches("TOTAL .*11400\.00", printout)
+        Dim printed As String = Printout(Sub() Press(FrmMonthlyRegister.MsfReport, Keys.Control Or Keys.P), "MONTHLY REGISTER \[MAIN BRANCH\] FROM +20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("TOTAL .*11400\.00", printed)
     End Sub
 
     <Fact>
@@ -431,8 +392,8 @@ Public Class FFormsTests
     <Fact>
     Public Sub SalesComparePrints()
         SalesCompare()
-        Dim printout As String = PdfText(FrmSalesCompareReport.Msf, "VENDOR PURCHASE SALES REPORT \[MAIN BRANCH\] FROM 20/Apr/2026 TO 21/Apr/2026")
-        Assert.Matches("TOTAL .*11400", printout)
+        Dim printed As String = Printout(Sub() Press(FrmSalesCompareReport.Msf, Keys.Control Or Keys.P), "VENDOR PURCHASE SALES REPORT \[MAIN BRANCH\] FROM 20/Apr/2026 TO 21/Apr/2026")
+        Assert.Matches("TOTAL .*11400", printed)
     End Sub
 
     <Fact>
@@ -444,9 +405,9 @@ Public Class FFormsTests
     <Fact>
     Public Sub SalesRegisterPrints()
         SalesRegister(Fr)
-        Dim printout As String = PdfText(FrmSalesRegisterQ.MsfReport, "SALESREPORT REPORT +FROM 20/Apr/2026 TO 20/Apr/2026")
-        Assert.Matches("RAVI TRADERS .*5000\.00", printout)
-        Assert.Matches("TOTAL .*9000\.00", printout)
+        Dim printed As String = Printout(Sub() Press(FrmSalesRegisterQ.MsfReport, Keys.Control Or Keys.P), "SALESREPORT REPORT +FROM 20/Apr/2026 TO 20/Apr/2026")
+        Assert.Matches("RAVI TRADERS .*5000\.00", printed)
+        Assert.Matches("TOTAL .*9000\.00", printed)
     End Sub
 
     <Fact>
@@ -454,51 +415,6 @@ Public Class FFormsTests
         SalesRegister(Fr)
         Assert.Matches(">SIVA BUILDERS</Data>.*>D1</Data>", Exported(FrmSalesRegisterQ.MsfReport))
     End Sub
-
-    ''' <summary>Runs the action while reply(box) says what to do with each modal box it knows (done after the timer's tick,
-    ''' so that a box it opens is answered too); Dialogs answers the others.</summary>
-    Private Shared Sub Answering(ByVal reply As Func(Of Form, Action), ByVal action As Action)
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim tick As MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim busy As New HashSet(Of Form)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal)
-                                 If box Is Nothing OrElse busy.Contains(box) Then Return
-                                 Dim act As Action = reply(box)
-                                 If act Is Nothing Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty}) : Return
-                                 busy.Add(box)
-                                 box.BeginInvoke(Sub()
-                                                     act()
-                                                     busy.Remove(box)
-                                                 End Sub)
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    ''' <summary>The box's button of that caption (Nothing when it has none).</summary>
-    Private Shared Function ButtonOf(ByVal box As Form, ByVal caption As String) As Button
-        Return AllControls(box).OfType(Of Button).FirstOrDefault(Function(b) b.Visible And b.Text.Replace("&", "") = caption)
-    End Function
-
-    ''' <summary>A file dialog (Mono's FileDialog is a modal form) gets the file's name typed in, then its button.</summary>
-    Private Shared Function FileBox(ByVal box As Form, ByVal file As String, ByVal caption As String) As Action
-        Dim name As ComboBox = AllControls(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-        Dim button As Button = ButtonOf(box, caption)
-        If name Is Nothing Or button Is Nothing Then Return Nothing
-        Return Sub()
-                   name.Text = file : button.PerformClick()
-               End Sub
-    End Function
-
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
 
     Private Shared Sub DeliverySalesFile()
         Login()
@@ -529,7 +445,7 @@ Public Class FFormsTests
         Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
         Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
         ' the photo is picked in the file dialog (Mono's is a modal form): its name typed into the file name box, then Open
-        Answering(Function(box) FileBox(box, photo, "Open"), Sub() Click(FrmDeliverySalesFile.cmdFile))
+        Answering(FileNamed(photo), Sub() Click(FrmDeliverySalesFile.cmdFile))
         ' The picture share's DS folder is there (Mono makes Directory.CreateDirectory("Pictures\DS") one folder of that name)
         Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
         IO.Directory.CreateDirectory(Path.GetDirectoryName(saved))

@@ -87,40 +87,6 @@ Public Class GFormsTests
         Assert.Contains("InValid File", Seen)
     End Sub
 
-    ''' <summary>Runs the action while a box it shows is answered by the given answer (the usual answers when it returns False);
-    ''' each answer is posted, so that the timer ticks on inside a box it opens.</summary>
-    Private Shared Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
-        Dim clock As Timer = GetType(Dialogs).GetField("Clock", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Dim tick As Reflection.MethodInfo = GetType(Dialogs).GetMethod("Clock_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim busy As New HashSet(Of Form)
-        Dim own As New Timer With {.Interval = 50}
-        AddHandler own.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal And Not busy.Contains(x))
-                                 If box Is Nothing Then Return
-                                 busy.Add(box)
-                                 box.BeginInvoke(Sub()
-                                                     If Not answer(box) Then tick.Invoke(Nothing, New Object() {own, EventArgs.Empty})
-                                                     busy.Remove(box)
-                                                 End Sub)
-                             End Sub
-        clock.Stop() : own.Start()
-        Try
-            action()
-        Finally
-            own.Dispose() : clock.Start()
-        End Try
-    End Sub
-
-    Private Shared Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
-    End Function
-
-    Private Shared Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
-        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
-        If b Is Nothing Then Return False
-        b.PerformClick() : Return True
-    End Function
-
     ''' <summary>The gate-pass report of today's entry of RAJA (TN01X1).</summary>
     Private Function GatePassReport() As FrmGatePass
         MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
@@ -138,14 +104,7 @@ Public Class GFormsTests
     Public Sub GatePassReportIsExported()
         Begin()
         Dim f As FrmGatePass = GatePassReport()
-        Dim file As String = Path.Combine(Folder, "gatepass-" & Guid.NewGuid.ToString("N") & ".xls")
-        Answering(Function(box)
-                      Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                      If name Is Nothing Then Return False
-                      name.Text = file
-                      Return PressButton(box, "Save")
-                  End Function, Sub() Press(f.MsfReport, Keys.F4))
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = Exported(f.MsfReport)
         Assert.Contains("RAJA", text)
         Assert.Contains("TN01X1", text)
     End Sub
@@ -154,30 +113,8 @@ Public Class GFormsTests
     Public Sub GatePassReportIsPrinted()
         Begin()
         Dim f As FrmGatePass = GatePassReport()
-        Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}))
-        ' Ctrl+P: the page setup and print boxes OK, the preview its Print button, then closed
-        Dim printed As Boolean = False
-        Answering(Function(box)
-                      If Not TypeOf box Is PrintPreviewDialog Then Return PressButton(box, "OK")
-                      If printed Then box.Close() : Return True
-                      printed = True
-                      Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).First
-                      GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
-                      Return True
-                  End Function, Sub() Press(f.MsfReport, Keys.Control Or Keys.P))
         ' other test runs print into the same folder: the report is the new PDF that names the vehicle
-        Dim text As String = ""
-        For waited As Integer = 1 To 300
-            For Each pdf As String In If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), {}).Where(Function(x) Not before.Contains(x))
-                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                    Dim t As String = p.StandardOutput.ReadToEnd()
-                    If t.Contains("TN01X1") Then text = t
-                End Using
-            Next
-            If text <> "" Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "TN01X1")
         Assert.Contains("RAJA", text)
     End Sub
 

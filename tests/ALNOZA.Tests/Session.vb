@@ -155,4 +155,95 @@ Public Module Dialogs
             Exit For
         Next
     End Sub
+
+    ''' <summary>
+    ''' Runs action while answer(box) answers the topmost modal box it knows (True) and Dialogs the others. Each answer runs
+    ''' after the timer's tick, so that the timer ticks on inside a box the answer opens (a print box over the preview).
+    ''' </summary>
+    Public Sub Answering(ByVal answer As Func(Of Form, Boolean), ByVal action As Action)
+        Dim busy As New HashSet(Of Form)
+        Dim own As New Timer With {.Interval = 50}
+        AddHandler own.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And x.Modal And Not busy.Contains(x))
+                                 If box Is Nothing Then Return
+                                 busy.Add(box)
+                                 box.BeginInvoke(Sub()
+                                                     If Not answer(box) Then Clock_Tick(own, EventArgs.Empty)
+                                                     busy.Remove(box)
+                                                 End Sub)
+                             End Sub
+        Clock.Stop() : own.Start()
+        Try
+            action()
+        Finally
+            own.Dispose() : Clock.Start()
+        End Try
+    End Sub
+
+    ''' <summary>Every control inside parent, at any depth.</summary>
+    Public Function Inside(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Inside(c)))
+    End Function
+
+    ''' <summary>Clicks the box's button of that caption; False when it has none.</summary>
+    Public Function PressButton(ByVal box As Form, ByVal caption As String) As Boolean
+        Dim b As Button = Inside(box).OfType(Of Button).FirstOrDefault(Function(x) x.Visible And x.Text.Replace("&", "") = caption)
+        If b Is Nothing Then Return False
+        b.PerformClick() : Return True
+    End Function
+
+    ''' <summary>A user's answer to a file box (Mono's FileDialog is a modal form): the file's name typed in, then Save or Open.</summary>
+    Public Function FileNamed(ByVal file As String) As Func(Of Form, Boolean)
+        Return Function(box)
+                   Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If name Is Nothing Then Return False
+                   name.Text = file
+                   Return PressButton(box, "Save") OrElse PressButton(box, "Open")
+               End Function
+    End Function
+
+    ''' <summary>A user's answer to printing: the page setup and print boxes (Mono's common dialogs) OK; the preview its Print
+    ''' button, then closed. Other boxes are left to Dialogs.</summary>
+    Public Function Printing(ByVal box As Form) As Boolean
+        If Not TypeOf box Is PrintPreviewDialog Then Return box.GetType.Name = "DialogForm" AndAlso PressButton(box, "OK")
+        Dim bar As ToolBar = Inside(box).OfType(Of ToolBar).First
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+        box.Close() : Return True
+    End Function
+
+    ''' <summary>The PDF printer's files now (scripts/pdf-printer.sh: each job lands in ~/PDF).</summary>
+    Public Function Pdfs() As HashSet(Of String)
+        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return New HashSet(Of String)(If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*.pdf"), {}))
+    End Function
+
+    ''' <summary>The text (pdftotext) of a PDF printed since before that matches every pattern (other runs print into the same
+    ''' folder); Nothing when none comes within 30 s.</summary>
+    Public Function PdfText(ByVal before As HashSet(Of String), ByVal ParamArray patterns() As String) As String
+        For waited As Integer = 1 To 300
+            For Each pdf As String In Pdfs().Where(Function(x) Not before.Contains(x))
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim text As String = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+                    If patterns.All(Function(x) System.Text.RegularExpressions.Regex.IsMatch(text, x)) Then Return text
+                End Using
+            Next
+            Threading.Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The text of the PDF that action prints while its print boxes are answered as a user does (see PdfText).</summary>
+    Public Function Printout(ByVal action As Action, ByVal ParamArray patterns() As String) As String
+        Dim before As HashSet(Of String) = Pdfs()
+        Answering(AddressOf Printing, action)
+        Return PdfText(before, patterns)
+    End Function
+
+    ''' <summary>F4 on the grid, a new file name typed into the save box; the text of the file written.</summary>
+    Public Function Exported(ByVal grid As Control) As String
+        Dim file As String = Path.Combine(Session.Folder, "export-" & Guid.NewGuid.ToString("N") & ".xls")
+        Answering(FileNamed(file), Sub() Press(grid, Keys.F4))
+        Assert.DoesNotContain("InValid File", Seen)
+        Return IO.File.ReadAllText(file)
+    End Function
 End Module
