@@ -1,30 +1,24 @@
 Imports System.Data.SqlClient
 ' The view's and the entry fields' Enter/KeyDown/Leave handlers, as FrmTravelsOrder has them (issue 8: events nothing joined).
 Partial Public Class FrmTravelsSlip
-    Private Sub CboAcNonAcE_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboAcNonAcE.Enter
+    ' A field shows it has the focus (BackColorSk 1) and gives it back (0), as the order form's fields do
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboAcNonAcE.Enter, CboDriverE.Enter, CboOrderNoE.Enter, CboType.Enter, TxtPictPath.Enter, TxtVehCode.Enter
         BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub Field_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboAcNonAcE.Leave, CboCategoryE.Leave, CboDriver.Leave, CboDriverE.Leave, CboEndPlace.Leave, CboEndPlaceE.Leave, _
+            CboOrderNoE.Leave, CboPCounter.Leave, CboPCounterE.Leave, CboProductE.Leave, CboScheme.Leave, CboSchemeE.Leave, _
+            CboStartPlace.Leave, CboStartPlaceE.Leave, CboSubProductE.Leave, CboType.Leave, CmbPartyE.Leave, TxtAdvance.Leave, _
+            TxtDriverBata.Leave, TxtDriverMsg1.Leave, TxtDriverMsg2.Leave, TxtDriverMsg3.Leave, TxtExAmtHrs.Leave, TxtExAmtKM.Leave, _
+            TxtFreeHrs.Leave, TxtPassengers.Leave, TxtPictPath.Leave, TxtRateKM.Leave, TxtTime.Leave, TxtTotal.Leave, _
+            TxtVehCode.Leave
+        BackColorSk(sender, 0)
     End Sub
 
     Private Sub CboAcNonAcE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboAcNonAcE.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboType.Focus()
         End If
-    End Sub
-
-    Private Sub CboAcNonAcE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboAcNonAcE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboCategoryE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategoryE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboDriver_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboDriver.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboDriverE_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboDriverE.Enter
-        BackColorSk(sender, 1)
     End Sub
 
     Private Sub CboDriverE_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboDriverE.KeyDown
@@ -38,22 +32,6 @@ Partial Public Class FrmTravelsSlip
         End If
     End Sub
 
-    Private Sub CboDriverE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboDriverE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboEndPlace_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboEndPlace.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboEndPlaceE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboEndPlaceE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboOrderNoE_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOrderNoE.Enter
-        BackColorSk(sender, 1)
-    End Sub
-
     Private Sub CboOrderNoE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboOrderNoE.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboCategoryE.Focus()
@@ -62,54 +40,10 @@ Partial Public Class FrmTravelsSlip
         End If
     End Sub
 
-    Private Sub CboOrderNoE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOrderNoE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboPCounter_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboPCounter.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboPCounterE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboPCounterE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboProductE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboProductE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboScheme_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboScheme.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboSchemeE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSchemeE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboStartPlace_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStartPlace.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboStartPlaceE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStartPlaceE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboSubProductE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSubProductE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub CboType_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboType.Enter
-        BackColorSk(sender, 1)
-    End Sub
-
     Private Sub CboType_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboType.KeyDown
         If e.KeyCode = Keys.Enter Then
             DtpFrDate.Focus()
         End If
-    End Sub
-
-    Private Sub CboType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboType.Leave
-        BackColorSk(sender, 0)
     End Sub
 
     Private Sub CmbPartyE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbPartyE.KeyDown
@@ -150,10 +84,6 @@ Partial Public Class FrmTravelsSlip
         End If
     End Sub
 
-    Private Sub CmbPartyE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbPartyE.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
     Private Sub CmdCloseE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCloseE.Click
         FrameView.Visible = False
     End Sub
@@ -175,70 +105,6 @@ Partial Public Class FrmTravelsSlip
         If e.KeyCode = Keys.Enter Then
             cmdViewE_Click(Me.cmdViewE, e)
         End If
-    End Sub
-
-    Private Sub TxtAdvance_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAdvance.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtDriverBata_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDriverBata.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtDriverMsg1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDriverMsg1.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtDriverMsg2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDriverMsg2.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtDriverMsg3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDriverMsg3.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtExAmtHrs_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExAmtHrs.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtExAmtKM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExAmtKM.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtFreeHrs_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtFreeHrs.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtPassengers_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPassengers.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtPictPath_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPictPath.Enter
-        BackColorSk(sender, 1)
-    End Sub
-
-    Private Sub TxtPictPath_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPictPath.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtRateKM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRateKM.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtTime_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTime.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtTotal_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTotal.Leave
-        BackColorSk(sender, 0)
-    End Sub
-
-    Private Sub TxtVehCode_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtVehCode.Enter
-        BackColorSk(sender, 1)
-    End Sub
-
-    Private Sub TxtVehCode_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtVehCode.Leave
-        BackColorSk(sender, 0)
     End Sub
 
     Private Sub cmdViewE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewE.Click
