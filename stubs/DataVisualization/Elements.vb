@@ -116,8 +116,8 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         End Property
     End Class
 
-    ''' <summary>The grid lines across the plot at an axis' labels.</summary>
-    Public Class Grid
+    ''' <summary>A part of the chart that is drawn or not.</summary>
+    Public MustInherit Class EnabledPart
         Inherits ChartPart
         Private _enabled As Boolean = True
 
@@ -133,6 +133,15 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
                 _enabled = value : Changed()
             End Set
         End Property
+    End Class
+
+    ''' <summary>The grid lines across the plot at an axis' labels.</summary>
+    Public Class Grid
+        Inherits EnabledPart
+
+        Friend Sub New(ByVal parent As ChartPart)
+            MyBase.New(parent)
+        End Sub
     End Class
 
     ''' <summary>An axis of a chart area. X is the category axis (one place per data point), Y the value axis.
@@ -289,21 +298,11 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
 
     ''' <summary>Whether labels are moved apart when they would overlap; with it off they stay where drawn.</summary>
     Public Class SmartLabelStyle
-        Inherits ChartPart
-        Private _enabled As Boolean = True
+        Inherits EnabledPart
 
         Friend Sub New(ByVal parent As ChartPart)
-            Me.Parent = parent
+            MyBase.New(parent)
         End Sub
-
-        Public Property Enabled() As Boolean
-            Get
-                Return _enabled
-            End Get
-            Set(ByVal value As Boolean)
-                _enabled = value : Changed()
-            End Set
-        End Property
     End Class
 
     ''' <summary>One point of a series: its X (a text X becomes the axis label, XValue 0) and its Y values.</summary>

@@ -392,12 +392,7 @@ Public Class EFormsTests
 
     <Fact>
     Public Sub IssueRegisterExport()
-        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
-        Dim f As FrmDieselIssue = Forms.FrmDieselIssue
-        Click(f.CmdView)
-        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
-        Click(f.Button1)
-        Dim text As String = Exported(f.MsfDetails)
+        Dim text As String = Exported(IssueRegister().MsfDetails)
         Assert.Contains("Opening", text)
         Assert.Contains("Closing", text)
     End Sub

@@ -384,17 +384,23 @@ Public Class GFormsTests
         Assert.Contains("Invalid Rate", Seen)
     End Sub
 
-    <Fact>
-    Public Sub GeneralRateIsSavedForAll()
+    ''' <summary>A general rate added in FrmRateMasterAll as the menu opens it: the product picked, the rate typed, Yes to save.</summary>
+    Private Function AddGeneralRate(ByVal product As String, ByVal rate As String) As FrmRateMasterAll
         Begin()
         MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
         Dim f As FrmRateMasterAll = FrmRateMasterAll
         Click(f.CmdAdd)
         Press(f.CboProduct, Keys.F1)
-        Pick(f.CboProduct, "40MM JELLY") : Press(f.CboProduct, Keys.Enter)
-        f.TxtRate.Text = "540"
+        Pick(f.CboProduct, product) : Press(f.CboProduct, Keys.Enter)
+        f.TxtRate.Text = rate
         Answers.Enqueue("Yes")
         Press(f.TxtRate, Keys.Enter)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub GeneralRateIsSavedForAll()
+        Dim f As FrmRateMasterAll = AddGeneralRate("40MM JELLY", "540")
         Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=6741 and Active='Y'"))
         Click(f.CmdView)
         Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
@@ -402,15 +408,7 @@ Public Class GFormsTests
 
     <Fact>
     Public Sub GeneralRateIsEditedAndDeleted()
-        Begin()
-        MainForm.MnuRateMasterAll_Click(MainForm.MnuRateMasterAll, EventArgs.Empty)
-        Dim f As FrmRateMasterAll = FrmRateMasterAll
-        Click(f.CmdAdd)
-        Press(f.CboProduct, Keys.F1)
-        Pick(f.CboProduct, "GRAVEL") : Press(f.CboProduct, Keys.Enter)
-        f.TxtRate.Text = "560"
-        Answers.Enqueue("Yes")
-        Press(f.TxtRate, Keys.Enter)
+        Dim f As FrmRateMasterAll = AddGeneralRate("GRAVEL", "560")
         Press(f.cboEProName, Keys.F1) : Pick(f.cboEProName, "GRAVEL")
         Click(f.CmdView)
         Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
