@@ -4,10 +4,6 @@ Imports System.Reflection
 Public Class AFormsTests
     Private Shared ReadOnly Fr As New Date(2027, 1, 1), Tod As New Date(2027, 1, 31)
 
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String)
-        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     ''' <summary>The session a login leaves, with MainForm on screen as the login shows it.</summary>
     Private Shared Sub SignIn()
         ReturnSet = ""
@@ -16,22 +12,6 @@ Public Class AFormsTests
         Next
         Login()
         If Not MainForm.Visible Then MainForm.Show()
-    End Sub
-
-    ''' <summary>The row whose column c reads text (-1 when none).</summary>
-    Private Shared Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal c As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To g.Rows.Count - 1
-            If UCase(Trim(g.Item(r, c) & "")) = UCase(text) Then Return r
-        Next
-        Return -1
-    End Function
-
-    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
-    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
-        For Each item As Object In cbo.Items
-            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
-        Next
-        Throw New Exception(cbo.Name & " has no item " & code)
     End Sub
 
     ''' <summary>A small JPEG of width 8, as a scanner or camera leaves one.</summary>

@@ -29,36 +29,10 @@ Public Class BFormsTests
         End Get
     End Property
 
-    Private Shared Function Tran(ByVal sql As String) As Object
-        Return Scalar(TRANDB, sql)
-    End Function
-
-    Private Shared Function Main(ByVal sql As String) As Object
-        Return Scalar(MAINDB, sql)
-    End Function
-
-    Private Shared Sub Answer(ByVal ParamArray answers() As String)
-        For Each a As String In answers
-            Dialogs.Answers.Enqueue(a)
-        Next
-    End Sub
-
-    ''' <summary>The combo's item that starts with the name (items are "Name`Code").</summary>
-    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal name As String)
-        Dim items As List(Of String) = cbo.Items.Cast(Of Object).Select(Function(i) i.ToString).ToList
-        Dim hit As String = items.FirstOrDefault(Function(i) i.StartsWith(name))
-        If hit Is Nothing Then Throw New Exception(cbo.Name & " has no " & name & ": " & String.Join(" | ", items))
-        cbo.Text = hit
-    End Sub
-
     ''' <summary>The node's cash counter picked and Enter pressed (the seed may hold more than one counter for the node).</summary>
     Private Shared Sub PickCounter(ByVal cbo As ComboBox)
-        Pick(cbo, "COUNTER 1")
+        PickNamed(cbo, "COUNTER 1")
         Press(cbo, Keys.Enter)
-    End Sub
-
-    Private Shared Sub DoubleClick(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
     ' ---------- FrmTravelsOrder ----------
@@ -71,15 +45,15 @@ Public Class BFormsTests
 
     ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
     Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date)
-        Pick(f.CboProduct, "INNOVA")
+        PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
-        Pick(f.CboSubProduct, "TN01AB1111")
-        Pick(f.CmbParty, "RAVI KUMAR")
+        PickNamed(f.CboSubProduct, "TN01AB1111")
+        PickNamed(f.CmbParty, "RAVI KUMAR")
         Press(f.CmbParty, Keys.Enter)
         Press(f.CboDriver, Keys.F1)
-        Pick(f.CboDriver, "SELVAM")
+        PickNamed(f.CboDriver, "SELVAM")
         Press(f.CboDriver, Keys.Enter)
-        Pick(f.CboScheme, "LOCAL")
+        PickNamed(f.CboScheme, "LOCAL")
         f.CboAcNonAc.Text = "YES"
         Press(f.CboAcNonAc, Keys.Enter)
         f.DataSearch.CurrentCell = f.DataSearch.Item(0, 0)
@@ -140,9 +114,9 @@ Public Class BFormsTests
     <Fact>
     Public Sub OrderRefusesBookedStartDate()
         Dim f As FrmTravelsOrder = OpenOrder()
-        Pick(f.CboProduct, "INNOVA")
+        PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
-        Pick(f.CboSubProduct, "TN01AB1111")
+        PickNamed(f.CboSubProduct, "TN01AB1111")
         f.DtpStartDate.Value = New Date(2026, 12, 20, 10, 0, 0)
         Press(f.DtpStartDate, Keys.Enter)
         Assert.Contains("This Date Already Booked  Kindly Check", Dialogs.Seen)
@@ -162,7 +136,7 @@ Public Class BFormsTests
     Public Sub OrderFreeTimeGridListsBookings()
         Dim f As FrmTravelsOrder = OpenOrder()
         Press(f.CboSubProduct, Keys.F1)
-        Pick(f.CboSubProduct, "TN01AB1111")
+        PickNamed(f.CboSubProduct, "TN01AB1111")
         f.DtpOrderDate.Value = New Date(2026, 12, 1)
         Press(f.CboSubProduct, Keys.F3)
         Assert.True(f.Msf.Visible)
@@ -173,7 +147,7 @@ Public Class BFormsTests
     Private Function OpenFreeTime() As FrmTravelsOrder
         Dim f As FrmTravelsOrder = OpenOrder()
         Press(f.CboSubProduct, Keys.F1)
-        Pick(f.CboSubProduct, "TN01AB1111")
+        PickNamed(f.CboSubProduct, "TN01AB1111")
         f.DtpOrderDate.Value = New Date(2026, 12, 1)
         Press(f.CboSubProduct, Keys.F3)
         Return f
@@ -320,7 +294,7 @@ Public Class BFormsTests
     ''' <summary>Selects a trip row as a double-click outside column 1 does.</summary>
     Private Shared Sub SelectTrip(ByVal f As FrmVehicleLogBook, ByVal row As Integer)
         f.MsfReport.Row = row : f.MsfReport.Col = 2
-        DoubleClick(f.MsfReport)
+        Raise(f.MsfReport, "OnDoubleClick")
     End Sub
 
     <Fact>
@@ -405,7 +379,7 @@ Public Class BFormsTests
     Public Sub LogBookOpensTripBillInLoadBook()
         Dim f As FrmVehicleLogBook = OpenLogBook()
         f.MsfReport.Row = 1 : f.MsfReport.Col = 1
-        DoubleClick(f.MsfReport)
+        Raise(f.MsfReport, "OnDoubleClick")
         Assert.Equal("VEHICLELOGBOOK", ReturnSet)
         Assert.True(App.FrmLoadBook.ViewDate)
         With App.FrmLoadBook.MsfView

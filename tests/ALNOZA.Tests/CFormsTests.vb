@@ -5,14 +5,6 @@ Imports ALNOZA.My.MyProject
 ''' <summary>Group C (issue 9): vehicle rates, sub-division rates and the vehicle reports, opened from MainForm's menu, on the seed of db/63-C.sql.</summary>
 Public Class CFormsTests
 
-    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
-    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
-        For Each item As Object In cbo.Items
-            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
-        Next
-        Throw New Exception(cbo.Name & " has no item " & code)
-    End Sub
-
     ''' <summary>Ticks the list item whose code (after the backtick) is code.</summary>
     Private Shared Sub Tick(ByVal lv As ListView, ByVal code As String)
         For Each item As ListViewItem In lv.Items
@@ -20,14 +12,6 @@ Public Class CFormsTests
         Next
         Throw New Exception(lv.Name & " has no item " & code & ": " & String.Join("|", lv.Items.Cast(Of ListViewItem).Select(Function(i) Trim(i.Text))))
     End Sub
-
-    ''' <summary>The grid row whose column c reads text (-1 when none).</summary>
-    Private Shared Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal c As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To g.Rows.Count - 1
-            If UCase(Trim(g.Item(r, c) & "")) = UCase(text) Then Return r
-        Next
-        Return -1
-    End Function
 
     Private Shared Function RateMaster() As FrmVehicleRateMaster
         Login()

@@ -8,14 +8,6 @@ Public Class DFormsTests
         If Not MainForm.Visible Then MainForm.Show()
     End Sub
 
-    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
-    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
-        For Each item As Object In cbo.Items
-            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
-        Next
-        Throw New Exception(cbo.Name & " has no item " & code)
-    End Sub
-
     Private Shared Function Num(ByVal db As String, ByVal sql As String) As Double
         Return Val(Scalar(db, sql) & "")
     End Function

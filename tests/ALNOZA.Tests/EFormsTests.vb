@@ -21,20 +21,6 @@ Public Class EFormsTests
         SKFileClose(1)
     End Sub
 
-    Private Shared Function Tran(ByVal sql As String) As Object
-        Return Scalar(TRANDB, sql)
-    End Function
-
-    Private Shared Function Main(ByVal sql As String) As Object
-        Return Scalar(MAINDB, sql)
-    End Function
-
-    Private Shared Sub Answer(ByVal ParamArray answers() As String)
-        For Each a As String In answers
-            Dialogs.Answers.Enqueue(a)
-        Next
-    End Sub
-
     Private Shared Function Today() As String
         Return Now.ToString("dd/MMM/yyyy")
     End Function

@@ -4,18 +4,6 @@ Imports System.Reflection
 Public Class FFormsTests
     Private Shared ReadOnly Fr As New Date(2026, 4, 20), Tod As New Date(2026, 4, 21)
 
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String)
-        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>The row whose column c reads text (-1 when none).</summary>
-    Private Shared Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal c As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To g.Rows.Count - 1
-            If UCase(Trim(g.Item(r, c) & "")) = UCase(text) Then Return r
-        Next
-        Return -1
-    End Function
-
     Private Shared Sub DaySummary()
         Login()
         MainForm.MnuDaySummary_Click(MainForm.MnuDaySummary, EventArgs.Empty)

@@ -8,11 +8,6 @@ Public Class GFormsTests
         MainForm.Show()
     End Sub
 
-    ''' <summary>Picks the list entry that starts with the name, as a user picks it after F1.</summary>
-    Private Sub Pick(ByVal cbo As ComboBox, ByVal name As String)
-        cbo.Text = cbo.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith(name)).ToString
-    End Sub
-
     Private Function GridRow(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal name As String) As Integer
         For r As Integer = 1 To grid.Rows.Count - 1
             If grid.Item(r, 2) & "" = name Then Return r
@@ -347,9 +342,9 @@ Public Class GFormsTests
         Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
         For Each rate As String In {"650", "700"}
             Click(f.CmdAdd)
-            Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS") : Press(f.CmbParty, Keys.Enter)
+            Press(f.CmbParty, Keys.F1) : PickNamed(f.CmbParty, "RAMU TRADERS") : Press(f.CmbParty, Keys.Enter)
             Press(f.CboProduct, Keys.F1)
-            Pick(f.CboProduct, "GRAVEL") : Press(f.CboProduct, Keys.Enter)
+            PickNamed(f.CboProduct, "GRAVEL") : Press(f.CboProduct, Keys.Enter)
             f.TxtRate.Text = rate
             Answers.Enqueue("Yes")
             Press(f.TxtRate, Keys.Enter)
@@ -358,7 +353,7 @@ Public Class GFormsTests
         Assert.Equal(700.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=6701 and SubCode=6742 and Active='Y'"))
         Assert.Equal(1, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=6701 and SubCode=6742 and Active='N' and de='Y' and Rate=650"))
         ' View, edit (R) and delete the live rate.
-        Press(f.CmbEParty, Keys.F1) : Pick(f.CmbEParty, "RAMU TRADERS")
+        Press(f.CmbEParty, Keys.F1) : PickNamed(f.CmbEParty, "RAMU TRADERS")
         Click(f.CmdView)
         Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.Equal(700.0, CDbl(f.DataProduct.Item("Rate", 0).Value))
@@ -376,9 +371,9 @@ Public Class GFormsTests
         Begin()
         MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
         Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
-        Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "RAMU TRADERS")
+        Press(f.CmbParty, Keys.F1) : PickNamed(f.CmbParty, "RAMU TRADERS")
         Press(f.CboProduct, Keys.F1)
-        Pick(f.CboProduct, "GRAVEL")
+        PickNamed(f.CboProduct, "GRAVEL")
         f.TxtRate.Text = ""
         Press(f.TxtRate, Keys.Enter)
         Assert.Contains("Invalid Rate", Seen)
@@ -391,7 +386,7 @@ Public Class GFormsTests
         Dim f As FrmRateMasterAll = FrmRateMasterAll
         Click(f.CmdAdd)
         Press(f.CboProduct, Keys.F1)
-        Pick(f.CboProduct, product) : Press(f.CboProduct, Keys.Enter)
+        PickNamed(f.CboProduct, product) : Press(f.CboProduct, Keys.Enter)
         f.TxtRate.Text = rate
         Answers.Enqueue("Yes")
         Press(f.TxtRate, Keys.Enter)
@@ -409,7 +404,7 @@ Public Class GFormsTests
     <Fact>
     Public Sub GeneralRateIsEditedAndDeleted()
         Dim f As FrmRateMasterAll = AddGeneralRate("GRAVEL", "560")
-        Press(f.cboEProName, Keys.F1) : Pick(f.cboEProName, "GRAVEL")
+        Press(f.cboEProName, Keys.F1) : PickNamed(f.cboEProName, "GRAVEL")
         Click(f.CmdView)
         Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
@@ -535,7 +530,7 @@ Public Class GFormsTests
         Begin()
         Dim g As DataGridView = OpenRequests()
         SelectRequest(g, "BILLNO: 5")
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {EventArgs.Empty})
+        Raise(g, "OnDoubleClick")
         Assert.Equal("AUTHENTICATION", ReturnSet)
         Assert.True(FrmCrusherSales.ViewDate)
         Assert.Equal("SA2627-5", FrmCrusherSales.MsfView.Item(1, 0) & "")

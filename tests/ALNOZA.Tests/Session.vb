@@ -106,6 +106,24 @@ Public Module Session
         End Using
     End Function
 
+    ''' <summary>Scalar on the year's database.</summary>
+    Public Function Tran(ByVal sql As String) As Object
+        Return Scalar(TRANDB, sql)
+    End Function
+
+    ''' <summary>Scalar on the masters' database.</summary>
+    Public Function Main(ByVal sql As String) As Object
+        Return Scalar(MAINDB, sql)
+    End Function
+
+    ''' <summary>The grid row whose column c reads text, in any case (-1 when none).</summary>
+    Public Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal c As Integer, ByVal text As String) As Integer
+        For r As Integer = 0 To g.Rows.Count - 1
+            If UCase(Trim(g.Item(r, c) & "")) = UCase(text) Then Return r
+        Next
+        Return -1
+    End Function
+
     ''' <summary>Keys pressed on a control, as the keyboard raises them.</summary>
     Public Sub Press(ByVal ctl As Control, ByVal ParamArray keys() As Keys)
         Dim m As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -114,9 +132,30 @@ Public Module Session
         Next
     End Sub
 
+    ''' <summary>The combo item whose code (after the backtick) is code, as a user picks it.</summary>
+    Public Sub Pick(ByVal cbo As ComboBox, ByVal code As String)
+        For Each item As Object In cbo.Items
+            If Trim(Mid(item & "", InStr(item & "", "`") + 1)) = code Then cbo.Text = item : Return
+        Next
+        Throw New Exception(cbo.Name & " has no item " & code)
+    End Sub
+
+    ''' <summary>The combo's item that starts with the name (items are "Name`Code").</summary>
+    Public Sub PickNamed(ByVal cbo As ComboBox, ByVal name As String)
+        Dim items As List(Of String) = cbo.Items.Cast(Of Object).Select(Function(i) i.ToString).ToList
+        Dim hit As String = items.FirstOrDefault(Function(i) i.StartsWith(name))
+        If hit Is Nothing Then Throw New Exception(cbo.Name & " has no " & name & ": " & String.Join(" | ", items))
+        cbo.Text = hit
+    End Sub
+
     ''' <summary>A click on a control, as the mouse raises it.</summary>
     Public Sub Click(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+        Raise(ctl, "OnClick")
+    End Sub
+
+    ''' <summary>An event of the control raised through its On... method (name), with no event data.</summary>
+    Public Sub Raise(ByVal ctl As Control, ByVal name As String)
+        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 End Module
 
@@ -128,6 +167,13 @@ Public Module Dialogs
     Public Seen As New List(Of String)
     Public Answers As New Queue(Of String)
     <ThreadStatic> Private Clock As Timer
+
+    ''' <summary>The answers the next boxes get, in order.</summary>
+    Public Sub Answer(ByVal ParamArray captions() As String)
+        For Each a As String In captions
+            Answers.Enqueue(a)
+        Next
+    End Sub
 
     ''' <summary>A timer on the test's own thread, which ticks inside the program's modal loops.</summary>
     Public Sub Watch()
