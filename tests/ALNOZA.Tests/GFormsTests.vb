@@ -55,12 +55,7 @@ Public Class GFormsTests
     <Fact>
     Public Sub GatePassReportListsTheRange()
         Begin()
-        MainForm.MnuGatePass_Click(MainForm.MnuGatePass, EventArgs.Empty)
-        Dim f As FrmGatePass = FrmGatePass
-        Click(f.CmdEntry)
-        f.CboEType.Text = "VEHICLE" : f.CboEName.Text = "RAJA" : f.CboEVehicleNo.Text = "TN01X1"
-        Click(f.CmdEntryOK)
-        Click(f.cmdReport)
+        Dim f As FrmGatePass = GatePassReport()
         f.CboVType.Text = "ALL" : f.CboVName.Text = "RAJA" : f.CboVVehicleNo.Text = "ALL"
         f.ChkEntry.Checked = True : f.ChkExit.Checked = False
         f.DtpFrTime.Value = Now.Date : f.DtpToTime.Value = Now.Date.AddDays(1)
