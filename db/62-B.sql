@@ -3,6 +3,8 @@
 -- seed data their jobs need (own codes: scheme 9, product 11, vehicles 41-43, bills LB1/LB2, order OR1-A1).
 USE ALNOZAMAIN
 GO
+ALTER TABLE RatePlaces ADD ProCode numeric(18,0), RateCode numeric(18,0)
+GO
 INSERT INTO Customer (CusCode, CusName, DoorNo, Add1, Add2, Add3, Area, City, PinCode, Phone, Cell, Category, De) VALUES (1, 'RAVI KUMAR', '12', 'GANDHI STREET', 'NEAR BUS STAND', '', 'ANNA NAGAR', 'CHENNAI', '600040', '0442222333', '9876543210', 'CUSTOMER', 'N')
 INSERT INTO Customer (CusCode, CusName, Cell, Category, De) VALUES (2, 'MURUGAN', '9000011111', 'DRIVER', 'N')
 INSERT INTO Customer (CusCode, CusName, Category, De) VALUES (9001, 'TRAVELS ADVANCE', 'LEDGER', 'N')
@@ -22,8 +24,8 @@ INSERT INTO VehicleScheme (SchemeCode, SchemeName, SchemeOrder, Active) VALUES (
 INSERT INTO Scheme (SchemeCode, SchemeName) VALUES (9, 'LOCAL')
 INSERT INTO VehicleRateMaster (RateCode, RateSchemeCode, ProCode, SchemeCode, AmountAc, AmountNonAc, DriverBata, OilKm, RatePerKMAc, RatePerKMNonAc, ExAmtAcPerKM, ExAmtNonAcPerKM, ExAmtAcPerHrs, ExAmtNonAcPerHrs, StartAmt, WaitingAmtPerHrs, FreeHours, KM, De)
   VALUES (1, 9, 11, 9, 2000, 1500, 300, 0, 15, 12, 16, 13, 150, 120, 100, 50, 8, 100, 'N')
-INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('CHENNAI', 9, 'N')
-INSERT INTO RatePlaces (Places, SchemeCode, De) VALUES ('VELLORE', 9, 'N')
+INSERT INTO RatePlaces (Places, SchemeCode, ProCode, RateCode, De) VALUES ('CHENNAI', 9, 11, 1, 'N')
+INSERT INTO RatePlaces (Places, SchemeCode, ProCode, RateCode, De) VALUES ('VELLORE', 9, 11, 1, 'N')
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('TRAVELSORDERCODE', 9001)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('CREDITCODE', 9003)
 INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('VEHICLEEXPENSESCODE', 9004)

@@ -125,8 +125,8 @@ Partial Public Class FrmTravelsOrder
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKTravelsRate1" & Node_Id)
             .Refresh()
-            ' A width of 0 hides the first column.
-            .Columns(0).Width = 0
+            ' The first column is hidden.
+            .Columns(0).Visible = False
             .Columns(1).Width = 300
         End With
         Dim RsData As SqlDataReader

@@ -130,8 +130,8 @@ Partial Public Class FrmTravelsSlip
             .DataSource = Nothing
             .DataSource = ds1.Tables("SKTravelsRate1" & Node_Id)
             .Refresh()
-            ' A zero width hides the first column.
-            .Columns(0).Width = 0
+            ' The first column is hidden.
+            .Columns(0).Visible = False
             .Columns(1).Width = 300
         End With
         ' The lowest Rno place is the start; the query below takes the highest as the end. With

@@ -192,6 +192,18 @@ Public Class BFormsTests
         Assert.False(VfrmCustomerForm)
     End Sub
 
+    <Fact>
+    Public Sub OrderRateRowFillsStartAndEndPlaces()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        PickNamed(f.CboProduct, "INNOVA")
+        Press(f.CboProduct, Keys.Enter)
+        PickNamed(f.CboScheme, "LOCAL")
+        f.CboAcNonAc.Text = "YES"
+        Press(f.CboAcNonAc, Keys.Enter, Keys.Enter) ' listed again, the rates come back on their first row, previewed
+        Assert.Equal("CHENNAI", f.CboStartPlace.Text)
+        Assert.Equal("VELLORE", f.CboEndPlace.Text)
+    End Sub
+
     ' ---------- FrmTravelsSlip ----------
 
     Private Function OpenSlipWithOrder() As FrmTravelsSlip
@@ -211,6 +223,19 @@ Public Class BFormsTests
         Assert.Equal("SELVAM`5", f.CboDriver.Text)
         Assert.Equal("CHENNAI", f.CboStartPlace.Text)
         Assert.True(Val(f.TxtAdvance.Text) >= 500)
+    End Sub
+
+    <Fact(Skip:="Details stops first under Mono at FrmTravelsSlip.11.vb:81-91 and :100 (column names as the select gives them: issue 19)")>
+    Public Sub SlipRateRowFillsStartAndEndPlaces()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        PickNamed(f.CboProduct, "INNOVA")
+        PickNamed(f.CboScheme, "LOCAL")
+        f.CboAcNonAc.Text = "YES"
+        Press(f.CboAcNonAc, Keys.Enter, Keys.Enter) ' listed again, the rates come back on their first row, previewed
+        Assert.Equal("CHENNAI", f.CboStartPlace.Text)
+        Assert.Equal("VELLORE", f.CboEndPlace.Text)
     End Sub
 
     <Fact>
