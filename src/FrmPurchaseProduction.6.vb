@@ -101,7 +101,9 @@ Partial Public Class FrmPurchaseProduction
     End Sub
 
     Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
-
+        MainForm.Picture1.Visible = True
+        Me.WindowState = FormWindowState.Minimized
+        MainForm.ViewSet()
     End Sub
 
 End Class

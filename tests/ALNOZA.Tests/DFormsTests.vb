@@ -347,6 +347,14 @@ Public Class DFormsTests
         Assert.Equal("20000.00", g(t, 9) & "")
     End Sub
 
+    <Fact>
+    Public Sub PurchaseProductionExitMinimisesTheForm()
+        Dim f = OpenPurchaseProduction()
+        Click(f.CmdExit)
+        Assert.Equal(FormWindowState.Minimized, f.WindowState)
+        Assert.True(MainForm.Picture1.Visible)
+    End Sub
+
     Private Shared Function PartyLedger() As FrmPurchaseProduction
         Dim f = OpenPurchaseProduction()
         Dialogs.Answers.Enqueue("No")
