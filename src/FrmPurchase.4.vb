@@ -230,8 +230,8 @@ Partial Public Class FrmPurchase
 
     Private Sub cmdMaster_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMaster.Click
         CboSubProduct.Focus() : ReturnSet = "CASHREC" : MainForm.Picture1.Visible = False : MainForm.VISIBLES()
-        If VCustomerform = False Then FrmAcHeadMaster.Show()
-        VCustomerform = True : FrmAcHeadMaster.WindowState = FormWindowState.Normal : Call FrmAcHeadMaster.CmdAdd_Click(FrmAcHeadMaster.CmdAdd, e)
+        If VFrmPartyMarketting = False Then FrmPartyMarketting.Show()
+        VFrmPartyMarketting = True : FrmPartyMarketting.WindowState = FormWindowState.Normal : Call FrmPartyMarketting.CmdAdd_Click(FrmPartyMarketting.CmdAdd, e)
     End Sub
 
     Private Sub CboNode_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboNode.Enter

@@ -51,12 +51,12 @@ Partial Public Class FrmTravelsOrder
 
         ' The customer form is shown only once. Later clicks only restore it and focus its add
         ' button.
-        If VfrmCustomerForm = False Then
-            frmCustomerForm.Show()
+        If VFrmPartyMarketting = False Then
+            FrmPartyMarketting.Show()
         End If
-        VfrmCustomerForm = True
-        frmCustomerForm.WindowState = FormWindowState.Normal
-        frmCustomerForm.CmdAdd.Focus()
+        VFrmPartyMarketting = True
+        FrmPartyMarketting.WindowState = FormWindowState.Normal
+        FrmPartyMarketting.CmdAdd.Focus()
 
     End Sub
 

@@ -16,7 +16,7 @@ Public Class BFormsTests
     ''' <summary>Each test closes the group's forms it opened, as a user closes them, so the next test opens them anew.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim mine() As Type = {GetType(FrmTravelsOrder), GetType(FrmTravelsSlip), GetType(FrmVehicleLogBook), GetType(FrmLoadBook),
-                              GetType(FrmVehicleMilage), GetType(FrmVehicleRemainder), GetType(frmCustomerForm)}
+                              GetType(FrmVehicleMilage), GetType(FrmVehicleRemainder), GetType(FrmPartyMarketting)}
         For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
             If mine.Contains(f.GetType) Then f.Close()
         Next
@@ -44,11 +44,11 @@ Public Class BFormsTests
     End Function
 
     ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
-    Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date)
+    Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date, Optional ByVal party As String = "RAVI KUMAR")
         PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
         PickNamed(f.CboSubProduct, "TN01AB1111")
-        PickNamed(f.CmbParty, "RAVI KUMAR")
+        PickNamed(f.CmbParty, party)
         Press(f.CmbParty, Keys.Enter)
         Press(f.CboDriver, Keys.F1)
         PickNamed(f.CboDriver, "SELVAM")
@@ -182,14 +182,21 @@ Public Class BFormsTests
     End Sub
 
     <Fact>
-    Public Sub OrderNewCustomerOpensCustomerForm()
+    Public Sub OrderBooksAPartyAddedThroughNew()
         Dim f As FrmTravelsOrder = OpenOrder()
         Click(f.cmdNewAddress)
-        Assert.Equal("TRAVELSBOOK", ReturnSet)
-        Assert.True(VfrmCustomerForm)
-        Assert.True(App.frmCustomerForm.Visible)
-        App.frmCustomerForm.Close()
-        Assert.False(VfrmCustomerForm)
+        Dim p As FrmPartyMarketting = App.FrmPartyMarketting
+        Assert.True(p.Visible)
+        p.TxtName.Text = "ANAND TOURS" : p.TxtCellNo.Text = "9800000777" : p.CboArea.Text = "ANNA NAGAR"
+        Pick(p.cboAgent, "505") : Pick(p.CboAreaMaster, "R1") : p.TxtRouteNo.Text = "R1"
+        Answer("Yes")
+        Click(p.CmdSave)
+        Dim code As Object = Main("select CusCode from Customer where CusName='ANAND TOURS'")
+        Press(f.CmbParty, Keys.F1)
+        TypeBooking(f, New Date(2027, 1, 6, 6, 0, 0), "ANAND TOURS")
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=" & code & " and StartDate='06/Jan/2027'")))
     End Sub
 
     <Fact>

@@ -441,14 +441,11 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
-    Public Sub PurchaseOpensTheLedgerHeadMasterForANewHead()
+    Public Sub PurchaseMasterOpensThePartyMasterForANewParty()
         Dim f = OpenPurchase()
         Click(f.cmdMaster)
-        Assert.True(VCustomerform)
         Assert.Equal("CASHREC", ReturnSet)
-        Dim nxt As Double = Num(TRANDB, "select max(CusCode)+1 from AcHeadMaster")
-        Assert.Equal("ACCOUNT HEAD MASTER  New Code " & nxt, FrmAcHeadMaster.Text)
-        FrmAcHeadMaster.Close()
-        Assert.False(VCustomerform)
+        Assert.True(FrmPartyMarketting.Visible)
+        Assert.Equal("TAMIL NADU", FrmPartyMarketting.CboState.Text) ' as Add leaves it
     End Sub
 End Class

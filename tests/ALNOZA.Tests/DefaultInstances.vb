@@ -7,11 +7,6 @@ Public Module DefaultInstances
             Return ALNOZA.My.MyProject.Forms.DieselOilExpenses
         End Get
     End Property
-    Public ReadOnly Property FrmAcHeadMaster As ALNOZA.FrmAcHeadMaster
-        Get
-            Return ALNOZA.My.MyProject.Forms.FrmAcHeadMaster
-        End Get
-    End Property
     Public ReadOnly Property FrmAuthentication As ALNOZA.FrmAuthentication
         Get
             Return ALNOZA.My.MyProject.Forms.FrmAuthentication
@@ -30,11 +25,6 @@ Public Module DefaultInstances
     Public ReadOnly Property FrmCrusherSales As ALNOZA.FrmCrusherSales
         Get
             Return ALNOZA.My.MyProject.Forms.FrmCrusherSales
-        End Get
-    End Property
-    Public ReadOnly Property frmCustomerForm As ALNOZA.frmCustomerForm
-        Get
-            Return ALNOZA.My.MyProject.Forms.frmCustomerForm
         End Get
     End Property
     Public ReadOnly Property FrmDailyProduction As ALNOZA.FrmDailyProduction
