@@ -7,6 +7,7 @@ Partial Public Class DieselOilExpenses
     ''' HasMorePages to False, so there is never a second page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        SKPageSetup(e.Graphics)
 
 
         Dim RecIssdate As Date

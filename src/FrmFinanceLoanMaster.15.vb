@@ -303,6 +303,7 @@ Partial Public Class FrmFinanceLoanMaster
     ''' starts or the report begins partway down the grid. PagNo goes up once per page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        SKPageSetup(e.Graphics)
         PagNo = PagNo + 1
         ' The local R hides the form-level R that counts customer rows.
         Dim R As Integer, i As Integer, strPrint As String, strUL As String

@@ -10,6 +10,7 @@ Partial Public Class FrmPurchase
     ''' then the totals block from the node's sksalespaint table, then the early-payment note.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        SKPageSetup(e.Graphics)
         Dim Ctrl, POut, Reman As String
         Dim FSize As Integer
         Dim i As Integer

@@ -7,6 +7,7 @@ Partial Public Class FrmTravelsOrder
     Inherits System.Windows.Forms.Form
 
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        SKPageSetup(e.Graphics)
         On Error GoTo eree
         Dim Value(5) As String
         Dim TValue As Double = 0

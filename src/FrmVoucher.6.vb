@@ -6,6 +6,7 @@ Partial Public Class FrmVoucher
     ''' PrintPage call, and it asks for another sheet only while rows remain.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        SKPageSetup(e.Graphics)
         Dim PageNo As Integer
         Dim p As Pen = New Pen(Color.Black, 1)
         Dim Astr As String = ""

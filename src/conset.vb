@@ -239,6 +239,14 @@ Public Module conset
         End Try
     End Sub
 
+    ''' <summary>The printed page in 1/100 inch, as .NET gives it to the forms' PrintPage handlers. Mono's printer Graphics
+    ''' (libgdiplus, the same object for every page of a job) draws lines and boxes in its PageUnit but places text at
+    ''' its numbers taken as points, 100/72 as far out; in points scaled by 0.72 both land in 1/100 inch (its text is
+    ''' then 0.96 of the size .NET prints).</summary>
+    Public Sub SKPageSetup(ByVal g As Graphics)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then g.PageUnit = GraphicsUnit.Point : g.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+    End Sub
+
     ' Security over SecurityMast
     Private Function Allowed(ByVal code As String, ByVal oper As Double, ByVal column As String) As Boolean
         Dim cmd As New SqlCommand("select count(*) from SecurityMast where ControlCode=@code and Oper_Code=@oper and " & column & "='Y' and isnull(Active,'')<>'N'", MainCon)

@@ -283,9 +283,10 @@ Public Class AFormsTests
         If party Then Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
     End Sub
 
-    ''' <summary>Two vouchers of 500 issued to RAVI BUILDERS, then listed for January.</summary>
-    Private Shared Function IssueAndList() As FrmVoucher
+    ''' <summary>Vouchers of 500 (two unless told) issued to RAVI BUILDERS, then listed for January.</summary>
+    Private Shared Function IssueAndList(Optional ByVal qty As String = "2") As FrmVoucher
         VoucherEntry(True)
+        FrmVoucher.TxtQty.Text = qty
         Dialogs.Answers.Enqueue("Yes")
         Press(FrmVoucher.TxtRemarks, Keys.Enter)
         FrmVoucher.DtpFrDateV.Value = Fr : FrmVoucher.DtpToDateV.Value = Tod
@@ -316,8 +317,10 @@ Public Class AFormsTests
 
     <Fact>
     Public Sub VoucherBulkPrintWritesTheAmountInWords()
-        Dim f = IssueAndList()
-        Assert.Contains("Rupees Five Hundred", Printout(Sub() Press(f.Msf, Keys.B), "Rupees"))
+        Dim f = IssueAndList("3")
+        Dim text As String = Printout(Sub() Press(f.Msf, Keys.B), "Voucher No : 103")
+        Assert.Contains("Rupees Five Hundred", text)
+        Assert.Equal(3, System.Text.RegularExpressions.Regex.Matches(text, "Valid Till").Count) ' the third voucher of the page too
     End Sub
 
     <Fact>

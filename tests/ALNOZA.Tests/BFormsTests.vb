@@ -109,6 +109,7 @@ Public Class BFormsTests
         ' the page printer's receipt (its heading gives the contact number, which the 40-column text has not)
         Dim text As String = PdfText(before, "Contact No : ", "Billno: " & billNo, "OrdNo: " & no, "RAVI KUMAR")
         Assert.Contains("RAVI KUMAR", text)
+        Assert.Matches("Total Amount +2400", text) ' the amounts' column (x=600) on the page
     End Sub
 
     <Fact>
