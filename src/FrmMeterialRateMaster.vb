@@ -454,7 +454,7 @@ L0:
                 ' Active filters used by every list hide it. Only the head-office table is
                 ' changed.
                 If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("rno", Ro).Value & "")), HeadMainCon) = True Then
-                    .Rows.RemoveAt(Ro)
+                    .Rows(Ro).DataBoundItem.Delete()
                 Else
                     MsgBox("Update Fail Kindly ReTry")
                 End If

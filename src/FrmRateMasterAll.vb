@@ -388,7 +388,7 @@ D0:
                 ' A delete only marks the row Active='N' and de='Y', the same markers the listing
                 ' query filters out. The grid row is removed only on success.
                 If SKCREATE("Update RateMaster Set Active='N',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(Active,'')<>'N' and Rno=" & Val(Trim(.Item("rno", R).Value & "")) & "", HeadMainCon) = True Then
-                    .Rows.RemoveAt(R)
+                    .Rows(R).DataBoundItem.Delete()
                 Else
                     MsgBox("Update Fail Kindly ReTry")
                 End If

@@ -362,6 +362,22 @@ Public Class GFormsTests
     End Sub
 
     <Fact>
+    Public Sub MeterialRateDeleteTakesOnlyItsRowOffTheList()
+        Begin()
+        Main("insert into RateMaster(ProCode,SubCode,CusCode,Rate,Active,de) values (6741,6741,6703,510,'Y','N')")
+        Main("insert into RateMaster(ProCode,SubCode,CusCode,Rate,Active,de) values (6742,6742,6703,520,'Y','N')")
+        MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
+        Dim f As FrmMeterialRateMaster = FrmMeterialRateMaster
+        Press(f.CmbEParty, Keys.F1) : PickNamed(f.CmbEParty, "KANNAN QUARRY")
+        Click(f.CmdView)
+        f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
+        Answers.Enqueue("Yes")
+        Press(f.DataProduct, Keys.Delete)
+        Assert.Equal(0, Scalar(MAINDB, "select count(*) from RateMaster where CusCode=6703 and SubCode=6741 and Active='Y'"))
+        Assert.Equal({"GRAVEL"}, f.DataProduct.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("MeterialName").Value & ""))
+    End Sub
+
+    <Fact>
     Public Sub MeterialRateNeedsARate()
         Begin()
         MainForm.MnuMeterialRateMaster_Click(MainForm.MnuMeterialRateMaster, EventArgs.Empty)
