@@ -203,6 +203,7 @@ Partial Class FrmFinanceLoanMaster
         Me.DataProduct.ReadOnly = True
         DataGridViewCellStyle16.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DataProduct.RowsDefaultCellStyle = DataGridViewCellStyle16
+        Me.DataProduct.RowTemplate.Height = 24
         Me.DataProduct.Size = New System.Drawing.Size(1000, 524)
         Me.DataProduct.TabIndex = 268
         '

@@ -461,6 +461,7 @@ Partial Class FrmMeterialRateMaster
         Me.DataProduct.ReadOnly = True
         DataGridViewCellStyle2.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DataProduct.RowsDefaultCellStyle = DataGridViewCellStyle2
+        Me.DataProduct.RowTemplate.Height = 24
         Me.DataProduct.Size = New System.Drawing.Size(958, 348)
         Me.DataProduct.TabIndex = 110
         Me.DataProduct.Visible = False

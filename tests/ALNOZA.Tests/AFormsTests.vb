@@ -403,6 +403,7 @@ Public Class AFormsTests
             If d.Item("VehicleNo", i).Value & "" = "TN59CD5678" Then r = i
         Next
         Assert.True(r >= 0)
+        Assert.True(Inked(d, r, "VehicleNo"))
         d.CurrentCell = d.Item("VehicleNo", r)
         ' S: mark the vehicle sold (remarks and date through the dialogs)
         Dialogs.Answers.Enqueue("Yes")

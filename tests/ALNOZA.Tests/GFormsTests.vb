@@ -352,6 +352,7 @@ Public Class GFormsTests
         Click(f.CmdView)
         Assert.Equal(1, f.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.Equal(700.0, CDbl(f.DataProduct.Item("Rate", 0).Value))
+        Assert.True(Inked(f.DataProduct, 0, "Rate"))
         f.DataProduct.CurrentCell = f.DataProduct.Item(1, 0)
         Answers.Enqueue("720")
         Press(f.DataProduct, Keys.R)
@@ -409,7 +410,8 @@ Public Class GFormsTests
         Dim f As FrmRateMasterAll = AddGeneralRate("40MM JELLY", "540")
         Assert.Equal(540.0, Scalar(MAINDB, "select Rate from RateMaster where CusCode=0 and SubCode=6741 and Active='Y'"))
         Click(f.CmdView)
-        Assert.Contains(f.DataProduct.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("Rate").Value IsNot Nothing AndAlso Val(r.Cells("Rate").Value & "") = 540)
+        Dim row As DataGridViewRow = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Rate").Value & "") = 540)
+        Assert.True(Inked(f.DataProduct, row.Index, "Rate"))
     End Sub
 
     <Fact>

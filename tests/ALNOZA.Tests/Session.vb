@@ -124,6 +124,16 @@ Public Module Session
         Return -1
     End Function
 
+    ''' <summary>Whether the grid paints text (dark pixels) inside a cell, as the screen shows it.</summary>
+    Public Function Inked(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As String) As Boolean
+        Dim cell As Rectangle = grid.GetCellDisplayRectangle(grid.Columns(column).Index, row, True)
+        cell.Inflate(-2, -2)
+        Using b As New Bitmap(grid.Width, grid.Height)
+            grid.DrawToBitmap(b, New Rectangle(Point.Empty, grid.Size))
+            Return Enumerable.Range(cell.Left, cell.Width).Any(Function(x) Enumerable.Range(cell.Top, cell.Height).Any(Function(y) b.GetPixel(x, y).GetBrightness < 0.25))
+        End Using
+    End Function
+
     ''' <summary>Keys pressed on a control, as the keyboard raises them.</summary>
     Public Sub Press(ByVal ctl As Control, ByVal ParamArray keys() As Keys)
         Dim m As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
