@@ -1,5 +1,5 @@
 ''' <summary>
-''' Help: shows the topic that HELPCONTENT names, from Help\&lt;topic&gt;.txt in the program folder.
+''' Help: shows the topic that HELPCONTENT names, from Help-&lt;topic&gt;.txt in the program folder.
 ''' </summary>
 Public Class FrmHelp
     Inherits Form
@@ -12,7 +12,7 @@ Public Class FrmHelp
 
     Private Sub FrmHelp_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Text = "Help - " & HELPCONTENT
-        Dim file As String = SKCurDir & "\Help\" & HELPCONTENT & ".txt"
-        TxtHelp.Text = If(Dir(file) <> "", IO.File.ReadAllText(file), HELPCONTENT)
+        Dim file As String = IO.Path.Combine(SKCurDir, "Help-" & HELPCONTENT & ".txt")
+        TxtHelp.Text = If(IO.File.Exists(file), IO.File.ReadAllText(file), HELPCONTENT)
     End Sub
 End Class

@@ -34,7 +34,7 @@ Public Class FrmSecurity
         DataSecurity.EndEdit()
         If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
         MainCon.Open()
-        For Each row As DataRow In Security.GetChanges(DataRowState.Modified)?.Rows
+        For Each row As DataRow In Security.Select("", "", DataViewRowState.ModifiedCurrent)
             Dim cmd As New SqlCommand("update SecurityMast set Visible=@visible,Access=@access,UpStaff=@staff where Oper_Code=@oper and ControlCode=@code", MainCon)
             cmd.Parameters.AddWithValue("@visible", UCase(Trim(row("Visible") & "")))
             cmd.Parameters.AddWithValue("@access", UCase(Trim(row("Access") & "")))

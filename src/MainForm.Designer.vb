@@ -111,7 +111,7 @@ Partial Class MainForm
         Controls.AddRange(New Control() {Picture1, MainFrame, status})
         IsMdiContainer = True
         Menu = SKMainMenu
-        Name = "MainForm"
+        Name = "MainForm" : Tag = "mainform"
         Text = "ALNOZA"
         ClientSize = New Size(1020, 685)
     End Sub

@@ -44,8 +44,19 @@ Public Class MainForm
         frmSKSUNMAIN.cmdyear()
     End Sub
 
+    Private Sub MnuLogin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuLogin.Click
+        frmSKSUNMAIN.WindowState = FormWindowState.Normal
+        frmSKSUNMAIN.panellogin.Visible = True
+        frmSKSUNMAIN.cbouser.Focus()
+    End Sub
+
+    Private Sub MnuhomePage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuhomePage.Click
+        Picture1.Visible = True
+        ViewSet()
+    End Sub
+
     Private Sub MnuExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuExit.Click, MnuExits.Click
-        frmSKSUNMAIN.cmdexit.PerformClick()
+        frmSKSUNMAIN.cmdexit_Click(frmSKSUNMAIN.cmdexit, e)
     End Sub
 
     Public Sub MnuPartyMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPartyMaster.Click

@@ -84,6 +84,7 @@ Public Module conset
             Dim r As SqlDataReader = SKDATA("select getdate()", MainCon)
             If r.Read Then ServerDate = CDate(r(0)).Date
             r.Close()
+            MainForm.DtpServerDate.Value = ServerDate : MainForm.DtpFinancialYearFrDate.Value = FrDate : MainForm.DtpFinancialYearToDate.Value = ToDate
             DbAttach = True
         Catch ex As Exception
             DbAttach = False
@@ -257,16 +258,17 @@ Public Module conset
         Return Allowed(code, oper, "Access")
     End Function
 
-    ''' <summary>Shows the menu items whose Tag the operator may see, and puts the operator on MainForm.</summary>
+    ''' <summary>Shows or hides each menu item whose Tag has a row of the operator, as its Visible says (an item with no row
+    ''' stays as it is, so that the login form's security generation reaches it), and puts the operator on MainForm.</summary>
     Public Sub MenuVisible(ByVal oper As Double)
-        Dim cmd As New SqlCommand("select ControlCode from SecurityMast where Oper_Code=@oper and Visible='Y' and isnull(Active,'')<>'N'", MainCon)
+        Dim cmd As New SqlCommand("select ControlCode,Visible from SecurityMast where Oper_Code=@oper and isnull(Active,'')<>'N'", MainCon)
         cmd.Parameters.AddWithValue("@oper", oper)
         If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
         MainCon.Open()
-        Dim codes As New List(Of String)
+        Dim codes As New Dictionary(Of String, Boolean)
         Dim r As SqlDataReader = cmd.ExecuteReader
         While r.Read
-            codes.Add(UCase(Trim(r(0) & "")))
+            codes(UCase(Trim(r(0) & ""))) = UCase(Trim(r(1) & "")) = "Y"
         End While
         r.Close()
         MenuVisible(MainForm.SKMainMenu.MenuItems, codes)
@@ -274,9 +276,9 @@ Public Module conset
         upstaff = Val(oper)
     End Sub
 
-    Private Sub MenuVisible(ByVal items As Menu.MenuItemCollection, ByVal codes As List(Of String))
+    Private Sub MenuVisible(ByVal items As Menu.MenuItemCollection, ByVal codes As Dictionary(Of String, Boolean))
         For Each m As MenuItem In items
-            If Trim(m.Tag & "") <> "" Then m.Visible = codes.Contains(UCase(Trim(m.Tag)))
+            If codes.ContainsKey(UCase(Trim(m.Tag & ""))) Then m.Visible = codes(UCase(Trim(m.Tag)))
             MenuVisible(m.MenuItems, codes)
         Next
     End Sub

@@ -98,7 +98,7 @@ Partial Public Class frmSKSUNMAIN
     End Sub
     Sub showall()
     End Sub
-    Private Sub cmdexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdexit.Click
+    Public Sub cmdexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdexit.Click
         If Not Val(UserCode) = 0 Then
             If SKCREATE("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & Format(ServerDate, "dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Replace(Trim(Node_Id), "'", "''") & "','O','LOGOUT" & Trim(TimeCaption) & "')", MainCon) Then
                 If SKCREATE("Update Operator set Lok='' where Oper_Code=" & Val(conset.UserCode), MainCon) = False Then

@@ -10,7 +10,7 @@ Public Class LoginTests
     Public Sub SeededOperatorLogsInAndSeesTheMenusHisRowsAllow()
         Start()
         MainForm.DtpToDate.Value = ToDate
-        Scalar(MAINDB, "delete from SecurityMast where Oper_Code=1 and ControlCode='MnuVoucher'")
+        Scalar(MAINDB, "update SecurityMast set Visible='N' where Oper_Code=1 and ControlCode='MnuVoucher'")
         Dim before As Integer = Scalar(MAINDB, "select count(*) from OperatorLog where InOut='I'")
         TypePassword(Keys.D1, Keys.D2, Keys.D3, Keys.D4)
         Assert.Equal(1.0, UserCode)
@@ -21,6 +21,82 @@ Public Class LoginTests
         Assert.True(MainForm.MnuPurchase.Visible)
         Assert.False(MainForm.MnuVoucher.Visible)
         Assert.True(MainForm.MnuFile.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub FileLoginBringsTheLoginPanelBack()
+        Start()
+        MainForm.DtpToDate.Value = ToDate
+        TypePassword(Keys.D1, Keys.D2, Keys.D3, Keys.D4)
+        frmSKSUNMAIN.WindowState = FormWindowState.Minimized
+        Dim shown As Boolean ' the login form itself is never shown here (its Load is the licence check): the panel's own change
+        AddHandler frmSKSUNMAIN.panellogin.VisibleChanged, Sub() shown = True
+        MainForm.MnuLogin.PerformClick()
+        Assert.True(shown)
+        Assert.Equal(FormWindowState.Normal, frmSKSUNMAIN.WindowState)
+    End Sub
+
+    <Fact>
+    Public Sub HomeShowsTheHomePicture()
+        Login()
+        MainForm.MnuSecurityMaster.PerformClick()
+        Assert.False(MainForm.Picture1.Visible)
+        MainForm.MnuhomePage.PerformClick()
+        Assert.True(MainForm.Picture1.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SessionDatesAreTheServersDayAndTheYear()
+        Login()
+        Tran("delete from DateSession where ProjectCode=1")
+        MainForm.MnuDateChange.PerformClick()
+        Assert.Equal(FrDate, FrmDateChange.DtpDate.Value.Date)
+        Assert.Equal(ToDate, MainForm.DtpFinancialYearToDate.Value)
+        Assert.Equal(ServerDate, MainForm.DtpServerDate.Value)
+    End Sub
+
+    <Fact>
+    Public Sub DateChangeLeavesMainFormOpen()
+        Login()
+        Dim resized As Boolean ' no window manager here iconifies MainForm: its minimising shows as a resize
+        AddHandler MainForm.Resize, Sub() resized = True
+        MainForm.MnuDateChange.PerformClick()
+        Assert.False(resized)
+        Assert.NotEqual(FormWindowState.Minimized, MainForm.WindowState)
+    End Sub
+
+    <Fact>
+    Public Sub SecuritySaveWithNothingChangedSucceeds()
+        Login()
+        MainForm.MnuSecurityMaster.PerformClick()
+        Click(FrmSecurity.CmdSave)
+        Assert.Contains("Saved", Seen)
+    End Sub
+
+    ''' <summary>F2 on EXIT logs in, adds the operator's missing security rows and ends the program (tests/ChildRunner).</summary>
+    <Fact>
+    Public Sub F2OnExitAddsTheMissingSecurityRows()
+        Start()
+        Scalar(MAINDB, "delete from SecurityMast where Oper_Code=1 and ControlCode='MnuVoucher'")
+        EndsInChild("GenerateSecurityInChild")
+        Assert.Equal("N", Scalar(MAINDB, "select Visible from SecurityMast where Oper_Code=1 and ControlCode='MnuVoucher'") & "")
+    End Sub
+
+    Public Shared Sub GenerateSecurityInChild(ByVal args() As String)
+        Port = CInt(args(0)) : Folder = args(1)
+        Start()
+        MainForm.DtpToDate.Value = ToDate
+        frmSKSUNMAIN.cbouser.Text = "ADMIN"
+        Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4)
+        Press(frmSKSUNMAIN.cmdexit, Keys.F2)
+    End Sub
+
+    <Fact>
+    Public Sub HelpShowsTheLoginTopic()
+        Start()
+        Click(frmSKSUNMAIN.HelpPict)
+        Assert.Contains("Sorry Invalid Password", FrmHelp.TxtHelp.Text)
+        FrmHelp.Close()
     End Sub
 
     <Fact>
@@ -47,17 +123,23 @@ Public Class LoginTests
         Assert.Equal({"From Date  :01/Apr/2026", "To Date    :31/Mar/2027", "Setup file :ALNOZA.ini"}, lines)
     End Sub
 
-    ''' <summary>Exit ends the program (End), so the login and the exit run in a process of their own (tests/ChildRunner).</summary>
-    <Fact>
-    Public Sub ExitLogsOutAndReleasesTheOperator()
-        Start()
+    ''' <summary>The Shared Sub method of this class in a process of its own (tests/ChildRunner), on this test's server and
+    ''' program folder: the program's End must end it.</summary>
+    Private Sub EndsInChild(ByVal method As String)
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(LoginTests).Assembly.Location & """ " & GetType(LoginTests).FullName & " LoginAndExitInChild " & Port & " """ & Folder & """")
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(LoginTests).Assembly.Location & """ " & GetType(LoginTests).FullName & " " & method & " " & Port & " """ & Folder & """")
         info.UseShellExecute = False : info.RedirectStandardError = True
         Dim child As Process = Process.Start(info)
         Dim err As String = child.StandardError.ReadToEnd()
         child.WaitForExit()
-        Assert.True(child.ExitCode = 0, "the exit did not end the program (" & child.ExitCode & "): " & err)
+        Assert.True(child.ExitCode = 0, "the program did not end (" & child.ExitCode & "): " & err)
+    End Sub
+
+    ''' <summary>File > Exit after a login ends the program (End), so the login and the exit run in a process of their own.</summary>
+    <Fact>
+    Public Sub ExitLogsOutAndReleasesTheOperator()
+        Start()
+        EndsInChild("LoginAndExitInChild")
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from OperatorLog where Oper_Code=1 and InOut='O' and Remarks like 'LOGOUT%'")))
         Assert.Equal("", Scalar(MAINDB, "select Lok from Operator where Oper_Code=1") & "")
     End Sub
@@ -68,6 +150,6 @@ Public Class LoginTests
         MainForm.DtpToDate.Value = ToDate
         frmSKSUNMAIN.cbouser.Text = "ADMIN"
         Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
-        Click(frmSKSUNMAIN.cmdexit)
+        MainForm.MnuExit.PerformClick()
     End Sub
 End Class
