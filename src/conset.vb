@@ -45,7 +45,7 @@ Public Module conset
     Public VFrmPurchaseProduction, VFrmPurchaseRateMaster, VFrmRateCreditControl, VFrmRateCreditControlDeliverySales, VFrmRateMasterAll As Boolean
     Public VFrmSalesCompareReport, VFrmSalesOTPAdjt, VFrmStatement, VFrmStockReport, VFrmTaxShow, VFrmVehicleLogBook, VFrmVehicleMilage As Boolean
     Public VFrmVehiclePL, VFrmVehiclePaymentReport, VFrmVehicleTrans, VFrmVoucher, VFrmFinanceLoanMaster, VFrmGate, VFrmPartyMarketting As Boolean
-    Public VFrmVehicleRemainder, VFrmEquipmentsReports, VFrmEquipmentsReport, VFrmSalesRegister, VCustomerform, VfrmCustomerForm As Boolean
+    Public VFrmVehicleRemainder, VFrmEquipmentsReports, VFrmEquipmentsReport, VFrmSalesRegister As Boolean
 
     ''' <summary>A value of the settings file that year.txt names (Key:Value lines).</summary>
     Friend Function Setting(ByVal key As String) As String
