@@ -62,7 +62,7 @@ UPDATE BControl SET EstNo = 7
 INSERT INTO AcHeadMaster (CusCode, Category, de) VALUES (6704, 'CUSTOMER', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) VALUES ('BR2627-1', 1, '13/Dec/2026', 6704, 1, 4200, 1, '2026', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de, BckUp) VALUES ('BR2627-0', 0, '12/Dec/2026', 6704, 1, 100, 0, '2026', 'N', 'Y')
-INSERT INTO SalesTmp (BillNo, Total, de, Transfered) VALUES ('BR2627-1', 4200, 'N', 'Y')
+INSERT INTO SalesTmp (BillNo, Total, de) VALUES ('BR2627-1', 4200, 'N')
 INSERT INTO Estimate (EstNo, Total) VALUES (7, 1500)
 INSERT INTO Lot (LotNo, Completed, Transfered) VALUES (1, 'Y', 'Y')
 INSERT INTO Lot (LotNo, Completed, Transfered) VALUES (2, 'N', 'Y')
@@ -73,7 +73,7 @@ INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeig
   VALUES ('10/Dec/2026', 1, 1, 'T1', 5, 10, 10, 'R', 300, '', 'Y')
 INSERT INTO NonTaged (RDate, SubCode, ProCode, TagId, Pieces, GrsWeight, NetWeight, RecIss, PurRate, Certificate, Transfered)
   VALUES ('12/Dec/2026', 1, 1, 'T1', 3, 6, 6, 'I', 300, '', 'Y')
-INSERT INTO OutStanding (CusCode, Amount, Transfered) VALUES (6704, 4200, 'Y')
+INSERT INTO OutStanding (CusCode, Amount) VALUES (6704, 4200)
 GO
 USE ALNOZABRMAIN
 GO

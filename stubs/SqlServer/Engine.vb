@@ -412,6 +412,7 @@ Public Class Engine
                 If t.Count > 0 AndAlso Not t(0).IsKw("COMMIT", "ROLLBACK", "BEGIN") Then OwnLock()
                 AttachNamed(t)
                 If seenViews <> viewVersion Then SyncViews()
+                NoLockReads(t)
                 ExecRange(t, 0, t.Count, results)
             Catch ex As BatchAbort
             Catch ex As Exception
@@ -1254,6 +1255,43 @@ Public Class Engine
             Threading.Monitor.Exit(gate)
         End Try
     End Function
+
+    ' ---------------- a NOLOCK read beside another connection's transaction ----------------
+    ' A WITH (NOLOCK) read sees another connection's uncommitted writes, as under SQL Server: a table of the database
+    ' that another connection's open transaction holds (that connection's own) is read through that connection, as a
+    ' write that meets its lock is run (Lend), into a temporary copy that the statement reads in its place
+    ' (FrmDataReceive's DataTransfer flags the branch's rows in one transaction and copies the flagged ones WITH (NOLOCK)
+    ' through another connection).
+    Private Sub NoLockReads(t As List(Of Tok))
+        For i = t.Count - 3 To 2 Step -1
+            If Not (t(i).Kind = TK.LP AndAlso t(i + 1).IsKw("NOLOCK") AndAlso t(i + 2).Kind = TK.RP) Then Continue For
+            Dim j = If(t(i - 1).IsKw("WITH"), i - 2, i - 1), k As Integer, h As Engine
+            If t(j - 1).IsKw("AS") Then j -= 2 Else If t(j - 1).Kind = TK.QIdent OrElse (t(j - 1).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(j - 1).Text)) Then j -= 1
+            k = j
+            While k >= 2 AndAlso t(k - 1).Kind = TK.Dot : k -= If(t(k - 2).Kind = TK.Dot, 1, 2) : End While
+            Dim db = If(j - k < 3, CurrentDb, t(If(t(j - 2).Kind = TK.Dot, j - 3, j - 4)).Text), nm = "__nolock_" & db & "_" & t(j).Text
+            SyncLock openTrans : h = openTrans.FirstOrDefault(Function(x) x IsNot Me AndAlso x.CurrentDb.Equals(db, StringComparison.OrdinalIgnoreCase)) : End SyncLock
+            If h Is Nothing OrElse Not Threading.Monitor.TryEnter(h.gate, 5000) Then Continue For
+            Dim cols As List(Of String()), rows As New List(Of String)
+            Try
+                cols = h.TableInfo("main", t(j).Text)
+                Using c As New SqliteCommand("SELECT " & String.Join(" || ',' || ", cols.Select(Function(x) "quote(" & Rewriter.Q(x(0)) & ")")) & " FROM main." & Rewriter.Q(t(j).Text), h.conn)
+                    Using r = c.ExecuteReader()
+                        While r.Read() : rows.Add(r.GetString(0)) : End While
+                    End Using
+                End Using
+            Catch ex As SqliteException
+                Continue For
+            Finally
+                Threading.Monitor.Exit(h.gate)
+            End Try
+            Run("DROP TABLE IF EXISTS temp." & Rewriter.Q(nm))
+            Run("CREATE TEMP TABLE " & Rewriter.Q(nm) & " (" & String.Join(", ", cols.Select(Function(x) Rewriter.Q(x(0)) & " " & x(1) & If(IsCharType(x(1)), " COLLATE NOCASE", ""))) & ")")
+            For Each v In rows : Run("INSERT INTO temp." & Rewriter.Q(nm) & " VALUES (" & v & ")") : Next
+            t.RemoveRange(k, j - k + 1) : t.Insert(k, New Tok(TK.QIdent, nm))
+            i = k
+        Next
+    End Sub
 
     Private Function Query(sql As String) As ResultTable
         Dim rt As New ResultTable

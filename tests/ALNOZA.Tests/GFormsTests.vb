@@ -316,6 +316,8 @@ Public Class GFormsTests
         Begin()
         OpenDataReceive()
         Dim f As FrmDataReceive = FrmDataReceive
+        ' a new sale at the branch, not flagged: the move flags it in its transaction and reads the flags WITH (NOLOCK)
+        Scalar("ALNOZABR2627", "insert into Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) values ('BR2627-2', 2, '14/Dec/2026', 6704, 1, 900, 2, '2026', 'N')")
         Answers.Enqueue("Yes")
         Try
             compcode = "SRR65"
@@ -324,6 +326,8 @@ Public Class GFormsTests
             compcode = Setting("COMPCODE")
         End Try
         Assert.Contains("Finished", Seen)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from Sales where BillNo='BR2627-2' and Total=900"))
+        Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from Sales"))
         Assert.Equal(1, Scalar(TRANDB, "select count(*) from SalesTmp where BillNo='BR2627-1'"))
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from SalesTmp"))
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from OutStanding"))
