@@ -39,7 +39,8 @@ INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCod
 INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('22/Apr/2026', 'C3', 104, '2627', 104, 20, 20, 500, 'I', '', 'SALES', '', 1, 1, '')
 INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('22/Apr/2026', 'C3', 104, '2627', 104, 20, 20, 500, 'R', '', 'SALES', '', 1, 1, '')
 INSERT INTO MemoTrans (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, AuditDate, de) VALUES ('20/Apr/2026', 'D1', 102, '2627', 102, 21, '', '')
-INSERT INTO CellActivation (RefNo, RecIssNo, Branch, YearControl, CustomerMobile, RetailerMobile, RetailerName, Area, CustomerName, ActivationDate, de) VALUES (1, 1, 1, 2627, '9000000031', '9000000032', 'SHOP ONE', 1, 'KUMAR', '20/Apr/2026', '')
+INSERT INTO CellActivation (RefNo, RecIssNo, Branch, YearControl, CusCode, CustomerMobile, RetailerMobile, RetailerName, Area, CustomerName, ActivationDate, de) VALUES (1, 1, 1, 2627, 6701, '9000000031', '9000000032', 'SHOP ONE', 1, 'KUMAR', '20/Apr/2026', '')
+INSERT INTO CellActivation (RefNo, RecIssNo, Branch, YearControl, CusCode, CustomerMobile, RetailerMobile, RetailerName, Area, CustomerName, ActivationDate, de) VALUES (2, 2, 1, 2627, 6702, '9000000033', '9000000034', 'SHOP TWO', 1, 'RAJA', '21/Apr/2026', '')
 GO
 USE ALNOZABACK
 GO

@@ -476,4 +476,16 @@ Public Class FFormsTests
         Press(g, Keys.D)
         Assert.True(IsDBNull(Scalar(TRANDB, "select LcsDate from CellActivation where Rno=1")))
     End Sub
+
+    <Fact>
+    Public Sub CellActivationReportOfOneRetailer()
+        Login()
+        MainForm.MnuCellActivationReport_Click(MainForm.MnuCellActivationReport, EventArgs.Empty)
+        FrmCellActivationReport.DtpFrDate.Value = Fr : FrmCellActivationReport.DtpToDate.Value = Tod
+        Press(FrmCellActivationReport.CmbParty, Keys.F1) : Pick(FrmCellActivationReport.CmbParty, "6702")
+        Click(FrmCellActivationReport.CmdOk)
+        Dim g = FrmCellActivationReport.C1FlexGrid1
+        Assert.Equal(2, g.Rows.Count)
+        Assert.Equal("SHOP TWO", g.Item(1, 3) & "")
+    End Sub
 End Class
