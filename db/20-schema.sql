@@ -145,7 +145,7 @@ GO
 CREATE TABLE Sales (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
 CREATE TABLE TravelsBill (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20), SubCode numeric(18,0), FrKM float, ToKM float, KM float, StartTime datetime, EndDate datetime, EndTime datetime, ToHrs datetime, Hrs float, EdiStaff int, EdiDated datetime, EdiTime varchar(20))
 CREATE TABLE Collection (RDate datetime, BillNo varchar(30), RefNo float, YearControl varchar(10), RecIssNo float, de varchar(1), DelReason varchar(200), Transfered varchar(1), DESTAFF float, dedated datetime, DEtime varchar(20))
-CREATE TABLE VehicleExpenses (SubCode numeric(18,0), RunningKM float, Transfered varchar(1))
+CREATE TABLE VehicleExpenses (SubCode numeric(18,0), RunningKM float, Transfered varchar(1), de varchar(1))
 GO
 USE SRR80P2627
 GO

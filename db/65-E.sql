@@ -27,3 +27,9 @@ INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (101, 'CREDITORS', 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (336.00001, 'EXPENSES', 'N')
 INSERT INTO AcHeadMaster (CusCode, AcGroup, De) VALUES (201, 'EXPENSES', 'N')
 GO
+USE SRR822627
+GO
+-- the lorry's running KM that DieselOilExpenses looks up (a deleted reading first)
+INSERT INTO VehicleExpenses (SubCode, RunningKM, de) VALUES (32, 15000, 'Y')
+INSERT INTO VehicleExpenses (SubCode, RunningKM, de) VALUES (32, 15400, 'N')
+GO

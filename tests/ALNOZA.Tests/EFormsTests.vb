@@ -78,6 +78,14 @@ Public Class EFormsTests
     End Sub
 
     <Fact>
+    Public Sub ExpensesKMComesFromTheVehiclesRunningKM()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        Press(f.CboSubProduct, Keys.F1) : Pick(f.CboSubProduct, "32") : Press(f.CboSubProduct, Keys.Enter)
+        Press(f.CboSubProName, Keys.F1) : Pick(f.CboSubProName, "24") : Press(f.CboSubProName, Keys.Enter)
+        Assert.Equal("15400", f.TxtKM.Text)
+    End Sub
+
+    <Fact>
     Public Sub ExpensesRefuseAFutureDate()
         Dim f As DieselOilExpenses = OpenExpenses()
         Dim before As Integer = Tran("select count(*) from VehicleExpenses")
