@@ -466,6 +466,7 @@ Public Class CFormsTests
         Assert.Contains(">9200<", Attached(text, "Email.Xls"))
         Assert.Contains(">306.67<", Attached(text, "Email.Xls"))
         Assert.Contains(">1450<", Attached(text, "EmailPL.Xls")) ' the tipper's May expenses
+        Assert.Contains(">TOLL GATE ", Attached(text, "EmailPL.Xls")) ' their account names (Meterial.PartsName)
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from EmailTable where Message like '% 10/May/2026 Day 3 Trips 30.000 Cub.M   By ADMIN' and PORTNO='0' and ProjectCode=10 and SEND='Y' and EmailID='production.reports@mail.example'")))
     End Sub
 
