@@ -387,6 +387,9 @@ Public Class CFormsTests
         Assert.Equal("EXCAVATOR EX1", r.Cells("Details").Value & "")
         Assert.Equal(30.0, CDbl(r.Cells("TotTon").Value))
         Assert.Equal(150.0, CDbl(r.Cells("Amount").Value))
+        ' laid out by position: the hours, trips and tons are shown, the codes are not
+        Assert.True({"StartHrs", "EndHrs", "Hrs", "Trips", "TotTon"}.All(Function(c) f.DataView.Columns(c).Visible))
+        Assert.False({"MachineCode", "Oper_Code", "VehicleCode"}.Any(Function(c) f.DataView.Columns(c).Visible))
         Assert.Empty(Posted(f, 6302)) ' the next day's sheet
         Press(f.DataView, Keys.Escape)
         Assert.False(f.DataView.Visible)
