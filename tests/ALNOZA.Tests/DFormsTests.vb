@@ -20,12 +20,12 @@ Public Class DFormsTests
         Dim f = FrmPurchaseRateMaster
         Click(f.CmdAdd)
         Pick(f.CmbParty, "702") : Press(f.CmbParty, Keys.Enter)
-        Pick(f.CboMeterial, "24") : Press(f.CboMeterial, Keys.Enter)
+        Pick(f.CboMeterial, "29") : Press(f.CboMeterial, Keys.Enter)
         f.TxtRate.Text = "350" : Press(f.TxtRate, Keys.Enter)
         Dialogs.Answers.Enqueue("Yes")
         Press(f.CboActive, Keys.Enter)
         Assert.Contains("Saved", Dialogs.Seen)
-        Assert.Equal(350.0, Num(MAINDB, "select Rate from PurRateMaster where CusCode=702 and SubCode=24 and Active='Y'"))
+        Assert.Equal(350.0, Num(MAINDB, "select Rate from PurRateMaster where CusCode=702 and SubCode=29 and Active='Y'"))
         Assert.Equal(2.0, Num(MAINDB, "select RateCode from PurRateMaster where CusCode=702"))
         ' The list: the two vendors' rates under BOULDER, then Enter on the new one to edit it
         Dim g = f.Msf
@@ -51,7 +51,7 @@ Public Class DFormsTests
         MainForm.MnuPurchaseRateMaster_Click(MainForm.MnuPurchaseRateMaster, EventArgs.Empty)
         Dim f = FrmPurchaseRateMaster
         Click(f.CmdAdd)
-        Pick(f.CmbParty, "701") : Pick(f.CboMeterial, "24")
+        Pick(f.CmbParty, "701") : Pick(f.CboMeterial, "29")
         Press(f.CboMeterial, Keys.Enter)
         Assert.Contains("Already Found this Party and Meteril Name in the Rate Master", Dialogs.Seen)
         f.TxtRate.Text = "0"
@@ -161,7 +161,7 @@ Public Class DFormsTests
         Click(f.cmdView)
         Dim b = f.MsfBoulders
         Dim r As Integer = RowOf(b, "Meterial", "BOULDER")
-        Dim inv As String = "select isnull(sum(case when RecIss='R' then Pieces else -Pieces end),0) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate"
+        Dim inv As String = "select isnull(sum(case when RecIss='R' then Pieces else -Pieces end),0) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=29 and TranDate"
         Dim opening As Double = Num(TRANDB, inv & "<'01/Dec/2026'")
         Assert.Equal(opening, Val(b(r, "Opening Stock") & ""))
         Assert.Equal(50.0, Val(b(r, "Quarry To Stock Point") & ""))
@@ -250,8 +250,8 @@ Public Class DFormsTests
         Next
         Click(f.CmdSave)
         Assert.Contains("Success", Dialogs.Seen)
-        Assert.Equal(40.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='R'"))
-        Assert.Equal(20.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=24 and RecIss='I'"))
+        Assert.Equal(40.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=29 and RecIss='R'"))
+        Assert.Equal(20.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=29 and RecIss='I'"))
         Assert.Equal(80.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=27 and RecIss='R'"))
         Assert.Equal(108.0, Num(TRANDB, "select NextFixHrs from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
         Assert.Equal("Y", Scalar(TRANDB, "select Adjt from VehicleExpenses where SubCode=25 and CurrFixHrs=100"))
@@ -297,7 +297,7 @@ Public Class DFormsTests
     <Fact>
     Public Sub PurchaseProductionSavesAfterTheStockAcknowledgement()
         Dim f = OpenPurchaseProduction()
-        Pick(f.CboSubProduct, "24") : Press(f.CboSubProduct, Keys.Enter)
+        Pick(f.CboSubProduct, "29") : Press(f.CboSubProduct, Keys.Enter)
         Assert.True(Val(f.TxtRate.Text) >= 400)
         f.TxtQty.Text = "12" : Press(f.TxtQty, Keys.Enter)
         f.TxtRate.Text = "400" : Press(f.TxtRate, Keys.Enter)
@@ -324,7 +324,7 @@ Public Class DFormsTests
     <Fact>
     Public Sub PurchaseProductionRefusesMissingDetailsAndNeedsOneAnswer()
         Dim f = OpenPurchaseProduction()
-        Pick(f.CboSubProduct, "24")
+        Pick(f.CboSubProduct, "29")
         f.TxtQty.Text = "5" : f.TxtAmount.Text = "2000"
         Click(f.CmdSave)
         Assert.Contains("Invalid Contract Supervisor", Dialogs.Seen)
@@ -386,7 +386,7 @@ Public Class DFormsTests
     Public Sub PurchaseProductionCapsTheDaysPurchase()
         Dim f = OpenPurchaseProduction()
         f.DtpDate.Value = New Date(2026, 12, 5) ' the day of one purchase (PUM11-26271)
-        Pick(f.CboSubProduct, "24")
+        Pick(f.CboSubProduct, "29")
         f.TxtQty.Text = "1401" : f.TxtAmount.Text = "560400"
         f.CboConSup.Text = "VELU" : f.CboSalesMan.Text = "KUMAR AGENT" : f.CboVehicle.Text = "TN59XY0001"
         f.CboVehicleName.Text = "SRI MURUGAN" : f.CboDriver.Text = "RAMU" : f.CboDriverCellNo.Text = "9800000999"
@@ -423,7 +423,7 @@ Public Class DFormsTests
             Assert.Equal("Y", Scalar("ALNOZAMAIN", "select BR2 from Customer where CusCode=701"))
             Assert.Equal("CITY BUILDERS", Scalar("ALNOZAMAIN", "select CusName from Customer where CusCode=2001"))
             Assert.Equal("Y", Scalar("ALNOZABRMAIN", "select BR2 from Customer where CusCode=2001"))
-            Assert.Equal("BOULDER", Scalar("ALNOZABRMAIN", "select SubProName from SubProduct where SubCode=24"))
+            Assert.Equal("BOULDER", Scalar("ALNOZABRMAIN", "select SubProName from SubProduct where SubCode=29"))
             Assert.Equal(1.0, Num("ALNOZABRMAIN", "select count(*) from Operator where Oper_Code=1"))
             Assert.Equal(1.0, Num("ALNOZATRAN2627", "select count(*) from AcHeadMaster where CusCode=2001"))
             Assert.Equal(1.0, Num("ALNOZABRTRAN2627", "select count(*) from AcHeadMaster where CusCode=701"))

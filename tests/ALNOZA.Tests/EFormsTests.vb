@@ -610,9 +610,9 @@ Public Class EFormsTests
         Dim open As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<'" & Today() & "'")
         Dim close As Decimal = Tran("select sum(case when RecIss='R' then Pieces else -Pieces end) from InventoryTrans where isnull(de,'')<>'Y' and SubCode=24 and TranDate<='" & Today() & "'")
         Dim g = f.MsfReport
-        ' The row of SubCode 24 (the code the report forces); its name is SubProduct's first row of code 24, and the merged
-        ' seed has two (group D's BOULDER before this group's DIESEL).
+        ' The row of SubCode 24 (the code the report forces): the diesel
         Dim r As Integer = Enumerable.Range(1, g.Rows.Count - 1).First(Function(i) Val(g.Item(i, "SubCode") & "") = 24)
+        Assert.Equal("DIESEL", g.Item(r, "Meterial") & "")
         Assert.Equal(open, CDec(Val(g.Item(r, "Opening Stock") & "")))
         Assert.Equal(close, CDec(Val(g.Item(r, "Closing Stock") & "")))
         Assert.Contains(g.Item(r, "Meterial") & "", Exported(g))
