@@ -7,7 +7,7 @@ GO
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (902, 'CASH', 'CASH', 'SALEM', '', '', '', '')
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (20, 'RAVI TRADERS', 'CUSTOMER', 'SALEM', '', '9000000020', '', '')
 INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (21, 'SIVA BUILDERS', 'CUSTOMER', 'ERODE', '', '9000000021', '', '')
-INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (30, 'MD ACCOUNT', 'OWNER', '', '', '', '', '')
+INSERT INTO Customer (CusCode, CusName, Category, City, Area, Cell, BadDebts, de) VALUES (87.00001, 'MD ACCOUNT', 'OWNER', '', '', '', '', '')
 INSERT INTO SubProduct (SubCode, SubProName, SOrder, Active, Sales) VALUES (1, '20MM JELLY', 1, 'Y', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SOrder, Active, Sales) VALUES (2, '12MM JELLY', 2, 'Y', 'Y')
 INSERT INTO SubProduct (SubCode, SubProName, SOrder, Active, Sales) VALUES (12, 'ED', 12, 'Y', 'N')
@@ -15,7 +15,7 @@ INSERT INTO SubProduct (SubCode, SubProName, SOrder, Active, Sales) VALUES (13, 
 INSERT INTO SubProduct (SubCode, SubProName, SOrder, Active, Sales) VALUES (24, 'DIESEL', 24, 'Y', 'N')
 INSERT INTO Flag VALUES ('C', 'CASH')
 INSERT INTO AgentMaster (AgentCode, AgentName, de) VALUES (1, 'DSE ONE', '')
-INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('MDCODE', 30)
+INSERT INTO ParamControl (ParamCode, ParamLong) VALUES ('MDCODE', 87.00001)
 INSERT INTO ParamControl (ParamCode, ParamText) VALUES ('MULTYBRANCHCODE', '')
 GO
 USE ALNOZATRAN2627
@@ -27,7 +27,8 @@ INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TC
 INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('20/Apr/2026', 'C1', 101, '2627', 101, 20, 20, 3000, 'R', '', 'SALES', '', 1, 1, '')
 INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('20/Apr/2026', 'C1', 101, '2627', 101, 902, 20, 3000, 'I', 'C', 'RECEIPT', '', 1, 1, '')
 INSERT INTO Collection (RDate, BillNo, RefNo, YearControl, RecIssNo, CusCode, TCusCode, Amount, RecIss, Flag, EntryPoint, CashCounterReport, projectcode, Branch, de) VALUES ('20/Apr/2026', 'D1', 102, '2627', 102, 21, 21, 4000, 'I', '', 'SALES', '', 1, 1, '')
-INSERT INTO DPurchase (RDate, RecIssNo, CusCode, AgainstCusCode, Amount, PureWeight, RecIss, ConvertString, Flag, EntryPoint, Remarks, projectcode, Branch, de) VALUES ('21/Apr/2026', 101, 902, 30, 1000, 0, 'R', '', 'C', 'CASH TO MD', 'TO MD', 1, 1, '')
+INSERT INTO DPurchase (RDate, RecIssNo, CusCode, AgainstCusCode, Amount, PureWeight, RecIss, ConvertString, Flag, EntryPoint, Remarks, projectcode, Branch, de) VALUES ('21/Apr/2026', 101, 902, 87.00001, 1000, 0, 'R', '', 'C', 'CASH TO MD', 'TO MD', 1, 1, '')
+INSERT INTO DPurchase (RDate, RecIssNo, CusCode, AgainstCusCode, Amount, PureWeight, RecIss, ConvertString, Flag, EntryPoint, Remarks, projectcode, Branch, de) VALUES ('21/Apr/2026', 101, 87.00001, 902, 1000, 0, 'I', '', '', 'CASH TO MD', 'TO MD', 1, 1, '')
 INSERT INTO OpeningBal (CusCode, Amount, PureWeight, RecIss, ConvertString, projectcode, Branch, de) VALUES (902, 1500, 0, 'R', '', 1, 1, '')
 INSERT INTO OpeningBal (CusCode, Amount, PureWeight, RecIss, ConvertString, projectcode, Branch, de) VALUES (21, 700, 0, 'I', '', 1, 1, '')
 INSERT INTO OutStanding (CusCode, Amount, RecIss, Rdate, projectcode, Branch, de) VALUES (20, 2000, 'R', '20/Apr/2026', 1, 1, '')

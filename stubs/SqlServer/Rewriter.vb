@@ -545,7 +545,10 @@ Public Class Rewriter
             Dim fname = parts(parts.Count - 1).Text
             Return FuncCall(fname, t, i, MatchParen(t, i))
         End If
-        Return Name(parts, t, e)
+        ' a float before LIKE is the text SQL Server makes of it (style 0, six digits: 501 is '501', not SQLite's '501.0')
+        Dim nm = Name(parts, t, e)
+        If i < t.Count AndAlso t(i).IsKw("LIKE") Then Return "(CASE WHEN typeof(" & nm & ") = 'real' THEN printf('%g', " & nm & ") ELSE " & nm & " END)"
+        Return nm
     End Function
 
     Private Function DateContext(t As List(Of Tok), i As Integer) As Boolean

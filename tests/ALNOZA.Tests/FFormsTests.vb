@@ -135,6 +135,7 @@ Public Class FFormsTests
         Assert.Equal(13.0, Val(s.Item(ravi, s.Cols.Count - 1) & ""))
         Dim r = FrmDayRep.MsfReport
         Assert.Equal(40.0, Val(r.Item(RowOf(r, 1, "Blasting"), 4) & ""))
+        Assert.Equal(1000.0, Val(r.Item(1, 4) & "")) ' CASH TO MD: the MD account's (MDCODE) rows
     End Sub
 
     Private Shared Sub MonthlyRegister()
@@ -154,6 +155,7 @@ Public Class FFormsTests
         Assert.Equal("3000.00", g.Item(d20, 4))
         Assert.Equal("1000.00", g.Item(d21, 5))
         Assert.Equal(500.0, Val(g.Item(d21, 7) & ""))
+        Assert.Equal(-1000.0, Val(g.Item(d21, 6) & "")) ' MD: the MD account's (87.00001) receipts less its issues
         Assert.Equal("11400.00", g.Item(tot, 3))
     End Sub
 
@@ -175,6 +177,7 @@ Public Class FFormsTests
         Assert.Equal(15.0, Val(g.Item(d20, 14) & ""))
         Assert.Equal(9000.0, Val(g.Item(d20, 23) & ""))
         Assert.Equal(2400.0, Val(g.Item(RowOf(g, 1, "21/Apr/2026"), 23) & ""))
+        Assert.Equal(1000.0, Val(g.Item(RowOf(g, 1, "21/Apr/2026"), 32) & "")) ' MD: the cash the MD account (87.00001) drew
     End Sub
 
     Private Shared Sub SalesCompare()
