@@ -7,7 +7,7 @@ GO
 -- the editor's stamp FrmFinanceLoanMaster's edit writes
 ALTER TABLE FinanceLoanMaster ADD EdiStaff numeric(18,0), Edidated datetime, Editime varchar(20)
 GO
-INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'Y')
+INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'N')
 INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (1, 'CRUSHER', 'Y')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('FINANCECODE', 901, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 902, '')

@@ -65,8 +65,6 @@ Public Class DFormsTests
         MainForm.MnuPurchase_Click(MainForm.MnuPurchase, EventArgs.Empty)
         Dim f = FrmPurchase
         Click(f.CmdAdd)
-        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
-        Pick(f.CboBranch, "1") : Press(f.CboBranch, Keys.Enter)
         Return f
     End Function
 
@@ -80,7 +78,7 @@ Public Class DFormsTests
         Assert.Contains("Success", Dialogs.Seen)
         Dim no As Double = Num(TRANDB, "select SuperMarketPurNo from BranchBControl where BranchCodes=1")
         Dim bill As String = Scalar(TRANDB, "select BillNo from DPurchase where Flag='P' and RecIssNo=" & no & " and EntryPoint='METERIAL PURCHASE'")
-        Assert.StartsWith("PUM1" & no & "-", bill)
+        Assert.Equal("PUM1" & no & "-26271", bill) ' counter 1, branch 1: the one active project fills them at Add
         Assert.Equal(before + 4, Num(TRANDB, "select count(*) from DPurchase where EntryPoint='METERIAL PURCHASE'"))
         Assert.Equal(4000.0, Num(TRANDB, "select Amount from DPurchase where Flag='D' and CusCode=701 and BillNo='" & bill & "'"))
         Assert.Equal("R", Scalar(TRANDB, "select RecIss from DPurchase where Flag='D' and BillNo='" & bill & "'"))
@@ -224,8 +222,6 @@ Public Class DFormsTests
         MainForm.MnuDailyProduction_Click(MainForm.MnuDailyProduction, EventArgs.Empty)
         Dim f = FrmDailyProduction
         Click(f.CmdAdd)
-        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
-        Pick(f.CboBranch, "1")
         Return f
     End Function
 
@@ -289,8 +285,6 @@ Public Class DFormsTests
         MainForm.MnuPurchaseProduction_Click(MainForm.MnuPurchaseProduction, EventArgs.Empty)
         Dim f = FrmPurchaseProduction
         Click(f.CmdAdd)
-        Pick(f.cboProject, "26") : Press(f.cboProject, Keys.Enter)
-        Pick(f.CboBranch, "1")
         Return f
     End Function
 
