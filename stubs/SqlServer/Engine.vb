@@ -1263,7 +1263,7 @@ Public Class Engine
     ' (FrmDataReceive's DataTransfer flags the branch's rows in one transaction and copies the flagged ones WITH (NOLOCK)
     ' through another connection).
     Private Sub NoLockReads(t As List(Of Tok))
-        For i = t.Count - 3 To 2 Step -1
+        For i = t.Count - 3 To 3 Step -1
             If Not (t(i).Kind = TK.LP AndAlso t(i + 1).IsKw("NOLOCK") AndAlso t(i + 2).Kind = TK.RP) Then Continue For
             Dim j = If(t(i - 1).IsKw("WITH"), i - 2, i - 1), k As Integer, h As Engine
             If t(j - 1).IsKw("AS") Then j -= 2 Else If t(j - 1).Kind = TK.QIdent OrElse (t(j - 1).Kind = TK.Ident AndAlso Not Rewriter.Keywords.Contains(t(j - 1).Text)) Then j -= 1
