@@ -387,6 +387,9 @@ Public Class CFormsTests
         Assert.Equal("EXCAVATOR EX1", r.Cells("Details").Value & "")
         Assert.Equal(30.0, CDbl(r.Cells("TotTon").Value))
         Assert.Equal(150.0, CDbl(r.Cells("Amount").Value))
+        ' laid out by position: the hours, trips and tons are shown, the codes are not
+        Assert.True({"StartHrs", "EndHrs", "Hrs", "Trips", "TotTon"}.All(Function(c) f.DataView.Columns(c).Visible))
+        Assert.False({"MachineCode", "Oper_Code", "VehicleCode"}.Any(Function(c) f.DataView.Columns(c).Visible))
         Assert.Empty(Posted(f, 6302)) ' the next day's sheet
         Press(f.DataView, Keys.Escape)
         Assert.False(f.DataView.Visible)
@@ -466,6 +469,7 @@ Public Class CFormsTests
         Assert.Contains(">9200<", Attached(text, "Email.Xls"))
         Assert.Contains(">306.67<", Attached(text, "Email.Xls"))
         Assert.Contains(">1450<", Attached(text, "EmailPL.Xls")) ' the tipper's May expenses
+        Assert.Contains(">TOLL GATE ", Attached(text, "EmailPL.Xls")) ' their account names (Meterial.PartsName)
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from EmailTable where Message like '% 10/May/2026 Day 3 Trips 30.000 Cub.M   By ADMIN' and PORTNO='0' and ProjectCode=10 and SEND='Y' and EmailID='production.reports@mail.example'")))
     End Sub
 
