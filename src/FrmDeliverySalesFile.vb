@@ -34,7 +34,7 @@ Public Class FrmDeliverySalesFile
         End If
         ' Delivery images live in the DS subfolder of the PICTUREPATH parameter, the same path
         ' that the form load builds.
-        TxtPictPath.Text = TxtPictPath.Text & "\" & "DS"
+        TxtPictPath.Text = IO.Path.Combine(TxtPictPath.Text, "DS")
         PICTPATH = TxtPictPath.Text
         If Trim(PICTPATH) = "" Then
             MsgBox("Invalid Image Path")
@@ -48,7 +48,7 @@ Public Class FrmDeliverySalesFile
         End If
         ' The placeholder lantalor.jpg means no photo was chosen or taken, so saving is refused
         ' until a real image is loaded.
-        If Not UCase(Trim(PhotoPicture.ImageLocation)) = UCase(Trim(SKCurDir & "\" & "lantalor.jpg")) Then
+        If Not UCase(Trim(PhotoPicture.ImageLocation)) = UCase(Trim(IO.Path.Combine(SKCurDir, "lantalor.jpg"))) Then
             PICTPATH = TxtPictPath.Text
             TMP = ""
             If Dir(PhotoPicture.ImageLocation) <> "" Then
@@ -258,7 +258,7 @@ Public Class FrmDeliverySalesFile
             ' Without a picture path there is nowhere to store images, so the screen closes.
             Me.Close()
         End If
-        TxtPictPath.Text = TxtPictPath.Text & "\" & "DS"
+        TxtPictPath.Text = IO.Path.Combine(TxtPictPath.Text, "DS")
         PhotoPicture.Load(IO.Path.Combine(SKCurDir, "lantalor.jpg"))
     End Sub
 

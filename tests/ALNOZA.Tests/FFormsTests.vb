@@ -434,16 +434,25 @@ Public Class FFormsTests
         Assert.Equal("SIVA BUILDERS", FrmDeliverySalesFile.CmbParty.Text)
         ' the photo is picked in the file dialog (Mono's is a modal form): its name typed into the file name box, then Open
         Answering(FileNamed(photo), Sub() Click(FrmDeliverySalesFile.cmdFile))
-        ' The picture share's DS folder is there (Mono makes Directory.CreateDirectory("Pictures\DS") one folder of that name)
+        ' The picture share as on a fresh program folder: no DS folder yet (the save makes it)
         Dim saved As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "D1.jpg")
-        IO.Directory.CreateDirectory(Path.GetDirectoryName(saved))
-        If File.Exists(saved) Then File.Delete(saved)
+        If IO.Directory.Exists(Path.GetDirectoryName(saved)) Then IO.Directory.Delete(Path.GetDirectoryName(saved), True)
         FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
         Click(FrmDeliverySalesFile.CmdSave)
         Assert.True(File.Exists(saved), saved)
         Assert.Equal(New FileInfo(photo).Length, CLng(Scalar("SRR80P2627", "select datalength(PictImage) from MemoTrans where BillNo='D1'")))
         Assert.Equal(1.0, CDbl(Scalar(TRANDB, "select AuditStaff from MemoTrans where BillNo='D1'")))
         Assert.Equal("", FrmDeliverySalesFile.TxtRefNo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryMemoWithoutPhotoIsNotAudited()
+        DeliverySalesFile()
+        FrmDeliverySalesFile.TxtRefNo.Text = "D1SK1"
+        Press(FrmDeliverySalesFile.TxtRefNo, Keys.Enter)
+        Click(FrmDeliverySalesFile.CmdSave) ' the placeholder still shown
+        Assert.Contains("InValid Image", Dialogs.Seen)
+        Assert.Equal("", Scalar(TRANDB, "select isnull(AuditDate,'') from MemoTrans where BillNo='D1'") & "")
     End Sub
 
     <Fact>
