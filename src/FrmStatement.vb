@@ -66,7 +66,7 @@ Public Class FrmStatement
         End If
         ' Slip image files are looked up in the DS folder under the configured picture path. An
         ' empty setting closes the form.
-        TxtPictPath.Text = TxtPictPath.Text & "\DS"
+        TxtPictPath.Text = IO.Path.Combine(TxtPictPath.Text, "DS")
         Me.CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' " & _
                        " and Category in('CUSTOMER')  Order by Name", MainCon, "", 1)
         If CmbParty.Items.Count > 0 Then
@@ -802,10 +802,10 @@ Public Class FrmStatement
         ' in the picture folder. A missing file or an empty BillNo keeps the default picture.
         If UCase(Trim(PhotoPicture.ImageLocation)) = UCase(Trim(IO.Path.Combine(SKCurDir, "sksun.jpg"))) Then
             If Trim(MsfReport.Item(MsfReport.Row, 12) & "") <> "" Then
-                TxtFileName = Trim(MsfReport.Item(MsfReport.Row, 12) & "") & ".Jpg"
+                TxtFileName = Trim(MsfReport.Item(MsfReport.Row, 12) & "") & ".jpg"
                 ' Dir returns an empty string when the file does not exist.
                 If Dir(Trim(TxtPictPath.Text) & "\" & TxtFileName) <> "" Then
-                    Me.PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & TxtFileName)
+                    Me.PhotoPicture.Load(IO.Path.Combine(Trim(TxtPictPath.Text), TxtFileName))
                 Else
                     Me.PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
                 End If

@@ -190,6 +190,19 @@ Public Class AFormsTests
     End Sub
 
     <Fact>
+    Public Sub StatementShowsTheBillsSlipFromThePictureShare()
+        Statement()
+        ' no slip stored in the database: the photo as the delivery memo's audit saves it, <bill>.jpg in the share's DS folder
+        Dim photo As String = Path.Combine(SKPARAMCONTROL("PICTUREPATH", "ParamText"), "DS", "SA2.jpg")
+        IO.Directory.CreateDirectory(Path.GetDirectoryName(photo))
+        File.WriteAllBytes(photo, Jpeg())
+        Dim g = FrmStatement.MsfReport
+        g.Row = RowOf(g, 12, "SA2")
+        Assert.Equal("SA2.jpg", Path.GetFileName(FrmStatement.PhotoPicture.ImageLocation))
+        Assert.Equal(8, FrmStatement.PhotoPicture.Image.Width)
+    End Sub
+
+    <Fact>
     Public Sub StatementIsPrintedAndExported()
         Statement()
         Assert.Contains("RAVI BUILDERS", Printout(Sub() Press(FrmStatement.MsfReport, Keys.Control Or Keys.P), "RAVI BUILDERS"))
