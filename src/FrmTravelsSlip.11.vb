@@ -35,16 +35,16 @@ Partial Public Class FrmTravelsSlip
                 ' Only the text YES, in any case, picks the air-conditioned columns; anything
                 ' else, blank included, uses the ordinary ones.
                 If UCase(Trim(CboAcNonAc.Text)) = "YES" Then
-                    TxtAmount.Text = Val(Trim(.Item("AmountAc", .CurrentRow.Index).Value & ""))
+                    TxtAmount.Text = Val(Trim(.Item("AmountAC", .CurrentRow.Index).Value & ""))
                     TxtDriverBata.Text = Val(Trim(.Item("DriverBata", .CurrentRow.Index).Value & ""))
-                    TxtOilKM.Text = Val(Trim(.Item("OilKm", .CurrentRow.Index).Value & ""))
+                    TxtOilKM.Text = Val(Trim(.Item("OilKM", .CurrentRow.Index).Value & ""))
                     TxtRateKM.Text = Val(Trim(.Item("RatePerKMAc", .CurrentRow.Index).Value & ""))
                     TxtExAmtKM.Text = Val(Trim(.Item("ExAmtAcPerKM", .CurrentRow.Index).Value & ""))
                     TxtExAmtHrs.Text = Val(Trim(.Item("ExAmtAcPerHrs", .CurrentRow.Index).Value & ""))
                 Else
-                    TxtAmount.Text = Val(Trim(.Item("AmountNonAc", .CurrentRow.Index).Value & ""))
+                    TxtAmount.Text = Val(Trim(.Item("AmountNonAC", .CurrentRow.Index).Value & ""))
                     TxtDriverBata.Text = Val(Trim(.Item("DriverBata", .CurrentRow.Index).Value & ""))
-                    TxtOilKM.Text = Val(Trim(.Item("OilKm", .CurrentRow.Index).Value & ""))
+                    TxtOilKM.Text = Val(Trim(.Item("OilKM", .CurrentRow.Index).Value & ""))
                     TxtRateKM.Text = Val(Trim(.Item("RatePerKMNonAc", .CurrentRow.Index).Value & ""))
                     TxtExAmtKM.Text = Val(Trim(.Item("ExAmtNonAcPerKM", .CurrentRow.Index).Value & ""))
                     TxtExAmtHrs.Text = Val(Trim(.Item("ExAmtNonAcPerHrs", .CurrentRow.Index).Value & ""))
@@ -53,7 +53,7 @@ Partial Public Class FrmTravelsSlip
                 TxtWaitAmtHrs.Text = Val(Trim(.Item("WaitingAmtPerHrs", .CurrentRow.Index).Value & ""))
                 TxtStartAmt.Text = Val(Trim(.Item("StartAmt", .CurrentRow.Index).Value & ""))
                 TxtFreeHrs.Text = Val(Trim(.Item("FreeHours", .CurrentRow.Index).Value & ""))
-                TxtKM.Text = Val(Trim(.Item("Km", .CurrentRow.Index).Value & ""))
+                TxtKM.Text = Val(Trim(.Item("KM", .CurrentRow.Index).Value & ""))
                 TxtTime.Text = Val(Trim(.Item("FreeHours", .CurrentRow.Index).Value & ""))
                 RateCode = Val(Trim(.Item("RateCode", .CurrentRow.Index).Value & ""))
                 DataAdd.Visible = False
@@ -78,17 +78,17 @@ Partial Public Class FrmTravelsSlip
     Private Sub Details()
         With DataSearch
             If UCase(Trim(CboAcNonAc.Text)) = "YES" Then
-                TxtAmount.Text = Val(Trim(.Item("AmountAc", RowSet).Value & ""))
+                TxtAmount.Text = Val(Trim(.Item("AmountAC", RowSet).Value & ""))
                 TxtDriverBata.Text = Val(Trim(.Item("DriverBata", RowSet).Value & ""))
-                TxtOilKM.Text = Val(Trim(.Item("OilKm", RowSet).Value & ""))
+                TxtOilKM.Text = Val(Trim(.Item("OilKM", RowSet).Value & ""))
                 TxtRateKM.Text = Val(Trim(.Item("RatePerKMAc", RowSet).Value & ""))
                 TxtExAmtKM.Text = Val(Trim(.Item("ExAmtAcPerKM", RowSet).Value & ""))
                 TxtExAmtHrs.Text = Val(Trim(.Item("ExAmtAcPerHrs", RowSet).Value & ""))
 
             Else
-                TxtAmount.Text = Val(Trim(.Item("AmountNonAc", RowSet).Value & ""))
+                TxtAmount.Text = Val(Trim(.Item("AmountNonAC", RowSet).Value & ""))
                 TxtDriverBata.Text = Val(Trim(.Item("DriverBata", RowSet).Value & ""))
-                TxtOilKM.Text = Val(Trim(.Item("OilKm", RowSet).Value & ""))
+                TxtOilKM.Text = Val(Trim(.Item("OilKM", RowSet).Value & ""))
                 TxtRateKM.Text = Val(Trim(.Item("RatePerKMNonAc", RowSet).Value & ""))
                 TxtExAmtKM.Text = Val(Trim(.Item("ExAmtNonAcPerKM", RowSet).Value & ""))
                 TxtExAmtHrs.Text = Val(Trim(.Item("ExAmtNonAcPerHrs", RowSet).Value & ""))
@@ -97,7 +97,7 @@ Partial Public Class FrmTravelsSlip
             TxtStartAmt.Text = Val(Trim(.Item("StartAmt", RowSet).Value & ""))
             TxtWaitAmtHrs.Text = Val(Trim(.Item("WaitingAmtPerHrs", RowSet).Value & ""))
             TxtFreeHrs.Text = Val(Trim(.Item("FreeHours", RowSet).Value & ""))
-            TxtKM.Text = Val(Trim(.Item("Km", RowSet).Value & ""))
+            TxtKM.Text = Val(Trim(.Item("KM", RowSet).Value & ""))
             TxtTime.Text = Val(Trim(.Item("FreeHours", RowSet).Value & ""))
             RateCode = Val(Trim(.Item("RateCode", RowSet).Value & ""))
             ' The total counts only fixed amounts, not per-km or per-hour rates. For example 1500

@@ -23,7 +23,7 @@ Partial Public Class FrmTravelsSlip
                     End While
                     Rs.Close()
                     TxtAdvance_KeyDown(TxtAdvance, E1)
-                    If Trim(.Item("drivername", CurRowId).Value & "") = "" Or Val(Trim(.Item("drivercode", CurRowId).Value & "")) = 0 Then CboDriver.Focus() Else CboDriver.Text = Trim(.Item("Drivername", CurRowId).Value) & "`" & Val(Trim(.Item("drivercode", CurRowId).Value))
+                    If Trim(.Item("DriverName", CurRowId).Value & "") = "" Or Val(Trim(.Item("DriverCode", CurRowId).Value & "")) = 0 Then CboDriver.Focus() Else CboDriver.Text = Trim(.Item("DriverName", CurRowId).Value) & "`" & Val(Trim(.Item("DriverCode", CurRowId).Value))
                     FrameView.Visible = False
                 End If
             ElseIf e.KeyCode = Keys.P And e.Modifiers = Keys.Control Then
@@ -110,7 +110,7 @@ Partial Public Class FrmTravelsSlip
                             lines(1) = LSet(Trim(.Item("StartDateTime", Count).Value & ""), 36)
                             PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                             lines(0) = LSet("TIME TO", 11)
-                            lines(1) = LSet(Trim(.Item("ENDDateTime", Count).Value & ""), 36)
+                            lines(1) = LSet(Trim(.Item("EndDateTime", Count).Value & ""), 36)
                             PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                             lines(0) = LSet("PLACE FROM", 11)
                             lines(1) = LSet(Trim(.Item("StartPlace", Count).Value & ""), 36)
@@ -123,10 +123,10 @@ Partial Public Class FrmTravelsSlip
                             Else
                                 lines(0) = LSet(Trim((.Item("OrderNo", Count).Value & "")), 11)
                             End If
-                            lines(1) = LSet(Format(Val(Trim(.Item("TOTAL", Count).Value & "")), "0.00"), 12) & "  ADVANCE : " & RSet(IIf(Val(Trim(.Item("ADVANCE", Count).Value & "")) = 0, "NIL", Format(Val(Trim(.Item("ADVANCE", Count).Value & "")), "0.00")), 12)
+                            lines(1) = LSet(Format(Val(Trim(.Item("Total", Count).Value & "")), "0.00"), 12) & "  ADVANCE : " & RSet(IIf(Val(Trim(.Item("ADVANCE", Count).Value & "")) = 0, "NIL", Format(Val(Trim(.Item("ADVANCE", Count).Value & "")), "0.00")), 12)
                             PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                             lines(0) = LSet("CUSTOMER", 11)
-                            lines(1) = LSet(Trim(.Item("CUSNAME", Count).Value & ""), 36)
+                            lines(1) = LSet(Trim(.Item("CusName", Count).Value & ""), 36)
                             PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                             lines(0) = LSet("CELL NO", 11)
                             lines(1) = LSet(Trim(.Item("Cell", Count).Value & ""), 36)
@@ -197,7 +197,7 @@ Partial Public Class FrmTravelsSlip
                                 lines(1) = LSet(Trim(.Item("StartDateTime", Count).Value & ""), 36)
                                 PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                                 lines(0) = LSet("TIME TO", 11)
-                                lines(1) = LSet(Trim(.Item("ENDDateTime", Count).Value & ""), 36)
+                                lines(1) = LSet(Trim(.Item("EndDateTime", Count).Value & ""), 36)
                                 PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                                 lines(0) = LSet("PLACE FROM", 11)
                                 lines(1) = LSet(Trim(.Item("StartPlace", Count).Value & ""), 36)
@@ -211,11 +211,11 @@ Partial Public Class FrmTravelsSlip
                                 Else
                                     lines(0) = LSet(Trim((.Item("OrderNo", Count).Value & "")), 11)
                                 End If
-                                lines(1) = LSet(Format(Val(Trim(.Item("TOTAL", Count).Value & "")), "0.00"), 12) & "  ADVANCE : " & RSet(IIf(Val(Trim(.Item("ADVANCE", Count).Value & "")) = 0, "NIL", Format(Val(Trim(.Item("ADVANCE", Count).Value & "")), "0.00")), 12)
+                                lines(1) = LSet(Format(Val(Trim(.Item("Total", Count).Value & "")), "0.00"), 12) & "  ADVANCE : " & RSet(IIf(Val(Trim(.Item("ADVANCE", Count).Value & "")) = 0, "NIL", Format(Val(Trim(.Item("ADVANCE", Count).Value & "")), "0.00")), 12)
 
                                 PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                                 lines(0) = LSet("CUSTOMER", 11)
-                                lines(1) = LSet(Trim(.Item("CUSNAME", Count).Value & ""), 36)
+                                lines(1) = LSet(Trim(.Item("CusName", Count).Value & ""), 36)
                                 PrintLine(1, Chr(27) + "G" + lines(0) + ": " + Trim(lines(1)) + Chr(27) + "H")
                                 lines(0) = LSet("CELL NO", 11)
                                 lines(1) = LSet(Trim(.Item("Cell", Count).Value & ""), 36)

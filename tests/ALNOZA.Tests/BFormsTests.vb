@@ -259,17 +259,34 @@ Public Class BFormsTests
         Assert.Contains("Invalid Amount", Dialogs.Seen)
     End Sub
 
-    <Fact>
-    Public Sub SlipViewPrintsDriverSlip80Columns()
-        Dim f As FrmTravelsSlip = OpenSlipWithOrder()
+    ''' <summary>The slip view (VIEW) listing the seeded booking's start day, its row current.</summary>
+    Private Function ViewSlips(ByVal f As FrmTravelsSlip) As FrmTravelsSlip
         Click(f.CmdView)
         f.CboType.Text = "Start" : f.CboAcNonAcE.Text = "YES" ' the view opens on NO (non-AC); the seeded booking is AC
         f.DtpFrDate.Value = New Date(2026, 12, 20) : f.DtpToDate.Value = New Date(2026, 12, 20)
         Press(f.DtpToDate, Keys.Enter)
         Assert.Equal("OR1-A1", f.DataProduct.Item("OrderNo", 0).Value & "")
+        f.DataProduct.CurrentCell = f.DataProduct.Item(0, 0)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub SlipViewRowLoadsItsOrder()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        PickCounter(App.FrmTravelsSlip.CboCashCounter)
+        Dim f As FrmTravelsSlip = ViewSlips(App.FrmTravelsSlip)
+        Press(f.DataProduct, Keys.Enter)
+        Assert.False(f.FrameView.Visible)
+        Assert.Equal("OR1-A1", f.CboOrderNo.Text)
+        Assert.Equal("SELVAM`5", f.CboDriver.Text)
+        Assert.Equal(2400.0, Val(f.TxtTotal.Text))
+    End Sub
+
+    <Fact>
+    Public Sub SlipViewPrintsDriverSlip80Columns()
+        Dim f As FrmTravelsSlip = ViewSlips(OpenSlipWithOrder())
         Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
         If IO.File.Exists(file) Then IO.File.Delete(file)
-        f.DataProduct.CurrentCell = f.DataProduct.Item(0, 0)
         Answer("Yes")
         Press(f.DataProduct, Keys.Control Or Keys.P)
         Dim text As String = IO.File.ReadAllText(file)
@@ -277,6 +294,49 @@ Public Class BFormsTests
         Assert.Contains("TN01AB1111", text)
         Assert.Contains("SELVAM", text)
         Assert.Contains("RAVI KUMAR - 9876543210", text)
+    End Sub
+
+    <Fact>
+    Public Sub SlipViewPrintsDriverSlip40Columns()
+        Dim f As FrmTravelsSlip = ViewSlips(OpenSlipWithOrder())
+        Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Answer("No", "No") ' 40 columns, the current row only
+        Press(f.DataProduct, Keys.Control Or Keys.P)
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Contains("TIME TO    : Dec 20 2026  8:00PM", text)
+        Assert.Contains("OR1        : 2400.00", text)
+        Assert.Contains("CUSTOMER   : RAVI KUMAR", text)
+        Assert.Contains("GANDHI STREET", text)
+    End Sub
+
+    <Fact>
+    Public Sub SlipWithoutOrderTakesItsRateAndIsSaved()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        Press(f.CboProduct, Keys.F1)
+        PickNamed(f.CboProduct, "INNOVA")
+        Press(f.CboProduct, Keys.Enter)
+        PickNamed(f.CboSubProduct, "TN01AB1111")
+        PickNamed(f.CmbParty, "RAVI KUMAR")
+        Press(f.CmbParty, Keys.Enter)
+        Press(f.CboDriver, Keys.F1)
+        PickNamed(f.CboDriver, "SELVAM")
+        Press(f.CboDriver, Keys.Enter)
+        Press(f.CboScheme, Keys.F1)
+        PickNamed(f.CboScheme, "LOCAL")
+        f.CboAcNonAc.Text = "YES"
+        Press(f.CboAcNonAc, Keys.Enter)
+        f.DataSearch.CurrentCell = f.DataSearch.Item(0, 0)
+        Press(f.DataSearch, Keys.Enter)
+        Assert.Equal(2000.0, Val(f.TxtAmount.Text))
+        f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
+        Press(f.TxtHaltAmt, Keys.Enter) ' the total: amount, driver bata and start amount
+        Press(f.TxtAdvance, Keys.Enter)
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
     End Sub
 
     ' ---------- FrmVehicleLogBook and FrmLoadBook ----------
