@@ -233,7 +233,7 @@ Public Class BFormsTests
         Assert.True(Val(f.TxtAdvance.Text) >= 500)
     End Sub
 
-    <Fact(Skip:="Details stops first under Mono at FrmTravelsSlip.11.vb:81-91 and :100 (column names as the select gives them: issue 19)")>
+    <Fact>
     Public Sub SlipRateRowFillsStartAndEndPlaces()
         App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
         Dim f As FrmTravelsSlip = App.FrmTravelsSlip
