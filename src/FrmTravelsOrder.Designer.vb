@@ -1693,6 +1693,7 @@ Partial Class FrmTravelsOrder
         Me.DataProduct.ReadOnly = True
         DataGridViewCellStyle8.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DataProduct.RowsDefaultCellStyle = DataGridViewCellStyle8
+        Me.DataProduct.RowTemplate.Height = 24
         Me.DataProduct.Size = New System.Drawing.Size(976, 395)
         Me.DataProduct.TabIndex = 296
         '

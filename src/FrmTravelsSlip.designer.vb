@@ -332,6 +332,7 @@ Partial Class FrmTravelsSlip
         Me.DataProduct.ReadOnly = True
         DataGridViewCellStyle13.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DataProduct.RowsDefaultCellStyle = DataGridViewCellStyle13
+        Me.DataProduct.RowTemplate.Height = 24
         Me.DataProduct.Size = New System.Drawing.Size(976, 395)
         Me.DataProduct.TabIndex = 296
         '

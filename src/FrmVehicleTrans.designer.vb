@@ -1162,6 +1162,7 @@ Partial Class FrmVehicleTrans
         Me.DataProduct.ReadOnly = True
         DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DataProduct.RowsDefaultCellStyle = DataGridViewCellStyle3
+        Me.DataProduct.RowTemplate.Height = 24
         Me.DataProduct.Size = New System.Drawing.Size(1002, 433)
         Me.DataProduct.TabIndex = 268
         '

@@ -178,6 +178,7 @@ Public Class BFormsTests
         Click(f.cmdViewE)
         Assert.Equal("OR1-A1", f.DataProduct.Item("OrderNo", 0).Value & "")
         Assert.Equal(500.0, CDbl(f.DataProduct.Item("ADVANCE", 0).Value))
+        Assert.True(Inked(f.DataProduct, 0, "OrderNo"))
         Press(f.DataProduct, Keys.Escape)
         Assert.False(f.FrameView.Visible)
     End Sub
@@ -299,6 +300,7 @@ Public Class BFormsTests
         f.DtpFrDate.Value = New Date(2026, 12, 20) : f.DtpToDate.Value = New Date(2026, 12, 20)
         Press(f.DtpToDate, Keys.Enter)
         Assert.Equal("OR1-A1", f.DataProduct.Item("OrderNo", 0).Value & "")
+        Assert.True(Inked(f.DataProduct, 0, "OrderNo"))
         f.DataProduct.CurrentCell = f.DataProduct.Item(0, 0)
         Return f
     End Function

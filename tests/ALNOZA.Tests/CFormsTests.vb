@@ -351,6 +351,7 @@ Public Class CFormsTests
         Assert.Equal(2, CInt(Scalar(BACKDB, "select count(*)" & sheet)))
         Assert.Equal(150.0, CDbl(Scalar(BACKDB, "select VehAmount" & sheet & " and Remarks='FIRST'")))
         Dim r As DataGridViewRow = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells("Remarks").Value & "" = "SECOND")
+        Assert.True(Inked(f.DataProduct, r.Index, "Vehicle"))
         f.DataProduct.CurrentCell = r.Cells("Remarks")
         Press(f.DataProduct, Keys.Delete)
         Assert.Equal(1, CInt(Scalar(BACKDB, "select count(*)" & sheet)))
