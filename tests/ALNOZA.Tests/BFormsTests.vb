@@ -317,14 +317,19 @@ Public Class BFormsTests
         Assert.Equal(2400.0, Val(f.TxtTotal.Text))
     End Sub
 
-    <Fact>
-    Public Sub SlipViewPrintsDriverSlip80Columns()
+    ''' <summary>The driver slip file that Ctrl+P on the slip view writes, its questions answered so.</summary>
+    Private Function SlipPrintout(ByVal ParamArray answers() As String) As String
         Dim f As FrmTravelsSlip = ViewSlips(OpenSlipWithOrder())
         Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
         If IO.File.Exists(file) Then IO.File.Delete(file)
-        Answer("Yes")
+        Answer(answers)
         Press(f.DataProduct, Keys.Control Or Keys.P)
-        Dim text As String = IO.File.ReadAllText(file)
+        Return IO.File.ReadAllText(file)
+    End Function
+
+    <Fact>
+    Public Sub SlipViewPrintsDriverSlip80Columns()
+        Dim text As String = SlipPrintout("Yes")
         Assert.Contains("Order Driver Slip Report", text)
         Assert.Contains("TN01AB1111", text)
         Assert.Contains("SELVAM", text)
@@ -333,12 +338,7 @@ Public Class BFormsTests
 
     <Fact>
     Public Sub SlipViewPrintsDriverSlip40Columns()
-        Dim f As FrmTravelsSlip = ViewSlips(OpenSlipWithOrder())
-        Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Answer("No", "No") ' 40 columns, the current row only
-        Press(f.DataProduct, Keys.Control Or Keys.P)
-        Dim text As String = IO.File.ReadAllText(file)
+        Dim text As String = SlipPrintout("No", "No") ' 40 columns, the current row only
         Assert.Contains("TIME TO    : Dec 20 2026  8:00PM", text)
         Assert.Contains("OR1        : 2400.00", text)
         Assert.Contains("CUSTOMER   : RAVI KUMAR", text)
