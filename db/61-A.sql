@@ -7,8 +7,8 @@ GO
 -- the editor's stamp FrmFinanceLoanMaster's edit writes
 ALTER TABLE FinanceLoanMaster ADD EdiStaff numeric(18,0), Edidated datetime, Editime varchar(20)
 GO
-INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'VEHICLES', 'N')
-INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (1, 'CRUSHER', 'Y')
+INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (2, 'VEHICLES', 'N')
+INSERT INTO Project (ProjectCode, ProjectName, Active) VALUES (26, 'CRUSHER', 'Y')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('FINANCECODE', 901, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('CASHCODE', 902, '')
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('VOUCHERACCODE', 903, '')
@@ -60,15 +60,15 @@ INSERT INTO FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Am
   VALUES (502, '11/May/2026', 'AG100', 1, 'FP1', 10000, 2, 2, '2627', 612, 'I', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA1', 1, '05/Jan/2027', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 11, '2627', 1, '10:00:00', 'N')
+  VALUES ('SA1', 1, '05/Jan/2027', 501, 621, 2, 2, 2, 1000, 1000, 2000, 100, 5, 2100, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 26, 11, '2627', 1, '10:00:00', 'N')
 INSERT INTO Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Pieces, Weight, NetWeight, Rate, MRP, Amount, Tax, TaxPer, Total, Metal, BillType, RecIss,
   Branch, VehicleNo, Hold, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES ('SA2', 2, '07/Jan/2027', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 1, 12, '2627', 1, '11:00:00', 'N')
+  VALUES ('SA2', 2, '07/Jan/2027', 501, 621, 3, 3, 3, 1000, 1000, 3000, 540, 18, 3540, 'O', 'SA', 'I', 1, 'TN59AB1234', 'C', 26, 12, '2627', 1, '11:00:00', 'N')
 INSERT INTO Collection (CusCode, RDate, BillDate, BillNo, BType, Amount, RefNo, RecIssNo, YearControl, EntryPoint, RecIss, UpStaff, UpTime, De)
   VALUES (501, '10/Jan/2027', '10/Jan/2027', 'CR1', 'CASH', 2000, 13, 1, '2627', 'CASH RECEIPT', 'R', 1, '12:00:00', 'N')
 INSERT INTO DPurchase (CusCode, RDate, BillNo, RecIssNo, SubCode, Pieces, Rate, Amount, Tax, TaxPer, Total, ConvertString, EntryPoint, BillType, BType, Flag,
   RecIss, Branch, ProjectCode, RefNo, YearControl, UpStaff, UpTime, De)
-  VALUES (501, '09/Jan/2027', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 1, 14, '2627', 1, '12:30:00', 'N')
+  VALUES (501, '09/Jan/2027', 'PU1', 1, 621, 1, 500, 500, 25, 5, 525, '', 'PURCHASE', 'DR', 'DR', 'P', 'R', 1, 26, 14, '2627', 1, '12:30:00', 'N')
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)
   VALUES ('TB1', 1, '05/Apr/2026', 504, 611, 1000, 1100, 90, 2250, 0, 100, 0, 'MADURAI', 21, '2627', 'N')
 INSERT INTO TravelsBill (BillNo, RecIssNo, RDate, DriverCode, SubCode, FrKm, ToKm, OilRate, OilAmt, WaitingAmt, TollGateAmt, ExAmount, EndPlace, RefNo, YearControl, De)

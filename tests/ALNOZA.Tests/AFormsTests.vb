@@ -291,7 +291,7 @@ Public Class AFormsTests
         Dim f = FrmVoucher
         Click(f.CmdAdd)
         f.DtpTranDate.Value = New Date(2027, 1, 20) : f.DtpFrdate.Value = New Date(2027, 3, 31)
-        Pick(f.cboVoucher, "903") : Pick(f.CboBranch, "1") : Pick(f.cboProject, "1")
+        Pick(f.cboVoucher, "903") : Pick(f.CboBranch, "1") : Pick(f.cboProject, "26")
         f.TxtAmount.Text = "500" : f.TxtQty.Text = "2" : f.TxtRemarks.Text = "DIWALI"
         If party Then Press(f.CmbParty, Keys.F1) : Pick(f.CmbParty, "501") Else f.CmbParty.Text = ""
     End Sub

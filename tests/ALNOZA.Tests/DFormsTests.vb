@@ -360,6 +360,27 @@ Public Class DFormsTests
     End Function
 
     <Fact>
+    Public Sub PurchaseProductionLedgerOpensWithTheEarlierPurchases()
+        Dim f = OpenPurchaseProduction()
+        f.DtpDate.Value = New Date(2026, 12, 6)
+        Pick(f.CboSubProduct, "29")
+        f.TxtQty.Text = "12" : f.TxtRate.Text = "400" : f.TxtAmount.Text = "4800"
+        f.CboConSup.Text = "VELU" : f.CboSalesMan.Text = "KUMAR AGENT" : f.CboVehicle.Text = "TN59XY0001"
+        f.CboVehicleName.Text = "SRI MURUGAN" : f.CboDriver.Text = "RAMU" : f.CboDriverCellNo.Text = "9800000999"
+        Click(f.CmdSave)
+        f.CheckBox1.Checked = True
+        Click(f.CmdOk)
+        Assert.Contains("Success", Dialogs.Seen)
+        Dialogs.Answers.Enqueue("No")
+        Press(f.CmbPartyV, Keys.F1)
+        Pick(f.CmbPartyV, "701")
+        f.DtpFrDate.Value = New Date(2026, 12, 10) : f.DtpToDate.Value = Tod
+        Click(f.CmdView)
+        Dim g = f.MsfView
+        Assert.Equal(24800.0, Val(g(RowOf(g, "Description", "Opening Balance"), "Credit") & "")) ' 20000 of 05/Dec and 4800 of 06/Dec
+    End Sub
+
+    <Fact>
     Public Sub PurchaseProductionPrintsTheLedger()
         Dim g As Control = PartyLedger().MsfView
         Assert.NotNull(Printout(Sub() Press(g, Keys.Control Or Keys.P)))

@@ -61,7 +61,7 @@ Public Class FFormsTests
     <Fact>
     Public Sub DaySummaryCashFollowsTheChosenProjects()
         Login()
-        Main("update Project set Active='Y' where ProjectCode=26") ' a second active project to choose
+        Main("update Project set Active='Y' where ProjectCode=2") ' a second active project to choose
         MainForm.MnuDaySummary_Click(MainForm.MnuDaySummary, EventArgs.Empty)
         FrmDaySummary.DtpFrDate.Value = Fr : FrmDaySummary.DtpToDate.Value = Tod
         ' only VEHICLES ticked (not ALL): the receipt and payment of project CRUSHER drop out of the cash rows
