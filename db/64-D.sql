@@ -18,6 +18,8 @@ INSERT INTO PurRateMaster (RateCode, CusCode, SubCode, Rate, Active) VALUES (1, 
 INSERT INTO ParamControl (ParamCode, ParamLong, ParamText) VALUES ('KATTISUBPROCODE', 0, '29')
 INSERT INTO Customer (CusCode, CusName, Category, AgentCode, de) VALUES (714, 'CLERK', 'STAFF', 505, 'N')
 INSERT INTO Operator (Oper_Code, OperName, CusCode) VALUES (2, 'CLERK', 714)
+INSERT INTO Customer (CusCode, CusName, Category, AgentCode, de) VALUES (715, 'ADMIN', 'STAFF', 505, 'N')
+UPDATE Operator SET CusCode = 715 WHERE Oper_Code = 1
 INSERT INTO SecurityMast (Oper_Code, ControlCode, visible, Access, Active) VALUES (1, 'SK20', 'Y', 'Y', 'Y')
 GO
 USE ALNOZATRAN2627

@@ -218,7 +218,6 @@ Public Class DFormsTests
     ' FrmDailyProduction
     Private Shared Function OpenDailyProduction() As FrmDailyProduction
         LoginShown()
-        UserCode = 2 ' the clerk, whose staff record names the supervisor
         MainForm.MnuDailyProduction_Click(MainForm.MnuDailyProduction, EventArgs.Empty)
         Dim f = FrmDailyProduction
         Click(f.CmdAdd)
@@ -246,6 +245,7 @@ Public Class DFormsTests
         Next
         Click(f.CmdSave)
         Assert.Contains("Success", Dialogs.Seen)
+        Assert.True(Num(TRANDB, "select count(*) from DPurchase where SalesMan=505") > 0) ' the supervisor of ADMIN's staff record
         Assert.Equal(40.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=29 and RecIss='R'"))
         Assert.Equal(20.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=29 and RecIss='I'"))
         Assert.Equal(80.0, Num(TRANDB, "select sum(Pieces) from InventoryTrans where OrderNo='DAY' and SubCode=27 and RecIss='R'"))
