@@ -156,7 +156,7 @@ L0:
             StrColumn = StrColumn & "upstaff,"
             StrInsert = StrInsert & "" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
             StrColumn = StrColumn & "uptime,"
-            ' The time is built from unpadded parts, so 9:05:07 is stored as 9:5:7.
+            ' The time is built from unpadded parts, so 9:05:07 is written as 9:5:7.
             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
             StrColumn = StrColumn & "edi,"
             StrInsert = StrInsert & "'N',"

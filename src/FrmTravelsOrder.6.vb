@@ -189,7 +189,7 @@ Partial Public Class FrmTravelsOrder
             StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & Val(BOOKNO) & ","
             StrColumn = StrColumn & "updated," : StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
             StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
-            ' Hour, minute and second are not zero-padded, so 9:05:03 is stored as 9:5:3.
+            ' Hour, minute and second are not zero-padded, so 9:05:03 is written as 9:5:3.
             StrColumn = StrColumn & "uptime," : StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
             StrColumn = StrColumn & "edi," : StrInsert = StrInsert & "'N',"
             StrColumn = StrColumn & "de" : StrInsert = StrInsert & "'N'"

@@ -228,7 +228,7 @@ Partial Public Class FrmTravelsSlip
                     StrColumn = StrColumn & "upstaff,"
                     StrInsert = StrInsert & "" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                     StrColumn = StrColumn & "uptime,"
-                    ' The parts of the time are not zero-padded. For example, 9:05:07 is stored as
+                    ' The parts of the time are not zero-padded. For example, 9:05:07 is written as
                     ' 9:5:7.
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                     StrColumn = StrColumn & "edi,"

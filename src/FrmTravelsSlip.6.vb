@@ -276,7 +276,7 @@ Partial Public Class FrmTravelsSlip
             StrColumn = StrColumn & "upstaff,"
             StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
             StrColumn = StrColumn & "uptime,"
-            ' The time parts are not zero-padded, so 9:05:07 is stored as "9:5:7".
+            ' The time parts are not zero-padded, so 9:05:07 is written as "9:5:7".
             StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
             StrColumn = StrColumn & "edi,"
             StrInsert = StrInsert & "'N',"

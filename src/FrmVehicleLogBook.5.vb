@@ -128,7 +128,7 @@ Partial Public Class FrmVehicleLogBook
                 LogCollection += "upstaff,"
                 LogValues += Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                 LogCollection += "uptime,"
-                ' uptime is not zero-padded, so 9:05:03 is stored as 9:5:3.
+                ' uptime is not zero-padded, so 9:05:03 is written as 9:5:3.
                 LogValues += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 LogCollection += "edi,"
                 LogValues += "'N',"

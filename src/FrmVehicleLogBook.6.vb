@@ -174,7 +174,7 @@ Partial Public Class FrmVehicleLogBook
                 Vals = Vals & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
 
                 Flds = Flds & "uptime,"
-                ' The parts are not zero-padded, so 9:05:03 is stored as 9:5:3.
+                ' The parts are not zero-padded, so 9:05:03 is written as 9:5:3.
                 Vals = Vals & "'" & (Now.Hour & ":" & Now.Minute & ":" & Now.Second) & "',"
 
                 Flds = Flds & "edi,"

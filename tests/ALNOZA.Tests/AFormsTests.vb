@@ -159,6 +159,7 @@ Public Class AFormsTests
         Assert.Equal("1500.00", g(RowOf(g, 5, "BALANCE"), 10))
         Assert.True(RowOf(g, 19, "SALES") > 0)
         Assert.True(RowOf(g, 19, "COLLECTION") > 0)
+        Assert.Equal("10:00 AM", g(RowOf(g, 12, "SA1"), 2)) ' the entry time
     End Sub
 
     <Fact>

@@ -95,6 +95,7 @@ Public Class BFormsTests
         Dim text As String = IO.File.ReadAllText(file)
         Assert.Contains(no, text)
         Assert.Contains("RAVI KUMAR", text)
+        Assert.Contains(Space(5) & Format(CDate(Tran("select uptime from TravelsOrder where OrderNo='" & no & "'")), "HH:mm") & Space(2), text) ' the entry time
     End Sub
 
     <Fact>
@@ -110,6 +111,7 @@ Public Class BFormsTests
         Dim text As String = PdfText(before, "Contact No : ", "Billno: " & billNo, "OrdNo: " & no, "RAVI KUMAR")
         Assert.Contains("RAVI KUMAR", text)
         Assert.Matches("Total Amount +2400", text) ' the amounts' column (x=600) on the page
+        Assert.Contains(Format(CDate(Tran("select uptime from TravelsOrder where OrderNo='" & no & "'")), "HH:mm"), text) ' the entry time
     End Sub
 
     <Fact>

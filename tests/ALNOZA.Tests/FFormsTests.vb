@@ -278,6 +278,13 @@ Public Class FFormsTests
     End Sub
 
     <Fact>
+    Public Sub SalesRegisterShowsTheEntryTime()
+        SalesRegister(New Date(2027, 1, 5))
+        Dim g = FrmSalesRegisterQ.MsfReport
+        Assert.Equal("05/01/2027 10:00:00 AM", g.Item(RowOf(g, 15, "SA1"), 1))
+    End Sub
+
+    <Fact>
     Public Sub SalesRegisterOpensTheBill()
         SalesRegister(Fr)
         Dim g = FrmSalesRegisterQ.MsfReport
