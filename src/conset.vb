@@ -248,6 +248,19 @@ Public Module conset
         If Type.GetType("Mono.Runtime") IsNot Nothing Then g.PageUnit = GraphicsUnit.Point : g.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
     End Sub
 
+    ''' <summary>For DataBindingComplete of the travels forms' bound lists. Mono's DataGridView, its current cell once on
+    ''' the new-row line, begins a new row (AddNew) and keeps it begun when the cell leaves the line and when the grid is
+    ''' bound again: the next list then gets no new-row line of its own, and its last row stands as one (drawn with "*",
+    ''' read empty). Bound so (no more rows than the list), the grid ends that row here as .NET does: its last row made
+    ''' current and the edit cancelled, which puts the line back and moves onto it (while binding, Mono begins no new row
+    ''' there), then its first row current as binding leaves it.</summary>
+    Public Sub EndNewRow(ByVal g As DataGridView)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse g.Rows.Count = 0 OrElse g.Rows.Count > g.BindingContext(g.DataSource, g.DataMember).Count Then Exit Sub
+        g.CurrentCell = g.Item(0, g.Rows.Count - 1)
+        g.CancelEdit()
+        g.CurrentCell = g.Item(0, 0)
+    End Sub
+
     ' Security over SecurityMast
     Private Function Allowed(ByVal code As String, ByVal oper As Double, ByVal column As String) As Boolean
         Dim cmd As New SqlCommand("select count(*) from SecurityMast where ControlCode=@code and Oper_Code=@oper and " & column & "='Y' and isnull(Active,'')<>'N'", MainCon)

@@ -213,6 +213,19 @@ Public Class BFormsTests
         Assert.Equal("VELLORE", f.CboEndPlace.Text)
     End Sub
 
+    <Fact>
+    Public Sub OrderSecondBookingTakesItsRate()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 9, 6, 0, 0))
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        TypeBooking(f, New Date(2027, 1, 10, 6, 0, 0), "SIVA STORES")
+        Assert.Equal(2000.0, Val(f.TxtAmount.Text))
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='10/Jan/2027' and RateCode=1")))
+    End Sub
+
     ' ---------- FrmTravelsSlip ----------
 
     Private Function OpenSlipWithOrder() As FrmTravelsSlip
@@ -345,11 +358,8 @@ Public Class BFormsTests
         Assert.Contains("GANDHI STREET", text)
     End Sub
 
-    <Fact>
-    Public Sub SlipWithoutOrderTakesItsRateAndIsSaved()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+    ''' <summary>A slip without an order typed in up to the advance: vehicle, party, driver, scheme, AC rate picked from the rate list, places.</summary>
+    Private Sub TypeSlip(ByVal f As FrmTravelsSlip)
         Press(f.CboProduct, Keys.F1)
         PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
@@ -369,9 +379,40 @@ Public Class BFormsTests
         f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
         Press(f.TxtHaltAmt, Keys.Enter) ' the total: amount, driver bata and start amount
         Press(f.TxtAdvance, Keys.Enter)
+    End Sub
+
+    <Fact>
+    Public Sub SlipWithoutOrderTakesItsRateAndIsSaved()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        TypeSlip(f)
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
+    End Sub
+
+    <Fact>
+    Public Sub SecondSlipWithoutOrderTakesItsRate()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        TypeSlip(f)
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        TypeSlip(f) ' the rate list bound again (issue 23)
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(2, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
+    End Sub
+
+    <Fact>
+    Public Sub SlipViewKeepsItsRowAfterEnter()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        PickCounter(App.FrmTravelsSlip.CboCashCounter)
+        Dim f As FrmTravelsSlip = ViewSlips(App.FrmTravelsSlip)
+        Press(f.DataProduct, Keys.Enter) ' the last row's order loaded; the cell moves down onto the new-row line
+        ViewSlips(f) ' listed again (issue 23): the row still reads OR1-A1 and is painted
     End Sub
 
     ' ---------- FrmVehicleLogBook and FrmLoadBook ----------
