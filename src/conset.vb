@@ -253,9 +253,13 @@ Public Module conset
     ''' bound again: the next list then gets no new-row line of its own, and its last row stands as one (drawn with "*",
     ''' read empty). Bound so (no more rows than the list), the grid ends that row here as .NET does: its last row made
     ''' current and the edit cancelled, which puts the line back and moves onto it (while binding, Mono begins no new row
-    ''' there), then its first row current as binding leaves it.</summary>
+    ''' there), then its first row current as binding leaves it. The cell leaving the line, Mono commits the rows it began
+    ''' there (two for one entry) to the table, blank and Added; the list shows the table's filled rows only (Unchanged),
+    ''' so these drop out of it as .NET's cancelled row does and the cell stays on the row it moved to.</summary>
     Public Sub EndNewRow(ByVal g As DataGridView)
-        If Type.GetType("Mono.Runtime") Is Nothing OrElse g.Rows.Count = 0 OrElse g.Rows.Count > g.BindingContext(g.DataSource, g.DataMember).Count Then Exit Sub
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        CType(g.DataSource, DataTable).DefaultView.RowStateFilter = DataViewRowState.Unchanged
+        If g.Rows.Count = 0 OrElse g.Rows.Count > g.BindingContext(g.DataSource, g.DataMember).Count Then Exit Sub
         g.CurrentCell = g.Item(0, g.Rows.Count - 1)
         g.CancelEdit()
         g.CurrentCell = g.Item(0, 0)

@@ -43,8 +43,9 @@ Public Class BFormsTests
         Return App.FrmTravelsOrder
     End Function
 
-    ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list, dates, advance.</summary>
-    Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date, Optional ByVal party As String = "RAVI KUMAR")
+    ''' <summary>A booking typed in up to the balance: vehicle, party, driver, scheme, AC rate picked from the rate list (Enter, or
+    ''' the keys given), dates, advance.</summary>
+    Private Sub TypeBooking(ByVal f As FrmTravelsOrder, ByVal start As Date, Optional ByVal party As String = "RAVI KUMAR", Optional ByVal rateKeys() As Keys = Nothing)
         PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
         PickNamed(f.CboSubProduct, "TN01AB1111")
@@ -57,7 +58,7 @@ Public Class BFormsTests
         f.CboAcNonAc.Text = "YES"
         Press(f.CboAcNonAc, Keys.Enter)
         f.DataSearch.CurrentCell = f.DataSearch.Item(0, 0)
-        Press(f.DataSearch, Keys.Enter)
+        Press(f.DataSearch, If(rateKeys, {Keys.Enter}))
         f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
         f.DtpStartDate.Value = start : Press(f.DtpStartDate, Keys.Enter)
         f.DtpEndDate.Value = start.AddHours(10) : Press(f.DtpEndDate, Keys.Enter)
@@ -226,6 +227,15 @@ Public Class BFormsTests
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='10/Jan/2027' and RateCode=1")))
+    End Sub
+
+    <Fact>
+    Public Sub OrderRateListDownAndUpTakesItsRate()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 11, 6, 0, 0), "SIVA STORES", {Keys.Down, Keys.Up, Keys.Enter}) ' onto the new-row line and back (issue 23)
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='11/Jan/2027' and RateCode=1")))
     End Sub
 
     ' ---------- FrmTravelsSlip ----------
