@@ -248,21 +248,22 @@ Public Module conset
         If Type.GetType("Mono.Runtime") IsNot Nothing Then g.PageUnit = GraphicsUnit.Point : g.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
     End Sub
 
-    ''' <summary>For DataBindingComplete of the travels forms' bound lists. Mono's DataGridView, its current cell once on
-    ''' the new-row line, begins a new row (AddNew) and keeps it begun when the cell leaves the line and when the grid is
-    ''' bound again: the next list then gets no new-row line of its own, and its last row stands as one (drawn with "*",
-    ''' read empty). Bound so (no more rows than the list), the grid ends that row here as .NET does: its last row made
-    ''' current and the edit cancelled, which puts the line back and moves onto it (while binding, Mono begins no new row
-    ''' there), then its first row current as binding leaves it. The cell leaving the line, Mono commits the rows it began
-    ''' there (two for one entry) to the table, blank and Added; the list shows the table's filled rows only (Unchanged),
-    ''' so these drop out of it as .NET's cancelled row does and the cell stays on the row it moved to.</summary>
+    ''' <summary>For DataSourceChanged of the travels forms' bound lists. Mono's DataGridView, its current cell once on
+    ''' the new-row line, begins a new row (AddNew) and keeps it begun (its flag new_row_editing) when the cell leaves the
+    ''' line and when the grid is bound again: the next list then gets no new-row line of its own, and its last row stands
+    ''' as one (drawn with "*", read empty). Unbound (DataSource Nothing, as these forms do before each list), the grid
+    ''' ends that row here as .NET does: the flag cleared and the line that stood for it taken away, so the next binding
+    ''' adds its own. The cell leaving the line, Mono commits the rows it began there (two for one entry) to the table,
+    ''' blank and Added; the list shows the table's filled rows only (Unchanged), so these drop out of it as .NET's
+    ''' cancelled row does and the cell stays on the row it moved to.</summary>
     Public Sub EndNewRow(ByVal g As DataGridView)
         If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
-        CType(g.DataSource, DataTable).DefaultView.RowStateFilter = DataViewRowState.Unchanged
-        If g.Rows.Count = 0 OrElse g.Rows.Count > g.BindingContext(g.DataSource, g.DataMember).Count Then Exit Sub
-        g.CurrentCell = g.Item(0, g.Rows.Count - 1)
-        g.CancelEdit()
-        g.CurrentCell = g.Item(0, 0)
+        If g.DataSource Is Nothing Then
+            GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(g, False)
+            g.AllowUserToAddRows = False : g.AllowUserToAddRows = True
+        Else
+            CType(g.DataSource, DataTable).DefaultView.RowStateFilter = DataViewRowState.Unchanged
+        End If
     End Sub
 
     ' Security over SecurityMast

@@ -219,23 +219,15 @@ Public Class BFormsTests
     <Fact>
     Public Sub OrderSecondBookingTakesItsRate()
         Dim f As FrmTravelsOrder = OpenOrder()
-        TypeBooking(f, New Date(2027, 1, 9, 6, 0, 0))
+        TypeBooking(f, New Date(2027, 1, 9, 6, 0, 0), "RAVI KUMAR", {Keys.Down, Keys.Up, Keys.Enter}) ' onto the new-row line and back
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=1 and StartDate='09/Jan/2027' and RateCode=1")))
         TypeBooking(f, New Date(2027, 1, 10, 6, 0, 0), "SIVA STORES")
         Assert.Equal(2000.0, Val(f.TxtAmount.Text))
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='10/Jan/2027' and RateCode=1")))
-    End Sub
-
-    <Fact>
-    Public Sub OrderRateListDownAndUpTakesItsRate()
-        Dim f As FrmTravelsOrder = OpenOrder()
-        TypeBooking(f, New Date(2027, 1, 11, 6, 0, 0), "SIVA STORES", {Keys.Down, Keys.Up, Keys.Enter}) ' onto the new-row line and back (issue 23)
-        Answer("Yes", "No")
-        Press(f.TxtBalance, Keys.Enter)
-        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='11/Jan/2027' and RateCode=1")))
     End Sub
 
     ' ---------- FrmTravelsSlip ----------
