@@ -255,7 +255,8 @@ Public Module conset
     ''' ends that row here as .NET does: the flag cleared and the line that stood for it taken away, so the next binding
     ''' adds its own. The cell leaving the line, Mono commits the rows it began there (two for one entry) to the table,
     ''' blank and Added; the list shows the table's filled rows only (Unchanged), so these drop out of it as .NET's
-    ''' cancelled row does and the cell stays on the row it moved to.</summary>
+    ''' cancelled row does and the cell stays on the row it moved to. The row begun there is entered (RowEnter) as a list
+    ''' row, not as the line .NET's forms skip: its numbers read 0, not DBNull, so the forms' previews of it don't stop.</summary>
     Public Sub EndNewRow(ByVal g As DataGridView)
         If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
         If g.DataSource Is Nothing Then
@@ -263,6 +264,9 @@ Public Module conset
             g.AllowUserToAddRows = False : g.AllowUserToAddRows = True
         Else
             CType(g.DataSource, DataTable).DefaultView.RowStateFilter = DataViewRowState.Unchanged
+            For Each c As DataColumn In CType(g.DataSource, DataTable).Columns
+                If c.DataType Is GetType(Decimal) Or c.DataType Is GetType(Double) Or c.DataType Is GetType(Integer) Then c.DefaultValue = 0
+            Next
         End If
     End Sub
 

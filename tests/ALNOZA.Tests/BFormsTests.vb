@@ -363,7 +363,7 @@ Public Class BFormsTests
     End Sub
 
     ''' <summary>A slip without an order typed in up to the advance: vehicle, party, driver, scheme, AC rate picked from the rate list, places.</summary>
-    Private Sub TypeSlip(ByVal f As FrmTravelsSlip)
+    Private Sub TypeSlip(ByVal f As FrmTravelsSlip, Optional ByVal rateKeys() As Keys = Nothing)
         Press(f.CboProduct, Keys.F1)
         PickNamed(f.CboProduct, "INNOVA")
         Press(f.CboProduct, Keys.Enter)
@@ -378,7 +378,7 @@ Public Class BFormsTests
         f.CboAcNonAc.Text = "YES"
         Press(f.CboAcNonAc, Keys.Enter)
         f.DataSearch.CurrentCell = f.DataSearch.Item(0, 0)
-        Press(f.DataSearch, Keys.Enter)
+        Press(f.DataSearch, If(rateKeys, {Keys.Enter}))
         Assert.Equal(2000.0, Val(f.TxtAmount.Text))
         f.CboStartPlace.Text = "CHENNAI" : f.CboEndPlace.Text = "VELLORE"
         Press(f.TxtHaltAmt, Keys.Enter) ' the total: amount, driver bata and start amount
@@ -404,7 +404,7 @@ Public Class BFormsTests
         TypeSlip(f)
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
-        TypeSlip(f) ' the rate list bound again (issue 23)
+        TypeSlip(f, {Keys.Down, Keys.Up, Keys.Enter}) ' the rate list bound again; onto its new-row line and back
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(2, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
