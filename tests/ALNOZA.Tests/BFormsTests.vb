@@ -394,17 +394,7 @@ Public Class BFormsTests
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
-    End Sub
-
-    <Fact>
-    Public Sub SecondSlipWithoutOrderTakesItsRate()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
-        TypeSlip(f)
-        Answer("Yes", "No")
-        Press(f.TxtBalance, Keys.Enter)
-        TypeSlip(f, {Keys.Down, Keys.Up, Keys.Enter}) ' the rate list bound again; onto its new-row line and back
+        TypeSlip(f, {Keys.Down, Keys.Up, Keys.Enter}) ' a second slip: the rate list bound again; onto its new-row line and back
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
         Assert.Equal(2, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and RateCode=1 and Amount=2000 and CusCode=1 and isnull(De,'')<>'Y'")))
