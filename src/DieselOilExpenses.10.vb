@@ -5,6 +5,7 @@ Partial Public Class DieselOilExpenses
         With Msf
             Select Case e.KeyCode
                 Case Keys.Delete
+                    If .Row < 1 OrElse .Row >= .Rows.Count Then Exit Sub
                     .Rows.Remove(.Row)
                     ' Row 0 is the header, so serial numbers restart at 1.
                     For j As Integer = 1 To .Rows.Count - 1
