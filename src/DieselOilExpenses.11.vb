@@ -30,7 +30,7 @@ Partial Public Class DieselOilExpenses
         Dim PageTop As Integer
         Dim RTFrom, RTTo, RTPre As Double
         ' Any runtime error jumps straight to ultRpa. The page then prints whatever was drawn up
-        ' to that point, and no message is shown.
+        ' to that point, and the error message is shown.
         On Error GoTo ultRpa
         RTFrom = 0
         RTTo = 0
@@ -125,6 +125,7 @@ Partial Public Class DieselOilExpenses
                 End If
             End If
             COMHEAD = COMHEAD & " INDENT"
+            rs.Close()
             rs = conset.SKDATA(PrnStrStr, conset.TranCon)
         Else
             COMHEAD = "DOP EXPENSES"
@@ -148,8 +149,8 @@ Partial Public Class DieselOilExpenses
             If Trim(PreviousFixing) = "" Then PreviousFixing = Trim(rs("PFix") & "")
             If Trim(PreFixDate) = "" Then PreFixDate = Trim(rs("KM") & "")
             If Trim(CashCusName) = "" Then CashCusName = Trim(rs("PQty") & "")
-            ' RecIssDate1 is taken from BillDate, not from PFixDate.
-            If Trim(RecIssDate1) = "" Then RecIssDate1 = Format(rs("BillDate"), "dd/MMM/yyyy")
+            ' RecIssDate1 is taken from PFixDate, the date of the previous reading.
+            If Trim(RecIssDate1) = "" And Not IsDBNull(rs("PFixDate")) Then RecIssDate1 = Format(rs("PFixDate"), "dd/MMM/yyyy")
             ' This is overwritten on every row, so the bottom DATE shows the last row read. With
             ' no rows it stays blank.
             RDATEPRT = Format(rs("RDate"), "dd/MMM/yyyy")
@@ -199,6 +200,7 @@ Partial Public Class DieselOilExpenses
                 ' These two lines frame the title band, one above and one below COMHEAD.
                 e.Graphics.DrawLine(Pen1, 10, PageTop - 10 + (irow * 25), 425, PageTop - 10 + (irow * 25))
                 e.Graphics.DrawLine(Pen1, 10, PageTop + ((irow + 1) * 25), 425, PageTop + ((irow + 1) * 25))
+                Pen1.Dispose()
                 DispString(0) = COMHEAD
                 DispString(0) = Space(((36 - Len(Trim(DispString(0)))) / 2)) + Trim(DispString(0))
                 e.Graphics.DrawString(DispString(0), TxtRent.Font, System.Drawing.Brushes.Black, 10, PageTop + (irow * 25))
@@ -335,6 +337,9 @@ Partial Public Class DieselOilExpenses
         irow = irow + 1
 ' This is also the normal exit, so it must stay the last step.
 ultRpa:
+        If Err.Number <> 0 Then MsgBox(Err.Description)
+        FileClose(1)
+        If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
         e.HasMorePages = False
     End Sub
 End Class
