@@ -35,8 +35,8 @@ Partial Public Class DieselOilExpenses
 
         CboSubProduct = FillComboBox1(CboSubProduct, "Select SubProName Name,SubCode Code from SubProduct where PDepartmentCode=2 and isnull(Active,'')<>'N' Order By Name", MainCon, "", 1)
         CboBank = FillComboBox1(CboBank, "Select BankName Name,BankAcCode code from BankMaster where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 order by BankName", MainCon, "", 1)
-        ' The branch is limited to the one owning this node's active cash counter.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        ' The branch is limited to those owning this node's active cash counters.
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         If CboBranch.Items.Count > 0 Then
             CboBranch.Text = CboBranch.Items(0)
@@ -239,7 +239,7 @@ Partial Public Class DieselOilExpenses
         Dim asasad As New ToolTip()
         asasad.SetToolTip(CboCashCounter, "Cash Counter Name")
 
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         ' The counter list is rebuilt only when none is selected, so a counter picked through F1
         ' stays selected for later entries.
         If CboCashCounter.Text = "" Then
