@@ -14,10 +14,10 @@ Partial Public Class DieselOilExpenses
             ' The party entry has the form "Name`Code", and only the digits after the backtick are
             ' used. For example, "Name`105" gives 105. Text with no backtick or no number gives 0
             ' and is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             PICTPATH = SKPARAMCONTROL("PICTUREPATH", "PARAMTEXT")
             Dim VGSTAMT As Double = 1
-            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             ' State is non-zero unless the connection is closed, so an open connection is closed
             ' first and Open does not fail.
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
