@@ -136,7 +136,7 @@ Partial Public Class DieselOilExpenses
             If Val(TxtKM.Text) = 0 Then MsgBox("Invalid Kilo Meter") : TxtKM.Focus() : Exit Sub
             If Val(TxtAmount.Text) = 0 Then MsgBox("Invalid Amount") : Exit Sub
             If Val(Microsoft.VisualBasic.Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Vehicle") : CboSubProduct.Focus() : Exit Sub
-            If Val(Microsoft.VisualBasic.Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Account") : CmbParty.Focus() : Exit Sub
+            If Val(Microsoft.VisualBasic.Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Account") : CmbParty.Focus() : Exit Sub
             If Val(Microsoft.VisualBasic.Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Account") : CmbParty1.Focus() : Exit Sub
             If Trim(CboDOP.Text) = "" Then MsgBox("Invalid DOP") : Exit Sub
             With Msf
@@ -154,15 +154,15 @@ Partial Public Class DieselOilExpenses
                 .Item(.Row, 0) = .Row
                 ' The text before the backtick is stored as the name and the code after it goes in
                 ' the next column. Party and sub-product follow the same layout.
-                .Item(.Row, 1) = Microsoft.VisualBasic.Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1))
+                .Item(.Row, 1) = Microsoft.VisualBasic.Trim(Mid(CboSubProduct.Text, 1, Math.Max(InStr(Trim(CboSubProduct.Text), "`") - 1, 0)))
                 .Item(.Row, 2) = Val(Microsoft.VisualBasic.Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1)))
-                .Item(.Row, 3) = Microsoft.VisualBasic.Trim(Mid(Me.CmbParty.Text, 1, InStr(Trim(Me.CmbParty.Text), "`") - 1))
-                .Item(.Row, 4) = Val(Microsoft.VisualBasic.Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1)))
+                .Item(.Row, 3) = Microsoft.VisualBasic.Trim(Mid(Trim(Me.CmbParty.Text), 1, Math.Max(InStr(Trim(Me.CmbParty.Text), "`") - 1, 0)))
+                .Item(.Row, 4) = Val(Microsoft.VisualBasic.Trim(Mid(Trim(Me.CmbParty.Text), InStr(Trim(Me.CmbParty.Text), "`") + 1)))
                 .Item(.Row, 5) = Trim(CboDOP.Text)
                 .Item(.Row, 6) = Val(TxtRate.Text)
                 .Item(.Row, 7) = Val(TxtLtr.Text)
                 .Item(.Row, 8) = Val(TxtAmount.Text)
-                .Item(.Row, 9) = Microsoft.VisualBasic.Trim(Mid(CboSubProName.Text, 1, InStr(Trim(CboSubProName.Text), "`") - 1))
+                .Item(.Row, 9) = Microsoft.VisualBasic.Trim(If(InStr(Trim(CboSubProName.Text), "`") > 0, Mid(CboSubProName.Text, 1, InStr(Trim(CboSubProName.Text), "`") - 1), CboSubProName.Text))
                 .Item(.Row, 10) = Trim(CboMaintain.Text)
                 .Item(.Row, 11) = Trim(TxtSerialNo.Text)
                 .Item(.Row, 12) = Val(TxtKM.Text)
