@@ -294,6 +294,7 @@ Partial Public Class DieselOilExpenses
         ds = New DataSet
         ' The table name carries Node_Id, and the same name is used again when binding the grid.
         SqlAdap.Fill(ds, "SKDOPEXP" & Node_Id)
+        SqlCon.Dispose()
 
         With DataGrid.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
