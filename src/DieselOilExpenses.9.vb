@@ -7,9 +7,9 @@ Partial Public Class DieselOilExpenses
 
     Dim PrnStrStr As String
     Private Sub RecPrint()
-        ' Any error from here on jumps to PrintError, which closes file 1 and still runs DOP.Bat.
-        ' A normal dot-matrix run also falls through into that label, so only the laser branch
-        ' skips the batch.
+        ' Any error from here on jumps to PrintError, which closes file 1, reports the error and
+        ' skips DOP.Bat. A normal dot-matrix run also falls through into that label and runs the
+        ' batch; the laser branch skips it.
         On Error GoTo PrintError
 
         Dim id As Integer
@@ -131,17 +131,21 @@ Partial Public Class DieselOilExpenses
 
 PrintError:
         FileClose(1)
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         ' DOP.Bat is written only when it is missing. An existing one is reused unchanged, so
         ' editing the lines below has no effect where the file already exists.
         If Dir(conset.SKCurDir & "\DOP.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\DOP.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' Sends DOP.txt to the DOS PRN device as raw text, so the ESC codes in it reach the
             ' printer.
-            PrintLine(1, "type " & conset.SKCurDir & "\DOP.txt" & ">Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\DOP.txt""" & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Shell(conset.SKCurDir & "\DOP.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & conset.SKCurDir & "\DOP.Bat""", AppWinStyle.MinimizedFocus)
     End Sub
 
 
@@ -285,6 +289,7 @@ PrintError:
         Dset = New DataSet
         ' The table name carries Node_Id, and the same name is used when binding below.
         drive.Fill(Dset, "SKDOPEXP" & Node_Id)
+        Dcon.Close()
         With DataGrid.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
