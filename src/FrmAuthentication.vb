@@ -41,6 +41,7 @@ Public Class FrmAuthentication
         ADOLocal = New SqlClient.SqlDataAdapter(StrView, CONLocal)
         DSLocal = New DataSet
         ADOLocal.Fill(DSLocal, "SKAuth" & Node_Id)
+        CONLocal.Dispose()
 
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
@@ -72,6 +73,8 @@ Public Class FrmAuthentication
     Private Sub DataProduct_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataProduct.DoubleClick
         Dim BNO As String
         Dim Rdate As String
+
+        If DataProduct.CurrentRow Is Nothing Then Exit Sub
 
         ReturnSet = "AUTHENTICATION"
 
@@ -112,6 +115,7 @@ Public Class FrmAuthentication
             ADOLocal.SelectCommand.Parameters.AddWithValue("@RDate", Trim(Rdate))
             DSLocal = New DataSet
             ADOLocal.Fill(DSLocal, "SKOrdV" & Node_Id)
+            ConLocal.Dispose()
 
             With FrmCrusherSales.MsfView
                 .DataSource = Nothing
@@ -143,6 +147,7 @@ Public Class FrmAuthentication
         Dim BNO As String
         Dim col, row As Integer
         With DataProduct
+            If .CurrentRow Is Nothing Then Exit Sub
             If e.KeyCode = Keys.Y Then
                 row = .CurrentRow.Index
                 col = .SelectedCells(0).ColumnIndex
