@@ -176,7 +176,7 @@ Public Class FrmBarrelToEquipMent
                 SendKeys.Send("{F4}")
             Else
                 ' The default branch is listed first (Rno 0), followed by the others (Rno 1).
-                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode,0 Rno Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
+                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
                 If CboBranch.Items.Count > 1 Then
                 ElseIf CboBranch.Items.Count = 1 Then
                     CboBranch.Text = CboBranch.Items(0)
@@ -314,7 +314,7 @@ L0:         D = 0
                 StrColumn = "DriverCode,"
                 StrInsert = "0,"
                 StrColumn += "CusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn += "CollCode,"
                 StrInsert = StrInsert & "0,"
                 StrColumn += "MaintainCode,"
@@ -400,7 +400,7 @@ L0:         D = 0
                 StrColumn = "DriverCode,"
                 StrInsert = "0,"
                 StrColumn += "CusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn += "CollCode,"
                 StrInsert = StrInsert & "0,"
                 StrColumn += "MaintainCode,"
@@ -495,12 +495,15 @@ L1:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
                     If D = 1 Then TRANS.Rollback()
-                    GoTo L0
+                    If SqlCon IsNot Nothing Then SqlCon.Close()
+                    Resume L0
                 Else
-                    TRANS.Rollback()
+                    If D = 1 Then TRANS.Rollback()
+                    If SqlCon IsNot Nothing Then SqlCon.Close()
                 End If
             Else
                 TRANS.Commit()
+                SqlCon.Close()
                 CmdAdd_Click(CmdAdd, SKClick)
             End If
         End If
@@ -515,7 +518,7 @@ L1:
             ' Combo entries hold "Name`Code" and the code is read with Val after the backtick.
             ' Text without a backtick passes whole to Val, which yields 0 for a name that does not
             ' start with digits.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Party") : Exit Sub
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Party") : Exit Sub
             TxtBillNo.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CmbParty = FillComboBox1(CmbParty, "select B.CUSNAME NAME,A.CusCode CODE from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y'  AND ISNULL(A.AcGroup,'')='EXPENSES' Order By B.CusName", TranCon, "", 1)
@@ -625,7 +628,7 @@ L1:
                 .Item(.Row, 1) = Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1)))
                 ' The name is the text before the backtick. The code check above must pass before
                 ' this line runs.
-                .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)))
+                .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, Math.Max(InStr(Trim(CboSubProduct.Text), "`") - 1, 0))))
                 .Item(.Row, 3) = Val(TxtPQty.Text)
                 .Item(.Row, 4) = Val(TxtHRS.Text)
                 TxtPQty.Text = ""
