@@ -49,6 +49,7 @@ Public Class FrmCellActivationReport
                               IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 ' R counts only database rows, not the "ALL `0" entry. When there are any, item 0
                 ' ("ALL") is preselected, which means no filter.
                 If R > 0 Then
@@ -76,6 +77,7 @@ Public Class FrmCellActivationReport
                                 IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()
@@ -212,9 +214,9 @@ Public Class FrmCellActivationReport
                 ' Clearing the date is keyed on the hidden columns 11 to 15 of the current row
                 ' (RNo, RefNo, YearControl, Branch, RecIssNo), so those columns must keep the
                 ' order CmdOk_Click fills them in. YearControl goes in trimmed but not passed
-                ' through Val, so its text lands in the SQL as it stands. The grid changes only
+                ' through Val, so its text lands in the SQL as a quoted literal. The grid changes only
                 ' when SKCREATE returns True.
-                If conset.SKCREATE("Update CellActivation set LcsDate=Null where RNo=" & Val(.Item(.Row, 11)) & " and RefNo=" & Val(.Item(.Row, 12)) & " and YearControl =" & Trim(.Item(.Row, 13)) & " and Branch=" & Val(.Item(.Row, 14)) & " and RecIssNo=" & Val(.Item(.Row, 15)) & " ", conset.TranCon) Then
+                If conset.SKCREATE("Update CellActivation set LcsDate=Null where RNo=" & Val(.Item(.Row, 11)) & " and RefNo=" & Val(.Item(.Row, 12)) & " and YearControl ='" & Replace(Trim(.Item(.Row, 13)), "'", "''") & "' and Branch=" & Val(.Item(.Row, 14)) & " and RecIssNo=" & Val(.Item(.Row, 15)) & " ", conset.TranCon) Then
                     .Item(.Row, 7) = ""
                     .Item(.Row, 10) = "Pending"
                     .Focus()
@@ -231,7 +233,7 @@ Public Class FrmCellActivationReport
                 ' Uses the same five-column row key as the D key, and the same dd/MMM/yyyy format
                 ' as the report query. Row 0 is the header, so Enter with the header row current
                 ' matches no record.
-                If conset.SKCREATE("Update CellActivation set LcsDate='" & Format(DtpLcsDate.Value, "dd/MMM/yyyy") & "' where RNo=" & Val(.Item(.Row, 11)) & " and RefNo=" & Val(.Item(.Row, 12)) & " and YearControl =" & Trim(.Item(.Row, 13)) & " and Branch=" & Val(.Item(.Row, 14)) & " and RecIssNo=" & Val(.Item(.Row, 15)) & " ", conset.TranCon) Then
+                If conset.SKCREATE("Update CellActivation set LcsDate='" & Format(DtpLcsDate.Value, "dd/MMM/yyyy") & "' where RNo=" & Val(.Item(.Row, 11)) & " and RefNo=" & Val(.Item(.Row, 12)) & " and YearControl ='" & Replace(Trim(.Item(.Row, 13)), "'", "''") & "' and Branch=" & Val(.Item(.Row, 14)) & " and RecIssNo=" & Val(.Item(.Row, 15)) & " ", conset.TranCon) Then
                     .Item(.Row, 7) = Format(DtpLcsDate.Value, "dd/MMM/yyyy")
                     .Item(.Row, 10) = "Sent"
                     .Focus()
@@ -265,6 +267,7 @@ Public Class FrmCellActivationReport
                               IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()
