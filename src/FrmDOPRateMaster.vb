@@ -306,9 +306,15 @@ trnerr:
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Con.Close()
         End Try
 
         Dim xl As Object
+        Dim ExcelIds As New System.Collections.Generic.List(Of Integer)
+        For Each P As Process In System.Diagnostics.Process.GetProcessesByName("EXCEL")
+            ExcelIds.Add(P.Id)
+        Next
         xl = CreateObject("Excel.Application")
         If xl Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
@@ -361,7 +367,7 @@ trnerr:
 
         For Each P As Process In System.Diagnostics.Process.GetProcessesByName("EXCEL")
 
-            P.Kill()
+            If Not ExcelIds.Contains(P.Id) Then P.Kill()
         Next
 ExitSub:
     End Sub
@@ -381,6 +387,7 @@ ExitSub:
             Dim da As New SqlClient.SqlDataAdapter(STRQ, con)
             Dim ds As New DataSet
             da.Fill(ds, "DOP" & Node_Id)
+            con.Close()
 
             With DataProduct.ColumnHeadersDefaultCellStyle
                 'set the alignment to top and left
@@ -466,6 +473,7 @@ ExitSub:
         Dim da As New SqlClient.SqlDataAdapter(STRQ, con)
         Dim ds As New DataSet
         da.Fill(ds, "SKDOP" & Node_Id)
+        con.Close()
 
         With DataProduct.ColumnHeadersDefaultCellStyle
             'set the alignment to top and left
