@@ -187,10 +187,9 @@ Partial Public Class FrmDailyProduction
         End If
     End Sub
     Private Sub TxtMachineQty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMachineQty.Leave
-        ' Usage is read from the first equipment row, which follows the name order of the
-        ' equipment query.
-        TxtDGHourUsage.Text = Val(MsfEquipment.Item(1, 5) & "")
-        LblDGHourUsage.Text = Val(MsfEquipment.Item(1, 5) & "")
+        ' Usage is read from the generator row (code 25) of the equipment grid.
+        TxtDGHourUsage.Text = DGUsageValue()
+        LblDGHourUsage.Text = DGUsageValue()
         TxtResult.Text = ""
         TxtIdealHrs.Text = ""
         lblMachineProduction.Text = Val(TxtMachineQty.Text) + Val(TxtStockToMachine.Text)
@@ -202,6 +201,13 @@ Partial Public Class FrmDailyProduction
         End If
         BackColorSk(sender, 0)
     End Sub
+    Private Function DGUsageValue() As Double
+        Dim J1 As Integer
+        For J1 = 1 To MsfEquipment.Rows.Count - 1
+            If Val(MsfEquipment.Item(J1, 2) & "") = 25 Then Return Val(MsfEquipment.Item(J1, 5) & "")
+        Next
+        Return 0
+    End Function
     Private Sub TxtStockQty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStockQty.Enter
         BackColorSk(sender, 1)
     End Sub
