@@ -180,6 +180,7 @@ L1:
         RSSTAX = New SqlDataAdapter(Psql, MsSql)
         cmdt = New SqlCommandBuilder(RSSTAX)
         RSSTAX.Fill(RSTTAX)
+        MsSql.Close()
         Dim IRow As Integer
         Dim SRate As Double = 0
         For IRow = 0 To RSTTAX.Rows.Count - 1
@@ -951,11 +952,12 @@ Rollback:
                 If IgnoreDuplicate = 1 Then
                     TRANS.Rollback()
                 End If
-                GoTo L1
+                Resume L1
             End If
             GoTo rollback1
         End If
         TRANS.Commit()
+        On Error GoTo 0
         TxtStockToMachine.Text = ""
         TxtTotalQty.Text = ""
         FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
@@ -970,6 +972,8 @@ Rollback:
         SaveYN = True
         Exit Sub
 rollback1:
-        TRANS.Rollback()
+        If IgnoreDuplicate = 1 Then
+            TRANS.Rollback()
+        End If
     End Sub
 End Class
