@@ -79,13 +79,13 @@ Public Class FrmDataReceive
         SqlMainTable.CommandTimeout = 320
         ' Only an empty field stops posting here. TxtToDataBase is not used otherwise; the targets
         ' come from TRANDB and MAINDB.
-        If Trim(Me.TxtToDataBase.Text) = "" Or Trim(Me.TxtFromDataBase.Text) = "" Then Exit Sub
+        If Trim(Me.TxtToDataBase.Text) = "" Or Trim(Me.TxtFromDataBase.Text) = "" Then GoTo CLOSECONN
         ' The server name goes between [ and ] and the database code goes in bare in every
         ' linked-server query. A ']' in the server name, or any character outside letters, digits
         ' and underscore in the code, is refused before any SQL runs.
         If InStr(Me.TxtServerName.Text, "]") > 0 Or Trim(Me.TxtFromDataBase.Text) Like "*[!A-Za-z0-9_]*" Then
             MsgBox("Invalid Server Or DataBase Name")
-            Exit Sub
+            GoTo CLOSECONN
         End If
         ' Each table step adds one. This path has at most 24 steps and ends at 25, so Value never
         ' passes the Maximum of 40.
@@ -154,6 +154,7 @@ Public Class FrmDataReceive
         VErrValue = 1
         Intable.Execute("Update EstSales set Transfered='Y' where isnull(Transfered,'')<>'Y' ")
         SqlMainTable.Execute("Insert Into EstSales (" + VSql + ") Select " + VSql + " From [" + Me.TxtServerName.Text + "]." + FROMDB + ".Dbo.EstSales  WITH (NOLOCK) where isnull(Transfered,'')='Y' ")
+        SqlMainTable.Execute("Insert Into " & BACKDB & ".Dbo.EstSales (" + VSql + ") Select " + VSql + " From [" + Me.TxtServerName.Text + "]." + FROMDB + ".Dbo.EstSales  WITH (NOLOCK) where isnull(Transfered,'')='Y' ")
         Intable.Execute("Delete from EstSales where isnull(Transfered,'')='Y' ")
         SqlMainTable.CommitTrans() : Intable.CommitTrans()
         SKBar.Value = SKBar.Value + 1 : SKBar.Refresh()
@@ -427,7 +428,7 @@ Public Class FrmDataReceive
         MsgBox("Finished")
         ' Reached only after a full run; the error path does not close the form.
         CmdExit_Click(CmdExit, SKClick)
-        Exit Sub
+        GoTo CLOSECONN
 ' Only the failing step is rolled back. Steps already committed stay, with their branch rows
 ' already flagged or deleted, so the next run carries on with the remaining rows. The form stays
 ' open because this path skips CmdExit_Click.
@@ -440,6 +441,9 @@ ERR1:
             End If
             MsgBox(Err.Description)
         End If
+CLOSECONN:
+        If Intable.State <> 0 Then Intable.Close()
+        If SqlMainTable.State <> 0 Then SqlMainTable.Close()
     End Sub
 
     ''' <summary>
@@ -477,10 +481,10 @@ ERR1:
         SqlMainTable = SKADODBCONNECTION(TRANDB, Trim(SERVER))
         Intable.CommandTimeout = 320
         SqlMainTable.CommandTimeout = 320
-        If Trim(Me.TxtToDataBase.Text) = "" Or Trim(Me.TxtFromDataBase.Text) = "" Then Exit Sub
+        If Trim(Me.TxtToDataBase.Text) = "" Or Trim(Me.TxtFromDataBase.Text) = "" Then GoTo CLOSECONN
         If InStr(Me.TxtServerName.Text, "]") > 0 Or Trim(Me.TxtFromDataBase.Text) Like "*[!A-Za-z0-9_]*" Then
             MsgBox("Invalid Server Or DataBase Name")
-            Exit Sub
+            GoTo CLOSECONN
         End If
         ' At most 28 steps follow, ending at 29, below the Maximum of 40.
         SKBar.Maximum = 40 : SKBar.Value = 1 : SKBar.Refresh()
@@ -710,7 +714,7 @@ ERR1:
         ' Replaces the group's lowest PurRate and null PRG with the highest receipt PurRate and
         ' its PRG for the same TagId and SubCode. The isnull calls let rows with no TagId match
         ' each other. Groups with no matching receipt keep the values set above.
-        Intable.Execute("Update NonTagedPsot" & Trim(NODE_ID) & " set PurRate=B.PurRate,PRG=B.PRG from NonTagedPsot" & Trim(NODE_ID) & " A,(Select SubCode,PRG,max(PurRate) PurRate,TagId from NonTaged  where reciss='R' and isnull(de,'')<>'Y' group by TagId,PRG,SubCode,RDate ) B where isnull(A.TagID,'')=isnull(B.TagID,'') and A.SubCode=B.SubCode ")
+        Intable.Execute("Update NonTagedPsot" & Trim(NODE_ID) & " set PurRate=B.PurRate,PRG=B.PRG from NonTagedPsot" & Trim(NODE_ID) & " A,(Select SubCode,PRG,max(PurRate) PurRate,TagId from NonTaged  where reciss='R' and isnull(de,'')<>'Y' group by TagId,PRG,SubCode,RDate ) B where isnull(A.TagID,'')=isnull(B.TagID,'') and A.SubCode=B.SubCode and B.PurRate=(Select max(C.PurRate) from NonTaged C where C.reciss='R' and isnull(C.de,'')<>'Y' and isnull(C.TagID,'')=isnull(A.TagID,'') and C.SubCode=A.SubCode) ")
 
         ' The summary rows go back into the branch NonTaged with BckUp='Y', so the next run's copy
         ' (BckUp<>'Y') does not send them to head office again.
@@ -977,6 +981,7 @@ ERR1:
             LBLPROCESS.Text = "PROCESSING GOLDRATEMASTER DOWNLOAD" : LBLPROCESS.Refresh()
             VSql = FetchColADODB("Bullion", "", MAINDB, SERVER, 1)
             Intable.BeginTrans() : SqlMainTable.BeginTrans()
+            VErrValue = 1
             ' Gives every branch rate row without a TmpRno a copy of its Rno, because the replace
             ' below matches on TmpRno together with branch. Rows whose TmpRno is already set keep
             ' it.
@@ -993,7 +998,7 @@ ERR1:
         SKBar.Value = SKBar.Maximum : SKBar.Refresh()
         MsgBox("Finished")
         CmdExit_Click(CmdExit, SKClick)
-        Exit Sub
+        GoTo CLOSECONN
 ' Same handling as in DataTransfer: only the current step is undone, and earlier steps stay
 ' committed.
 ERR1:
@@ -1005,6 +1010,9 @@ ERR1:
             End If
             MsgBox(Err.Description)
         End If
+CLOSECONN:
+        If Intable.State <> 0 Then Intable.Close()
+        If SqlMainTable.State <> 0 Then SqlMainTable.Close()
     End Sub
 
     Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
