@@ -70,17 +70,21 @@ Public Class FrmDateChange
                 If Val(SqlReader("Re") & "") = 1 Then
                 Else
                     If Val(SqlReader("Re") & "") = 0 Then
+                        SqlReader.Close()
                         MsgBox("This Date Session Already Exist")
                         Exit Sub
                     Else
+                        SqlReader.Close()
                         MsgBox("Date Session Not Allowed Excess Date")
                         Exit Sub
                     End If
                 End If
             Else
+                SqlReader.Close()
                 MsgBox("Invalid Date Session")
                 Exit Sub
             End If
+            SqlReader.Close()
 
             Call Save()
 
@@ -123,7 +127,7 @@ Public Class FrmDateChange
     End Sub
 
     Private Sub Save()
-        On Error GoTo 0
+        On Error GoTo ErrSave
 
         Dim Errcount As Integer
 
@@ -172,14 +176,16 @@ Public Class FrmDateChange
         SqlCmd.CommandText = "insert into DateSession (" & StrColumn & ") values (" & StrInsert & ")"
         SqlCmd.ExecuteNonQuery()
 
-0:
+ErrSave:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            SqlTrans.Rollback()
+            If SqlTrans IsNot Nothing Then SqlTrans.Rollback()
+            If SqlCnsSave IsNot Nothing Then SqlCnsSave.Close()
             Exit Sub
         Else
             ' Commit runs only when Err holds no description.
             SqlTrans.Commit()
+            SqlCnsSave.Close()
             MsgBox("Date Changed")
             Saved = True
         End If
