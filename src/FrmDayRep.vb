@@ -77,8 +77,8 @@ Public Class FrmDayRep
             End If
 
             Html = "Select PartyName,TCusCode,SUM(isnull(Recd,0)) CASHSALES,SUM(isnull(Total,0)-isnull(Recd,0)) " & _
-                   "CREDITSALES from SKSALS" & Trim(Node_Id) & _
-                   " Group by PartyName,TCusCode order by PartyName,TCusCode "
+                   "CREDITSALES from (select PartyName,TCusCode,BillNo,max(isnull(Recd,0)) Recd,sum(isnull(Total,0)) Total from SKSALS" & Trim(Node_Id) & _
+                   " Group by PartyName,TCusCode,BillNo) X Group by PartyName,TCusCode order by PartyName,TCusCode "
             RdrDayBook = SKDATA(Html, RepTranCon)
             ' ChildNo is the header row, whose product-pair cells hold the SubCodes matched below.
             ChildNo = .Row
@@ -604,14 +604,19 @@ Public Class FrmDayRep
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 xlsFileName = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             ' A cancelled dialog leaves the name empty, which stops here before anything is saved.
             If Trim(xlsFileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is saved before Excel is started, so it stays on disk even when Excel
             ' cannot be opened.
             MsfSales.SaveExcel(xlsFileName, "DAYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ObjExcel As Object = CreateObject("Excel.Application")
+            Dim ObjExcel As Object = Nothing
+            Try
+                ObjExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ObjExcel = Nothing
+            End Try
             If (ObjExcel Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                       "This operation requires MS Excel to be installed on this machine.", _
@@ -654,11 +659,16 @@ Public Class FrmDayRep
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 xlsFileName = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             If Trim(xlsFileName) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(xlsFileName, "DAYREPORTS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ObjExcel As Object = CreateObject("Excel.Application")
+            Dim ObjExcel As Object = Nothing
+            Try
+                ObjExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ObjExcel = Nothing
+            End Try
             If (ObjExcel Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                       "This operation requires MS Excel to be installed on this machine.", _
