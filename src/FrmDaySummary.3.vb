@@ -64,8 +64,8 @@ Partial Public Class FrmDaySummary
 
         '--------SET FOCUS
         CboProject.Focus()
-        ' Runs the report at once, so the first project and branch must be ticked before this.
-        CmdOk.PerformClick()
+        ' Runs the report once the form is shown, so the first project and branch must be ticked before this.
+        Me.BeginInvoke(New System.Windows.Forms.MethodInvoker(AddressOf CmdOk.PerformClick))
     End Sub
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then
