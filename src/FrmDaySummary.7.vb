@@ -195,6 +195,7 @@ Partial Public Class FrmDaySummary
 
             If Not Sqlconn.State = ConnectionState.Closed Then Sqlconn.Close()
             Sqlconn.ConnectionString = conset.TranStr
+            Try
             Sqlconn.Open()
             Da = New SqlClient.SqlDataAdapter(SqlStr, Sqlconn)
             Ds = New DataSet
@@ -218,6 +219,9 @@ Partial Public Class FrmDaySummary
 
             .Refresh()
             Sqlconn.Close()
+            Finally
+                Sqlconn.Dispose()
+            End Try
 
             ' Row 0 is the header. Subtotal rows get yellow and the grand total gets cyan.
             For Row = 1 To .Rows.Count - 1
