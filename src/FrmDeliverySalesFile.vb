@@ -28,9 +28,14 @@ Public Class FrmDeliverySalesFile
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         TxtToKM.Text = ""
         Dim TMP As String = ""
+        If InStr(Trim(TxtRefNo.Text), "SK") <= 0 Then
+            MsgBox("Invalid RefNo")
+            Exit Sub
+        End If
         TxtPictPath.Text = SKPARAMCONTROL("PICTUREPATH", "PARAMTEXT")
         If Trim(TxtPictPath.Text) = "" Then
             MsgBox("Invalid Picture Path")
+            Exit Sub
         End If
         ' Delivery images live in the DS subfolder of the PICTUREPATH parameter, the same path
         ' that the form load builds.
@@ -68,6 +73,8 @@ Public Class FrmDeliverySalesFile
                         Kill(PICTPATH & "\" & Trim(Mid(Trim(TxtRefNo.Text), 1, InStr(Trim(TxtRefNo.Text), "SK") - 1)) & ".jpg")
                         FileCopy(PICTPATH & "\" & "tmp" & Node_Id & ".jpg", PICTPATH & "\" & Trim(Mid(Trim(TxtRefNo.Text), 1, InStr(Trim(TxtRefNo.Text), "SK") - 1)) & ".jpg")
                         Kill(PICTPATH & "\" & "tmp" & Node_Id & ".jpg")
+                    Else
+                        Exit Sub
                     End If
                 Else
                     FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & Trim(Mid(Trim(TxtRefNo.Text), 1, InStr(Trim(TxtRefNo.Text), "SK") - 1)) & ".jpg")
@@ -172,6 +179,7 @@ Public Class FrmDeliverySalesFile
             Dim ds As New DataSet
             ' The table name includes Node_Id so that each node fills its own table name.
             ad.Fill(ds, "SKSalDeliveryAudit" & Node_Id)
+            vconn.Close()
 
             .DataSource = Nothing
             .DataSource = ds.Tables("SKSalDeliveryAudit" & Node_Id)
@@ -286,9 +294,13 @@ Public Class FrmDeliverySalesFile
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
 
         Dim iRet As Integer
-        ' This disconnects the last capture window opened. If the camera was never started, hCap
-        ' is 0.
+        ' This disconnects and destroys the last capture window opened. If the camera was never
+        ' started, hCap is 0.
         iRet = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0&)
+        If hCap <> 0 Then
+            DestroyWindow(hCap)
+            hCap = 0
+        End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()

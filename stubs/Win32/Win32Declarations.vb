@@ -1,5 +1,5 @@
 ' Stand-in for the Windows video-capture calls the forms make undeclared (avicap32 capCreateCaptureWindowA, user32
-' SendMessage and the vfw.h / winuser.h constants). Compiled into the program (namespace ALNOZA, module
+' SendMessage and DestroyWindow, and the vfw.h / winuser.h constants). Compiled into the program (namespace ALNOZA, module
 ' Win32Declarations, as FrmTravelsOrder.7's Imports names it), so FrmDeliverySalesFile and FrmFinanceLoanMaster.3 reach
 ' it unqualified. A webcam is a device not to be had here: a capture window is only a handle number, and the messages
 ' sent to it are answered as a driver that is there would answer (1 = done), without a picture; the snapshot itself is
@@ -33,6 +33,11 @@ Namespace Global.ALNOZA
         Public Function SendMessage(ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
             If Not CaptureWindows.Contains(hWnd) Then Return 0
             Return 1
+        End Function
+
+        ''' <summary>Destroys a capture window made by capCreateCaptureWindow: 1 (done), or 0 for any other handle.</summary>
+        Public Function DestroyWindow(ByVal hWnd As Integer) As Integer
+            Return If(CaptureWindows.Remove(hWnd), 1, 0)
         End Function
 
     End Module
