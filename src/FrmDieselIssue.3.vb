@@ -89,9 +89,11 @@ L0:
             TRANS = DBCBS.BeginTransaction
             ContinueProcess = 1
 
-            ' The counters are read through MainCon, not DBCBS, so this read is not part of TRANS.
+            ' The counters are read through DBCBS with an update lock, so this read is part of TRANS.
             ' A null counter starts at 1. For example, a stored TyreTransNo of 41 gives VNO 42.
-            DCUS1 = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+            DCMD = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", DBCBS)
+            DCMD.Transaction = TRANS
+            DCUS1 = DCMD.ExecuteReader
             VNO = 1
             TSNO = 1
             YearControl = ""
@@ -289,11 +291,14 @@ L1:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
                     If ContinueProcess = 1 Then TRANS.Rollback()
-                    GoTo L0
+                    If DBCBS IsNot Nothing Then DBCBS.Close()
+                    Resume L0
                 End If
-                TRANS.Rollback()
+                If ContinueProcess = 1 Then TRANS.Rollback()
+                If DBCBS IsNot Nothing Then DBCBS.Close()
             Else
                 TRANS.Commit()
+                DBCBS.Close()
                 ' This is reached only after a commit, so the form moves on only when the save
                 ' succeeded.
                 CmdAdd_Click(CmdAdd, SKClick)
