@@ -57,6 +57,7 @@ Partial Public Class FrmDieselIssue
             If Dr1.Read Then
                 TxtOpeStock.Text = Val(Dr1.Item("Qty") & "")
             End If
+            Dr1.Close()
             CboSubProduct.Focus()
         End If
     End Sub
@@ -163,6 +164,7 @@ Partial Public Class FrmDieselIssue
             If mydr.Read Then
                 MaxNexthrs = Val(mydr.Item("Qty") & "")
             End If
+            mydr.Close()
             ' CurrFixHrs replaces the figure only when larger, so the comparison uses whichever
             ' reading is higher.
             mysql = "Select max(CurrFixHrs) Qty from VehicleExpenses Where  isnull(de,'')<>'Y' and RDate<='" &
@@ -173,10 +175,11 @@ Partial Public Class FrmDieselIssue
                     MaxNexthrs = Val(mydr.Item("Qty") & "")
                 End If
             End If
+            mydr.Close()
             ' Warning only, the row is still added. Example: highest recorded hours 1000, entry
             ' 1013 warns, entry 1012 does not.
             If Val(TxtHRS.Text) - Val(MaxNexthrs) > 12 Then
-                MsgBox("This Equiptment " + UCase(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1))) + " Hrs Increase 12Hrs")
+                MsgBox("This Equiptment " + UCase(Trim(Mid(CboSubProduct.Text, 1, Math.Max(0, InStr(Trim(CboSubProduct.Text), "`") - 1)))) + " Hrs Increase 12Hrs")
             End If
             With MsfReport
                 ' Row 0 is the header. Column 0 is renumbered on every pass, and an equipment code
@@ -191,7 +194,7 @@ Partial Public Class FrmDieselIssue
                 .Row = .Rows.Count - 1
                 .Item(.Row, 0) = .Row
                 .Item(.Row, 1) = Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1)))
-                .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)))
+                .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, Math.Max(0, InStr(Trim(CboSubProduct.Text), "`") - 1))))
                 .Item(.Row, 3) = Val(TxtPQty.Text)
                 .Item(.Row, 4) = Val(TxtHRS.Text)
                 .Item(.Row, 5) = Trim(MyShrotNm)
