@@ -39,7 +39,7 @@ Partial Public Class FrmDieselIssue
             MsgBox("Kindly ReTry.") : Exit Function
         End If
         PortNo = PortFlag
-        PortNo += Now.ToString("ddMMyyyyHH:MM:ss")
+        PortNo += Now.ToString("ddMMyyyyHH:mm:ss")
         ' The party text must contain a backtick, and only the part before it is used. Without
         ' one, InStr returns 0 and Mid is given a length of -1, which raises an error.
         StrMessage = "Diesel Distribution " & Trim(Mid(CmbParty.Text, 1, InStr(CmbParty.Text, "`") - 1)) & Val(TxtQty.Text) & " Ltr @ " & Val(TxtRate.Text) & " = " & Val(TxtAmount.Text) & " " & Trim(TxtRemarks.Text) & " UpTime : " & Now.ToString("dd/MMM/yyyy hh:mm:tt")
