@@ -41,6 +41,7 @@ Partial Public Class FrmDieselIssue
             SqlCommand.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
             Dim DsDepartments As New DataSet
             SqlCommand.Fill(DsDepartments, "SKSDisDieselView1" & Node_Id)
+            Dacommand.Close()
             .DataSource = Nothing
             .DataSource = DsDepartments.Tables("SKSDisDieselView1" & Node_Id)
             Dim Font As New Font("Times New Roman", 10, FontStyle.Bold)
@@ -106,16 +107,20 @@ Partial Public Class FrmDieselIssue
             SFD.Filter = "(*.xls)|*.xls"
             If SFD.ShowDialog() = DialogResult.OK Then
                 strpath = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             ' Cancelling the dialog leaves the path empty, so the export stops here.
             If Trim(strpath) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
             End If
             MsfDetails.SaveExcel(strpath, "DIESELDISTRIBUTIONSREPORT", FileFlags.IncludeFixedCells)
-            Dim objExcel As Object
-            objExcel = CreateObject("Excel.Application")
+            Dim objExcel As Object = Nothing
+            Try
+                objExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objExcel = Nothing
+            End Try
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -127,7 +132,7 @@ Partial Public Class FrmDieselIssue
     Private Sub MsfDetails_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MsfDetails.MouseDoubleClick
         With MsfDetails
             ' Opening, Closing and Total carry SubCode 0, so a double-click on them does nothing.
-            If Val(.Item(.Row, "SubCode") & "") > 0 Then
+            If Val(.Item(.Row, "SubCode") & "") > 0 AndAlso Val(.Item(.Row, "Sno") & "") = 100 Then
                 ReturnSet = "DIESELISSUE"
                 If UCase(Trim(compCode)) = "SRR80" Or UCase(Trim(compCode)) = "SRR81" Or UCase(Trim(compCode)) = "SRR82" Or UCase(Trim(compCode)) = "SRRAP" Then
                     MainForm.MnuEquipmentsReport_Click(MainForm.MnuEquipmentsReport, SKClick)
