@@ -75,7 +75,8 @@ L0:
             ' Next numbers come from BControl. TyreTransNo feeds RecIssNo and the bill number, and
             ' RefNo ties together every row written in this save. A NULL counter starts at 1, for
             ' example NULL becomes 1 and 41 becomes 42.
-            oREader = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+            DbCmdObj = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock, holdlock)", ConTran, TRANS)
+            oREader = DbCmdObj.ExecuteReader()
             TransactionNo = 1
             SRefNo = 1
             Dim YearControl As String = ""
@@ -688,9 +689,11 @@ L1:
                     ' The retry starts over at L0 with a new connection and transaction. It
                     ' rereads the BControl counters and rebuilds every row, so nothing from the
                     ' failed attempt is reused.
-                    GoTo L0
+                    If Not ConTran Is Nothing Then ConTran.Close()
+                    Resume L0
                 Else
-                    TRANS.Rollback()
+                    If I = 1 Then TRANS.Rollback()
+                    If Not ConTran Is Nothing Then ConTran.Close()
                     Exit Sub
                 End If
             Else
@@ -698,6 +701,8 @@ L1:
                 ' counters, both Collection rows, any balancing stock rows, and all per-row
                 ' receipts, issues and closures.
                 TRANS.Commit()
+                I = 0
+                ConTran.Close()
 
             End If
 
