@@ -193,6 +193,7 @@ Partial Public Class FrmDieselPurchaseAndDistribution
                     If SdrNew.Read Then
                         pqty = Val(SdrNew("Qty") & "")
                     End If
+                    SdrNew.Close()
 
                     st = "Select max(CurrFixHrs) Qty from VehicleExpenses Where  isnull(de,'')<>'Y' and RDate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & " and RecIss='I' and MeterialCode=" & Val(k) & " "
                     SdrNew = SKDATA(st, TranCon)
@@ -202,11 +203,12 @@ Partial Public Class FrmDieselPurchaseAndDistribution
                         End If
 
                     End If
+                    SdrNew.Close()
                     ' A jump of more than 12 hours only shows a warning and the row is still
                     ' added. For example, a previous reading of 1510 and an entry of 1525 differ
                     ' by 15, so the warning appears.
                     If Val(TxtHRS.Text) - Val(pqty) > 12 Then
-                        MsgBox("This Equiptment " + UCase(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1))) + " Hrs Increase 12Hrs")
+                        MsgBox("This Equiptment " + UCase(Trim(Mid(CboSubProduct.Text, 1, Math.Max(0, InStr(Trim(CboSubProduct.Text), "`") - 1)))) + " Hrs Increase 12Hrs")
                     End If
                     Dim i As Integer
 
@@ -230,7 +232,7 @@ Partial Public Class FrmDieselPurchaseAndDistribution
                         .Row = .Rows.Count - 1
                         .Item(.Row, 0) = .Row
                         .Item(.Row, 1) = Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1)))
-                        .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)))
+                        .Item(.Row, 2) = UCase(Trim(Mid(CboSubProduct.Text, 1, Math.Max(0, InStr(Trim(CboSubProduct.Text), "`") - 1))))
                         .Item(.Row, 3) = Val(TxtPQty.Text)
                         .Item(.Row, 4) = Val(TxtHRS.Text)
                         .Item(.Row, 5) = Trim(str)
