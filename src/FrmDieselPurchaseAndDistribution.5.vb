@@ -43,7 +43,7 @@ Partial Public Class FrmDieselPurchaseAndDistribution
             MsgBox("Kindly ReTry.")
             Exit Function
         End If
-        ST = PortFlag & Now.ToString("ddMMyyyyHH:MM:ss")
+        ST = PortFlag & Now.ToString("ddMMyyyyHH:mm:ss")
         StrMessage = "Diesel Distribution " & Trim(Mid(CmbParty.Text, 1, InStr(CmbParty.Text, "`") - 1)) & Val(TxtQty.Text) & " Ltr @ " & Val(TxtRate.Text) & " = " & Val(TxtAmount.Text) & " " & Trim(TxtRemarks.Text) & " UpTime : " & Now.ToString("dd/MMM/yyyy hh:mm:tt")
         VG = MsfReport
         With VG
@@ -160,6 +160,7 @@ End_SMS_Slot:
             sdacus = New SqlDataAdapter(Read_Cmd, ConView)
             dscus = New DataSet
             sdacus.Fill(dscus, "SKSDieselView" & Node_Id & "")
+            ConView.Dispose()
             .DataSource = Nothing
             .DataSource = dscus.Tables("SKSDieselView" & Node_Id & "")
             .Refresh()
