@@ -116,7 +116,11 @@ Partial Public Class FrmDieselPurchaseAndDistribution
             ADP19.SelectCommand.Parameters.AddWithValue("@Branch", Branch)
             ADP19.SelectCommand.Parameters.AddWithValue("@RDate", RDate)
             Dim DR19 As New DataSet
-            ADP19.Fill(DR19, "SKSDieselView1" & Node_Id)
+            Try
+                ADP19.Fill(DR19, "SKSDieselView1" & Node_Id)
+            Finally
+                CN1.Close()
+            End Try
             .DataSource = Nothing
             .DataSource = DR19.Tables("SKSDieselView1" & Node_Id)
             .Refresh()
