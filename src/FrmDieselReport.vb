@@ -137,6 +137,8 @@ Public Class FrmDieselReport
             Dim adapter As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter(StrSql, connection)
             Dim ds As DataSet = New DataSet
             adapter.Fill(ds, "SKStkView" & Node_Id)
+            adapter.Dispose()
+            connection.Close()
             .DataSource = Nothing
             .DataSource = ds.Tables("SKStkView" & Node_Id)
             .Refresh()
@@ -187,14 +189,18 @@ Public Class FrmDieselReport
             saveFileDialog1.Filter = "(*.xls)|*.xls"
             If saveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 excelFname = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             ' Cancelling the dialog leaves the name empty, so nothing is saved.
             If Trim(excelFname) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row into the sheet as well.
             MsfReport.SaveExcel(excelFname, "DIESELREPORT", FileFlags.IncludeFixedCells)
-            Dim oXL As Object
-            oXL = CreateObject("Excel.Application")
+            Dim oXL As Object = Nothing
+            Try
+                oXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oXL = Nothing
+            End Try
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -217,12 +223,16 @@ Public Class FrmDieselReport
             saveFileDialog1.Filter = "(*.xls)|*.xls"
             If saveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 excelFname = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             If Trim(excelFname) = "" Then MsgBox("InValid File") : Exit Sub
             MsfBoulders.SaveExcel(excelFname, "DIESELREPORT", FileFlags.IncludeFixedCells)
-            Dim oXL As Object
-            oXL = CreateObject("Excel.Application")
+            Dim oXL As Object = Nothing
+            Try
+                oXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oXL = Nothing
+            End Try
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
