@@ -31,7 +31,7 @@ Public Class FrmDriversAccount
         Dim ExAmount As Double
         Dim DelBillDate As String
         Dim TotOilAmt As Double
-        Dim TotOilAmt1 As Double, TotDieselAmt As Double
+        Dim TotOilAmt1 As Double, TotDieselAmt As Double, TotCashAmt As Double
 
         If Trim(CmbParty.Text) = "" Then
             MsgBox("Invalid Driver")
@@ -113,6 +113,7 @@ Public Class FrmDriversAccount
             Sqlstr = Sqlstr & " order by Sno,DriverName,DriverCode,RDate,FrKm,RecIssNo "
 
             SKINDIANLocal = SKDATA(Sqlstr, TranCon)
+            SkSqlCn.Close()
             ' The grid is rebuilt on each view, with row 0 as the header. The loop below writes by
             ' these column numbers, so columns must not be reordered without updating it.
             .Clear()
@@ -217,6 +218,7 @@ Public Class FrmDriversAccount
                 End If
                 ' Cash paid to the driver is OilAmt less WaitingAmt for the trip.
                 .Item(.Row, 10) = Format(Val(SKINDIANLocal("OilAmt") & "") - Val(SKINDIANLocal("WaitingAmt") & ""), "0.00")
+                TotCashAmt = Val(Format(Val(Format(Val(TotCashAmt), "0.00")) + Val(Format(Val(.Item(.Row, 10) & ""), "0.00")), "0.00"))
                 ' These are distance bands for the trip salary, with upper bounds inclusive: up to
                 ' 30 km pays 100, up to 60 pays 150, up to 90 pays 200, and beyond that pays 250.
                 ' For example, 45 km pays 150 and exactly 60 km also pays 150. A trip with no
@@ -263,7 +265,7 @@ Public Class FrmDriversAccount
             ' This is the diesel cost per km over all driven distance. A zero distance total
             ' behaves the same way as the zero litre total above.
             .Item(.Row, 9) = Format(Val(TotDieselAmt) / Val(TotOilAmt), "0.00")
-            .Item(.Row, 10) = Format(Val(.Item(.Row, 8) & "") - Val(.Item(.Row, 9) & ""), "0.00")
+            .Item(.Row, 10) = Format(Val(TotCashAmt), "0.00")
             ' The total row repeats the final running balance.
             .Item(.Row, 21) = Format(Val(.Item(.Row - 1, 21) & ""), "0.00")
             TOTDnHt = .Row
@@ -274,13 +276,13 @@ Public Class FrmDriversAccount
 
 
             ' Trips before the From date were still loaded so they count in the running balance;
-            ' here they are only hidden. The loop stops at the first row on or after the From
-            ' date, so it relies on rows being in ascending date order. Rows.Count - 2 keeps the
+            ' here they are only hidden. Every row before the From date is hidden, whatever
+            ' order the drivers come in. Rows.Count - 2 keeps the
             ' total row out of the loop.
             For i = 1 To MsfReport.Rows.Count - 2
                 Dim dtm As Date = Trim(.Item(i, 1) & "")
                 Dim FrDt As Date = Format(DtpFrDate.Value, "dd/MMM/yyyy")
-                If dtm >= FrDt Then Exit For
+                If dtm >= FrDt Then Continue For
                 .Rows(i).Visible = False
             Next
             .Visible = True
@@ -470,8 +472,8 @@ Public Class FrmDriversAccount
             saveFileDialog.Filter = "(*.xls)|*.xls"
             If (saveFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
                 SFileName = saveFileDialog.FileName
-                saveFileDialog.Dispose()
             End If
+            saveFileDialog.Dispose()
 
             ' A cancelled dialog leaves the name empty and stops the export.
             If Trim(SFileName) = "" Then MsgBox("InValid File") : Exit Sub
