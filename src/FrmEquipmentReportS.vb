@@ -47,6 +47,14 @@ Public Class FrmEquipmentReportS
             Str.backcolor = System.Drawing.Color.White
         End If
     End Sub
+    Private Function HmToHours(ByVal Hm As Double) As Double
+        Dim H As Double = Fix(Hm)
+        Return H + Math.Round((Hm - H) * 100) / 60
+    End Function
+    Private Function HoursToHm(ByVal Hrs As Double) As Double
+        Dim TotMin As Double = Math.Round(Hrs * 60)
+        Return Math.Round(Fix(TotMin / 60) + (TotMin Mod 60) / 100, 2)
+    End Function
     Private Sub CboSubProduct_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSubProduct.Enter
         BackColorSk(sender, 1)
 
@@ -141,6 +149,7 @@ Public Class FrmEquipmentReportS
             Dim SqlQry As String = ""
             mCon.ConnectionString = TranStr
             mCon.Open()
+            mCon.Close()
             .Visible = True
             Dim Trow As Integer
             Dim Tm As Integer
@@ -209,7 +218,7 @@ Public Class FrmEquipmentReportS
             .Item(.Row, 13) = "Total Ton Produced"
             .Cols(13).Width = 100
             .Item(.Row, 14) = "Cost of Operation Per Ton"
-            .Cols(15).Width = 100
+            .Cols(14).Width = 100
             .Item(.Row, 15) = "ToDay Cost of Production"
             .Cols(15).Visible = False
             .Item(.Row, 16) = "Total Ton Produced"
@@ -312,16 +321,18 @@ Public Class FrmEquipmentReportS
                     End If
                     .Item(.Row, 7) = Val(Format(Val(ResultVale), "0.000"))
                 End If
-                ' The two usage cells are added as plain numbers. A shift missing its open or
+                ' The two usage cells are hours.minutes, so they are added as time and the total is
+                ' kept as hours.minutes. A shift missing its open or
                 ' close reading leaves its usage blank, which counts as 0.
-                .Item(.Row, 8) = Val(.Item(.Row, 4) & "") + Val(.Item(.Row, 7) & "")
+                .Item(.Row, 8) = HoursToHm(HmToHours(Val(.Item(.Row, 4) & "")) + HmToHours(Val(.Item(.Row, 7) & "")))
                 .Item(.Row, 9) = Val(RsRe("Avg") & "")
                 .Item(.Row, 10) = Format(Val(RsRe("DieselRate") & ""), "0.00")
                 ' Cost per hour is the diesel rate × AVG. Example: 90.00 × 12 = 1080.
                 .Item(.Row, 11) = Format(Val(.Item(.Row, 10) & "") * Val(.Item(.Row, 9) & ""), "0")
-                ' Day cost is cost per hour × total usage. Example: 1080 × 7.6 = 8208, rounded to
+                ' Day cost is cost per hour × total usage in decimal hours. Example: 1080 × 7.5
+                ' (7.30) = 8100, rounded to
                 ' a whole number.
-                .Item(.Row, 12) = Format(Val(.Item(.Row, 11) & "") * Val(.Item(.Row, 8) & ""), "0")
+                .Item(.Row, 12) = Format(Val(.Item(.Row, 11) & "") * HmToHours(Val(.Item(.Row, 8) & "")), "0")
                 .Item(.Row, 13) = Val(RsRe("Producedton") & "")
                 ' When no tons are recorded for the day the divisor is 0. Double division then
                 ' gives Infinity, or NaN when the cost is also 0, and no exception is raised.
@@ -388,8 +399,8 @@ Public Class FrmEquipmentReportS
             ' A cancelled dialog leaves the file name empty, which is rejected below.
             If oSaveFileDialog.ShowDialog() = DialogResult.OK Then
                 excelFileName = oSaveFileDialog.FileName
-                oSaveFileDialog.Dispose()
             End If
+            oSaveFileDialog.Dispose()
 
             If Trim(excelFileName) = "" Then
                 MsgBox("InValid File")
@@ -399,8 +410,12 @@ Public Class FrmEquipmentReportS
             ' IncludeFixedCells writes both header rows into the sheet as well.
             MsfReport.SaveExcel(excelFileName, "EQUIPTMENTSREPORT", FileFlags.IncludeFixedCells)
             'add excel object
-            Dim excel As Object
-            excel = CreateObject("Excel.Application")
+            Dim excel As Object = Nothing
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                excel = Nothing
+            End Try
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation " & _
                        "requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
@@ -634,7 +649,9 @@ Line1:
         trans = Mcon.BeginTransaction
         SNO = 1
         '------ReadBControl-----------------
-        Rstemp = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+        ObjCmd = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", Mcon)
+        ObjCmd.Transaction = trans
+        Rstemp = ObjCmd.ExecuteReader
         TxnId = 1
 
         Refno = 1
@@ -775,12 +792,17 @@ Line2:
                 If SNO = 1 Then
                     trans.Rollback()
                 End If
-                GoTo Line1
+                If Not Mcon Is Nothing Then Mcon.Close()
+                Resume Line1
             Else
-                trans.Rollback()
+                If SNO = 1 Then
+                    trans.Rollback()
+                End If
+                If Not Mcon Is Nothing Then Mcon.Close()
             End If
         Else
             trans.Commit()
+            Mcon.Close()
 
             TxtLtrs.Text = ""
             TxtHRS.Text = ""
@@ -847,7 +869,7 @@ Line2:
                 SendKeys.Send("{F4}")
             Else
                 ' Rno 0 puts the default branch first and Rno 1 puts the others after it.
-                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode,0 Rno Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
+                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
 
                 If CboBranch.Items.Count > 1 Then
                     '  Do Nothing
