@@ -323,6 +323,7 @@ Public Class FrmEquipmentsReport
             Next
             .Visible = True
         End With
+        Connection.Close()
     End Sub
 
     Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
@@ -348,8 +349,8 @@ Public Class FrmEquipmentsReport
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 TourCode = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             If Trim(TourCode) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -357,7 +358,11 @@ Public Class FrmEquipmentsReport
             MsfReport.SaveExcel(TourCode, "EQUIPTMENTSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' The grid has already been written to the chosen file before Excel starts; Excel only
             ' opens that file.
-            ObjExcel = CreateObject("Excel.Application")
+            Try
+                ObjExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ObjExcel = Nothing
+            End Try
             If ObjExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -596,10 +601,12 @@ NewTrans:
         End If
         tr = Connection.BeginTransaction
         flag = 1
-        ' The counters are read through MainCon outside the transaction. Only the update below
-        ' runs inside it, so a rollback undoes the increment. Without a BControl row both numbers
+        ' The counters are read under an update lock inside the transaction, so concurrent saves
+        ' take turns, and a rollback undoes the increment. Without a BControl row both numbers
         ' start at 1.
-        dr = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+        dataCommand = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", Connection)
+        dataCommand.Transaction = tr
+        dr = dataCommand.ExecuteReader
         TransNo = 1
         RefNo = 1
         YCode = ""
@@ -748,12 +755,15 @@ L1:
                 If flag = 1 Then
                     tr.Rollback()
                 End If
-                GoTo NewTrans
+                If Connection IsNot Nothing Then Connection.Close()
+                Resume NewTrans
             Else
-                tr.Rollback()
+                If flag = 1 Then tr.Rollback()
+                If Connection IsNot Nothing Then Connection.Close()
             End If
         Else
             tr.Commit()
+            Connection.Close()
             TxtLtrs.Text = ""
             TxtHRS.Text = ""
             CmdView_Click(CmdView, SKClick)
@@ -810,7 +820,7 @@ L1:
                 CboBranch.Focus()
                 SendKeys.Send("{F4}")
             Else
-                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode,0 Rno Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
+                CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,0 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "")
                 If CboBranch.Items.Count > 1 Then
                 ElseIf CboBranch.Items.Count = 1 Then
                     CboBranch.Text = CboBranch.Items(0)
