@@ -195,15 +195,16 @@ Public Class FrmExplosiveReport
             Str = Str + " select 200 Sno,0 SubCode,0 SOrder,'TOTAL' Meterial,SUM(Opening) Opening,SUM(PurChase) Purchase,SUM(Sales) Issue,SUM(Clo_Stock) CloStock "
             Str = Str + "from SKDieselStkRep" + Node_Id + " "
             Str = Str + " Order by Sno,Sorder,SubCode,Meterial"
-            Dim Con As New SqlConnection
-            Con.ConnectionString = conset.TranStr
-            Con.Open()
-            ' Stays False if the query or the fill throws, and is set True only after the grid is
-            ' bound.
-            DataFind = False
-            rssub = New SqlDataAdapter(Str, Con)
-            rs = New DataSet
-            rssub.Fill(rs, "SKStkView" + conset.Node_Id)
+            Using Con As New SqlConnection
+                Con.ConnectionString = conset.TranStr
+                Con.Open()
+                ' Stays False if the query or the fill throws, and is set True only after the grid is
+                ' bound.
+                DataFind = False
+                rssub = New SqlDataAdapter(Str, Con)
+                rs = New DataSet
+                rssub.Fill(rs, "SKStkView" + conset.Node_Id)
+            End Using
             .DataSource = Nothing
             .DataSource = rs.Tables("SKStkView" + conset.Node_Id)
             .Refresh()
@@ -262,15 +263,19 @@ Public Class FrmExplosiveReport
             svfile.Filter = "(*.xls)|*.xls"
             If (svfile.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
                 File = svfile.FileName
-                svfile.Dispose()
             End If
+            svfile.Dispose()
             ' A cancelled dialog leaves File empty, so nothing is saved.
             If Trim(File) = "" Then MsgBox("InValid File") : Exit Sub
             ' Writes the grid with its fixed cells first, then opens the file in a visible Excel
             ' window that is left open for the user.
             MsfReport.SaveExcel(File, "DIESELREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim appXL As Object
-            appXL = CreateObject("Excel.Application")
+            Dim appXL As Object = Nothing
+            Try
+                appXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                appXL = Nothing
+            End Try
             If appXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -296,12 +301,16 @@ Public Class FrmExplosiveReport
             svfile.Filter = "(*.xls)|*.xls"
             If (svfile.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
                 File = svfile.FileName
-                svfile.Dispose()
             End If
+            svfile.Dispose()
             If Trim(File) = "" Then MsgBox("InValid File") : Exit Sub
             MsfBoulders.SaveExcel(File, "DIESELREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim appXL As Object
-            appXL = CreateObject("Excel.Application")
+            Dim appXL As Object = Nothing
+            Try
+                appXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                appXL = Nothing
+            End Try
             If appXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
