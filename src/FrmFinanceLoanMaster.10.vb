@@ -90,7 +90,7 @@ Partial Public Class FrmFinanceLoanMaster
                 StrInsert = StrInsert + "'" & "GENERAL" & "',"
                 StrColumn = StrColumn + "IssueBillGenerate,"
                 StrInsert = StrInsert + "'" & "GENERAL" & "',"
-                On Error GoTo 0
+                On Error GoTo L1
                 objdr = SKDATA("Select * from SubProduct where SubProName='" & Replace(Trim(TxtVehicleNo.Text), "'", "''") & "'", MainCon)
                 If objdr.Read Then
                     subcode = Val(objdr.Item("SubCode") & "")
@@ -117,6 +117,7 @@ Partial Public Class FrmFinanceLoanMaster
                 End If
                 StrColumn = StrColumn + "subcode"
                 StrInsert = StrInsert + "" & Val(subcode) & ""
+                If Not MainCon Is Nothing Then MainCon.Close()
                 MainCon = New SqlClient.SqlConnection(MainStr)
                 MainCon.Open()
                 cmd = New SqlClient.SqlCommand("Select * from sysobjects", MainCon)
@@ -227,7 +228,7 @@ Partial Public Class FrmFinanceLoanMaster
                 StrColumn = StrColumn + "Active,"
                 StrInsert = StrInsert + "'" & UCase(Microsoft.VisualBasic.Mid(Trim(CboActive.Text), 1, 1)) & "',"
                 StrColumn = StrColumn + "ProjectCode,"
-                StrInsert = StrInsert + "" & 10 & ","
+                StrInsert = StrInsert + "" & Val(Microsoft.VisualBasic.Mid(cboProject.Text, InStr(cboProject.Text, "`") + 1)) & ","
                 StrColumn = StrColumn + "UpStaff,"
                 StrInsert = StrInsert + "" & Val(upstaff) & ","
                 StrColumn = StrColumn + "updated,"
@@ -506,9 +507,10 @@ Partial Public Class FrmFinanceLoanMaster
                     cmd.ExecuteNonQuery()
                 End If
 0:
+L1:
                 If Not Trim(Err.Description) = "" Then
                     MsgBox(Err.Description)
-                    trans.Rollback()
+                    If Not trans Is Nothing Then trans.Rollback()
                 Else
                     trans.Commit()
                     TxtVehCode.Text = subcode
@@ -627,7 +629,7 @@ Partial Public Class FrmFinanceLoanMaster
                     StrColumn = StrColumn + "Active,"
                     StrInsert = StrInsert + "'" & UCase(Microsoft.VisualBasic.Mid(Trim(CboActive.Text), 1, 1)) & "',"
                     StrColumn = StrColumn + "ProjectCode,"
-                    StrInsert = StrInsert + "" & 10 & ","
+                    StrInsert = StrInsert + "" & Val(Microsoft.VisualBasic.Mid(cboProject.Text, InStr(cboProject.Text, "`") + 1)) & ","
                     StrColumn = StrColumn + "UpStaff,"
                     StrInsert = StrInsert + "" & Val(upstaff) & ","
                     StrColumn = StrColumn + "updated,"
@@ -683,6 +685,7 @@ Partial Public Class FrmFinanceLoanMaster
                 objadp = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", objb)
                 objcmds = New SqlClient.SqlCommandBuilder(objadp)
                 objadp.Fill(objdts)
+                objb.Close()
                 i = 0
                 Do While i < objdts.Rows.Count
                     If Not Val(objdts.Rows(i).Item("BranchCode") & "") = 0 Then
@@ -761,6 +764,7 @@ Partial Public Class FrmFinanceLoanMaster
                 objadp = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", objb)
                 objcmds = New SqlClient.SqlCommandBuilder(objadp)
                 objadp.Fill(objdts)
+                objb.Close()
                 i = 0
                 Do While i < objdts.Rows.Count
                     If Not Val(objdts.Rows(i).Item("BranchCode") & "") = 0 Then
@@ -835,18 +839,14 @@ Partial Public Class FrmFinanceLoanMaster
                 Else
                     StrColumn = StrColumn + "" & "Null" & ","
                 End If
-                If DtpLoanStartDate.Checked = True Then
-                    StrColumn = StrColumn + "FirstDueDate='" & Format(DtpLoanStartDate.Value, "dd/MMM/yyyy") & "',"
-                Else
-                    StrColumn = StrColumn + "FirstDueDate=" & "Null" & ","
-                End If
+                StrColumn = StrColumn + "FirstDueDate='" & Format(DtpEMIDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn + "InitialPer=" & Val(TxtInitialPer.Text) & ","
                 StrColumn = StrColumn + "InitialAmt=" & Val(TxtInitialAmount.Text) & ","
                 StrColumn = StrColumn + "OwnerCode=" & Val(Microsoft.VisualBasic.Mid(Trim(cmbOwner.Text), InStr(Trim(cmbOwner.Text), "`") + 1)) & ","
                 StrColumn = StrColumn + "RegisterNo="
                 StrColumn = StrColumn + "'" & Replace(Trim(TxtRegisterNo.Text), "'", "''") & "',"
                 StrColumn = StrColumn + "ProjectCode="
-                StrColumn = StrColumn + "" & 10 & ","
+                StrColumn = StrColumn + "" & Val(Microsoft.VisualBasic.Mid(cboProject.Text, InStr(cboProject.Text, "`") + 1)) & ","
                 StrColumn = StrColumn + "Vehiclepictpath="
                 StrColumn = StrColumn + "'" & Val(lblSubcode.Text) & ".jpg',"
                 StrColumn = StrColumn + "Active="
@@ -879,6 +879,7 @@ Partial Public Class FrmFinanceLoanMaster
                 objadp1 = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", objb1)
                 objcmds1 = New SqlClient.SqlCommandBuilder(objadp1)
                 objadp1.Fill(objdts1)
+                objb1.Close()
                 i = 0
                 Do While i < objdts1.Rows.Count
                     If Not Val(objdts1.Rows(i).Item("BranchCode") & "") = 0 Then
@@ -918,7 +919,7 @@ Partial Public Class FrmFinanceLoanMaster
 L0:
 1:
                 If Not Trim(Err.Description) = "" Then
-                    trans.Rollback()
+                    If Not trans Is Nothing Then trans.Rollback()
                     MsgBox(Err.Description)
                     Me.TxtTotalFinance.Focus()
                 Else
