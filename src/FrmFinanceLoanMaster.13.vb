@@ -18,6 +18,7 @@ Partial Public Class FrmFinanceLoanMaster
         If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
         MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
+        MainForm.RSS.Close()
 
         MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(cmbOwner.Text, InStr(Trim(cmbOwner.Text), "`") + 1))) & "", conset.MainCon)
         ' Same close-before-open guard for the customer connection.
@@ -109,6 +110,7 @@ Partial Public Class FrmFinanceLoanMaster
                 R = R + 1
             End With
         Loop
+        MainForm.RSS.Close()
         ' R stays 0 only when the reader returned no customer row.
         If R = 0 Then
             MsgBox("Party Name Invalid")
@@ -188,12 +190,12 @@ Partial Public Class FrmFinanceLoanMaster
     End Sub
 
     ''' <summary>
-    ''' With a first instalment given, the remaining instalments are worked out. With none, focus
-    ''' goes to TxtDueAmount for a manual amount.
+    ''' With a first instalment given and more than one instalment, the remaining instalments are
+    ''' worked out. Otherwise focus goes to TxtDueAmount for a manual amount.
     ''' </summary>
     Private Sub TxtFirstDue_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFirstDue.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If Not Val(TxtFirstDue.Text) = 0 Then
+            If Not Val(TxtFirstDue.Text) = 0 AndAlso Val(TxtDue.Text) > 1 Then
                 ' The remainder after the first instalment is spread over the other TxtDue - 1
                 ' instalments and rounded to a whole number. For example, 100000 financed plus
                 ' 20000 interest, less a first instalment of 12000, over 10 instalments gives
