@@ -28,6 +28,7 @@ Partial Public Class FrmFinanceLoanMaster
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS.Close() : MainForm.StrSql.Connection.Close()
 
             '-------------------------------------Address Fill--------------------------------------------
 
@@ -97,6 +98,7 @@ Partial Public Class FrmFinanceLoanMaster
                 End If
                 R = R + 1
             End While
+            MainForm.RSS.Close() : MainForm.StrSql.Connection.Close()
             ' Focus moves to the date only after at least one Customer row was found.
             If R = 0 Then
                 MsgBox("Party Name Invalid")
@@ -111,7 +113,7 @@ Partial Public Class FrmFinanceLoanMaster
             With CboInsuranceCompany : .Items.Clear() : MainForm.StrSql = New SqlCommand("select (select CusName from " & conset.MAINDB & ".dbo.customer where cuscode =a.cuscode) CusName,CusCode from AcHeadMaster a where isnull(de,'')<>'Y' Order By CusName", conset.TranCon)
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader : R = 0 : While MainForm.RSS.Read
-                    .Items.Add(IIf((MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName"))) & "`" & IIf((MainForm.RSS.Item("CusCode") & "") = "", "", MainForm.RSS.Item("CusCode")))
+                    .Items.Add(IIf((MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName") & "")) & "`" & IIf((MainForm.RSS.Item("CusCode") & "") = "", "", MainForm.RSS.Item("CusCode")))
                     R = R + 1
                 End While
                 If R > 0 Then
