@@ -23,6 +23,7 @@ Partial Public Class FrmFinanceLoanMaster
             .StrSql.Connection.Open()
             .StrSql.ExecuteNonQuery()
             .RSS = .StrSql.ExecuteReader
+            .RSS.Close()
 
             .StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CboInsuranceCompany.Text, InStr(Trim(CboInsuranceCompany.Text), "`") + 1))) & "", MainCon)
             ' Customer details come from MainCon, while the purchase balance above uses TranCon.
@@ -73,6 +74,8 @@ Partial Public Class FrmFinanceLoanMaster
                     If Trim(strsql) <> "" Then .Items.Add(Trim(strsql))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
+                MainCon.Close()
                 ' R stays 0 only when no Customer row matched the code.
                 If R = 0 Then MsgBox("Party Name Invalid")
             End With
