@@ -108,6 +108,7 @@ Partial Public Class FrmFinanceLoanMaster
             ' Each search fills a new DataSet, so the table name with Node_Id is only what the
             ' grid binds to below.
             MyAdopter.Fill(MyDs, "SKVehMaster" & Node_Id)
+            MyCon.Close()
             With DataProduct
                 .AlternatingRowsDefaultCellStyle.BackColor = Color.PowderBlue
                 .Visible = True
@@ -175,6 +176,7 @@ Partial Public Class FrmFinanceLoanMaster
         Dim MyAdopter As New SqlClient.SqlDataAdapter(MyCmd)
         Dim MyDs As New DataSet
         MyAdopter.Fill(MyDs, "SKVehMaster" & Node_Id)
+        MyCon.Close()
         With DataProduct
             .AlternatingRowsDefaultCellStyle.BackColor = Color.PowderBlue
             .Visible = True
@@ -340,11 +342,13 @@ Partial Public Class FrmFinanceLoanMaster
             ' in the write-back below.
             If SKCREATE("Update FinanceLoanMaster set Transfered='',SalSurScrab='" & Replace(CAPTION, "'", "''") & "',SalSurScrabDate='" & Replace(SDATE, "'", "''") & "',SalSurScrabRemarks='" & Replace(remarks, "'", "''") & "' where SubCode=" & Val(Trim(DataProduct.Item("Code", DataProduct.CurrentRow.Index).Value & "")), MainCon) = True Then
                 MsgBox("Update Success")
-                ' Cells are set by column name, so the grid must have been filled by the
+                ' Cells are set by column name, only when the grid was filled by the
                 ' TextChanged query. The row shows the new values without querying again.
-                DataProduct.Item("SalSurScrab", DataProduct.CurrentRow.Index).Value = CAPTION
-                DataProduct.Item("SalSurScrabDate", DataProduct.CurrentRow.Index).Value = SDATE
-                DataProduct.Item("SalSurScrabRemarks", DataProduct.CurrentRow.Index).Value = remarks
+                If DataProduct.Columns.Contains("SalSurScrab") Then
+                    DataProduct.Item("SalSurScrab", DataProduct.CurrentRow.Index).Value = CAPTION
+                    DataProduct.Item("SalSurScrabDate", DataProduct.CurrentRow.Index).Value = SDATE
+                    DataProduct.Item("SalSurScrabRemarks", DataProduct.CurrentRow.Index).Value = remarks
+                End If
 
             Else
                 MsgBox("Failed Kindly ReTry")
