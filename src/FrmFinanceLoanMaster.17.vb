@@ -33,6 +33,7 @@ Partial Public Class FrmFinanceLoanMaster
 
         If Not SKCREATE(ssql, MainCon) Then
             MsgBox("Create Error Kindly ReTry")
+            Con.Close()
             Exit Sub
         End If
 
@@ -53,14 +54,15 @@ Partial Public Class FrmFinanceLoanMaster
         ssql = ssql & " union all"
         ssql = ssql & " select 4 Sno,Category,SalSurScrab VehicleNo1,VehicleNo,OwnerName,EngineNo,ChasisNo,YearOfMf,Model,Insur,FC,Permit,Tax,SalSurScrab,SalSurScrabDate,SalSurScrabRemarks from SKVehRepV" & Trim(Node_Id) & "   where ISNULL(SalSurScrabDate,'')<>'' "
         ssql = ssql & " union all"
-        ' This blank row has a null VehicleNo1, which SQL Server sorts first, so it separates each
-        ' disposal group from the rows above it.
-        ssql = ssql & " select 4 Sno,Category,Null VehicleNo1,Null VehicleNo,Null OwnerName,Null EngineNo,Null ChasisNo,Null YearOfMf,Null Model,Null Insur,Null FC,Null Permit,Null Tax,Null SalSurScrab,Null SalSurScrabDate,Null SalSurScrabRemarks from SKVehRepV" & Trim(Node_Id) & "   where ISNULL(SalSurScrabDate,'')<>'' group by Category,SalSurScrab "
+        ' This blank row carries its group's SalSurScrab in VehicleNo1 and a null VehicleNo, which
+        ' SQL Server sorts first within the group, so it separates each disposal group from the rows above it.
+        ssql = ssql & " select 4 Sno,Category,SalSurScrab VehicleNo1,Null VehicleNo,Null OwnerName,Null EngineNo,Null ChasisNo,Null YearOfMf,Null Model,Null Insur,Null FC,Null Permit,Null Tax,Null SalSurScrab,Null SalSurScrabDate,Null SalSurScrabRemarks from SKVehRepV" & Trim(Node_Id) & "   where ISNULL(SalSurScrabDate,'')<>'' group by Category,SalSurScrab "
         ssql = ssql & " Order by Category,Sno,VehicleNo1,VehicleNo"
 
         adp = New SqlClient.SqlDataAdapter(ssql, Con)
         ds = New DataSet
         adp.Fill(ds, "SKVehRep" & Node_Id)
+        Con.Close()
 
         With Msf
             ' Clearing first drops the previous table before the new one is bound.
@@ -127,8 +129,8 @@ Partial Public Class FrmFinanceLoanMaster
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sfilename = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' A cancelled dialog leaves the name empty, so the handler stops here before any file
             ' is written.
             If Trim(sfilename) = "" Then
