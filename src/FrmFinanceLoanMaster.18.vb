@@ -88,7 +88,7 @@ L0:
                          "',DEtime='" & Now.Hour & ":" & Now.Minute & _
                          ":" & Now.Second & _
                          "' where RecIssNo=" & Val(EReceiptNo) & _
-                         " and RefNo=" & Val(ERefNo) & " and YearControl =" & Trim(EYearNo) & _
+                         " and RefNo=" & Val(ERefNo) & " and YearControl ='" & Replace(Trim(EYearNo), "'", "''") & "'" & _
                          " and Rdate='" & Format(DtpLoanStartDate.Value, "dd/MMM/yyyy") & "'"
             MainForm.StrSqlT.ExecuteNonQuery()
         Else
@@ -169,7 +169,7 @@ L1:
                 Err.Description = ""
                 If R = 1 Then TRANS.Rollback()
                 Err.Description = ""
-                GoTo L0
+                Resume L0
             Else
                 Err.Description = ""
                 If R = 1 Then TRANS.Rollback()
