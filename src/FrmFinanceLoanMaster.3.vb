@@ -168,6 +168,10 @@ Partial Public Class FrmFinanceLoanMaster
         PhotoPicture1.Refresh()
         ' The capture window is a child of PhotoPicture1 at 0,0. A zero hCap means it was not
         ' created, and no driver messages are sent.
+        If hCap Then
+            Call SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+            DestroyWindow(hCap)
+        End If
         hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsX(PhotoPicture1.Width)), CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
         If hCap Then
             Call SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
@@ -179,6 +183,10 @@ Partial Public Class FrmFinanceLoanMaster
 
     Private Sub cmdCloseCamara_Click(sender As Object, e As EventArgs) Handles cmdCloseCamara.Click
         Call SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        If hCap Then
+            DestroyWindow(hCap)
+            hCap = 0
+        End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
