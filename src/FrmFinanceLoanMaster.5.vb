@@ -20,6 +20,8 @@ Partial Public Class FrmFinanceLoanMaster
         MainForm.StrSql.Connection.Open()
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
+        MainForm.RSS.Close()
+        MainForm.StrSql.Connection.Close()
         MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
         MainForm.StrSql.Connection.Open()
@@ -75,6 +77,8 @@ Partial Public Class FrmFinanceLoanMaster
                 If Trim(STR) <> "" Then .Items.Add(Trim(STR))
                 R += 1
             End While
+            MainForm.RSS.Close()
+            MainForm.StrSql.Connection.Close()
             ' R stays 0 only when no Customer row has this code.
             If R = 0 Then MsgBox("Party Name Invalid")
         End With
