@@ -26,37 +26,37 @@ Partial Public Class FrmFinanceLoanMaster
                 If RF.Read Then
                     ' Combo text is "Name`Code". For example, name CRANE with code 12 gives
                     ' "CRANE`12".
-                    CboCategory.Text = IIf(RF.Item("CategoryName") & "" = "", "", Trim(RF.Item("CategoryName"))) & "`" & IIf(RF.Item("CategoryCode") & "" = "", "", RF.Item("CategoryCode"))
+                    CboCategory.Text = IIf(RF.Item("CategoryName") & "" = "", "", Trim(RF.Item("CategoryName") & "")) & "`" & IIf(RF.Item("CategoryCode") & "" = "", "", RF.Item("CategoryCode"))
                 End If
 
                 RF = SKDATA("select * from PCounter where countercode=" & Val(Trim(.Item("PCounter", i).Value & "")) & "", MainCon)
                 RF = SKDATA("select * from Product where Procode=" & Val(Trim(.Item("Procode", i).Value & "")) & "", MainCon)
                 If RF.Read Then
-                    CboProduct.Text = IIf(RF.Item("ProName") & "" = "", "", Trim(RF.Item("ProName"))) & "`" & IIf(RF.Item("ProCode") & "" = "", "", RF.Item("ProCode"))
+                    CboProduct.Text = IIf(RF.Item("ProName") & "" = "", "", Trim(RF.Item("ProName") & "")) & "`" & IIf(RF.Item("ProCode") & "" = "", "", RF.Item("ProCode"))
                 End If
 
                 RF = SKDATA("select * from Customer where cuscode=" & Val(Trim(.Item("VendorCode", i).Value & "")) & "", MainCon)
 
                 If RF.Read Then
-                    CmbParty.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName"))) & "`" & IIf(RF.Item("CusName") & "" = "", "", RF.Item("CusCode"))
+                    CmbParty.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName") & "")) & "`" & IIf(RF.Item("CusCode") & "" = "", "", RF.Item("CusCode"))
                 End If
 
                 RF = SKDATA("select * from Customer where cuscode=" & Val(Trim(.Item("FinancierCode", i).Value & "")) & "", MainCon)
 
                 If RF.Read Then
-                    CmbFinancier.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName"))) & "`" & IIf(RF.Item("CusName") & "" = "", "", RF.Item("CusCode"))
+                    CmbFinancier.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName") & "")) & "`" & IIf(RF.Item("CusCode") & "" = "", "", RF.Item("CusCode"))
                 End If
 
                 RF = SKDATA("select * from Customer where cuscode=" & Val(Trim(.Item("OwnerCode", i).Value & "")) & "", MainCon)
 
                 If RF.Read Then
-                    cmbOwner.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName"))) & "`" & IIf(RF.Item("CusName") & "" = "", "", RF.Item("CusCode"))
+                    cmbOwner.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName") & "")) & "`" & IIf(RF.Item("CusCode") & "" = "", "", RF.Item("CusCode"))
                 End If
 
                 RF = SKDATA("select * from Customer where cuscode=" & Val(Trim(.Item("InsuranceCode", i).Value & "")) & "", MainCon)
 
                 If RF.Read Then
-                    CboInsuranceCompany.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName"))) & "`" & IIf(RF.Item("CusName") & "" = "", "", RF.Item("CusCode"))
+                    CboInsuranceCompany.Text = IIf(RF.Item("CusName") & "" = "", "", Trim(RF.Item("CusName") & "")) & "`" & IIf(RF.Item("CusCode") & "" = "", "", RF.Item("CusCode"))
                 End If
 
                 TxtRegisterNo.Text = Trim(.Item("RegisterNo", i).Value & "")
@@ -189,7 +189,7 @@ Partial Public Class FrmFinanceLoanMaster
 
                 ' Active defaults to the first item. Only an exact upper-case "N" selects the
                 ' second, unlike the case-insensitive Own check.
-                If Trim(.Item("Active", i).Value) = "N" Then
+                If Trim(.Item("Active", i).Value & "") = "N" Then
                     CboActive.Text = CboActive.Items(1)
                 End If
 
@@ -292,11 +292,12 @@ Partial Public Class FrmFinanceLoanMaster
                 ' PagNo and Currow are reset so the print handler starts from the first page and
                 ' the first row.
                 PagNo = 0
-                SKPrintDialog.ShowDialog()
-                SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
-                SKPrint.PrinterSettings.Copies = 1
-                Currow = 0
-                SKPrint.Print()
+                If SKPrintDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
+                    SKPrint.PrinterSettings.Copies = 1
+                    Currow = 0
+                    SKPrint.Print()
+                End If
             End If
         ElseIf e.KeyCode = Keys.S Then
             ' DefaultButton2 makes No the default, so Enter alone does not open the entry panel.
