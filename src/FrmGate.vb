@@ -125,6 +125,10 @@ Public Class FrmGate
     End Sub
 
     Private Sub SKSerialPort_DataReceived(sender As Object, e As SerialDataReceivedEventArgs) Handles SKSerialPort.DataReceived
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New SerialDataReceivedEventHandler(AddressOf SKSerialPort_DataReceived), sender, e)
+            Return
+        End If
         With Me.SKSerialPort
             If Not .IsOpen Then
                 .PortName = TxtPortNo.Text
