@@ -262,7 +262,7 @@ LockCommand:
 
         If StrCheck.Connection.State Then StrCheck.Connection.Close()
         StrCheck = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon) : StrCheck.Connection.Open() : StrCheck.ExecuteNonQuery()
-        MainForm.RSS = StrCheck.ExecuteReader
+        MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK, HOLDLOCK)", TranCon, TRANS).ExecuteReader
 
         ' The lock check only decides whether to go on. The counter values used for the pass are
         ' the ones read here, inside the transaction.
@@ -324,9 +324,9 @@ ErrGo:
                 ' T is 1 only once TRANS has begun, so an error before that point retries without
                 ' a rollback. Rolling back also undoes the Lok='Y' update made inside TRANS.
                 Err.Description = "" : If T = 1 Then TRANS.Rollback()
-                Err.Description = "" : GoTo CHKFIELD
+                Err.Description = "" : Resume CHKFIELD
             Else
-                Err.Description = "" : TRANS.Rollback()
+                Err.Description = "" : If T = 1 AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             End If
         Else
             TRANS.Commit()
@@ -417,7 +417,7 @@ LockCommand:
 
         If StrCheck.Connection.State Then StrCheck.Connection.Close()
         StrCheck = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon) : StrCheck.Connection.Open() : StrCheck.ExecuteNonQuery()
-        MainForm.RSS = StrCheck.ExecuteReader
+        MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK, HOLDLOCK)", TranCon, TRANS).ExecuteReader
 
         OldID = 1 : OldRef = 1 : OldYear = ""
         If MainForm.RSS.Read Then
@@ -473,9 +473,9 @@ ErrGo:
                 ' The rollback also reverts the Lok='Y' flag set inside TRANS, so the retry at
                 ' CHKFIELD finds BControl unlocked again.
                 Err.Description = "" : If T = 1 Then TRANS.Rollback()
-                Err.Description = "" : GoTo CHKFIELD
+                Err.Description = "" : Resume CHKFIELD
             Else
-                Err.Description = "" : TRANS.Rollback()
+                Err.Description = "" : If T = 1 AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             End If
         Else
             TRANS.Commit()
@@ -523,7 +523,7 @@ ErrGo:
             Dim ds As New DataSet
             ' The table name carries Node_Id, and the same name is used to pick the table back out
             ' of the DataSet.
-            da.Fill(ds, "SKVisitS" & Node_Id)
+            da.Fill(ds, "SKVisitS" & Node_Id) : StrConnect.Close()
             .DataSource = Nothing
             .DataSource = ds.Tables("SKVisitS" & Node_Id)
 
