@@ -275,9 +275,11 @@ Public Class FrmLoanReport
                 ' A sub-product code with no loan master row stops here, and the party list is not
                 ' reloaded.
                 If RecGemmas.Read = False Then
+                    RecGemmas.Close()
                     MsgBox("Invalid Vehicle")
                     Exit Sub
                 End If
+                RecGemmas.Close()
                 CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct FinancierCode from FinanceLoanMaster where isnull(de,'')<>'Y' and subcode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & ") Order by CusName", MainCon, "", 1)
             Else
                 CmbParty = FillComboBox1(CmbParty, "select CusName Name,CusCode Code from Customer where Cuscode in(Select distinct FinancierCode from FinanceLoanMaster where isnull(de,'')<>'Y') Order by CusName", MainCon, "ALL", 1)
@@ -435,6 +437,7 @@ Public Class FrmLoanReport
                     PaidAmt = Val(PaidAmt) + Val(Msf(.Row, 3))
                     I += 1
                 Loop
+                RecGemmas.Close()
                 ' SRAMT and SPAMT add up over every instalment in the run. They feed the DUE
                 ' AMOUNT figure at the end.
                 SRAMT = Val(SRAMT) + Val(Msf(SR, 1))
@@ -454,6 +457,7 @@ Public Class FrmLoanReport
             ' This second pass fills rows the first pass left without a day count. Unpaid
             ' instalments are measured against today, and remainder rows are measured from their
             ' hidden date to today.
+            Dim RunBal As Double = TotLoanAmt
             For SR As Integer = 1 To .Rows.Count - 1
                 If Val(Msf(SR, 0)) > 0 And Trim(Msf(SR, 7)) = "" Then
                     Dim TTDate As Date
@@ -488,10 +492,10 @@ Public Class FrmLoanReport
                         End If
                     End If
                 End If
-                ' The running balance takes column 5 of the row directly above and subtracts this
-                ' row's paid amount. That row may be the opening total in row 1, an earlier
-                ' instalment or a remainder row, so the row order built above decides the result.
-                If Val(Msf(SR, 0)) > 0 Then Msf(SR, 5) = Val((Msf(SR - 1, 5) & "")) - Val(Msf(SR, 3) & "")
+                ' The running balance starts from the opening total in row 1 and subtracts every
+                ' paid amount, including extra payment rows. It is shown on instalment rows.
+                RunBal = Val(RunBal) - Val(Msf(SR, 3) & "")
+                If Val(Msf(SR, 0)) > 0 Then Msf(SR, 5) = RunBal
             Next
             .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
@@ -513,9 +517,8 @@ Public Class FrmLoanReport
                 .SetCellStyle(.Rows.Count - 1, SR, .Styles("Yellow"))
             Next
 
-            ' This query, unlike the one for row 1, does not exclude rows marked de='Y'. So the
-            ' LOAN and Fin.Cha. figures can differ from the opening balance.
-            TText = "SELECT sum(isnull(FinanceAmt,0)) Fin_Amt,Sum(isnull(FinanceIntAmt,0)) Fin_Int_Amt FROM FinanceLoanMaster WHERE ISNULL(Active,'')<>'N' "
+            ' This query, like the one for row 1, excludes rows marked de='Y'.
+            TText = "SELECT sum(isnull(FinanceAmt,0)) Fin_Amt,Sum(isnull(FinanceIntAmt,0)) Fin_Int_Amt FROM FinanceLoanMaster WHERE ISNULL(Active,'')<>'N' and isnull(de,'')<>'Y' "
             If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
                 TText &= " and FINANCIERCODE=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " "
             End If
