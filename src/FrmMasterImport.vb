@@ -75,6 +75,7 @@ Public Class FrmMasterImport
 
         Dim stmain As String, sttran As String
         On Error GoTo PushErr
+        Bl = 1
         Cc1 = "LANVALIO54MAIN"
         NewMain = "LANVALIO541617"
 
@@ -630,18 +631,22 @@ Public Class FrmMasterImport
         ' Sets the bar to full however many steps were counted.
         SKBar.Value = SKBar.Maximum
         SKBar.Refresh()
+        If MainCn.State <> 0 Then MainCn.Close()
+        If TranCn.State <> 0 Then TranCn.Close()
+        If SaleCn.State <> 0 Then SaleCn.Close()
         MsgBox("Finished")
         ' Closing through the exit handler raises FormClosed, which restores the main form.
         CmdExit_Click(CmdExit, SKClick)
         Exit Sub
 PushErr:
         If Trim(Err.Description) <> "" Then
+            M = Err.Description
             If Bl = 1 Then
-                MainCn.RollbackTrans() : SaleCn.RollbackTrans()
+                RollbackOpen(MainCn) : RollbackOpen(SaleCn)
             ElseIf Bl = 2 Then
-                SaleCn.RollbackTrans()
+                RollbackOpen(SaleCn)
             End If
-            MsgBox(Err.Description)
+            MsgBox(M)
         End If
     End Sub
     ''' <summary>
@@ -667,6 +672,7 @@ PushErr:
 
         Dim stmain As String, sttran As String
         On Error GoTo PushErr
+        Bl = 1
         Cc1 = "LANVALIO20MAIN"
         NewMain = "LANVALIO201718"
         ' This one company code uses another pair of databases.
@@ -805,12 +811,13 @@ PushErr:
         Exit Sub
 PushErr:
         If Trim(Err.Description) <> "" Then
+            M = Err.Description
             If Bl = 1 Then
-                MainCn.RollbackTrans() : SaleCn.RollbackTrans()
+                RollbackOpen(MainCn) : RollbackOpen(SaleCn)
             ElseIf Bl = 2 Then
-                SaleCn.RollbackTrans()
+                RollbackOpen(SaleCn)
             End If
-            MsgBox(Err.Description)
+            MsgBox(M)
         End If
     End Sub
     ''' <summary>
@@ -1090,7 +1097,7 @@ PushErr:
                     cns.Execute("Update RateMaster Set ProCode=B.ProCode from RateMaster A, [" & HOServer & "]." & MainCn.DefaultDatabase & ".Dbo.CentralizedData B Where isnull(b.BR" & Val(DefaultBranch) & ",'')<>'Y' and A.SubCode=B.SubCode")
                 End If
                 cns.Execute("Delete from SubProduct where active='X' ")
-                MainCn.Execute("Update SubProduct set BR" & Val(DefaultBranch) & "='Y',Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' Where isnull(BR" & Val(DefaultBranch) & ",'')<>'Y'  ")
+                MainCn.Execute("Update SubProduct set BR" & Val(DefaultBranch) & "='Y',Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' Where subcode in(Select subcode From CentralizedData Where isnull(BR" & Val(DefaultBranch) & ",'')<>'Y')  ")
                 cns.CommitTrans() : MainCn.CommitTrans()
             End If
 
@@ -1256,6 +1263,7 @@ PushErr:
                 If Trim(M) <> "" Then
                     CnT.Execute("UpDate CentralizedData set " & Trim(M) & "")
                 End If
+                rcus.Close()
 
                 CnT.BeginTrans() : TranCn.BeginTrans()
 
@@ -1275,7 +1283,7 @@ PushErr:
                 ' download probe that follows then skips them.
                 TranCn.Execute("Update ACHEADMASTER set BR" & Val(DefaultBranch) & "='Y' where cuscode in(Select cuscode From [" & conset.server & "]." & CnT.DefaultDatabase & ".Dbo.CentralizedData Where isnull(BR" & Val(DefaultBranch) & ",'')<>'Y')")
 
-                CnT.Execute("Update ACHEADMASTER set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' Where isnull(BR" & Val(DefaultBranch) & ",'')<>'Y'  ")
+                CnT.Execute("Update ACHEADMASTER set BR" & Val(DefaultBranch) & "='Y',Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' Where isnull(BR" & Val(DefaultBranch) & ",'')<>'Y'  ")
 
                 TranCn.CommitTrans() : CnT.CommitTrans()
             End If
@@ -1312,6 +1320,10 @@ PushErr:
             SKBar.Refresh()
             SKBar.Value = SKBar.Maximum
             SKBar.Refresh()
+            If MainCn.State <> 0 Then MainCn.Close()
+            If TranCn.State <> 0 Then TranCn.Close()
+            If cns.State <> 0 Then cns.Close()
+            If CnT.State <> 0 Then CnT.Close()
             MsgBox("Finished")
             CmdExit_Click(CmdExit, SKClick)
             Exit Sub
@@ -1320,12 +1332,13 @@ PushErr:
 ' main block is skipped. In that case Err.Description is blank and the handler does nothing.
 PushErr:
         If Trim(Err.Description) <> "" Then
+            M = Err.Description
             If Bl = 1 Then
-                MainCn.RollbackTrans() : cns.RollbackTrans()
+                RollbackOpen(MainCn) : RollbackOpen(cns) : RollbackOpen(TranCn) : RollbackOpen(CnT)
             ElseIf Bl = 2 Then
-                cns.RollbackTrans()
+                RollbackOpen(cns)
             End If
-            MsgBox(Err.Description)
+            MsgBox(M)
         End If
     End Sub
 
@@ -1339,5 +1352,13 @@ PushErr:
     Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdExit.Click
         ' Raises FormClosed, which resets VFrmMasterImport and restores the main form.
         Me.Close()
+    End Sub
+
+    ' Rolls back the connection's transaction if one is open; does nothing otherwise.
+    Private Sub RollbackOpen(ByVal Cn As ADODB.Connection)
+        Try
+            If Cn IsNot Nothing AndAlso Cn.State <> 0 Then Cn.RollbackTrans()
+        Catch
+        End Try
     End Sub
 End Class
