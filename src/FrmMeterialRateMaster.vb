@@ -11,11 +11,14 @@ Public Class FrmMeterialRateMaster
     Dim StrColumn As String
     Dim StrInsert As String
     Dim HoCon As Boolean
+    Dim InActivated As Boolean
     ''' <summary>
     ''' Runs every time the form regains focus, so the head-office connection is reopened on each
     ''' activation, not only at Load.
     ''' </summary>
     Private Sub FrmMeterialRateMaster_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated
+        If InActivated Then Exit Sub
+        InActivated = True
         Me.Width = 1024
         Me.Height = 768
         Me.Left = 0
@@ -25,10 +28,12 @@ Public Class FrmMeterialRateMaster
         HoConChk()
         If HoCon = False Then
             MsgBox("Head Office Not Set")
+            InActivated = False
             Exit Sub
         Else
 
         End If
+        InActivated = False
     End Sub
 
     Private Sub FrmMeterialRateMaster_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
@@ -345,9 +350,9 @@ L0:
             If Trim(Err.Description & "") <> "" Then
 
                 MsgBox(Err.Description)
-                HeadTran.Rollback()
+                If HeadTran IsNot Nothing AndAlso HeadTran.Connection IsNot Nothing Then HeadTran.Rollback()
 
-                If HeadOffice = False Then
+                If HeadOffice = False AndAlso LocalTran IsNot Nothing AndAlso LocalTran.Connection IsNot Nothing Then
                     LocalTran.Rollback()
 
                 End If
@@ -362,6 +367,8 @@ L0:
                 End If
                 MsgBox("Rate Master UpDate Success", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Smith")
             End If
+            HeadSubCon.Dispose()
+            LocalSubCon.Dispose()
             ' Runs after both success and failure. It clears the rate and returns focus to the
             ' party for the next entry.
             CmdAdd_Click(CmdAdd, SKClick)
@@ -397,6 +404,7 @@ L0:
         Ds = New DataSet
         ' The table name carries Node_Id, and the lookup below must use the same name.
         Adp.Fill(Ds, "SKRateMaster" & Node_Id)
+        ConView.Close()
         With DataProduct
             .Visible = True
             FrameView.Top = 75
