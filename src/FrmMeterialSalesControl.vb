@@ -153,6 +153,7 @@ L0:
         Dim BackCon1 As SqlConnection, DepoCmd1 As SqlCommand, DepoTrans1 As SqlTransaction
         Dim DRNO As SqlDataReader, DRNO1 As SqlDataReader
         HoConChk()
+        If Not HoCon Then Exit Sub
 
         DRNO = conset.SKDATA("Select * from Code ", HeadMainCon)
         If Not DRNO.IsClosed Then DRNO.Close()
@@ -244,8 +245,8 @@ L0:
             MsgBox(Err.Description)
             ' The head-office and local transactions are rolled back together, so neither keeps a
             ' partial save.
-            DepoTrans.Rollback()
-            If HeadOffice = False Then
+            If DepoTrans IsNot Nothing AndAlso DepoTrans.Connection IsNot Nothing Then DepoTrans.Rollback()
+            If HeadOffice = False AndAlso DepoTrans1 IsNot Nothing AndAlso DepoTrans1.Connection IsNot Nothing Then
                 DepoTrans1.Rollback()
             End If
         Else
@@ -257,6 +258,8 @@ L0:
             ' Reloading shows what was stored. Blanks now appear as 0.
             FillDatas()
         End If
+        If BackCon IsNot Nothing Then BackCon.Dispose()
+        If BackCon1 IsNot Nothing Then BackCon1.Dispose()
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
