@@ -90,7 +90,7 @@ Public Class FrmMonthlyReport
         If CboBranch.Items.Count > 0 Then CboBranch.Items(0).Checked = True
         CboProject.Focus()
         ' The report runs straight away on opening, using the pickers' default dates.
-        CmdOk.PerformClick()
+        CmdOk_Click(CmdOk, EventArgs.Empty)
     End Sub
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
@@ -434,6 +434,7 @@ Public Class FrmMonthlyReport
             ' (D and C), and production rows carry an empty EntryPoint. ChkDDate remembers the
             ' last date written, so a new grid row opens only when the date changes. It starts as
             ' "X" so the first date always opens a row.
+            Try
             While RES.Read
                 If Val(RES("Sno") & "") = 0 Then
                     If UCase(Trim(ChkDDate)) <> UCase(Format(RES("RDate"), "dd/MMM/yyyy")) Then
@@ -513,9 +514,9 @@ Public Class FrmMonthlyReport
                 .Item(.Row, 20) = (Val(.Item(.Row, 20) & "") + Format(Val(RES("Exp1") & ""), "0"))
                 ' Column 25 first holds the total production cost and is then turned into a
                 ' per-ton figure. For example, (27,500 + 1,875 + 2,625) / 250 gives 128. The
-                ' division is skipped when the total cost is zero.
+                ' per-ton figure is 0 when there is no production.
                 .Item(.Row, 25) = Val(.Item(.Row, 18)) + Val(.Item(.Row, 19)) + Val(.Item(.Row, 20))
-                If Val(.Item(.Row, 25)) <> 0 Then .Item(.Row, 25) = Format(Val(.Item(.Row, 25)) / Val(.Item(.Row, 5)), "0")
+                If Val(.Item(.Row, 5)) <> 0 Then .Item(.Row, 25) = Format(Val(.Item(.Row, 25)) / Val(.Item(.Row, 5)), "0") Else .Item(.Row, 25) = "0"
                 ' Stock value is total stock tons times this period's per-ton cost. For example,
                 ' 800 × 128 gives 102,400.
                 .Item(.Row, 24) = Format(Val(.Item(.Row, 17)) * Val(.Item(.Row, 25)), "0")
@@ -526,7 +527,7 @@ Public Class FrmMonthlyReport
                 End If
                 .Item(.Row, 23) = Format(Val(.Item(.Row, 21) & "") + Val(.Item(.Row, 22) & ""), "0")
                 ' This is sales value per ton sold. For example, 40,000 / 250 gives 160.
-                .Item(.Row, 26) = Format(Val(.Item(.Row, 23)) / Val(.Item(.Row, 14)), "0")
+                If Val(.Item(.Row, 14)) <> 0 Then .Item(.Row, 26) = Format(Val(.Item(.Row, 23)) / Val(.Item(.Row, 14)), "0") Else .Item(.Row, 26) = "0"
                 ' Gross profit per ton is sales per ton minus cost per ton. For example, 160 - 128
                 ' gives 32.
                 .Item(.Row, 27) = Format(Val(.Item(.Row, 26)) - Val(.Item(.Row, 25)), "0")
@@ -540,6 +541,9 @@ Public Class FrmMonthlyReport
                 .Item(.Row, 33) = Format(Val(.Item(.Row, 28)) - Val(Val(.Item(.Row, 29)) + Val(.Item(.Row, 30)) + Val(.Item(.Row, 31)) + Val(.Item(.Row, 32))), "0")
 
             End While
+            Finally
+                RES.Close()
+            End Try
             .AutoSizeCols()
         End With
     End Sub
@@ -680,16 +684,20 @@ Public Class FrmMonthlyReport
 
             If sd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 InfilePath = sd.FileName
-                sd.Dispose()
 
             End If
+            sd.Dispose()
             ' Cancelling the save dialog leaves the path empty and ends here with nothing saved.
             If Trim(InfilePath) = "" Then MsgBox("InValid File", MsgBoxStyle.OkOnly) : Exit Sub
             ' IncludeFixedCells makes the two caption rows part of the saved sheet.
             MsfReport.SaveExcel(InfilePath, "MONTHLYREGISTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim APP As Object
             ' Excel is reached late-bound, so the project needs no Excel reference.
-            APP = CreateObject("Excel.Application")
+            Try
+                APP = CreateObject("Excel.Application")
+            Catch ex As Exception
+                APP = Nothing
+            End Try
             If APP Is Nothing Then
                 MsgBox( _
                     "It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _
