@@ -8,6 +8,7 @@ Public Class FrmOTPSettings
         Dim Rs As SqlClient.SqlDataReader
         Dim InsStr1 As String = ""
         Dim InsStr2 As String = ""
+        Dim SaveOk As Boolean = True
         Rs = SKDATA("select * from SecurityMast where controlcode='SALESOTP' ", MainCon)
         ' No row came back, so the SALESOTP row does not exist yet.
         If Rs.Read = False Then
@@ -41,6 +42,7 @@ Public Class FrmOTPSettings
             InsStr2 = InsStr2 & "'" & "N" & "'"
             If SKCREATE("insert into SecurityMast(" & InsStr1 & ") values (" & InsStr2 & ")", MainCon) = False Then
                 MsgBox("Create Error Kindly ReTry")
+                SaveOk = False
             End If
         End If
         Str = "N"
@@ -51,6 +53,7 @@ Public Class FrmOTPSettings
         ' columns must change together.
         If SKCREATE("UpDate SecurityMast set Visible='" & Str & "',Access='" & Str & "' where ControlCode='SALESOTP'", MainCon) = False Then
             MsgBox("UpDate Error Kindly ReTry")
+            SaveOk = False
         End If
         ' These are the same steps as for SALESOTP, using the PAYMENTOTP row; keep the two blocks
         ' matching.
@@ -82,6 +85,7 @@ Public Class FrmOTPSettings
             InsStr2 = InsStr2 & "'" & "N" & "'"
             If SKCREATE("insert into SecurityMast(" & InsStr1 & ") values (" & InsStr2 & ")", MainCon) = False Then
                 MsgBox("Create Error Kindly ReTry")
+                SaveOk = False
             End If
         End If
         Str = "N"
@@ -90,8 +94,11 @@ Public Class FrmOTPSettings
         End If
         If SKCREATE("UpDate SecurityMast set Visible='" & Str & "',Access='" & Str & "' where ControlCode='PAYMENTOTP'", MainCon) = False Then
             MsgBox("UpDate Error Kindly ReTry")
+            SaveOk = False
         End If
-        MsgBox("Save Success")
+        If SaveOk Then
+            MsgBox("Save Success")
+        End If
     End Sub
 
     Private Sub FrmOTPSettings_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
