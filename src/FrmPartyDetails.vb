@@ -133,10 +133,13 @@ Public Class FrmPartyDetails
             Dim DSUser As New DataSet
             ' The table name carries Node_Id and must match the name used to bind it on the next
             ' lines.
-            ad.Fill(DSUser, "SKPartyDetails" & Node_Id)
-            .DataSource = Nothing
-            .DataSource = DSUser.Tables("SKPartyDetails" & Node_Id)
-            cn.Close()
+            Try
+                ad.Fill(DSUser, "SKPartyDetails" & Node_Id)
+                .DataSource = Nothing
+                .DataSource = DSUser.Tables("SKPartyDetails" & Node_Id)
+            Finally
+                cn.Close()
+            End Try
             .Cols.Item(0).Width = 45
             .Cols.Item(1).Width = 65
             .Cols.Item(2).Width = 150
@@ -183,6 +186,7 @@ Public Class FrmPartyDetails
                 g.FillRectangle(grBrush, Rec)
                 g.DrawString(StrCaption, StrFont, S, LeftLoc, RightLoc)
                 grBrush.Dispose()
+                S.Dispose()
             Else
                 Dim Color1 As Color = Color.Yellow
                 Dim grBrush As New Drawing2D.LinearGradientBrush(Rec, Color.White, Color1, Drawing2D.LinearGradientMode.Horizontal)
@@ -194,7 +198,9 @@ Public Class FrmPartyDetails
                 g.FillRectangle(grBrush, Rec)
                 g.DrawString(StrCaption, StrFont, S, LeftLoc, RightLoc)
                 grBrush.Dispose()
+                S.Dispose()
             End If
+            g.Dispose()
         Catch Ex As Exception
             MsgBox(Ex.Message)
         End Try
