@@ -49,6 +49,8 @@ Partial Public Class FrmPartyMarketting
         TxtRouteNo.Text = ""
         TxtBusinessWith.Text = ""
         TxtReason.Text = ""
+        TxtContactPerson1.Text = "" : TxtContactPerson2.Text = "" : TxtContactPerson3.Text = ""
+        TxtContactPerson1Cell.Text = "" : TxtContactPerson2Cell.Text = "" : TxtContactPerson3Cell.Text = ""
         With (CboBusiness)
             .Items.Clear()
             .Items.Add("RBM")
@@ -206,11 +208,11 @@ Partial Public Class FrmPartyMarketting
         If e.KeyCode = Keys.Enter Then
             Dim VRs As SqlClient.SqlDataReader
             ' Single quotes are doubled so a quote typed in the number cannot end the SQL literal.
-            ' An empty number is looked up as well.
+            ' An empty number is never reported as a duplicate.
             VRs = SKDATA("Select * from Customer where Cell='" & Replace(Trim(Me.TxtCellNo.Text), "'", "''") & "' and isnull(de,'')<>'Y' ", MainCon)
             ' On a match the message names the existing party and focus stays on the number. The
             ' reader is closed on both paths.
-            If VRs.Read = True Then
+            If Trim(Me.TxtCellNo.Text) <> "" AndAlso VRs.Read = True Then
                 MsgBox("This CellNo Already Exist at the Name of " & Trim(VRs("CusName") & ""))
                 VRs.Close()
                 Exit Sub
