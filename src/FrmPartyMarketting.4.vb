@@ -116,7 +116,7 @@ Partial Public Class FrmPartyMarketting
                 ' code is found.
                 StrColumn = StrColumn & "Cuscode"
 
-                On Error GoTo 0
+                On Error GoTo AddFail
 
                 Dim RsCode As SqlDataReader
                 RsCode = SKDATA("Select * from code", MainCon)
@@ -124,7 +124,7 @@ Partial Public Class FrmPartyMarketting
                 If RsCode.Read Then
                     ' The next code is the stored counter plus one, or 1 when the Code table has
                     ' no row or a blank value.
-                    cuscode = IIf((RsCode.Item("cuscode") & "") = "", 1, RsCode.Item("cuscode") + 1)
+                    cuscode = If((RsCode.Item("cuscode") & "") = "", 1, RsCode.Item("cuscode") + 1)
                 End If
                 If RsCode.IsClosed = False Then RsCode.Close()
                 Dim SqlMainCon = New SqlConnection(MainStr)
@@ -231,10 +231,11 @@ Start:
 
                 ' Any error rolls back both transactions; otherwise the account heads commit
                 ' first, then the customer rows.
+AddFail:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TranTrans.Rollback()
-                    mainTrans.Rollback()
+                    If TranTrans IsNot Nothing Then TranTrans.Rollback()
+                    If mainTrans IsNot Nothing Then mainTrans.Rollback()
                 Else
                     TranTrans.Commit()
                     mainTrans.Commit()
@@ -245,6 +246,8 @@ Start:
                     ' Running the Add handler resets the form for the next entry.
                     CmdAdd_Click(CmdAdd, SKClick)
                 End If
+                If SqlTranCon IsNot Nothing Then SqlTranCon.Close()
+                If SqlMainCon IsNot Nothing Then SqlMainCon.Close()
             ElseIf ad = 2 Then
                 Dim DaBr As New SqlDataAdapter
                 Dim CBr As New SqlCommandBuilder
@@ -259,6 +262,7 @@ Start:
                 DaBr = New SqlDataAdapter("Select * from branch Order by BranchCode", conBr)
                 CBr = New SqlCommandBuilder(DaBr)
                 DaBr.Fill(DtBr)
+                conBr.Close()
 
                 ' Builds a clear for every branch flag column except branch 0. Example: branch
                 ' codes 0, 1 and 3 give "BR1='',BR3='',". Each BRn column must exist in Customer
@@ -377,6 +381,7 @@ ReEditTran:
 
                     ' The account head statements run on a fresh connection and their own
                     ' TranTrans.
+                    SqlTranCon.Close()
                     SqlTranCon = New SqlConnection(TranStr)
                     SqlTranCon.Open()
                     CmdTran = New SqlCommand("select * from sysobjects", SqlTranCon)
@@ -424,6 +429,7 @@ ReEditTran:
                     StrColumn = StrColumn & "Cuscode"
                     StrInsert = StrInsert & Ecuscode
 
+                    SqlTranCon.Close()
                     SqlTranCon = New SqlConnection(TranStr)
                     SqlTranCon.Open()
                     CmdTran = New SqlCommand("select * from sysobjects", SqlTranCon)
@@ -454,8 +460,8 @@ ReEditTran:
 Gaga:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TranTrans.Rollback()
-                    mainTrans.Rollback()
+                    If TranTrans IsNot Nothing Then TranTrans.Rollback()
+                    If mainTrans IsNot Nothing Then mainTrans.Rollback()
                 Else
                     TranTrans.Commit()
                     mainTrans.Commit()
@@ -463,6 +469,8 @@ Gaga:
                     CmdAdd.Focus()
                     CmdAdd_Click(CmdAdd, SKClick)
                 End If
+                If SqlTranCon IsNot Nothing Then SqlTranCon.Close()
+                If SqlMainCon IsNot Nothing Then SqlMainCon.Close()
             End If
         End If
 
