@@ -18,7 +18,7 @@ Partial Public Class FrmPartyMarketting
             With cusflx
                 ' A row opens only when it has a name and a positive code in column 6. That code
                 ' is the key used in the query.
-                If Trim(.SelectedItems(0).SubItems(1).Text) <> "" And Val(.SelectedItems(0).SubItems(6).Text) > 0 Then
+                If .SelectedItems.Count > 0 AndAlso Trim(.SelectedItems(0).SubItems(1).Text) <> "" AndAlso Val(.SelectedItems(0).SubItems(6).Text) > 0 Then
                     ' The left join still loads a customer that has no AcHeadMaster row. In
                     ' OpeningBal, 'R' rows add and all others subtract, and deleted rows are
                     ' skipped. For example, R 500 and I 200 give 300.
@@ -139,6 +139,8 @@ L1:         If Trim(Err.Description) <> "" Then
                 MsgBox("Delete Sucess", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 Me.CmdAdd.Focus()
             End If
+            If TraCn IsNot Nothing Then TraCn.Dispose()
+            If TraConT IsNot Nothing Then TraConT.Dispose()
         End If
     End Sub
 
