@@ -55,9 +55,9 @@ Partial Public Class FrmPartyMarketting
 
     Private Sub TxtReason_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtReason.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' Each Enter here overwrites any existing remarks with the reason, so remarks typed
-            ' earlier are lost.
-            TxtRemarks.Text = TxtReason.Text
+            ' Enter here fills the remarks with the reason only while the remarks are empty, so
+            ' remarks typed earlier are kept.
+            If Trim(TxtRemarks.Text) = "" Then TxtRemarks.Text = TxtReason.Text
             ' Enter goes past remarks straight to the last-entry date.
             DtpLastEntry.Focus()
         End If
