@@ -97,7 +97,7 @@ Partial Public Class FrmPurchase
 TransExit:
 
                     If Trim(Err.Description) <> "" Then
-                        TRANS.Rollback()
+                        If MainTime = 1 Then TRANS.Rollback()
                         MsgBox(Err.Description)
                         Exit Sub
                     Else
