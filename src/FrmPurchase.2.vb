@@ -116,7 +116,7 @@ Partial Public Class FrmPurchase
 
     Sub Calc()
         With LstAdd
-            TxtTotDAmt.Text = 0 : TxtTotCAmt.Text = TxtPieces.Text : TxtTotal.Text = 0
+            TxtTotDAmt.Text = 0 : TxtTotCAmt.Text = 0 : TxtTotal.Text = 0
             For I As Integer = 0 To .Items.Count - 1
                 ' Column 4 of each line holds the credit amount and column 3 the debit amount.
                 ' Changing the ListView column order breaks these totals.
