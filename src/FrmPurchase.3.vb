@@ -202,6 +202,7 @@ L0:
             RDA = New SqlDataAdapter(SQL, CONN)
             CMDB = New SqlCommandBuilder(RDA)
             RDA.Fill(DTS)
+            CONN.Close()
             i = 0
             For i = 0 To DTS.Rows.Count - 1
                 CusCode = Val(Trim(DTS.Rows(i).Item("CusCode") & ""))
@@ -799,13 +800,14 @@ L1:
                 If REstaff = 1 Then
                     TRANS.Rollback()
                 End If
-                GoTo L0
+                Resume L0
             End If
 L3:
-            TRANS.Rollback()
+            If REstaff = 1 Then TRANS.Rollback()
             GoTo L5
 L4:
             TRANS.Commit()
+            On Error GoTo 0
 
             FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(Ref))
