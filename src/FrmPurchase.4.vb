@@ -8,7 +8,7 @@ Partial Public Class FrmPurchase
 
     Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         With LstAdd
-            If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+            If e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 For I As Integer = 1 To .Items.Count : .Items.Item(I - 1).Text = I : Next
                 Me.Calc()
@@ -125,7 +125,7 @@ Partial Public Class FrmPurchase
 
         Str = Str & " GROUP BY Billtype,RDATE,BILLDATE,INVOICENO,BILLNO,CashCounterCode,branch,RecIssNo,Node_ID,SubCode,RefNo,YearControl,isnull(SerNo,0)"
         If SKCREATE(Str, TranCon) = False Then
-            MsgBox("Create Error Kindly ReTry") : Exit Sub
+            CON.Close() : MsgBox("Create Error Kindly ReTry") : Exit Sub
         Else
             Str = "Select * From SKPurV" & Trim(Node_Id) & " "
             Str = Str & " union all select Null RecIssNo,Null BillType,'Total' CusName,Null RDATE1,Null BILLDATE1,Null INVNO,SUM(AMOUNT) Amount,SUM(DISCOUNT) Discount,SUM(BEFOREDISC) BEFOREDISC,Null BILLNO,Null Node_ID,count(*) Item,isnull(sum(Qty),0) Pieces,isnull(sum(TOTALAmount),0) Totals,Null RefNo,Null YearControl,Null CusCode,Null branch,Null CashCounterCode,Null Rdate,Null BillDate,1 Sno,Null SerNo from SKPurV" & Trim(Node_Id) & " "
@@ -133,6 +133,7 @@ Partial Public Class FrmPurchase
             DAAGST = New SqlDataAdapter(Str, CON)
             DSAGST = New DataSet
             DAAGST.Fill(DSAGST, "SKPurView" & Node_Id)
+            CON.Close()
             With MsfReport
                 .DataSource = Nothing
                 .DataSource = DSAGST.Tables("SKPurView" & Node_Id)
