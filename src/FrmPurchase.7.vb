@@ -35,6 +35,7 @@ Partial Public Class FrmPurchase
                 Else
                     MsgBox("Project Name Mismatch")
                 End If
+                N.Close()
                 Exit Sub
             End If
             ' Enter settles the row in full by copying the bill amount in column 5 into column 6
@@ -87,6 +88,7 @@ Partial Public Class FrmPurchase
             For R = 1 To y.Rows.Count - 1
                 If Am <= Val(Val(y.Item(R, 5))) Then
                     y.Item(R, 6) = Format(Val(Am), "0.00")
+                    calc1()
                     calc2()
                     TxtPieces.Focus()
                     Exit Sub
@@ -95,6 +97,8 @@ Partial Public Class FrmPurchase
                     Am = Am - Val(y.Item(R, 6))
                 End If
             Next
+            calc1()
+            calc2()
         End If
         y = Nothing
     End Sub
@@ -122,6 +126,7 @@ Partial Public Class FrmPurchase
                     MsgBox("Project Name Mismatch")
                     e.Handled = True
                 End If
+                N.Close()
                 Exit Sub
             End If
             y = Nothing
