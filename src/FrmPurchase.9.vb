@@ -89,6 +89,7 @@ Partial Public Class FrmPurchase
         ' and Rno goes through Val so only a number reaches the SQL.
         SQle = "Select (select top 1 CusName from " & MAINDB & ".Dbo.Customer where Cuscode=(select top 1 CusCode from DPurchase D Where flag in('C') and Billno='" & Replace(Trim(BillNo), "'", "''") & "' and YearControl='" & Replace(Trim(YearStr), "'", "''") & "' and RefNo=" & Val(Rno) & " and RDate='" & Rdate.ToString("dd/MMM/yyyy") & "' and isnull(de,'')<>'Y')) AcName, (select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.Cuscode) CusName,* from DPurchase D Where flag not in('C') and Billno='" & Replace(Trim(BillNo), "'", "''") & "' and YearControl='" & Replace(Trim(YearStr), "'", "''") & "' and RefNo=" & Val(Rno) & " and RDate='" & Rdate.ToString("dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
         PRS = SKDATA(SQle, TranCon)
+        PKsize.Dispose()
         PKsize = New Drawing.Font("Lucida Console", 9, FontStyle.Regular)
 
         i = 0
@@ -191,7 +192,7 @@ Partial Public Class FrmPurchase
             If Not Val(PRS!Disc & "") = 0 Then
                 ' Labels are right-set to 54 characters and amounts to 40, and RSet cuts longer
                 ' text to that width. A Disc of 125.5 gives "(-)125.50".
-                Ctrl = RSet("Trade Discount", 54) & RSet("(" & IIf(Val(PRS!Disc & "") > 0, "-", "+") & ")" & Format(Val(PRS!Disc & ""), "0.00"), 40)
+                Ctrl = RSet("Trade Discount", 54) & RSet("(" & IIf(Val(PRS!Disc & "") > 0, "-", "+") & ")" & Format(Math.Abs(Val(PRS!Disc & "")), "0.00"), 40)
                 e.Graphics.DrawString(Ctrl, PKsize, System.Drawing.Brushes.Black, 50, (j * 20) + Rcnt, System.Drawing.StringFormat.GenericTypographic)
                 j = j + 1
             Else
@@ -201,11 +202,11 @@ Partial Public Class FrmPurchase
             ' The percentage appears in the label only when both percent and amount are nonzero. A
             ' percent with no amount prints nothing.
             If Not Val(PRS!CDiscPer & "") = 0 And Not Val(PRS!CDiscAmt & "") = 0 Then
-                Ctrl = RSet("Cash Discount " & Val(PRS!CDiscPer & "") & "%", 54) & RSet("(" & IIf(Val(PRS!CDiscAmt & "") > 0, "-", "+") & ")" & Format(Val(PRS!CDiscAmt & ""), "0.00"), 40)
+                Ctrl = RSet("Cash Discount " & Val(PRS!CDiscPer & "") & "%", 54) & RSet("(" & IIf(Val(PRS!CDiscAmt & "") > 0, "-", "+") & ")" & Format(Math.Abs(Val(PRS!CDiscAmt & "")), "0.00"), 40)
                 e.Graphics.DrawString(Ctrl, PKsize, System.Drawing.Brushes.Black, 50, (j * 20) + Rcnt, System.Drawing.StringFormat.GenericTypographic)
                 j = j + 1
             ElseIf Not Val(PRS!CDiscAmt & "") = 0 Then
-                Ctrl = RSet("Cash Discount", 54) & RSet("(" & IIf(Val(PRS!CDiscAmt & "") > 0, "-", "+") & ")" & Format(Val(PRS!CDiscAmt & ""), "0.00"), 40)
+                Ctrl = RSet("Cash Discount", 54) & RSet("(" & IIf(Val(PRS!CDiscAmt & "") > 0, "-", "+") & ")" & Format(Math.Abs(Val(PRS!CDiscAmt & "")), "0.00"), 40)
                 e.Graphics.DrawString(Ctrl, PKsize, System.Drawing.Brushes.Black, 50, (j * 20) + Rcnt, System.Drawing.StringFormat.GenericTypographic)
                 j = j + 1
             Else
@@ -213,7 +214,7 @@ Partial Public Class FrmPurchase
             End If
 
             If Not Val(PRS!tokenamt & "") = 0 Then
-                Ctrl = RSet("Token Amount", 54) & RSet("(" & IIf(Val(PRS!tokenamt & "") > 0, "-", "+") & ")" & Format(Val(PRS!tokenamt & ""), "0.00"), 40)
+                Ctrl = RSet("Token Amount", 54) & RSet("(" & IIf(Val(PRS!tokenamt & "") > 0, "-", "+") & ")" & Format(Math.Abs(Val(PRS!tokenamt & "")), "0.00"), 40)
                 e.Graphics.DrawString(Ctrl, PKsize, System.Drawing.Brushes.Black, 50, (j * 20) + Rcnt, System.Drawing.StringFormat.GenericTypographic)
                 j = j + 1
             Else
@@ -248,6 +249,7 @@ Partial Public Class FrmPurchase
 
             ' The note lines use 7 pt only when a totals row was read; otherwise they stay at 9
             ' pt.
+            PKsize.Dispose()
             PKsize = New Drawing.Font("Lucida Console", 7, FontStyle.Regular)
             ' This base stays 0 when there is no totals row, which selects the note without a
             ' figure.
@@ -269,6 +271,7 @@ Partial Public Class FrmPurchase
         e.Graphics.DrawString(Ctrl, PKsize, System.Drawing.Brushes.Black, 50, (j * 20) + Rcnt, System.Drawing.StringFormat.GenericTypographic)
         ' Set last, this replaces the True set in the row loop, so the job ends after this page.
         e.HasMorePages = False
+        PKsize.Dispose()
     End Sub
 
     Private Sub LstAdd_KeyDown1(ByVal sender As Object, ByVal e As Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
