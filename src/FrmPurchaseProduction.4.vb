@@ -164,6 +164,7 @@ L0:
         DA = New SqlDataAdapter(SQL, Conn)
         cmd = New SqlCommandBuilder(DA)
         DA.Fill(DtSet2)
+        Conn.Close()
         cntss = 0
 
         Do While cntss < DtSet2.Rows.Count
@@ -965,17 +966,19 @@ oveer:
 
 
 L1:
+        If Conn IsNot Nothing Then Conn.Close()
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description + "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Err.Description = ""
                 If ct = 1 Then TRANS.Rollback()
-                GoTo L0
+                Resume L0
             End If
 a:
-            TRANS.Rollback()
+            If ct = 1 Then TRANS.Rollback()
 
         Else
             TRANS.Commit()
+            On Error GoTo L2
             TxtAmount.Text = ""
             TxtQty.Text = ""
             FileOpen(1, SKCurDir + "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -989,6 +992,12 @@ a:
             PrintLine(1, "YearControl" + Space(1) + ":" + Trim(NewYearControl))
             PrintLine(1, "BillDate" + Space(4) + ":" + Format(DtpDate.Value, "dd/MMM/yyyy"))
             FileClose(1)
+L2:
+            If Err.Number <> 0 Then
+                FileClose(1)
+                MsgBox(Err.Description)
+            End If
+            On Error GoTo 0
 
             MsgBox("Success")
             CmdAdd_Click(CmdAdd, SKClick)
