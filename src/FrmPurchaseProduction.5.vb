@@ -152,9 +152,9 @@ Partial Public Class FrmPurchaseProduction
             CmdOk.Refresh()
             Dim SUBSTK As Double
             Dim MSG As String = ""
-            ' Receipts ('R') add and every other row subtracts. There is no branch or material
-            ' filter, so this is one total over all non-deleted rows up to that date.
-            RsCus = SKDATA("select sum(Case when RecIss='R' then Pieces Else -Pieces end) Pcs from inventorytrans where isnull(de,'')<>'Y' and TranDate<='20/Nov/2018'", TranCon)
+            ' Receipts ('R') add and every other row subtracts. The total covers the selected
+            ' material and branch over all non-deleted rows up to the entry date.
+            RsCus = SKDATA("select sum(Case when RecIss='R' then Pieces Else -Pieces end) Pcs from inventorytrans where isnull(de,'')<>'Y' and TranDate<='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & " and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", TranCon)
             If RsCus.Read Then
                 ' Format returns text, which is stored back into a Double, so the stock keeps
                 ' three decimals.
