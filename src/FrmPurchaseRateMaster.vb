@@ -188,6 +188,7 @@ Public Class FrmPurchaseRateMaster
                     If HDsr.Read = False Then
                         Exit While
                     Else
+                        HDsr.Close()
                         Txtcode.Text = Val(Txtcode.Text) + 1
                     End If
                 End While
@@ -221,7 +222,7 @@ Public Class FrmPurchaseRateMaster
 Err1:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    SkTrans.Rollback()
+                    If SkTrans IsNot Nothing Then SkTrans.Rollback()
                     CboActive.Focus()
                 Else
                     SkTrans.Commit()
@@ -231,6 +232,7 @@ Err1:
                     Call CmdView_Click(CmdView, SKClick)
                     CmdAdd_Click(CmdAdd, SKClick)
                 End If
+                If SkCon IsNot Nothing Then SkCon.Close()
             ElseIf EntMode = 2 Then
 
                 StrColumn = "update PurRateMaster set CusCode="
@@ -255,6 +257,7 @@ Err1:
                 da = New SqlDataAdapter("Select * from branch Order by BranchCode", Mycon)
                 cb = New SqlCommandBuilder(da)
                 da.Fill(dt)
+                Mycon.Close()
                 ' R is the class-level field here, not a local.
                 For R = 0 To dt.Rows.Count - 1
                     If (Val(dt.Rows(R)("BranchCode") & "")) <> 0 Then
@@ -290,11 +293,13 @@ Err1:
 Err2:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    SkTrans.Rollback()
+                    If SkTrans IsNot Nothing Then SkTrans.Rollback()
+                    SkCon.Close()
                     ' A failed edit stays in edit mode so the same values can be saved again.
                     Exit Sub
                 Else
                     SkTrans.Commit()
+                    SkCon.Close()
                     MsgBox("Edit Sucessfully", vbInformation + vbMsgBoxSetForeground, "LantaLor Message")
                     Call CmdView_Click(CmdView, SKClick)
                     CmdAdd_Click(CmdAdd, SKClick)
@@ -370,6 +375,7 @@ Err2:
         da = New SqlDataAdapter(S, Mycon)
         ds = New DataSet
         da.Fill(ds, "SKPurRateMaster" & Node_Id)
+        Mycon.Close()
 
         With Msf
             ' With no fixed column, grid column numbers equal SELECT positions: 1 Meterials, 2
@@ -498,8 +504,8 @@ Err2:
                 Row = .Row
                 ' Rebuilds the "Name`Code" text that the combos are parsed by, so save and the
                 ' duplicate check read the code back from after the backtick.
-                CmbParty.Text = Trim(.Item(Row, "PartyName")) & "`" & Val(.Item(Row, "CusCode"))
-                Txtcode.Text = Val(Trim((.Item(Row, "RateCode"))))
+                CmbParty.Text = Trim(.Item(Row, "PartyName") & "") & "`" & Val(.Item(Row, "CusCode") & "")
+                Txtcode.Text = Val(Trim((.Item(Row, "RateCode") & "")))
                 TxtRate.Text = Val(Trim(.Item(Row, "Rate") & ""))
                 CboMeterial.Text = Trim(.Item(Row, "Meterials") & "") & "`" & Val(.Item(Row, "SubCode"))
                 CboActive.Text = CboActive.Items(0)
