@@ -164,6 +164,7 @@ ERR1:
             On Error GoTo ERR1
             Dim Dr As SqlDataReader
             HoConChk()
+            If Not HoCon Then Exit Sub
             Dr = SKDATA("Select * from Code ", HeadMainCon)
             If Dr.IsClosed = False Then Dr.Close()
 
@@ -282,8 +283,8 @@ ERR1:
 ' selects commit over rollback.
 ERR1:         If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                If Not THead Is Nothing Then THead.Rollback()
-                If HeadOffice = False AndAlso Not TMain Is Nothing Then TMain.Rollback()
+                If Not THead Is Nothing AndAlso Not THead.Connection Is Nothing Then THead.Rollback()
+                If HeadOffice = False AndAlso Not TMain Is Nothing AndAlso Not TMain.Connection Is Nothing Then TMain.Rollback()
             Else
                 ' Head office and branch run separate transactions, committed one after the other.
                 ' If the second commit fails, the first is already committed.
@@ -292,6 +293,8 @@ ERR1:         If Trim(Err.Description) <> "" Then
                 MsgBox("Rate Master UpDate Success", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Raman")
                 FillDatas()
             End If
+            If Not HeadCon Is Nothing Then HeadCon.Dispose()
+            If Not MainCon1 Is Nothing Then MainCon1.Dispose()
         End If
 
     End Sub
