@@ -159,6 +159,7 @@ Public Class FrmRateCreditControlDeliverySales
         ' through to label 1, where an empty Err.Description decides between commit and rollback.
         On Error GoTo 1
         HoConChk()
+        If Not HoCon Then Exit Sub
 
         Rs = SKDATA("Select * from Code ", HeadMainCon)
         If Rs.IsClosed = False Then Rs.Close()
@@ -243,14 +244,16 @@ Public Class FrmRateCreditControlDeliverySales
         ' Both transactions are rolled back, so neither database keeps a partial grid save.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            If tTrans IsNot Nothing Then tTrans.Rollback()
-            If HeadOffice = False AndAlso mTrans IsNot Nothing Then mTrans.Rollback()
+            If tTrans IsNot Nothing AndAlso tTrans.Connection IsNot Nothing Then tTrans.Rollback()
+            If HeadOffice = False AndAlso mTrans IsNot Nothing AndAlso mTrans.Connection IsNot Nothing Then mTrans.Rollback()
         Else
             tTrans.Commit()
             If HeadOffice = False Then mTrans.Commit()
             ' The reload shows the grid as stored, with retired rates gone.
             MsgBox("Rate Master UpDate Success", vbInformation + vbMsgBoxSetForeground, "S.Solsatro") : FillDatas()
         End If
+        If tCon IsNot Nothing Then tCon.Dispose()
+        If mCon IsNot Nothing Then mCon.Dispose()
 
 
     End Sub
