@@ -3,11 +3,14 @@ Public Class FrmRateMasterAll
     Dim R As Integer, EntMode As Integer
     Dim SkCon As String, StrColumn As String, StrInsert As String
     Dim HoCon As Boolean
+    Dim InActivated As Boolean
     ''' <summary>
     ''' Activated fires each time the form regains focus. Size and position are reset and the
-    ''' head-office connection is reopened every time.
+    ''' head-office connection is reopened every time, but not again while its own message box closes.
     ''' </summary>
     Private Sub FrmRateMasterAll_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        If InActivated Then Exit Sub
+        InActivated = True
         Me.Width = 1024
         Me.Height = 768
         Me.Left = 0
@@ -20,6 +23,7 @@ Public Class FrmRateMasterAll
         Else
 
         End If
+        InActivated = False
     End Sub
 
     Private Sub FrmRateMasterAll_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -299,8 +303,8 @@ L0:
 D0:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                SqlTranHead.Rollback()
-                If HeadOffice = False Then SqlTran.Rollback()
+                If SqlTranHead IsNot Nothing AndAlso SqlTranHead.Connection IsNot Nothing Then SqlTranHead.Rollback()
+                If HeadOffice = False AndAlso SqlTran IsNot Nothing AndAlso SqlTran.Connection IsNot Nothing Then SqlTran.Rollback()
             Else
                 SqlTranHead.Commit()
                 If HeadOffice = False Then SqlTran.Commit()
@@ -308,6 +312,8 @@ D0:
             End If
             ' Runs after both success and failure. It clears the rate box and puts the form back
             ' in add mode.
+            HeadConVou.Close()
+            MainConVou.Close()
             Call CmdAdd_Click(CmdAdd, SKClick)
         End If
     End Sub
@@ -337,6 +343,7 @@ D0:
         Dim DsSkSaleBill As New DataSet
         ' The table name carries Node_Id. The lookup on DataSource below must use the same name.
         cmdSaleBill.Fill(DsSkSaleBill, "SKRateMaster" & Node_Id)
+        ConSal.Close()
         With DataProduct
             .Visible = True
             FrameView.Top = 75
