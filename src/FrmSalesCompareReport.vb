@@ -98,6 +98,7 @@ Public Class FrmSalesCompareReport
         Dim adp As New SqlClient.SqlDataAdapter(STR, cn)
         Dim ds As New DataSet
         adp.Fill(ds, "SKVSALESREPORT" & Node_Id)
+        cn.Dispose()
         With Msf
             .DataSource = Nothing
             .DataSource = ds.Tables("SKVSALESREPORT" & Node_Id)
@@ -230,8 +231,8 @@ Public Class FrmSalesCompareReport
         ElseIf e.KeyCode = Keys.C Then
             Dim STR As String
             SKCLEAR("SKSalPurComp", TranCon)
-            STR = "select 0 TCusCode,Null CustomerName,0 ProCode,0 SubCode,Null ProName,Null SubProName,Null RDate,maker,VendorName,sum(PQty) PurQty,sum(SalQty) SalQty,sum(PAmount) PurAmount,sum(SalAmount) SalAmount into SKSalPurComp from SKVSALESREP" & Trim(Node_Id) & " "
-            STR = STR & " where isnull(maker,0)<>0 group by maker,VendorName "
+            STR = "select 0 TCusCode,Null CustomerName,0 ProCode,0 SubCode,Null ProName,Null SubProName,Null RDate,TCusCode maker,VendorName,sum(PQty) PurQty,sum(SalQty) SalQty,sum(PAmount) PurAmount,sum(SalAmount) SalAmount into SKSalPurComp from SKVSALESREP" & Trim(Node_Id) & " "
+            STR = STR & " where isnull(TCusCode,0)<>0 group by TCusCode,VendorName "
             If SKCREATE(STR, TranCon) = True Then
                 StockFilter = "VENDORWISEPURSALCOMPARE"
                 RepStockReport.Close()
@@ -250,13 +251,17 @@ Public Class FrmSalesCompareReport
             saveFileDialog1.Filter = "(*.xls)|*.xls"
             If saveFileDialog1.ShowDialog() = DialogResult.OK Then
                 fileName = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             ' A cancelled dialog leaves fileName empty and ends the export here.
             If Trim(fileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row into the file as well.
             Msf.SaveExcel(fileName, "VENDORPURSALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            oXL = CreateObject("Excel.Application")
+            Try
+                oXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oXL = Nothing
+            End Try
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -385,6 +390,7 @@ Public Class FrmSalesCompareReport
         Dim adp As New SqlClient.SqlDataAdapter(STR, cn)
         Dim ds As New DataSet
         adp.Fill(ds, "SKVSALESREPORT" & Node_Id)
+        cn.Dispose()
         With Msf
             .DataSource = Nothing
             .DataSource = ds.Tables("SKVSALESREPORT" & Node_Id)
