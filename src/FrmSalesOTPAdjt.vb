@@ -83,6 +83,7 @@ Public Class FrmSalesOTPAdjt
             DA = New SqlClient.SqlDataAdapter(connectStr, connect)
             DS = New DataSet
             DA.Fill(DS, "SKSalOTP" & Node_Id)
+            connect.Close()
             .DataSource = Nothing
             .DataSource = DS.Tables("SKSalOTP" & Node_Id)
 
