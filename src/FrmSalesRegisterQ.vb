@@ -150,7 +150,7 @@ Public Class FrmSalesRegisterQ
 
             StrSqlD = StrSqlD & " (select SUM(case when RecIss='R' then Amount else 0 end) from Collection where BillNo=D.BillNo and CusCode=D.TCusCode and ISNULL(de,'')<>'Y') Recd,"
 
-            StrSqlD = StrSqlD & " (case when isnull(Hold,'')='C' then 'CRUSHER SALES' else 'DELIVRY SALES' end) SalesType, "
+            StrSqlD = StrSqlD & " (case when isnull(Hold,'')<>'D' then 'CRUSHER SALES' else 'DELIVRY SALES' end) SalesType, "
 
             StrSqlD = StrSqlD & " isnull(DeliveryPlace,'') DeliveryPlace,Tcuscode,RefNo,YearControl,0 Sno"
             StrSqlD = StrSqlD & " from Sales D where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
@@ -165,7 +165,7 @@ Public Class FrmSalesRegisterQ
                 StrSqlD = StrSqlD & " and isnull(D.Hold,'')<>'D' "
             End If
 
-            StrSqlD = StrSqlD & " group by isnull(DeliveryPlace,''),UpStaff,(case when isnull(Hold,'')='C' then 'CRUSHER SALES' else 'DELIVRY SALES' end),MRP,SubCode,(case when isnull(Hold,'')='C' then 'CRUSHER SALES' else 'DELIVERY SALES' end),BillNo,RefNo,YearControl,RecIssNo,RDate,Tcuscode,VehicleNo  "
+            StrSqlD = StrSqlD & " group by isnull(DeliveryPlace,''),UpStaff,(case when isnull(Hold,'')<>'D' then 'CRUSHER SALES' else 'DELIVRY SALES' end),MRP,SubCode,(case when isnull(Hold,'')<>'D' then 'CRUSHER SALES' else 'DELIVERY SALES' end),BillNo,RefNo,YearControl,RecIssNo,RDate,Tcuscode,VehicleNo  "
 
             StrSqlD = StrSqlD & " order by Sno,RDate,RecIssNo"
 
@@ -302,7 +302,7 @@ Public Class FrmSalesRegisterQ
             .Item(.Row, 4) = "TOTAL"
             .Item(.Row, 7) = Val(TC)
 
-            .Item(.Row, 8) = Format((Val(ValueCalc) / Val(TC)), "0.00")
+            If Val(TC) <> 0 Then .Item(.Row, 8) = Format((Val(ValueCalc) / Val(TC)), "0.00")
 
             .Item(.Row, 9) = Format(Val(ValueCalc), "0.00")
             .Item(.Row, 10) = Format(Val(OPA), "0.00")
@@ -313,6 +313,7 @@ Public Class FrmSalesRegisterQ
             For P = 0 To .Cols.Count - 1
                 .SetCellStyle(R, P, CstyleR)
             Next
+            Cn.Close()
          
             .Visible = True
         End With
@@ -396,6 +397,7 @@ Public Class FrmSalesRegisterQ
                     .Focus()
                     FrmCrusherSales.FillDatas()
                 End With
+                CnV.Close()
             End If
         End With
     End Sub
@@ -450,6 +452,7 @@ Public Class FrmSalesRegisterQ
                     .Focus()
                     FrmCrusherSales.FillDatas()
                 End With
+                CnV.Close()
 
             End With
 
@@ -508,7 +511,8 @@ Public Class FrmSalesRegisterQ
                     MainForm.StrSqlT.CommandText = "Update SRR82" & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo.Collection set DelReason='" & Trim(Reason) & "',Transfered='',de='Y',DESTAFF=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(de,'')<>'Y' and RefNo=" & Val(.Item(.Row, 17) & "") & " and RecIssNo=" & Val(.Item(.Row, 2) & "") & " and BillNo=@BillNo and YearControl=@YearControl and Rdate between '" & Trim(.Item(.Row, 14)) & "' and '" & Trim(.Item(.Row, 14)) & "' "
                     MainForm.StrSqlT.ExecuteNonQuery()
 UpErr:
-                    If Trim(Err.Description) <> "" Then : TRANS.Rollback()
+                    If Trim(Err.Description) <> "" Then
+                        If I = 1 Then TRANS.Rollback()
                         MsgBox(Err.Description)
                     Else
                         TRANS.Commit()
@@ -531,8 +535,8 @@ UpErr:
             f.Filter = "(*.xls)|*.xls"
             If f.ShowDialog = DialogResult.OK Then
                 fileN = f.FileName
-                f.Dispose()
             End If
+            f.Dispose()
             If Trim(fileN) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(fileN, "SALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
