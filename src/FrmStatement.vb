@@ -328,10 +328,9 @@ Public Class FrmStatement
                     .Cols(1).TextAlign = 4
                 End If
 
-            End If
 
             ' Because of the " - " separator this text is never blank, so the city line is always
-            ' added.
+            ' added for a found party.
             MNo = Trim(SqlDrP1.Item("City") & "") & " - " & Trim(SqlDrP1.Item("PinCode") & "")
             If Trim(MNo) <> "" Then
                 .Rows.Count = .Rows.Count + 1
@@ -357,6 +356,7 @@ Public Class FrmStatement
                 .AllowMerging = 1
                 .Rows(.Row).AllowMerging = True
                 .Cols(1).TextAlign = 4
+            End If
             End If
             .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
@@ -568,6 +568,7 @@ Public Class FrmStatement
                 Next
             End If
             .Visible = True
+            SqlCon.Close()
             ViewShowTF = True
         End With
     End Sub
@@ -626,6 +627,7 @@ Public Class FrmStatement
                 Dim Ada As New SqlDataAdapter(SqlStr, SqlCon)
                 Dim Ds As New DataSet
                 Ada.Fill(Ds, "SKOrdV" & Node_Id)
+                SqlCon.Close()
 
                 With FrmCrusherSales.MsfView
                     .DataSource = Nothing
@@ -677,8 +679,8 @@ Public Class FrmStatement
 
             If SFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Spath = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             ' A cancelled dialog leaves Spath empty, and the export ends here without saving.
             If Trim(Spath) = "" Then
                 MsgBox("InValid File")
@@ -820,7 +822,7 @@ Public Class FrmStatement
         ' Printing happens only when a slip is shown, that is, when the picture path differs from
         ' the default picture.
         If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(IO.Path.Combine(SKCurDir, "sksun.jpg"))) Then
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             SKPrint.PrinterSettings.Copies = 1
             SKPrint.Print()
