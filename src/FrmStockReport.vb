@@ -176,6 +176,7 @@ Public Class FrmStockReport
                 Dim Cmdtotal As New SqlClient.SqlDataAdapter(StrBoulders, StockCon)
                 Dim Dstotal As New DataSet
                 Cmdtotal.Fill(Dstotal, "SKStkViewB" & Node_Id)
+                StockCon.Close()
 
                 .DataSource = Nothing
                 .DataSource = Dstotal.Tables("SKStkViewB" & Node_Id)
@@ -311,6 +312,7 @@ Public Class FrmStockReport
             Dim Cmd As New SqlClient.SqlDataAdapter(StrHoral, TransCon)
             Dim Ds As New DataSet
             Cmd.Fill(Ds, "SKStkView" & Node_Id)
+            TransCon.Close()
 
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKStkView" & Node_Id)
