@@ -18,6 +18,7 @@ Partial Public Class FrmSubDivisionRateMaster
             
             CN.ConnectionString = MainStr
             CN.Open()
+            Try
             Dim STR As String
             Dim I As Integer
             Dim CodeIn As String
@@ -163,6 +164,9 @@ Partial Public Class FrmSubDivisionRateMaster
                 .CurrentCell = .Item(3, 0)
                 .Focus()
             End With
+            Finally
+                CN.Dispose()
+            End Try
         End If
     End Sub
 
