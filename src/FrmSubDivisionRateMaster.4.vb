@@ -132,9 +132,9 @@ L1:
                         ' The error text is cleared because L1 treats any leftover text as a new
                         ' failure and would prompt again.
                         Err.Description = ""
-                        GoTo L0
+                        Resume L0
                     Else
-                        TRANS.Rollback()
+                        If debbb = 1 Then TRANS.Rollback()
                         Err.Description = ""
                         Exit Sub
                     End If
