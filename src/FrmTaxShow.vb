@@ -123,7 +123,7 @@ Public Class FrmTaxShow
         Str = Str & Str1
         Qry = "select 0 Sno,RDate,TaxPer,Branch,RecIssno,YearControl,RefNo,Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,(case when reciss='I' then Pieces else -Pieces end)  Pieces,(case when reciss='I' then Weight else -Weight end) Weight,(case when reciss='I' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='I' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0)) end) Amount,(case when RecIss='I' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0))  end) Tax,(case when reciss='I' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0))) end)  Total,BillType,RecIss into  SKSALTAX" & Trim(Node_Id) & " from SALES T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' " & Str & ""
         Qry = Qry & " and BillType in('SA','SR','OD','BS') "
-        Qry = Qry & " union all Select 0 Sno,RDate,TaxPer,Branch,RecIssno,YearControl,RefNo,Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.stoneSubCode) ItemName,(case when RecIss='I' then Pieces else -Pieces end) Pieces,(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss from SALESSTONE T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  " & Str & ""
+        Qry = Qry & " union all Select 0 Sno,RDate,TaxPer,Branch,RecIssno,YearControl,RefNo,Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.stoneSubCode) ItemName,(case when RecIss='I' then Pieces else -Pieces end) Pieces,(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,Amount Amount,Tax Tax,Total Total,BillType,RecIss from SALESSTONE T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  " & Str & ""
         Qry = Qry & " and BillType in('SA','SR','OD','BS') "
         Qry = Qry & " union all select 0 Sno,RDate,TaxPer,Branch,RecIssno,YearControl,RefNo,'O' Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,(case when reciss='R' then Pieces else -Pieces end)  Pieces,(case when reciss='R' then Weight else -Weight end) Weight,(case when reciss='R' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='R' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0)) end) Amount,(case when RecIss='R' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0))  end) Tax,(case when reciss='R' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0))) end)  Total,BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss from DPurchase T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' " & Str & ""
         Qry = Qry & " and BType in('DR') and isnull(flag,'') in('P') "
@@ -141,7 +141,11 @@ Public Class FrmTaxShow
         ConStock.Open()
         Dim DaStock As SqlDataAdapter = New SqlDataAdapter(Qry, ConStock)
         Dim DsStock As New DataSet
-        DaStock.Fill(DsStock, "SKSalesTax" & Node_Id)
+        Try
+            DaStock.Fill(DsStock, "SKSalesTax" & Node_Id)
+        Finally
+            ConStock.Close()
+        End Try
         With MsfReport
             .DataSource = Nothing
             .DataSource = DsStock.Tables("SKSalesTax" & Node_Id)
@@ -326,8 +330,8 @@ Public Class FrmTaxShow
             saveFileDialog1.Filter = "(*.xls)|*.xls"
             If (saveFileDialog1.ShowDialog() = DialogResult.OK) Then
                 path = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             If Trim(path) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(path, "TAX VIEW", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
