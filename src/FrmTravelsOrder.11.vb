@@ -98,7 +98,11 @@ Partial Public Class FrmTravelsOrder
         DsNew = New DataSet
         ' The table name carries Node_Id and must match the name used for DataSource below, or the
         ' grid binds to Nothing.
-        DaNew.Fill(DsNew, "SKTravelsOrderView" & Node_Id)
+        Try
+            DaNew.Fill(DsNew, "SKTravelsOrderView" & Node_Id)
+        Finally
+            MainCon.Dispose()
+        End Try
 
         With DataProduct
             With .ColumnHeadersDefaultCellStyle
