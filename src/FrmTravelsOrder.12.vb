@@ -103,6 +103,7 @@ Partial Public Class FrmTravelsOrder
         Dim SqlAdapter As New SqlClient.SqlDataAdapter("Select * from RatePlaces where SchemeCode=" & Val(DataSearch.Item("RateSchemeCode", RowSet).Value & "") & " and isnull(de,'')<>'Y' order by Rno", SqlConn)
         Dim Ds As New DataSet
         SqlAdapter.Fill(Ds, "SKTravelsRate1" & Node_Id)
+        SqlConn.Close()
         ' The style object belongs to the grid, so changes to it take effect there. Setting the
         ' local variable to Nothing afterwards only drops the reference.
         Dim ObjStyle As DataGridViewCellStyle = DataAdd.ColumnHeadersDefaultCellStyle
@@ -155,9 +156,8 @@ Partial Public Class FrmTravelsOrder
         If e.KeyCode = Keys.Escape Then
             Msf.Visible = False
         ElseIf e.KeyCode = Keys.P And e.Modifiers = Keys.Control Then
-            ' CboSubProduct text must contain a backtick. The title is the text before it. Without
-            ' one, InStr gives 0 and Mid is called with length -1.
-            Msf.PrintGrid(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)), PrintGridFlags.ShowPreviewDialog, Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)) & " Free Time Report - " & Format(DtpOrderDate.Value, "dd/MMM/yyyy"), "")
+            ' The title is the CboSubProduct text before its backtick, or the whole text without one.
+            Msf.PrintGrid(Trim(Split(Trim(CboSubProduct.Text), "`")(0)), PrintGridFlags.ShowPreviewDialog, Trim(Split(Trim(CboSubProduct.Text), "`")(0)) & " Free Time Report - " & Format(DtpOrderDate.Value, "dd/MMM/yyyy"), "")
         ElseIf e.KeyCode = Keys.F4 Then
             Dim SaveFileDialog As New SaveFileDialog
             Dim FILENAME As String = ""
@@ -170,7 +170,7 @@ Partial Public Class FrmTravelsOrder
             If Trim(FILENAME) = "" Then
                 MsgBox("InValid File") : Exit Sub
             End If
-            Msf.SaveExcel(FILENAME, Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)) & " Free Time Report " & Format(DtpOrderDate.Value, "dd/MMM/yyyy"), FileFlags.IncludeFixedCells)
+            Msf.SaveExcel(FILENAME, Trim(Split(Trim(CboSubProduct.Text), "`")(0)) & " Free Time Report " & Format(DtpOrderDate.Value, "dd/MMM/yyyy"), FileFlags.IncludeFixedCells)
             Dim oXL As Object
             ' Excel is late-bound through COM, so no Excel reference is needed to build the form.
             oXL = CreateObject("Excel.Application")
