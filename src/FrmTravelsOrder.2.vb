@@ -239,7 +239,7 @@ Partial Public Class FrmTravelsOrder
                 Dim ST As String : ST = ""
                 ' The free window opens at midnight of the order date; each trip's end becomes the
                 ' start of the next window.
-                Dim ST1 As String : ST1 = Format(DtpOrderDate.Value, "dd/MMM/yyyy") & " 0:00AM"
+                Dim ST1 As String : ST1 = Format(DtpOrderDate.Value, "dd\/MM\/yyyy") & " 12:00AM"
                 Dim ST2 As String : ST2 = ""
                 Dim DR As SqlDataReader
                 ' Existing trips for the vehicle whose start is on or after the order date,
@@ -270,14 +270,14 @@ Partial Public Class FrmTravelsOrder
         ElseIf e.KeyCode = Keys.Enter Then
             Msf.Visible = False
             Dim TmpPictPath As String : TmpPictPath = SKPARAMCONTROL("VEHICLEPICTPATH", "PARAMTEXT")
-            Dim DR As SqlDataReader : DR = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
+            Dim DR As SqlDataReader : DR = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(Trim(CboSubProduct.Text), InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
 
             ' An unknown code stops here, leaving the picture and product list as they were.
             If DR.Read = False Then MsgBox("Invalid Vehicle") : Exit Sub
             PictSavname = Trim(DR.Item("VehiclePictPath") & "")
             ' Dir returns an empty string when the file is absent, so a missing vehicle photo
             ' falls back to the default image.
-            If Dir(TmpPictPath & "\" & PictSavname) <> "" Then
+            If PictSavname <> "" AndAlso Dir(TmpPictPath & "\" & PictSavname) <> "" Then
                 PhotoPicture.Load(TmpPictPath & "\" & PictSavname)
             Else
                 PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
