@@ -9,7 +9,7 @@ Partial Public Class FrmTravelsOrder
         PictPath = SKPARAMCONTROL("VEHICLEPICTPATH", "PARAMTEXT")
         ' The sub-product code is the text after the backtick in the combo entry. With no
         ' backtick, the whole text goes to Val, and leading non-digits give 0.
-        Dr = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
+        Dr = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(Trim(CboSubProduct.Text), InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
         If Dr.Read = False Then
             PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
             MsgBox("Invalid Vehicle")
@@ -19,7 +19,7 @@ Partial Public Class FrmTravelsOrder
         PictSavname = Trim(Dr("VehiclePictPath") & "")
         ' Dir returns "" when the file is absent, so the default picture from SKCurDir is shown
         ' instead.
-        If Dir(PictPath & "\" & PictSavname) <> "" Then
+        If PictSavname <> "" AndAlso Dir(PictPath & "\" & PictSavname) <> "" Then
             PhotoPicture.Load(PictPath & "\" & PictSavname)
         Else
             PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
@@ -41,7 +41,7 @@ Partial Public Class FrmTravelsOrder
             StTime = ""
             ' The first free slot runs from midnight of the order date up to the first booking's
             ' start.
-            EndTime = Format(DtpOrderDate.Value, "dd/MMM/yyyy") & " 0:00AM"
+            EndTime = Format(DtpOrderDate.Value, "dd\/MM\/yyyy") & " 12:00AM"
             StrTim = ""
             ' Styles 103 and 100 build "dd/mm/yyyy h:mmAM" text for display and comparison. The
             ' raw StartTime is kept only for ordering.
@@ -131,6 +131,7 @@ Partial Public Class FrmTravelsOrder
             Dim ds As New DataSet
             ' This table name must match the one bound to the grid below.
             adp.Fill(ds, "SKTravelsRate" & Node_Id)
+            Con.Dispose()
             Dim dsDataGrid As Windows.Forms.DataGridViewCellStyle
             dsDataGrid = DataSearch.ColumnHeadersDefaultCellStyle ' Get the Column Header Style.
             With dsDataGrid
