@@ -132,6 +132,14 @@ Partial Public Class FrmTravelsOrder
             ' From here any runtime error jumps to eRR1, which rolls back both transactions, so
             ' the counter update and every insert below stand or fall together.
             On Error GoTo eRR1
+            ' The counters are read again once the BControl row is locked inside the transaction,
+            ' so two saves at once cannot take the same numbers.
+            T1Executor.CommandText = "Update Bcontrol set Lok=Lok" : T1Executor.ExecuteNonQuery()
+            T1Executor.CommandText = "Select * from BControl" : Y1Read = T1Executor.ExecuteReader
+            If Y1Read.Read Then
+                If Not Y1Read.Item("RefNo") Is DBNull.Value Then REFNO = Y1Read.Item("RefNo") + 1
+                If Not Y1Read.Item("TravelsOrderNo") Is DBNull.Value Then BOOKNO = Y1Read.Item("TravelsOrderNo") + 1
+            End If : Y1Read.Close()
             ' The counters are written inside the transaction before any insert, so a rollback
             ' also returns RefNo and TravelsOrderNo to the values read above.
             T1Executor.CommandText = "Update Bcontrol set RefNo=" & REFNO & ",TravelsOrderNo=" & BOOKNO
@@ -360,6 +368,8 @@ Partial Public Class FrmTravelsOrder
             If Trim(Err.Description) = "" Then GoTo AAA Else GoTo eRR1
 AAA:        SerTrans.Commit()
             MainTrans.Commit()
+            MainCon1.Close() : TranCon1.Close()
+            On Error GoTo eRR2
             ' This is cleared after the commit, and the form is then reset by cls and the Add
             ' handler.
             Partycode = 0
@@ -381,10 +391,18 @@ AAA:        SerTrans.Commit()
             cls()
             CmdAdd_Click(CmdAdd, SKClick)
             Exit Sub
+eRR2:       FileClose(1)
+            If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
+            Err.Description = ""
+            cls()
+            CmdAdd_Click(CmdAdd, SKClick)
+            Exit Sub
 ' Clearing the description keeps this failure from tripping the check before the commit on a later
 ' save.
 eRR1:       SerTrans.Rollback()
             MainTrans.Rollback()
+            MainCon1.Close() : TranCon1.Close()
+            If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
             Err.Description = "" : Exit Sub
         End If
         ' This is reached only when the user declines, because the Yes branch always leaves
