@@ -19,7 +19,7 @@ Partial Public Class FrmTravelsOrder
             ' with one copy and returns, so nothing below runs for it.
             If opt = vbYes Then
             Else
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
                 SKPrint.Print()
@@ -98,7 +98,7 @@ Partial Public Class FrmTravelsOrder
         PrintLine(1, "")        ' Ten cpi 
         '''''''''''''''''''''''''''''''''''' print compno  '''''''''''''''''
         '    18'
-        PrintLine(1, Space(Format(18 - (Len(Trim(CompName)) / 2), "0")) & Chr(27) & "!" & " " & Trim(CompName) & Chr(27) & "!" & Chr(2))  '''''''''''''''''''''''''''''''''''''
+        PrintLine(1, Space(Math.Max(0, Val(Format(18 - (Len(Trim(CompName)) / 2), "0")))) & Chr(27) & "!" & " " & Trim(CompName) & Chr(27) & "!" & Chr(2))  '''''''''''''''''''''''''''''''''''''
         '''''''''''''''''''''ADDRESS''''''''''''''''''''''''''''''
         CompName = IIf(Trim(conset.add1) = "", "", conset.add1 & ", ") & IIf(Trim(conset.add2) = "", "", conset.add2 & ",")
         ' LSet pads or cuts to 46 characters, so a longer address is truncated.
@@ -166,8 +166,8 @@ Partial Public Class FrmTravelsOrder
                 wrdStr = LSet(Trim(wrdStr), 46)
                 PrintLine(1, Chr(27) & "G" & wrdStr & Chr(27) & "H")
             End If
-            ' Phone and cell are joined with no separator.
-            wrdStr = Dr!phone & "" & Dr!cell & ""
+            ' Phone and cell are joined with a comma when both are given.
+            wrdStr = Dr!phone & IIf(Trim(Dr!phone & "") = "" Or Trim(Dr!cell & "") = "", "", ", ") & Dr!cell & ""
             If Trim(wrdStr) <> "" Then
                 wrdStr = LSet(Trim(wrdStr), 46)
                 PrintLine(1, Chr(27) & "G" & wrdStr & Chr(27) & "H")
@@ -381,13 +381,13 @@ Partial Public Class FrmTravelsOrder
 
 
             ' The batch copies the receipt text straight to the PRN device.
-            PrintLine(1, "type " & SKCurDir & "\SupTravels.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupTravels.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell does not wait for the batch to finish. The text file must already be closed at
         ' this point, which it is.
-        Shell(SKCurDir & "\SupTravelsPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SupTravelsPrint.Bat""", AppWinStyle.MinimizedFocus)
 
 
         Exit Sub
