@@ -55,9 +55,8 @@ Partial Public Class FrmTravelsOrder
         Recno = 0
         Recno = Recno + 1
         ' Centres the name within 36 character widths. For example, a 16-character name gets 18 -
-        ' 8 = 10 leading spaces. A name longer than 36 characters makes the count negative, which
-        ' Space rejects, so the error handler runs.
-        e.Graphics.DrawString(Space(CInt(Format(18 - (Len(Trim(TCom)) / 2), "0"))) & Trim(TCom), TextBox1.Font, Brushes.Red, 250, Recno * 25)
+        ' 8 = 10 leading spaces. A name longer than 36 characters gets no leading spaces.
+        e.Graphics.DrawString(Space(Math.Max(0, CInt(Format(18 - (Len(Trim(TCom)) / 2), "0")))) & Trim(TCom), TextBox1.Font, Brushes.Red, 250, Recno * 25)
         TCom = IIf(Trim(add1) = "", "", add1 & ", ") & IIf(Trim(add2) = "", "", add2 & ",")
 
         Value(0) = LSet(TCom, 46)
@@ -127,7 +126,7 @@ Partial Public Class FrmTravelsOrder
                 Recno = Recno + 1
                 e.Graphics.DrawString(TCom, TxtAmount.Font, Brushes.Black, 0, Recno * 25)
             End If
-            TCom = Rread("phone") & "" & Rread("cell") & ""
+            TCom = Rread("phone") & IIf(Trim(Rread("phone") & "") = "" Or Trim(Rread("cell") & "") = "", "", ", ") & Rread("cell") & ""
             If Trim(TCom) <> "" Then
                 TCom = LSet(Trim(TCom), 46)
                 Recno = Recno + 1
@@ -176,10 +175,10 @@ Partial Public Class FrmTravelsOrder
                 Recno = Recno + 1
                 e.Graphics.DrawString(Liberlines, TxtAmount.Font, Brushes.Black, 0, Recno * 25)
             End If
-            ' Recno restarts at 3 for every order row, so the body is placed by fixed offsets: the
+            ' Recno restarts at 3 for the first order row, so the body is placed by fixed offsets: the
             ' scheme line lands at 4 * 15 + 380 = 440, whatever number of header lines was drawn
             ' above.
-            Recno = 3
+            If c = 0 Then Recno = 3
             c += 1
             ' Only "Y", in any case, prints AC. Null or any other value prints NON AC.
             Value(2) = IIf(UCase(Trim(Rread("acnonac") & "")) = "Y", "AC", "NON AC")
