@@ -112,6 +112,7 @@ Partial Public Class FrmTravelsSlip
         Dim ds1 As New DataSet
         ' The table name carries Node_Id, so each node fills its own named table in the DataSet.
         dap1.Fill(ds1, "SKTravelsRate1" & Node_Id)
+        con.Close()
         With DataAdd.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .BackColor = ColorTranslator.FromOle(&H80FF80)
