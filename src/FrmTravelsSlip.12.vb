@@ -156,6 +156,7 @@ Partial Public Class FrmTravelsSlip
                 SalesTran = SqlAutoCon.BeginTransaction
                 TransTrans = SqlTransCon.BeginTransaction
                 TransState = 1
+                On Error GoTo AAA
                 SqlcomAuto.Transaction = SalesTran
                 SqlTransCmd.Transaction = TransTrans
                 ' The counters are written inside the transaction, so a rollback restores them.
@@ -376,12 +377,18 @@ AAA:
 ERR11:
                 TransTrans.Rollback()
                 SalesTran.Rollback()
+                SqlTransCon.Close()
+                SqlAutoCon.Close()
+                If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
                 Err.Description = ""
                 Exit Sub
 MAINSAVE:
                 ' The transaction database is committed before the main one.
                 TransTrans.Commit()
                 SalesTran.Commit()
+                On Error GoTo 0
+                SqlTransCon.Close()
+                SqlAutoCon.Close()
                 ' The number shown is the receipt or issue counter that was just written to
                 ' BControl.
                 PCusCode = Nothing
