@@ -267,7 +267,7 @@ Partial Public Class FrmTravelsSlip
             ' SubCode is the text after the backtick, e.g. "Innova `12" gives "12", which Val
             ' turns into 12. Text without a backtick is read whole, and leading letters make Val
             ' return 0, so the lookup finds no row and "Invalid Vehicle" is shown.
-            RSSUB = conset.SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", conset.MainCon)
+            RSSUB = conset.SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(Trim(CboSubProduct.Text), InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", conset.MainCon)
             If Not RSSUB.Read Then
                 MsgBox("Invalid Vehicle")
                 Exit Sub
@@ -277,7 +277,7 @@ Partial Public Class FrmTravelsSlip
             PictSavname = Trim(RSSUB("VehiclePictPath") & "")
             ' Dir returns "" when the file is missing, so the stock sksun.jpg from the program
             ' folder is shown instead.
-            If Dir(VehPictPath & "\" & PictSavname) <> "" Then
+            If PictSavname <> "" AndAlso Dir(VehPictPath & "\" & PictSavname) <> "" Then
                 PhotoPicture.Load(VehPictPath & "\" & PictSavname)
             Else
                 PhotoPicture.Load(IO.Path.Combine(conset.SKCurDir, "sksun.jpg"))
