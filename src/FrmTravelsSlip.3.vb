@@ -98,7 +98,7 @@ Partial Public Class FrmTravelsSlip
                     If MainForm.RSS("pictpath") Is DBNull.Value = False Then
                         PictSavname = MainForm.RSS("pictpath")
 
-                        If Dir(PICTPATH + "\" & PictSavname) <> "" Then
+                        If Trim(PictSavname) <> "" AndAlso Dir(PICTPATH + "\" & PictSavname) <> "" Then
                             PhotoPictur2.Load(PICTPATH + "\" & PictSavname)
                         Else
                             PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
