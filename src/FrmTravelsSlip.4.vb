@@ -93,7 +93,7 @@ Partial Public Class FrmTravelsSlip
                 ' is shown instead.
                 If MainForm.RSS("pictpath") IsNot DBNull.Value Then
                     PictSavname = MainForm.RSS("pictpath")
-                    If Dir(PICTPATH & "\" & PictSavname) <> "" Then
+                    If Trim(PictSavname) <> "" AndAlso Dir(PICTPATH & "\" & PictSavname) <> "" Then
                         PhotoPictur2.Load(PICTPATH & "\" & PictSavname)
                     Else
                         PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
@@ -215,7 +215,7 @@ Partial Public Class FrmTravelsSlip
         Dim DrVehicle As SqlDataReader
         ' The vehicle photo comes from one vehiclemaster row for this subcode, joined with the
         ' SubProduct row.
-        DrVehicle = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(CboSubProduct.Text, InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
+        DrVehicle = SKDATA("Select (select top 1 VehiclePictPath from vehiclemaster where subcode=s.subcode) VehiclePictPath,* from SubProduct s where SubCode=" & Val(Trim(Mid(Trim(CboSubProduct.Text), InStr(Trim(CboSubProduct.Text), "`") + 1))) & "", MainCon)
 
         ' With no SubProduct row, the default picture is shown before the message so the previous
         ' vehicle's photo does not remain.
@@ -225,7 +225,7 @@ Partial Public Class FrmTravelsSlip
             Exit Sub
         End If
         PictSavname = Trim(DrVehicle("VehiclePictPath") & "")
-        If Dir(PICTUREPATH & "\" & PictSavname) <> "" Then
+        If PictSavname <> "" AndAlso Dir(PICTUREPATH & "\" & PictSavname) <> "" Then
             PhotoPicture.Load(PICTUREPATH & "\" & PictSavname)
         Else
             PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
