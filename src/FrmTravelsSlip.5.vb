@@ -21,6 +21,7 @@ Partial Public Class FrmTravelsSlip
                 Dim Ds1 As New DataSet
                 ' The table name carries Node_Id, and the grid binds by that same name below.
                 Da1.Fill(Ds1, "SKTravelsRate" & Node_Id)
+                Rs1.Dispose()
 
                 With DataSearch.ColumnHeadersDefaultCellStyle
                     .Alignment = DataGridViewContentAlignment.TopLeft
@@ -55,6 +56,7 @@ Partial Public Class FrmTravelsSlip
             Dim Da1 As New SqlClient.SqlDataAdapter("Select * from VehicleRateMaster where procode=" & Val(Trim(Mid(CboProduct.Text, InStr(Trim(CboProduct.Text), "`") + 1))) & " and SchemeCode=" & Val(Trim(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1))) & " and isnull(de,'')<>'Y' order by Rno", Rs1)
             Dim Ds1 As New DataSet
             Da1.Fill(Ds1, "SKTravelsRate" & Node_Id)
+            Rs1.Dispose()
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
                 .BackColor = System.Drawing.ColorTranslator.FromOle(&H80FF80)
