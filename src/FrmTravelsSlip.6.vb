@@ -105,15 +105,16 @@ Partial Public Class FrmTravelsSlip
             Dim StrSms As String
 
             Dim ProcessContinueing As Integer
-            On Error GoTo EndPart
             ProcessContinueing = 0
             On Error GoTo 0
+            On Error GoTo EndPart
             VBookingNo = 1
             VRefNo = 1
 
             VOrderUpdated = ""
-            ' The next numbers are read before any transaction begins. A null column leaves the
-            ' default of 1; for example, a stored RefNo of 41 gives 42.
+            ' The next numbers are read here, and read again for a new order once the BControl row
+            ' is locked. A null column leaves the default of 1; for example, a stored RefNo of 41
+            ' gives 42.
             RDA3 = SKDATA("Select * from BControl", TranCon)
             If RDA3.Read = True Then
                 If RDA3("RefNo") Is DBNull.Value = False Then VRefNo = RDA3("RefNo") + 1
@@ -144,6 +145,15 @@ Partial Public Class FrmTravelsSlip
                 ' A new order takes the next RefNo and TravelsOrderNo. An edit keeps its numbers,
                 ' but the self-assignment Lok=Lok still takes the BControl row lock inside VMtran
                 ' without changing any value.
+                Mcmd.CommandText = "Update Bcontrol set Lok=Lok"
+                Mcmd.ExecuteNonQuery()
+                Mcmd.CommandText = "Select * from BControl"
+                RDT = Mcmd.ExecuteReader
+                If RDT.Read = True Then
+                    If RDT("RefNo") Is DBNull.Value = False Then VRefNo = RDT("RefNo") + 1
+                    If RDT("TravelsOrderNo") Is DBNull.Value = False Then VBookingNo = RDT("TravelsOrderNo") + 1
+                End If
+                RDT.Close()
                 Mcmd.CommandText = "Update Bcontrol set RefNo=" & VRefNo & ",TravelsOrderNo=" & VBookingNo
                 Mcmd.ExecuteNonQuery()
             Else
@@ -288,10 +298,10 @@ Partial Public Class FrmTravelsSlip
             Else
                 ' An edit never updates the old row in place: it marks the live row deleted
                 ' (de='Y' with date, time and staff) and then inserts a new row that carries the
-                ' original numbers. This update runs through SKCREATE on TranCon rather than
-                ' through Mcmd, and a False result jumps to the path that rolls back both
-                ' transactions.
-                If SKCREATE("Update TravelsOrder set de='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & " where RefNo=" & Val(ERefNo) & " and RecIssNo=" & Val(ERecIssNo) & " and YearControl='" & Replace(Trim(EYearNo), "'", "''") & "' and OrderNo='" & Replace(Trim(CboOrderNo.Text), "'", "''") & "' and branch=" & Val(EBranch) & " and cashcountercode='" & Replace(Trim(ECashCounterCode), "'", "''") & "' and node_id='" & Replace(Trim(ENode_Id), "'", "''") & "'", TranCon) = False Then GoTo GoOnError
+                ' original numbers. This update runs through Mcmd inside VMtran, so an error in it
+                ' or in the insert rolls back both transactions.
+                Mcmd.CommandText = "Update TravelsOrder set de='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & " where RefNo=" & Val(ERefNo) & " and RecIssNo=" & Val(ERecIssNo) & " and YearControl='" & Replace(Trim(EYearNo), "'", "''") & "' and OrderNo='" & Replace(Trim(CboOrderNo.Text), "'", "''") & "' and branch=" & Val(EBranch) & " and cashcountercode='" & Replace(Trim(ECashCounterCode), "'", "''") & "' and node_id='" & Replace(Trim(ENode_Id), "'", "''") & "'"
+                Mcmd.ExecuteNonQuery()
                 Mcmd.CommandText = "insert into TravelsOrder(" & StrColumn & ") values (" & StrInsert & ")"
                 Mcmd.ExecuteNonQuery()
             End If
@@ -360,13 +370,21 @@ EndPart:
             If Trim(Err.Description) = "" Then GoTo EndPart1
 GoOnError:
 EndofProcess2:
-            VMtran.Rollback()
-            Vtran.Rollback()
+            If ProcessContinueing = 1 Then
+                VMtran.Rollback()
+                Vtran.Rollback()
+            End If
+            If ConT IsNot Nothing Then ConT.Close()
+            If ConS IsNot Nothing Then ConS.Close()
+            If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
             Err.Description = ""
             Exit Sub
 EndPart1:
             VMtran.Commit()
             Vtran.Commit()
+            On Error GoTo 0
+            ConT.Close()
+            ConS.Close()
             VCusCode = 0
             ' The slip file is overwritten on every save. Each label is padded to 12 characters
             ' before the colon; for example, "RefNo" has 5 characters plus 7 spaces.
