@@ -88,7 +88,7 @@ Partial Public Class FrmTravelsSlip
                         PrintLine(1, Chr(27) + "jZ")
                         PrintLine(1, "")
                         PrintLine(1, "")
-                        PrintLine(1, Space(CInt(Format(18 - Len(Trim(keyword1)) / 2, "0"))) + Chr(27) + "!" + Chr(32) + Trim(keyword1) + Chr(27) + "!" + Chr(2))
+                        PrintLine(1, Space(Math.Max(0, CInt(Format(18 - Len(Trim(keyword1)) / 2, "0")))) + Chr(27) + "!" + Chr(32) + Trim(keyword1) + Chr(27) + "!" + Chr(2))
                         lines(1) = "Order Driver Slip Report"
                         PrintLine(1, Chr(27) + "G" + lines(1) + Chr(27) + "H")
                         keyword1 = "------------------------------------------------------------"
@@ -291,11 +291,11 @@ Partial Public Class FrmTravelsSlip
                     FileClose(1)
                     If Dir(SKCurDir & "\SupTravelsPrint.Bat") = "" Then
                         FileOpen(1, SKCurDir & "\SupTravelsPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                        PrintLine(1, "type " & SKCurDir & "\SupTravels.txt>Prn")
+                        PrintLine(1, "type """ & SKCurDir & "\SupTravels.txt"">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If
-                    Shell(SKCurDir & "\SupTravelsPrint.Bat", vbMinimizedFocus)
+                    Shell("""" & SKCurDir & "\SupTravelsPrint.Bat""", vbMinimizedFocus)
 
                     Exit Sub
                     ' Handle errors.
