@@ -43,7 +43,7 @@ Partial Public Class FrmTravelsSlip
                 ' SQL literal. Only orders that are neither deleted nor delivered are found.
                 RdCon = SKDATA("Select * from TravelsOrder where  isnull(de,'')<>'Y' and isnull(delivered,'')<>'Y' and OrderNo='" & Replace(Trim(CboOrderNo.Text), "'", "''") & "' order by OrderNo", TranCon)
                 If RdCon.Read = True Then
-                    FillDetails() : CboDriver.Text = ""
+                    RdCon.Close() : FillDetails() : CboDriver.Text = ""
                     ' Receipts ('R') count as positive and other entries as negative. For example,
                     ' receipts of 500 and 300 with one 200 entry give an advance of 600.
                     RdCon = SKDATA("select isnull((Case when reciss='R' then amount else -amount end),0) Amount from Outstanding where isnull(de,'')<>'Y' and projectcode=9 and BILLNO='" & Replace(Trim(CboOrderNo.Text), "'", "''") & "'", TranCon)
@@ -63,9 +63,10 @@ Partial Public Class FrmTravelsSlip
                             CboDriver.Text = Trim(RdCon.Item("Drivername")) & "`" & Val(Trim(RdCon.Item("drivercode")))
                         End If
                     End If
+                    RdCon.Close()
                 Else
                     ' Exit Sub skips the focus move, so the cursor stays on the order number.
-                    MsgBox("Invalid Order No") : Exit Sub
+                    RdCon.Close() : MsgBox("Invalid Order No") : Exit Sub
                 End If
             End If
             ' Also reached when the box is empty, which only moves the cursor on.
@@ -126,6 +127,7 @@ Partial Public Class FrmTravelsSlip
         Else
             MsgBox("Invalid Order No")
         End If
+        RdCon.Close()
     End Sub
 
     Private Sub CboOrderNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOrderNo.Leave
