@@ -287,7 +287,7 @@ Partial Public Class FrmVehicleLogBook
             MsfReport.Item(MsfReport.Row, 4) = Val(GAmt)
             MsfReport.Item(MsfReport.Row, 6) = Val(OpBalWT)
             MsfReport.Item(MsfReport.Row, 8) = Format(Val(OpBalAmt), "0.00")
-            MsfReport.Item(MsfReport.Row, 10) = Format(Val(MsfReport.Item(MsfReport.Row, 8) & "") - Val(MsfReport.Item(MsfReport.Row, 9) & ""), "0.00")
+            MsfReport.Item(MsfReport.Row, 10) = Format(Val(CashPaid), "0.00")
             ' The totals row carries the last row's running balance; with no data rows this is the
             ' header text, which reads as 0.
             MsfReport.Item(MsfReport.Row, 19) = Format(Val(MsfReport.Item(MsfReport.Row - 1, 19) & ""), "0.00")
@@ -311,6 +311,7 @@ Partial Public Class FrmVehicleLogBook
             MsfReport.Visible = True
             ' This clears only the local reference; the form's grid keeps its contents.
             MsfReport = Nothing
+            scon.Close()
         End If
     End Sub
 
