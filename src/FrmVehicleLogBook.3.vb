@@ -237,6 +237,7 @@ Partial Public Class FrmVehicleLogBook
             DaR.SelectCommand.Parameters.AddWithValue("@ToDate", Format(MsfReport.Item(MsfReport.Row, 13), "dd/MMM/yyyy"))
             Dim DsR As New DataSet
             DaR.Fill(DsR, "SKOrdV" & Node_Id)
+            con.Dispose()
             With FrmLoadBook.MsfView
                 ' Clearing DataSource first makes the grid rebuild its columns from the new table
                 ' instead of keeping the old layout.
