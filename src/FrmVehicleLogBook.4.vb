@@ -24,8 +24,8 @@ Partial Public Class FrmVehicleLogBook
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 FILENAME = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' A cancelled dialog leaves FILENAME empty, so nothing is saved.
             If Trim(FILENAME) = "" Then
                 MsgBox("InValid File")
@@ -35,7 +35,11 @@ Partial Public Class FrmVehicleLogBook
             ' it.
             MsfReport.SaveExcel(FILENAME, "VEHICLEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xls As Object
-            xls = CreateObject("Excel.Application")
+            Try
+                xls = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xls = Nothing
+            End Try
             If xls Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
                 Exit Sub
