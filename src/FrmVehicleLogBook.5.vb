@@ -47,11 +47,11 @@ Partial Public Class FrmVehicleLogBook
         MainForm.StrSqlT.ExecuteNonQuery()
         Dim Tran As SqlTransaction = conset.TranCon.BeginTransaction
         srno = 1
-        ' BControl is read on MainCon, outside the transaction. Missing or null values start both
+        ' BControl is read on TranCon, inside the transaction, and its rows stay locked until the
+        ' transaction ends. Missing or null values start both
         ' numbers at 1; for example, a stored PaymentNo of 41 gives LNO 42.
-        MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-        If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
-        MainForm.StrSql.Connection.Open()
+        MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl With (UpdLock, HoldLock)", conset.TranCon)
+        MainForm.StrSql.Transaction = Tran
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
         LNO = 1
@@ -247,10 +247,11 @@ Partial Public Class FrmVehicleLogBook
             End If
         End With
 L0:
-        ' A non-empty Err.Description is the only failure signal. The transaction is rolled back
-        ' and no message is shown.
+        ' A non-empty Err.Description is the only failure signal. The transaction, if started, is
+        ' rolled back and the error message is shown.
         If Trim(Err.Description) <> "" Then
-            Tran.Rollback()
+            If Tran IsNot Nothing Then Tran.Rollback()
+            MsgBox(Err.Description)
         Else
             Tran.Commit()
 
