@@ -447,7 +447,7 @@ Partial Public Class FrmVehicleLogBook
 EndLine:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            TrnT.Rollback()
+            If TrnT IsNot Nothing Then TrnT.Rollback()
         Else
             TrnT.Commit()
             Dim M5 As Integer
