@@ -209,14 +209,16 @@ ERR:
             End With
 SaveErr:    If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                transm.Rollback()
-                If HeadOffice = False Then TRANSMAIN.Rollback()
+                If Not transm Is Nothing Then transm.Rollback()
+                If HeadOffice = False And Not TRANSMAIN Is Nothing Then TRANSMAIN.Rollback()
             Else
                 transm.Commit()
                 If HeadOffice = False Then TRANSMAIN.Commit()
                 MsgBox("UpDate Success", MsgBoxStyle.OkOnly + MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 FillDatas()
             End If
+            If Not conm Is Nothing Then conm.Dispose()
+            If Not ConmMain Is Nothing Then ConmMain.Dispose()
         End If
     End Sub
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
