@@ -120,6 +120,7 @@ Public Class FrmVehiclePL
                 Dim StrSer As String = ""
                 tran.ConnectionString = TranStr
                 tran.Open()
+                tran.Close()
                 .Visible = True
                 ' AVG comes from SubProduct.Pieces and is used as the distance per litre. The
                 ' dates are written with a month name so day and month cannot be swapped. BETWEEN
@@ -290,8 +291,8 @@ Public Class FrmVehiclePL
                     .Item(.Row, 23) = Val(Dr("CusCode") & "")
                     .Item(.Row, 24) = Val(Dr("RNo") & "")
                     .Item(.Row, 25) = Val(Dr("SubCode") & "")
-                    ' These keep the last trip row's values. With no trips, SubCode stays 0 for
-                    ' the expense and revenue queries below.
+                    ' These keep the last trip row's values. With no trips, SubCode stays 0
+                    ' until the master lookup below.
                     SubCode = Val(Dr("SubCode") & "")
                     VehName = Trim(Dr("VehName") & "")
                     TipperNam = Trim(Dr("TipperName") & "")
@@ -303,12 +304,15 @@ Public Class FrmVehiclePL
                 .Item(.Row, 3) = "TOTAL"
                 .Item(.Row, 4) = Val(TotKm)
                 .Item(.Row, 6) = Val(DiselCostTot)
-                ' Average rate per litre = cost / litres. With no litres, this Double division
-                ' yields NaN or Infinity instead of raising an error. The same happens to the
-                ' per-km figure below when TotKm is 0.
-                .Item(.Row, 7) = Format(Val(DieselCost) / Val(DiselCostTot), "0.00")
+                ' Average rate per litre = cost / litres. With no litres, the cell is left
+                ' empty. The same happens to the per-km figure below when TotKm is 0.
+                If Val(DiselCostTot) <> 0 Then
+                    .Item(.Row, 7) = Format(Val(DieselCost) / Val(DiselCostTot), "0.00")
+                End If
                 .Item(.Row, 8) = Format(Val(DieselCost), "0.00")
-                .Item(.Row, 9) = Format(Val(DieselCost) / Val(TotKm), "0.00")
+                If Val(TotKm) <> 0 Then
+                    .Item(.Row, 9) = Format(Val(DieselCost) / Val(TotKm), "0.00")
+                End If
                 .Item(.Row, 10) = Format(Val(.Item(.Row, 8) & "") - Val(.Item(.Row, 9) & ""), "0.00")
                 ' The total row repeats the closing running balance.
                 .Item(.Row, 19) = Format(Val(.Item(.Row - 1, 19) & ""), "0.00")
@@ -317,6 +321,16 @@ Public Class FrmVehiclePL
                 ' Expenses whose MeterialCode equals TotOth go to TOLL GATE, and all others go to
                 ' OTHER EXPENSE.
                 TotOth = 38
+
+                ' Reads SubCode and the division name again from the master table, so the summary
+                ' row gets them even when the vehicle had no trips. It runs before the two sums, so
+                ' those sums use the SubCode from the master table.
+                StrSer = "Select SubCode,(select top 1 Division from " & MAINDB & ".Dbo.Division where DivisionCode=D.DivisionCode) TipperName from " & MAINDB & ".Dbo.SubProduct D where SubProName='" & Replace(Trim(CboSubProduct.Text), "'", "''") & "'"
+                Dr = SKDATA(StrSer, MainCon)
+                If Dr.Read Then
+                    SubCode = Val(Dr("SubCode") & "")
+                    TipperNam = Trim(Dr("TipperName") & "")
+                End If
 
                 ' SUM over no rows returns NULL. The & "" and Val turn that into 0. This query and
                 ' the revenue query filter only by SubCode and dates, so the driver filter does
@@ -333,15 +347,6 @@ Public Class FrmVehiclePL
                 Dr = SKDATA(StrSer, TranCon)
                 If Dr.Read Then
                     REvenue = Val(Dr("Amount") & "")
-                End If
-                ' Reads SubCode and the division name again from the master table, so the summary
-                ' row gets them even when the vehicle had no trips. It runs after the two sums, so
-                ' those sums used the SubCode from the trip rows.
-                StrSer = "Select SubCode,(select top 1 Division from " & MAINDB & ".Dbo.Division where DivisionCode=D.DivisionCode) TipperName from " & MAINDB & ".Dbo.SubProduct D where SubProName='" & Replace(Trim(CboSubProduct.Text), "'", "''") & "'"
-                Dr = SKDATA(StrSer, MainCon)
-                If Dr.Read Then
-                    SubCode = Val(Dr("SubCode") & "")
-                    TipperNam = Trim(Dr("TipperName") & "")
                 End If
 
                 With Msf
@@ -605,8 +610,8 @@ Public Class FrmVehiclePL
             FSave.Filter = "(*.xls)|*.xls"
             If FSave.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Fpath = FSave.FileName
-                FSave.Dispose()
             End If
+            FSave.Dispose()
             ' Cancelling the dialog leaves Fpath empty, so nothing is saved.
             If Trim(Fpath) = "" Then
                 MsgBox("InValid File")
@@ -614,7 +619,11 @@ Public Class FrmVehiclePL
             End If
             MsfReport.SaveExcel(Fpath, "VEHICLEREPORT")
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -715,15 +724,19 @@ Public Class FrmVehiclePL
             FSave.Filter = "(*.xls)|*.xls"
             If FSave.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Fpath = FSave.FileName
-                FSave.Dispose()
             End If
+            FSave.Dispose()
             If Trim(Fpath) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
             End If
             Msf.SaveExcel(Fpath, "VEHICLEPLREPORT")
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
