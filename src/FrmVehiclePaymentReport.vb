@@ -170,6 +170,7 @@ Public Class FrmVehiclePaymentReport
                 .SetCellStyle(TotalColumn, CC, Sty)
             Next CC
             .Visible = True
+            Cn.Close()
         End With
     End Sub
     Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
@@ -359,14 +360,19 @@ Public Class FrmVehiclePaymentReport
             Dim sFile As String = ""
             oDlg.Filter = "(*.xls)|*.xls"
             If oDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                sFile = oDlg.FileName : oDlg.Dispose()
+                sFile = oDlg.FileName
             End If
+            oDlg.Dispose()
             If Trim(sFile) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row too, so the sheet keeps the column titles.
             MsfReport.SaveExcel(sFile, "VEHICLEPAYMENTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
             ' Excel is late bound through COM, so no Excel reference is needed at build time.
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub
