@@ -119,7 +119,7 @@ Partial Public Class FrmVehicleProfitLoss
 
             ' Dir returns "" when no file matches, and then the default picture from the
             ' application folder is shown instead.
-            If (Dir((PhotoPath + "\" + PictSavname)) <> "") Then
+            If (PictSavname <> "" AndAlso Dir((PhotoPath + "\" + PictSavname)) <> "") Then
                 PhotoPicture.Load(IO.Path.Combine(PhotoPath, PictSavname))
             Else
                 PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
