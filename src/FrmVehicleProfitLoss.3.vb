@@ -58,7 +58,7 @@ Partial Public Class FrmVehicleProfitLoss
             PictSavname = Trim(Rs!VehiclePictPath & "")
             ' Dir returns an empty string when no file matches, so the default image is shown
             ' instead.
-            If Dir(VehicPath & "\" & PictSavname) <> "" Then
+            If PictSavname <> "" AndAlso Dir(VehicPath & "\" & PictSavname) <> "" Then
                 PhotoPicture.Load(IO.Path.Combine(VehicPath, PictSavname))
             Else
                 PhotoPicture.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
