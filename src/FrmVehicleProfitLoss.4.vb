@@ -25,7 +25,6 @@ Partial Public Class FrmVehicleProfitLoss
         ' conset.TranCon.
         CN = New SqlConnection
         CN.ConnectionString = conset.TranStr
-        CN.Open()
 
         VehicleType = conset.SKPARAMCONTROL("DRIVERBATACODE", "ParamLong")
         ' Comparing with False tests the numeric value against 0. A blank or non-numeric setting
@@ -687,8 +686,13 @@ Partial Public Class FrmVehicleProfitLoss
         ' TranStr, has to reach the same database in which TranCon created it.
         da = New SqlClient.SqlDataAdapter(InsSql, CN)
         RPt = New DataSet
-        ' The DataSet table name also carries Node_Id, and the grid binds to it by that name.
-        da.Fill(RPt, "SKVehPL" & conset.Node_Id)
+        CN.Open()
+        Try
+            ' The DataSet table name also carries Node_Id, and the grid binds to it by that name.
+            da.Fill(RPt, "SKVehPL" & conset.Node_Id)
+        Finally
+            CN.Dispose()
+        End Try
 
         With Msf
             .DataSource = Nothing
