@@ -40,8 +40,8 @@ Partial Public Class FrmVehicleProfitLoss
             SaveFileDial.Filter = "(*.xls)|*.xls"
             If SaveFileDial.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = SaveFileDial.FileName
-                SaveFileDial.Dispose()
             End If
+            SaveFileDial.Dispose()
             ' A cancelled dialog leaves FileName empty, so nothing is saved or opened.
             If VB.Trim(FileName) = "" Then
                 MsgBox("InValid File")
@@ -53,7 +53,11 @@ Partial Public Class FrmVehicleProfitLoss
             Dim oApp As Object
             ' Excel is created late-bound through Object, so the project needs no Excel interop
             ' reference.
-            oApp = CreateObject("Excel.Application")
+            Try
+                oApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oApp = Nothing
+            End Try
             If oApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
