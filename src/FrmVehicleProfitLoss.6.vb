@@ -124,6 +124,8 @@ Partial Public Class FrmVehicleProfitLoss
                     MLastProductKMRowIndex = .Row
                 End If
             Loop
+            MR.Close()
+            Mcn.Close()
             .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1
             Dim Q As Integer
             Q = 0
