@@ -32,10 +32,11 @@ Partial Public Class FrmVehicleRateMaster
             ' normally yields 0 and is rejected.
             If Val(Trim(Mid(CboProduct.Text, InStr(Trim(CboProduct.Text), "`") + 1))) = 0 Then MsgBox("Invalid Vehicle Name") : Exit Sub
             Dim CmdS As SqlDataReader = SKDATA("Select * from Product where procode=" & Val(Trim(Mid(CboProduct.Text, InStr(Trim(CboProduct.Text), "`") + 1))), MainCon)
-            If Not CmdS.Read Then MsgBox("Invalid Vehicle Name") : Exit Sub
+            If Not CmdS.Read Then CmdS.Close() : MsgBox("Invalid Vehicle Name") : Exit Sub
             ' Passengers comes only from the product's pieces field, so the box needs no typing of
             ' its own.
             TxtPassengers.Text = Val(CmdS!pieces & "")
+            CmdS.Close()
             ' Scheme codes 3 and 4 move on to the place combo. Every other scheme moves on to free
             ' hours.
             If Val(Trim(Mid(Trim(CboScheme.Text), InStr(Trim(CboScheme.Text), "`") + 1))) = 3 Or Val(Trim(Mid(Trim(CboScheme.Text), InStr(Trim(CboScheme.Text), "`") + 1))) = 4 Then
@@ -66,6 +67,7 @@ Partial Public Class FrmVehicleRateMaster
             ' The table name includes Node_Id, and the same name is used again to pick the table
             ' for binding.
             Dad.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Scon.Close()
             With DataProduct
                 .DataSource = Nothing
                 ' Setting ColumnCount to 0 drops the columns made by the previous binding, so a
@@ -177,6 +179,7 @@ Partial Public Class FrmVehicleRateMaster
             SQl = SQl & " order by VehicleName,Km,FreeHours "
             Dad = New SqlDataAdapter(SQl, Scon) : Ds = New DataSet
             Dad.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Scon.Close()
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
