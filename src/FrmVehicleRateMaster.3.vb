@@ -37,6 +37,8 @@ Partial Public Class FrmVehicleRateMaster
         con = New SqlClient.SqlDataAdapter(EnStr, Mas)
         ds = New DataSet
         con.Fill(ds, "SKVehRateMaster" & Node_Id)
+        Mas.Close()
+        Mas.Dispose()
 
 
         With DataProduct
@@ -105,7 +107,7 @@ Partial Public Class FrmVehicleRateMaster
                     ' A rate code of 0 stops loading here. The product and the remaining fields
                     ' keep whatever they held before.
                     If Val(lblSubcode.Text) = 0 Then
-                        MsgBox("Invalid Rate Code") : Exit Sub
+                        dr.Close() : MsgBox("Invalid Rate Code") : Exit Sub
                     End If
                     CboProduct.Text = Trim(dr.Item("proname") & "") & "`" & Val(Trim(dr.Item("Procode") & ""))
                     TxtPassengers.Text = Val(Trim(dr.Item("Passengers") & ""))
@@ -130,6 +132,7 @@ Partial Public Class FrmVehicleRateMaster
                     If Val(Trim(Mid(Trim(CboScheme.Text), InStr(Trim(CboScheme.Text), "`") + 1))) = 2 Then
                         TxtFreeHours.Text = Format(Val(Trim(dr.Item("StartAmt") & "")), "0.00")
                     End If
+                    dr.Close()
                     dr = SKDATA("Select * from RatePlaces where isnull(De,'')<>'Y' and Schemecode=" & Val(Trim(.Item("RateSchemeCode", i).Value & "")), MainCon)
                     LstAdd.Items.Clear()
                     Do While dr.Read
