@@ -147,7 +147,7 @@ Herr:
             ' An empty error description means every statement succeeded.
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                Trans.Rollback()
+                If Not Trans Is Nothing Then Trans.Rollback()
             Else
                 Trans.Commit()
                 MsgBox("VEHICLE RATE MASTER SAVED ", vbInformation + vbMsgBoxSetForeground, "J.Doe")
@@ -155,6 +155,7 @@ Herr:
                 CmdView_Click(Me.CmdView, SKClick)
                 CmdAdd_Click(Me.CmdAdd, SKClick)
             End If
+            If Not Sqlconn Is Nothing Then Sqlconn.Close()
         End If
     End Sub
 
@@ -237,6 +238,7 @@ Herr:
             Sqldt = New SqlDataAdapter(STrSq, SqlCn)
             sqlds = New DataSet
             Sqldt.Fill(sqlds, "SKVehRateMaster" & Node_Id)
+            SqlCn.Close()
             With DataProduct
                 .DataSource = Nothing
                 ' Dropping the old columns before rebinding makes the widths below apply to the
