@@ -49,7 +49,11 @@ Partial Public Class FrmVehicleRateMaster
             Da = New SqlDataAdapter(SSQL, Con)
             Ds = New DataSet
             ' The table name here must match the one read back when binding below.
-            Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Try
+                Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Finally
+                Con.Close()
+            End Try
             With DataProduct
                 ' Clearing the source and the column count first makes the grid build its columns
                 ' from this result alone.
@@ -129,7 +133,11 @@ Partial Public Class FrmVehicleRateMaster
             SSQL = SSQL & " order by VehicleName,Km,FreeHours "
             Da = New SqlDataAdapter(SSQL, Con)
             Ds = New DataSet
-            Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Try
+                Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Finally
+                Con.Close()
+            End Try
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
@@ -198,7 +206,11 @@ Partial Public Class FrmVehicleRateMaster
             SSQL = SSQL & " order by VehicleName,Km,FreeHours "
             Da = New SqlDataAdapter(SSQL, Con)
             Ds = New DataSet
-            Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Try
+                Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Finally
+                Con.Close()
+            End Try
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
@@ -260,7 +272,11 @@ Partial Public Class FrmVehicleRateMaster
             SSQL = SSQL & " order by VehicleName,Km,FreeHours "
             Da = New SqlDataAdapter(SSQL, Con)
             Ds = New DataSet
-            Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Try
+                Da.Fill(Ds, "SKVehRateMaster" & Node_Id)
+            Finally
+                Con.Close()
+            End Try
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
