@@ -60,6 +60,7 @@ Partial Public Class FrmVehicleRateMaster
             ' The table name carries Node_Id, and the same name is used to look the table up again
             ' below.
             Da.Fill(ds, "SKVehRateMaster" & Node_Id)
+            Mycon.Close()
             With DataProduct
                 .DataSource = Nothing
                 ' Clearing the columns after unbinding drops the previous listing's columns. The
@@ -131,6 +132,7 @@ Partial Public Class FrmVehicleRateMaster
             Da = New SqlDataAdapter(strSql, Mycon)
             ds = New DataSet
             Da.Fill(ds, "SKVehRateMaster" & Node_Id)
+            Mycon.Close()
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
@@ -191,6 +193,7 @@ Partial Public Class FrmVehicleRateMaster
             Da = New SqlDataAdapter(strSql, Mycon)
             ds = New DataSet
             Da.Fill(ds, "SKVehRateMaster" & Node_Id)
+            Mycon.Close()
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
@@ -252,6 +255,7 @@ Partial Public Class FrmVehicleRateMaster
             Da = New SqlDataAdapter(strSql, Mycon)
             ds = New DataSet
             Da.Fill(ds, "SKVehRateMaster" & Node_Id)
+            Mycon.Close()
             With DataProduct
                 .DataSource = Nothing
                 .ColumnCount = 0
