@@ -54,7 +54,7 @@ Partial Public Class FrmTravelsOrder
                         PictSavname = MainForm.RSS!pictpath
                         ' Dir returns an empty string when the file is absent, so a missing photo
                         ' falls back to sksun.jpg.
-                        If Not Dir(PICTPATH & "\" & PictSavname) = "" Then
+                        If Trim(PictSavname) <> "" AndAlso Not Dir(PICTPATH & "\" & PictSavname) = "" Then
                             PhotoPictur2.Load(PICTPATH & "\" & PictSavname)
                         Else
                             PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
