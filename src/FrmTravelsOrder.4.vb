@@ -80,7 +80,7 @@ Partial Public Class FrmTravelsOrder
                     PictSavname = MainForm.RSS("pictpath")
                     ' Dir returns an empty string when the file is absent, which falls back to the
                     ' default photo.
-                    If Dir(PICTPATH & "\" & PictSavname) <> "" Then
+                    If Trim(PictSavname) <> "" AndAlso Dir(PICTPATH & "\" & PictSavname) <> "" Then
                         PhotoPictur2.Load(PICTPATH & "\" & PictSavname)
                     Else
                         PhotoPictur2.Load(IO.Path.Combine(SKCurDir, "sksun.jpg"))
