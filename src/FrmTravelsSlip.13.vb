@@ -178,7 +178,11 @@ Partial Public Class FrmTravelsSlip
         DaNew = New SqlDataAdapter(SqlStr, MainCon)
         DaNew.SelectCommand.Parameters.AddRange(Params.ToArray())
         DsNew = New DataSet
-        DaNew.Fill(DsNew, "SKTravelsOrderView" & Node_Id)
+        Try
+            DaNew.Fill(DsNew, "SKTravelsOrderView" & Node_Id)
+        Finally
+            MainCon.Dispose()
+        End Try
         With DataProduct
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
