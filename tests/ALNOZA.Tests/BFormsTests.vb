@@ -230,6 +230,44 @@ Public Class BFormsTests
         Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where CusCode=6702 and StartDate='10/Jan/2027' and RateCode=1")))
     End Sub
 
+    <Fact>
+    Public Sub OrderReceipt80ColumnsSeparatesPhoneAndCell()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
+        Dim before As HashSet(Of String) = Pdfs()
+        Answer("Yes", "Yes", "No") ' save, print, 80 columns
+        Press(f.TxtBalance, Keys.Enter)
+        Dim no As String = Tran("select max(OrderNo) from TravelsOrder where SubCode=41 and StartDate='08/Jan/2027'")
+        Dim text As String = PdfText(before, "Contact No : ", "OrdNo: " & no, "RAVI KUMAR")
+        Assert.Contains("0442222333, 9876543210", text) ' the party's phone and cell, kept apart
+    End Sub
+
+    <Fact>
+    Public Sub OrderReceiptPrintsALongCompanyName()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
+        COM = "SRI VENKATESWARA TOURS AND TRAVELS PVT LTD" ' wider than the 36 columns the name is centred in
+        Dim file As String = Path.Combine(SKCurDir, "SupTravels.txt")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Answer("Yes", "Yes", "Yes") ' save, print, 40 columns
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Contains("SRI VENKATESWARA TOURS AND TRAVELS PVT LTD", IO.File.ReadAllText(file))
+    End Sub
+
+    <Fact>
+    Public Sub OrderFreeTimeAfterAMidnightBookingStartsAtItsEnd()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 2, 15, 0, 0, 0))
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        f.DtpOrderDate.Value = New Date(2027, 2, 15)
+        Press(f.CboSubProduct, Keys.F1)
+        PickNamed(f.CboSubProduct, "TN01AB1111") ' the vehicle picked: its free time listed
+        Assert.Equal("15/02/2027 10:00AM", f.Msf.Item(1, 0) & "") ' no empty slot up to the midnight start
+        Press(f.CboSubProduct, Keys.F3)
+        Assert.Equal("15/02/2027 10:00AM", f.Msf.Item(1, 0) & "")
+    End Sub
+
     ' ---------- FrmTravelsSlip ----------
 
     Private Function OpenSlipWithOrder() As FrmTravelsSlip
