@@ -48,6 +48,7 @@ Partial Public Class FrmVehicleRateMaster
                 Da1 = New SqlDataAdapter(Strsql, Cmd1)
                 Dt1 = New DataSet
                 Da1.Fill(Dt1, "SKVehRateMaster" & Node_Id)
+                Cmd1.Close()
                 DG = DataProduct
                 DG.DataSource = Nothing
                 ' Clearing the data source and then the columns drops the previous columns, so the
@@ -115,6 +116,7 @@ Partial Public Class FrmVehicleRateMaster
                 Da1 = New SqlDataAdapter(Strsql, Cmd1)
                 Dt1 = New DataSet
                 Da1.Fill(Dt1, "SKVehRateMaster" & Node_Id)
+                Cmd1.Close()
                 DG = DataProduct
                 DG.DataSource = Nothing
                 DG.ColumnCount = 0
@@ -177,6 +179,7 @@ Partial Public Class FrmVehicleRateMaster
                 Da1 = New SqlDataAdapter(Strsql, Cmd1)
                 Dt1 = New DataSet
                 Da1.Fill(Dt1, "SKVehRateMaster" & Node_Id)
+                Cmd1.Close()
                 DG = DataProduct
                 DG.DataSource = Nothing
                 DG.ColumnCount = 0
