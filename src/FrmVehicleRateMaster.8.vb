@@ -95,6 +95,7 @@ Partial Public Class FrmVehicleRateMaster
             Dset = New DataSet
             ' The table name includes Node_Id, and the binding below must use the same name.
             SQLAdapter.Fill(Dset, "SKVehRateMaster" & Node_Id & "")
+            SQLConn.Close()
             With DataProduct
                 ' Clearing the source and the column count makes the grid rebuild its columns from
                 ' the new result instead of keeping the old ones.
