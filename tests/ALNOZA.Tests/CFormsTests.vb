@@ -223,6 +223,30 @@ Public Class CFormsTests
         Assert.Equal(360.0, CDbl(g(r, 3)))
         Assert.Equal(2540.0, CDbl(g(r, 9)))
     End Sub
+
+    <Fact>
+    Public Sub VehiclePLCountsTheExpensesOfATipperWithoutTrips()
+        Login()
+        Tran("insert into VehicleExpenses (RDate, SubCode, CusCode, MeterialCode, RecIss, Amount, Remarks, Ltr, CurrFix, FullTank, de) values ('20/Jul/2026', 6332, 6302, 38, 'I', 300, 'NO TRIPS', 0, 0, 'N', 'N')")
+        Try
+            Forms.MainForm.MnuVehiclePL_Click(Forms.MainForm.MnuVehiclePL, EventArgs.Empty)
+            Dim f = Forms.FrmVehiclePL
+            f.DtpFrDate.Value = New Date(2026, 7, 1) : f.DtpToDate.Value = New Date(2026, 7, 31)
+            f.CboDivision.Text = "TIPPER FLEET"
+            Press(f.CboDivision, Keys.Enter)
+            Click(f.CmdView)
+            Dim g = f.Msf
+            Dim r As Integer = RowOf(g, 2, "TN63 T 1002")
+            Assert.Equal(300.0, CDbl(g(r, 5)))
+            Assert.Equal(300.0, CDbl(g(r, 7)))
+            Assert.Equal(-300.0, CDbl(g(r, 9)))
+            ' the trip grid's total row (the last vehicle's, no trips): no rate per km
+            Dim t = f.MsfReport
+            Assert.Equal("", t(t.Rows.Count - 1, 9) & "")
+        Finally
+            Tran("delete from VehicleExpenses where Remarks='NO TRIPS'")
+        End Try
+    End Sub
     ' FrmVehicleProfitLoss
     Private Shared Function ProfitLoss(ByVal kind As RadioButton, Optional ByVal month As Integer = 5) As C1.Win.C1FlexGrid.C1FlexGrid
         Dim f = Forms.FrmVehicleProfitLoss
@@ -301,6 +325,22 @@ Public Class CFormsTests
         Press(f.CboSubProduct, Keys.Enter)
         Assert.Equal(40, f.PhotoPicture.Image.Width)
         Assert.EndsWith("TN63T1001.jpg", f.PhotoPicture.ImageLocation)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleProfitLossShowsTheDefaultPhotoForAVehicleWithoutOne()
+        Login()
+        Dim photos As String = Path.Combine(Folder, "VehiclePhotos")
+        IO.Directory.CreateDirectory(photos)
+        Using b As New Bitmap(40, 30)
+            b.Save(Path.Combine(photos, "TN63T1001.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Scalar(MAINDB, "update ParamControl set ParamText='" & photos & "' where ParamCode='VEHICLEPICTPATH'")
+        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
+        Dim f = Forms.FrmVehicleProfitLoss
+        f.CboProduct.Text = "TIPPER`633" : f.CboSubProduct.Text = "TN63 T 1002`6332"
+        Press(f.CboSubProduct, Keys.Enter)
+        Assert.EndsWith("sksun.jpg", f.PhotoPicture.ImageLocation)
     End Sub
 
     ' Print and export, once for the group's reports: the vehicle P&L grid
