@@ -17,9 +17,9 @@ Partial Public Class FrmDailyProduction
     End Sub
 
     Private Sub TxtStockToMachine_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStockToMachine.Leave
-        ' Appending "" lets an empty cell read as 0.
-        TxtDGHourUsage.Text = Val(MsfEquipment.Item(1, 5) & "")
-        LblDGHourUsage.Text = Val(MsfEquipment.Item(1, 5) & "")
+        ' Usage is read from the generator row (code 25) of the equipment grid.
+        TxtDGHourUsage.Text = DGUsageValue()
+        LblDGHourUsage.Text = DGUsageValue()
         ' Cleared first so earlier results don't remain when the guard below fails.
         TxtResult.Text = ""
         TxtIdealHrs.Text = ""
