@@ -54,6 +54,7 @@ Partial Public Class FrmPurchaseProduction
         ADcustomer = New SqlDataAdapter(Bcond, Tcon)
         Ds = New DataSet
         ADcustomer.Fill(Ds, "SKPPurView" & Node_Id)
+        Tcon.Close()
         With MsfView
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKPPurView" & Node_Id)
