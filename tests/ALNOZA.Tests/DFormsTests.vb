@@ -256,6 +256,28 @@ Public Class DFormsTests
     End Sub
 
     <Fact>
+    Public Sub DailyProductionTakesTheGeneratorUsageFromItsOwnRow()
+        LoginShown()
+        Main("INSERT INTO SubProduct (SubCode, SubProName, ProCode, PDepartmentCode, SOrder, Sales, Active) VALUES (28, 'AIR COMPRESSOR', 71, 3, 5, 'N', 'Y')")
+        MainForm.MnuDailyProduction_Click(MainForm.MnuDailyProduction, EventArgs.Empty)
+        Dim f = FrmDailyProduction
+        Click(f.CmdAdd)
+        Dim e = f.MsfEquipment
+        Assert.Equal("AIR COMPRESSOR", e(1, 1) & "") ' listed by name, before the generator
+        Dim dg As Integer = 2
+        Assert.Equal("DG SET", e(dg, 1) & "")
+        e(dg, 4) = Val(e(dg, 3) & "") + 8
+        e(1, 4) = Val(e(1, 3) & "") + 3
+        e.Row = dg : e.Row = 1 ' the usage column follows the readings as the cursor moves
+        f.TxtMachineQty.Text = "60"
+        Raise(f.TxtMachineQty, "OnLeave")
+        Assert.Equal("8", f.TxtDGHourUsage.Text)
+        f.TxtStockToMachine.Text = "20"
+        Raise(f.TxtStockToMachine, "OnLeave")
+        Assert.Equal("8", f.LblDGHourUsage.Text)
+    End Sub
+
+    <Fact>
     Public Sub DailyProductionRefusesOverProductionUntallyStockAndLongHours()
         Dim f = OpenDailyProduction()
         f.TxtMachineQty.Text = "1000" : f.TxtStockQty.Text = "600" : Press(f.TxtStockQty, Keys.Enter)
@@ -313,6 +335,18 @@ Public Class DFormsTests
         Assert.Equal(12.0, Num(TRANDB, "select Pieces" & where))
         Dim bill As String = Scalar(TRANDB, "select BillNo" & where)
         Assert.Equal(12.0, Num(TRANDB, "select Pieces from InventoryTrans where BType='PU' and BillNo='" & bill & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseProductionShowsTheMaterialsStockAtTheBranch()
+        Dim f = OpenPurchaseProduction()
+        f.DtpDate.Value = Tod
+        Pick(f.CboSubProduct, "29")
+        f.TxtQty.Text = "12" : f.TxtRate.Text = "400" : f.TxtAmount.Text = "4800"
+        f.CboConSup.Text = "VELU" : f.CboSalesMan.Text = "KUMAR AGENT" : f.CboVehicle.Text = "TN59XY0001"
+        f.CboVehicleName.Text = "SRI MURUGAN" : f.CboDriver.Text = "RAMU" : f.CboDriverCellNo.Text = "9800000999"
+        Click(f.CmdSave)
+        Assert.Equal("Available Stock 120.000 Ton.", f.LblStock.Text) ' BOULDER at branch 1: 100 of 20/Nov, 50 in and 30 out in December
     End Sub
 
     <Fact>
