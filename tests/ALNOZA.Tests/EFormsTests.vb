@@ -112,6 +112,26 @@ Public Class EFormsTests
     End Sub
 
     <Fact>
+    Public Sub ExpensesDeleteOnTheEmptyGridKeepsItsHeader()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        Press(f.Msf, Keys.Delete)
+        EnterExpense(f, "2600")
+        Assert.Equal(2600D, CDec(Tran("select Amount from VehicleExpenses where RecPay='EXP' and RefNo=" & Tran("select RefNo from BControl"))))
+    End Sub
+
+    <Fact>
+    Public Sub ExpensesLineWithoutAPartName()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        f.CboSubProduct.Text = "TN30AB1234`32" : f.CboSubProName.Text = ""
+        f.CmbParty.Text = "VEHICLE EXPENSES`201" : f.CmbParty1.Text = "DIESEL BUNK`101"
+        f.CboDOP.Text = "DIESEL" : f.TxtKM.Text = "1500" : f.TxtAmount.Text = "500"
+        Answer("Yes")
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Equal(2, f.Msf.Rows.Count)
+        Assert.Equal(500D, CDec(f.Msf(1, 8)))
+    End Sub
+
+    <Fact>
     Public Sub ExpensesViewADateRange()
         Dim f As DieselOilExpenses = OpenExpenses()
         EnterExpense(f, "1850")
@@ -453,6 +473,14 @@ Public Class EFormsTests
         Click(f.CmdAdd)
         Click(f.CmdSave)
         Assert.Contains("Invalid LTR", Seen)
+    End Sub
+
+    <Fact>
+    Public Sub BarrelIssueListsTheBranchesOnF1()
+        Forms.MainForm.MnuBarrelToEquipMent_Click(Forms.MainForm.MnuBarrelToEquipMent, EventArgs.Empty)
+        Dim f As FrmBarrelToEquipMent = Forms.FrmBarrelToEquipMent
+        Press(f.CboBranch, Keys.F1)
+        Assert.Matches("^MAIN BRANCH +`1$", f.CboBranch.Text)
     End Sub
 
     ' ---------- FrmEquipmentsReport and FrmEquipmentReportS ----------
