@@ -360,6 +360,18 @@ Public Class EFormsTests
     End Sub
 
     <Fact>
+    Public Sub PurchaseAndIssueBranchListsCarryTheBranchCode()
+        ' No default branch (the seed's ParamLong 0): F1 lists the active branches, each with its own code.
+        Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
+        Press(f.CboBranch, Keys.F1)
+        Assert.EndsWith("`1", f.CboBranch.Text)
+        Forms.MainForm.MnuDieselIssue_Click(Forms.MainForm.MnuDieselIssue, EventArgs.Empty)
+        Dim g As FrmDieselIssue = Forms.FrmDieselIssue
+        Press(g.CboBranch, Keys.F1)
+        Assert.EndsWith("`1", g.CboBranch.Text)
+    End Sub
+
+    <Fact>
     Public Sub PurchaseViewDetailsAndDelete()
         Dim f As FrmDieselPurchaseAndDistribution = OpenPurchase()
         Dim ref As Integer = Val(Tran("select max(RefNo) from BControl") & "") + 1
@@ -580,9 +592,9 @@ Public Class EFormsTests
         Assert.Contains("Invalid Hours", Seen)
     End Sub
 
-    ''' <summary>An SRR company's shift report (FrmEquipmentReportS) of today for one issue of 40 litres, 2000 to 2008 hours at 09:00, diesel at 95.</summary>
-    Private Sub ShiftReport(ByVal test As Action(Of FrmEquipmentReportS))
-        Tran("insert into VehicleExpenses (SubCode, MeterialCode, RecIss, RDate, CurrFixHrs, NextFixHrs, Pieces, uptime, RefNo) values (31, 24, 'I', '" & Today() & "', 2000, 2008, 40, '09:00:00', 0)")
+    ''' <summary>An SRR company's shift report (FrmEquipmentReportS) of today for one issue of 40 litres, 2000 to 2008 hours (or close) at 09:00, diesel at 95.</summary>
+    Private Sub ShiftReport(ByVal test As Action(Of FrmEquipmentReportS), Optional ByVal close As String = "2008")
+        Tran("insert into VehicleExpenses (SubCode, MeterialCode, RecIss, RDate, CurrFixHrs, NextFixHrs, Pieces, uptime, RefNo) values (31, 24, 'I', '" & Today() & "', 2000, " & close & ", 40, '09:00:00', 0)")
         Main("insert into DOPRateMaster (IDate, DOP, Rate, RateGroup) values ('" & Today() & "', 'DIESEL', 95, 950)")
         Dim saved As String = compcode
         compcode = "SRR80"
@@ -605,6 +617,16 @@ Public Class EFormsTests
                         Dim r As Integer = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
                         Assert.Equal({2000.0, 2008.0, 8.0, 95.0}, {Val(g.Item(r, 2) & ""), Val(g.Item(r, 3) & ""), Val(g.Item(r, 4) & ""), Val(g.Item(r, 10) & "")})
                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentShiftReportCostsHoursAndMinutes()
+        ' 2000 to 2005.5 hours shows as 5.30 (5 h 30 min); the day's cost is 95 x AVG 10 = 950 an hour x 5.5 hours.
+        ShiftReport(Sub(f)
+                        Dim g = f.MsfReport
+                        Dim r As Integer = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
+                        Assert.Equal({5.3, 5.3, 950.0, 5225.0}, {Val(g.Item(r, 4) & ""), Val(g.Item(r, 8) & ""), Val(g.Item(r, 11) & ""), Val(g.Item(r, 12) & "")})
+                    End Sub, "2005.5")
     End Sub
 
     <Fact>
