@@ -333,6 +333,24 @@ Public Class GFormsTests
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from OutStanding"))
     End Sub
 
+    <Fact>
+    Public Sub DataReceiveMoveKeepsTheEstimatesInTheBackup()
+        Begin()
+        OpenDataReceive()
+        Scalar("ALNOZABR2627", "insert into EstSales (BillNo, RefNo, Total, De) values ('EST-7', 7, 1500, 'N')")
+        Answers.Enqueue("Yes")
+        Try
+            compcode = "SRR65"
+            Click(FrmDataReceive.CmdStart)
+        Finally
+            compcode = Setting("COMPCODE")
+        End Try
+        Assert.Contains("Finished", Seen)
+        Assert.Equal(1, Scalar(TRANDB, "select count(*) from EstSales where BillNo='EST-7'"))
+        Assert.Equal(1, Scalar(BACKDB, "select count(*) from EstSales where BillNo='EST-7' and Total=1500"))
+        Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from EstSales"))
+    End Sub
+
     ' FrmMeterialRateMaster and FrmRateMasterAll
     <Fact>
     Public Sub MeterialRateIsAddedAndReplaced()
@@ -554,6 +572,18 @@ Public Class GFormsTests
         Assert.Equal("RAMU TRADERS", FrmCrusherSales.MsfView.Item(1, 4) & "")
         Assert.Equal(8500.0, Val(FrmCrusherSales.MsfView.Item(1, 7) & ""))
         ReturnSet = ""
+    End Sub
+
+    <Fact>
+    Public Sub RequestsAreNotTouchedBeforeTheyAreListed()
+        ' a double-click and an approval on the grid before Generate has listed anything
+        Begin()
+        MainForm.MnuAuthentication_Click(MainForm.MnuAuthentication, EventArgs.Empty)
+        Dim g As DataGridView = FrmAuthentication.DataProduct
+        Raise(g, "OnDoubleClick")
+        Press(g, Keys.Y)
+        Click(FrmAuthentication.CmdGenerate)
+        Assert.Equal(Scalar(BACKDB, "select count(*) from Authentication where isnull(AcceptYN,'') in ('N','')"), g.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
     End Sub
 
     ' FrmDateChange
