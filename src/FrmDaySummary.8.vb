@@ -325,8 +325,8 @@ Partial Public Class FrmDaySummary
             dlg.Filter = "(*.xls)|*.xls"
             If dlg.ShowDialog() = DialogResult.OK Then
                 strFileName = dlg.FileName
-                dlg.Dispose()
             End If
+            dlg.Dispose()
             ' Cancelling the dialog leaves the file name empty, which ends the export here.
             If Trim(strFileName) = "" Then
                 MsgBox("InValid File")
