@@ -16,7 +16,8 @@ Partial Public Class FrmDaySummary
             Dim xLexls As Object
             Dim FSave As New SaveFileDialog, FName As String = ""
             FSave.Filter = "(*.xls)|*.xls"
-            If FSave.ShowDialog() = Windows.Forms.DialogResult.OK Then FName = FSave.FileName() : FSave.Dispose()
+            If FSave.ShowDialog() = Windows.Forms.DialogResult.OK Then FName = FSave.FileName()
+            FSave.Dispose()
             ' A cancelled dialog leaves FName empty, so nothing is saved or opened.
             If Trim(FName) = "" Then MsgBox("InValid File") : Exit Sub
             MsfPayments.SaveExcel(FName, UCase(Trim(CStr(MsfReport.Item(MsfReport.Row, 5) & ""))) & "REPORT", 1)
