@@ -337,7 +337,11 @@ Partial Public Class FrmDaySummary
             MsfReport.SaveExcel(strFileName, "CASHBOOK", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
             ' Excel is late-bound through COM, which Option Strict Off allows.
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
