@@ -479,6 +479,8 @@ Public Class BFormsTests
             Assert.Equal("-47.00", .Item(1, 35) & "")
             Assert.Equal("-940.00", .Item(1, 36) & "")
             Assert.Equal("TOTAL", .Item(3, 3) & "")
+            ' the visible cash-paid total adds the trips' cash paid (2000 + 1000), not the diesel cost (900)
+            Assert.Equal("3000.00", .Item(3, 7) & "")
         End With
     End Sub
 

@@ -139,6 +139,18 @@ Public Class FFormsTests
         Assert.Equal(1000.0, Val(r.Item(1, 4) & "")) ' CASH TO MD: the MD account's (MDCODE) rows
     End Sub
 
+    <Fact>
+    Public Sub DayRepCountsABillsReceiptOnce()
+        DayRep()
+        ' a second product on bill C1 (1000 more): its 3000 receipt is cash once, the rest of RAVI TRADERS' bills credit
+        Tran("INSERT INTO Sales (RDate, BillNo, RefNo, YearControl, RecIssNo, TCusCode, SubCode, VehicleNo, Pieces, MRP, Total, RecIss, Hold, PONO, UpTime, UpStaff, projectcode, Branch, de) VALUES ('20/Apr/2026', 'C1', 101, '2627', 101, 20, 2, 'TN30A1111', 2, 500, 1000, 'I', '', '', '1900-01-01 09:00:00.000', 1, 26, 1, '')")
+        Click(FrmDayRep.CmdOK)
+        Dim s = FrmDayRep.MsfSales
+        Dim ravi As Integer = RowOf(s, 2, "RAVI TRADERS")
+        Assert.Equal("3000", s.Item(ravi, 3))
+        Assert.Equal("5400", s.Item(ravi, 4))
+    End Sub
+
     Private Shared Sub MonthlyRegister()
         Login()
         MainForm.MnuMonthlyRegister_Click(MainForm.MnuMonthlyRegister, EventArgs.Empty)
@@ -194,9 +206,11 @@ Public Class FFormsTests
         SalesCompare()
         Dim g = FrmSalesCompareReport.Msf
         Assert.Equal(11400.0, Val(g.Item(RowOf(g, 3, "TOTAL"), 8) & ""))
-        ' The compare table reads a column (maker) that the work table does not have: the code's own message
+        ' C opens the vendor compare report: one row a party (maker is its code) with its sales
         Press(g, Keys.C)
-        Assert.Contains("Geberate Problem Kindly Retry", Dialogs.Seen)
+        Dim t As DataTable = RepStockReport.Grid.DataSource
+        Assert.Equal(7400.0, CDbl(t.Select("VendorName='RAVI TRADERS'")(0)("SalAmount")))
+        Assert.Equal(20.0, CDbl(t.Select("VendorName='RAVI TRADERS'")(0)("maker")))
     End Sub
 
     <Fact>
