@@ -130,7 +130,7 @@ Partial Public Class FrmFinanceLoanMaster
                 While MainForm.RSS.Read
                     ' The entries use the "Name`Code" format that Enter parses. A code with no
                     ' customer name gives an entry that starts with the backtick.
-                    .Items.Add(IIf(MainForm.RSS.Item("CusName") & "" = "", "", Trim(MainForm.RSS.Item("CusName"))) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
+                    .Items.Add(IIf(MainForm.RSS.Item("CusName") & "" = "", "", Trim(MainForm.RSS.Item("CusName") & "")) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
                     R = R + 1
                 End While
                 If R > 0 Then
