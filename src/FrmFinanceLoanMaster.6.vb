@@ -135,7 +135,7 @@ Partial Public Class FrmFinanceLoanMaster
                     MainForm.RSS = MainForm.StrSql.ExecuteReader
                     R = 0
                     While MainForm.RSS.Read
-                        .Items.Add(IIf(MainForm.RSS.Item("CusName") & "" = "", "", Trim(MainForm.RSS.Item("CusName"))) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
+                        .Items.Add(IIf(MainForm.RSS.Item("CusName") & "" = "", "", Trim(MainForm.RSS.Item("CusName") & "")) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
                         R = R + 1
                     End While
                     If R > 0 Then
