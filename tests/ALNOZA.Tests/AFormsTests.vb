@@ -138,6 +138,22 @@ Public Class AFormsTests
         Assert.Equal(-10.0, Val(g(first, 7) & ""))
     End Sub
 
+    <Fact>
+    Public Sub LoanReportRunsTheBalanceThroughPartPayments()
+        SignIn()
+        ' instalment 2 paid in two parts
+        Tran("insert into FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De) values (502, '05/Jun/2026', 'AG100', 2, 'FP2', 4000, 3, 3, '2627', 612, 'I', 'N')")
+        Tran("insert into FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De) values (502, '10/Jun/2026', 'AG100', 2, 'FP3', 6000, 4, 4, '2627', 612, 'I', 'N')")
+        MainForm.MnuLoanReport_Click(MainForm.MnuLoanReport, EventArgs.Empty)
+        Dim f = FrmLoanReport
+        Pick(f.CmbParty, "502")
+        f.TxtInterestPer.Text = "0"
+        Click(f.CmdView)
+        Dim g = f.Msf
+        Assert.Equal(16000.0, Val(g(RowOf(g, 0, "2"), 5) & ""))
+        Assert.Equal(10000.0, Val(g(RowOf(g, 0, "3"), 5) & "")) ' 30000 less 10000, 4000 and 6000
+    End Sub
+
     ' FrmStatement
     Private Shared Sub Statement()
         SignIn()
@@ -240,6 +256,7 @@ Public Class AFormsTests
         Assert.Equal(180.0, Val(g(t, 4) & ""))
         Assert.Equal(45.0, Val(g(t, 6) & ""))
         Assert.Equal("4050.00", g(t, 8))
+        Assert.Equal("4050.00", g(t, 10)) ' the cash paid to the driver: 2250 + 1800
         Assert.Equal(250.0, Val(g(t - 2, 11) & ""))
         Assert.Equal(200.0, Val(g(t - 1, 11) & ""))
     End Sub
@@ -517,6 +534,8 @@ Public Class AFormsTests
         Assert.Contains("Edit Sucessfully", Dialogs.Seen)
         Assert.Equal("ENG612B", Scalar(MAINDB, "select EngineNo from FinanceLoanMaster where SubCode=612"))
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from FinanceLoanMaster where SubCode=612")))
+        Assert.Equal("01/May/2026", CDate(Scalar(MAINDB, "select FirstDueDate from FinanceLoanMaster where SubCode=612")).ToString("dd/MMM/yyyy"))
+        Assert.Equal(26.0, CDbl(Scalar(MAINDB, "select ProjectCode from FinanceLoanMaster where SubCode=612")))
     End Sub
 
     <Fact>
