@@ -253,6 +253,10 @@ Public Module Dialogs
         Return Function(box)
                    Dim name As ComboBox = Inside(box).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                    If name Is Nothing Then Return False
+                   ' Mono's file view makes its folder's thumbnails on a thread that waits on this one while it holds the
+                   ' lock that closing the box takes: let it finish first
+                   Dim wait As Stopwatch = Stopwatch.StartNew
+                   While wait.ElapsedMilliseconds < 1000 : Application.DoEvents() : Threading.Thread.Sleep(10) : End While
                    name.Text = file
                    Return PressButton(box, "Save") OrElse PressButton(box, "Open")
                End Function
