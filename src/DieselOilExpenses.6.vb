@@ -418,9 +418,9 @@ L1:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
                     If K = 1 Then TRANS.Rollback()
-                    GoTo Ls0
+                    Resume Ls0
                 Else
-                    TRANS.Rollback()
+                    If K = 1 Then TRANS.Rollback()
                 End If
             Else
                 ' The commit happens only when no error was raised. The payment number is shown
