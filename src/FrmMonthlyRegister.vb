@@ -486,15 +486,20 @@ Public Class FrmMonthlyRegister
             savef.Filter = "(*.xls)|*.xls"
             If savef.ShowDialog = Windows.Forms.DialogResult.OK Then
                 vname = savef.FileName
-                savef.Dispose()
             End If
+            savef.Dispose()
             ' A cancelled dialog leaves vname empty, which ends here.
             If Trim(vname) = "" Then MsgBox("InValid File") : Exit Sub
 
             ' IncludeFixedCells keeps the header row in the saved file.
             Me.MsfReport.SaveExcel(vname, "MONTHLYREGISTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim app As Object = CreateObject("Excel.Application")
+            Dim app As Object = Nothing
+            Try
+                app = CreateObject("Excel.Application")
+            Catch ex As Exception
+                app = Nothing
+            End Try
             If app Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Else
