@@ -50,8 +50,8 @@ Partial Public Class FrmPurchaseProduction
             SDig.Filter = "(*.xls)|*.xls"
             If SDig.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 SFileNm = SDig.FileName
-                SDig.Dispose()
             End If
+            SDig.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(SFileNm) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.ApplicationModal)
@@ -63,7 +63,11 @@ Partial Public Class FrmPurchaseProduction
             Dim vkey As Object
             ' Excel is started late-bound. It opens the file just written and becomes visible for
             ' the user.
-            vkey = CreateObject("Excel.Application")
+            Try
+                vkey = CreateObject("Excel.Application")
+            Catch ex As Exception
+                vkey = Nothing
+            End Try
             If vkey Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
