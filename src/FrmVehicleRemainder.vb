@@ -256,14 +256,19 @@ Public Class FrmVehicleRemainder
             Dim SaveFile As New SaveFileDialog, SPath As String = ""
             SaveFile.Filter = "(*.xls)|*.xls"
             ' On cancel SPath stays empty and the check below stops the export.
-            If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then SPath = SaveFile.FileName : SaveFile.Dispose()
+            If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then SPath = SaveFile.FileName
+            SaveFile.Dispose()
             If Trim(SPath) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is started, so the export exists even if opening it
             ' fails.
             Msf.SaveExcel(SPath, "SKQuery", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim objApp As Object
-            objApp = CreateObject("Excel.Application")
+            Try
+                objApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objApp = Nothing
+            End Try
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
