@@ -611,12 +611,7 @@ Public Class FrmDayRep
             ' The file is saved before Excel is started, so it stays on disk even when Excel
             ' cannot be opened.
             MsfSales.SaveExcel(xlsFileName, "DAYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ObjExcel As Object = Nothing
-            Try
-                ObjExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                ObjExcel = Nothing
-            End Try
+            Dim ObjExcel As Object = NewExcel()
             If (ObjExcel Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                       "This operation requires MS Excel to be installed on this machine.", _
@@ -663,12 +658,7 @@ Public Class FrmDayRep
             SaveExcel.Dispose()
             If Trim(xlsFileName) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(xlsFileName, "DAYREPORTS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ObjExcel As Object = Nothing
-            Try
-                ObjExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                ObjExcel = Nothing
-            End Try
+            Dim ObjExcel As Object = NewExcel()
             If (ObjExcel Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                       "This operation requires MS Excel to be installed on this machine.", _

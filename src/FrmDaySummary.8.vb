@@ -337,11 +337,7 @@ Partial Public Class FrmDaySummary
             MsfReport.SaveExcel(strFileName, "CASHBOOK", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
             ' Excel is late-bound through COM, which Option Strict Off allows.
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            oExcel = NewExcel()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -21,11 +21,7 @@ Partial Public Class FrmDaySummary
             ' A cancelled dialog leaves FName empty, so nothing is saved or opened.
             If Trim(FName) = "" Then MsgBox("InValid File") : Exit Sub
             MsfPayments.SaveExcel(FName, UCase(Trim(CStr(MsfReport.Item(MsfReport.Row, 5) & ""))) & "REPORT", 1)
-            Try
-                xLexls = CreateObject("Excel.Application") 'CREATE EXCEL OBJECT
-            Catch ex As Exception
-                xLexls = Nothing
-            End Try
+            xLexls = NewExcel() 'CREATE EXCEL OBJECT
             If xLexls Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _
                     vbCritical)

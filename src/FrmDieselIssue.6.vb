@@ -115,12 +115,7 @@ Partial Public Class FrmDieselIssue
                 Exit Sub
             End If
             MsfDetails.SaveExcel(strpath, "DIESELDISTRIBUTIONSREPORT", FileFlags.IncludeFixedCells)
-            Dim objExcel As Object = Nothing
-            Try
-                objExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                objExcel = Nothing
-            End Try
+            Dim objExcel As Object = NewExcel()
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -195,12 +195,7 @@ Public Class FrmDieselReport
             If Trim(excelFname) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row into the sheet as well.
             MsfReport.SaveExcel(excelFname, "DIESELREPORT", FileFlags.IncludeFixedCells)
-            Dim oXL As Object = Nothing
-            Try
-                oXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oXL = Nothing
-            End Try
+            Dim oXL As Object = NewExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -227,12 +222,7 @@ Public Class FrmDieselReport
             saveFileDialog1.Dispose()
             If Trim(excelFname) = "" Then MsgBox("InValid File") : Exit Sub
             MsfBoulders.SaveExcel(excelFname, "DIESELREPORT", FileFlags.IncludeFixedCells)
-            Dim oXL As Object = Nothing
-            Try
-                oXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oXL = Nothing
-            End Try
+            Dim oXL As Object = NewExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -410,12 +410,7 @@ Public Class FrmEquipmentReportS
             ' IncludeFixedCells writes both header rows into the sheet as well.
             MsfReport.SaveExcel(excelFileName, "EQUIPTMENTSREPORT", FileFlags.IncludeFixedCells)
             'add excel object
-            Dim excel As Object = Nothing
-            Try
-                excel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                excel = Nothing
-            End Try
+            Dim excel As Object = NewExcel()
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation " & _
                        "requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -358,11 +358,7 @@ Public Class FrmEquipmentsReport
             MsfReport.SaveExcel(TourCode, "EQUIPTMENTSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' The grid has already been written to the chosen file before Excel starts; Excel only
             ' opens that file.
-            Try
-                ObjExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                ObjExcel = Nothing
-            End Try
+            ObjExcel = NewExcel()
             If ObjExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -270,12 +270,7 @@ Public Class FrmExplosiveReport
             ' Writes the grid with its fixed cells first, then opens the file in a visible Excel
             ' window that is left open for the user.
             MsfReport.SaveExcel(File, "DIESELREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim appXL As Object = Nothing
-            Try
-                appXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                appXL = Nothing
-            End Try
+            Dim appXL As Object = NewExcel()
             If appXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -305,12 +300,7 @@ Public Class FrmExplosiveReport
             svfile.Dispose()
             If Trim(File) = "" Then MsgBox("InValid File") : Exit Sub
             MsfBoulders.SaveExcel(File, "DIESELREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim appXL As Object = Nothing
-            Try
-                appXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                appXL = Nothing
-            End Try
+            Dim appXL As Object = NewExcel()
             If appXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

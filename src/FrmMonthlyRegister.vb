@@ -494,12 +494,7 @@ Public Class FrmMonthlyRegister
             ' IncludeFixedCells keeps the header row in the saved file.
             Me.MsfReport.SaveExcel(vname, "MONTHLYREGISTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim app As Object = Nothing
-            Try
-                app = CreateObject("Excel.Application")
-            Catch ex As Exception
-                app = Nothing
-            End Try
+            Dim app As Object = NewExcel()
             If app Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Else

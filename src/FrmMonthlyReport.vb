@@ -693,11 +693,7 @@ Public Class FrmMonthlyReport
             MsfReport.SaveExcel(InfilePath, "MONTHLYREGISTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim APP As Object
             ' Excel is reached late-bound, so the project needs no Excel reference.
-            Try
-                APP = CreateObject("Excel.Application")
-            Catch ex As Exception
-                APP = Nothing
-            End Try
+            APP = NewExcel()
             If APP Is Nothing Then
                 MsgBox( _
                     "It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _

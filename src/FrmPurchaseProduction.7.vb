@@ -63,11 +63,7 @@ Partial Public Class FrmPurchaseProduction
             Dim vkey As Object
             ' Excel is started late-bound. It opens the file just written and becomes visible for
             ' the user.
-            Try
-                vkey = CreateObject("Excel.Application")
-            Catch ex As Exception
-                vkey = Nothing
-            End Try
+            vkey = NewExcel()
             If vkey Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -257,11 +257,7 @@ Public Class FrmSalesCompareReport
             If Trim(fileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header row into the file as well.
             Msf.SaveExcel(fileName, "VENDORPURSALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Try
-                oXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oXL = Nothing
-            End Try
+            oXL = NewExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -35,11 +35,7 @@ Partial Public Class FrmVehicleLogBook
             ' it.
             MsfReport.SaveExcel(FILENAME, "VEHICLEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xls As Object
-            Try
-                xls = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xls = Nothing
-            End Try
+            xls = NewExcel()
             If xls Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
                 Exit Sub

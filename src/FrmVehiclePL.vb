@@ -619,11 +619,7 @@ Public Class FrmVehiclePL
             End If
             MsfReport.SaveExcel(Fpath, "VEHICLEREPORT")
             Dim xlApp As Object
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = NewExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -732,11 +728,7 @@ Public Class FrmVehiclePL
             End If
             Msf.SaveExcel(Fpath, "VEHICLEPLREPORT")
             Dim xlApp As Object
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = NewExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -368,11 +368,7 @@ Public Class FrmVehiclePaymentReport
             MsfReport.SaveExcel(sFile, "VEHICLEPAYMENTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
             ' Excel is late bound through COM, so no Excel reference is needed at build time.
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = NewExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

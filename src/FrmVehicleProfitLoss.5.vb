@@ -53,11 +53,7 @@ Partial Public Class FrmVehicleProfitLoss
             Dim oApp As Object
             ' Excel is created late-bound through Object, so the project needs no Excel interop
             ' reference.
-            Try
-                oApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oApp = Nothing
-            End Try
+            oApp = NewExcel()
             If oApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

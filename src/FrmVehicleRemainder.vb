@@ -264,11 +264,7 @@ Public Class FrmVehicleRemainder
             Msf.SaveExcel(SPath, "SKQuery", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim objApp As Object
-            Try
-                objApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                objApp = Nothing
-            End Try
+            objApp = NewExcel()
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -240,6 +240,16 @@ Public Module conset
         End Try
     End Sub
 
+    ''' <summary>For the reports' F4 exports: Excel (CreateObject), or Nothing on a machine without it, where CreateObject
+    ''' throws, so the export's own not-installed message is shown.</summary>
+    Public Function NewExcel() As Object
+        Try
+            Return CreateObject("Excel.Application")
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
     ''' <summary>The printed page in 1/100 inch, as .NET gives it to the forms' PrintPage handlers. Mono's printer Graphics
     ''' (libgdiplus, the same object for every page of a job) draws lines and boxes in its PageUnit but places text at
     ''' its numbers taken as points, 100/72 as far out; in points scaled by 0.72 both land in 1/100 inch (its text is
