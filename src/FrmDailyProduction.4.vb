@@ -189,7 +189,7 @@ Partial Public Class FrmDailyProduction
     Private Sub TxtMachineQty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMachineQty.Leave
         ' Usage is read from the generator row (code 25) of the equipment grid.
         TxtDGHourUsage.Text = DGUsageValue()
-        LblDGHourUsage.Text = DGUsageValue()
+        LblDGHourUsage.Text = TxtDGHourUsage.Text
         TxtResult.Text = ""
         TxtIdealHrs.Text = ""
         lblMachineProduction.Text = Val(TxtMachineQty.Text) + Val(TxtStockToMachine.Text)

@@ -19,7 +19,7 @@ Partial Public Class FrmDailyProduction
     Private Sub TxtStockToMachine_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStockToMachine.Leave
         ' Usage is read from the generator row (code 25) of the equipment grid.
         TxtDGHourUsage.Text = DGUsageValue()
-        LblDGHourUsage.Text = DGUsageValue()
+        LblDGHourUsage.Text = TxtDGHourUsage.Text
         ' Cleared first so earlier results don't remain when the guard below fails.
         TxtResult.Text = ""
         TxtIdealHrs.Text = ""
