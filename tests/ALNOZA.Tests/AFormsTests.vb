@@ -119,15 +119,20 @@ Public Class AFormsTests
     End Sub
 
     ' FrmLoanReport
-    <Fact>
-    Public Sub LoanReportSetsTheScheduleAgainstPayments()
-        SignIn()
+    ''' <summary>The loan report of party 502 without interest.</summary>
+    Private Function LoanReport() As C1.Win.C1FlexGrid.C1FlexGrid
         MainForm.MnuLoanReport_Click(MainForm.MnuLoanReport, EventArgs.Empty)
         Dim f = FrmLoanReport
         Pick(f.CmbParty, "502")
         f.TxtInterestPer.Text = "0"
         Click(f.CmdView)
-        Dim g = f.Msf
+        Return f.Msf
+    End Function
+
+    <Fact>
+    Public Sub LoanReportSetsTheScheduleAgainstPayments()
+        SignIn()
+        Dim g = LoanReport()
         Dim t As Integer = RowOf(g, 0, "TOTAL")
         Assert.Equal(30000.0, Val(g(t, 1) & ""))
         Assert.Equal(10000.0, Val(g(t, 3) & ""))
@@ -144,12 +149,7 @@ Public Class AFormsTests
         ' instalment 2 paid in two parts
         Tran("insert into FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De) values (502, '05/Jun/2026', 'AG100', 2, 'FP2', 4000, 3, 3, '2627', 612, 'I', 'N')")
         Tran("insert into FinanceOutStanding (CusCode, RDate, AgreementNo, Inst_No, BillNo, Amount, RefNo, RecIssNo, YearControl, SubCode, RecIss, De) values (502, '10/Jun/2026', 'AG100', 2, 'FP3', 6000, 4, 4, '2627', 612, 'I', 'N')")
-        MainForm.MnuLoanReport_Click(MainForm.MnuLoanReport, EventArgs.Empty)
-        Dim f = FrmLoanReport
-        Pick(f.CmbParty, "502")
-        f.TxtInterestPer.Text = "0"
-        Click(f.CmdView)
-        Dim g = f.Msf
+        Dim g = LoanReport()
         Assert.Equal(16000.0, Val(g(RowOf(g, 0, "2"), 5) & ""))
         Assert.Equal(10000.0, Val(g(RowOf(g, 0, "3"), 5) & "")) ' 30000 less 10000, 4000 and 6000
     End Sub

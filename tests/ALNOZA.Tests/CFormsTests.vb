@@ -325,20 +325,8 @@ Public Class CFormsTests
         Press(f.CboSubProduct, Keys.Enter)
         Assert.Equal(40, f.PhotoPicture.Image.Width)
         Assert.EndsWith("TN63T1001.jpg", f.PhotoPicture.ImageLocation)
-    End Sub
-
-    <Fact>
-    Public Sub VehicleProfitLossShowsTheDefaultPhotoForAVehicleWithoutOne()
-        Login()
-        Dim photos As String = Path.Combine(Folder, "VehiclePhotos")
-        IO.Directory.CreateDirectory(photos)
-        Using b As New Bitmap(40, 30)
-            b.Save(Path.Combine(photos, "TN63T1001.jpg"), Imaging.ImageFormat.Jpeg)
-        End Using
-        Scalar(MAINDB, "update ParamControl set ParamText='" & photos & "' where ParamCode='VEHICLEPICTPATH'")
-        Forms.MainForm.MnuVehicleProfitLoss_Click(Forms.MainForm.MnuVehicleProfitLoss, EventArgs.Empty)
-        Dim f = Forms.FrmVehicleProfitLoss
-        f.CboProduct.Text = "TIPPER`633" : f.CboSubProduct.Text = "TN63 T 1002`6332"
+        ' a vehicle without a picture name: the default photo, not the folder
+        f.CboSubProduct.Text = "TN63 T 1002`6332"
         Press(f.CboSubProduct, Keys.Enter)
         Assert.EndsWith("sksun.jpg", f.PhotoPicture.ImageLocation)
     End Sub

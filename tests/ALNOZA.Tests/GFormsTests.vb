@@ -318,6 +318,7 @@ Public Class GFormsTests
         Dim f As FrmDataReceive = FrmDataReceive
         ' a new sale at the branch, not flagged: the move flags it in its transaction and reads the flags WITH (NOLOCK)
         Scalar("ALNOZABR2627", "insert into Sales (BillNo, RecIssNo, RDate, TCusCode, SubCode, Total, RefNo, YearControl, de) values ('BR2627-2', 2, '14/Dec/2026', 6704, 1, 900, 2, '2026', 'N')")
+        Scalar("ALNOZABR2627", "insert into EstSales (BillNo, RefNo, Total, De) values ('EST-7', 7, 1500, 'N')")
         Answers.Enqueue("Yes")
         Try
             compcode = "SRR65"
@@ -331,21 +332,7 @@ Public Class GFormsTests
         Assert.Equal(1, Scalar(TRANDB, "select count(*) from SalesTmp where BillNo='BR2627-1'"))
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from SalesTmp"))
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from OutStanding"))
-    End Sub
-
-    <Fact>
-    Public Sub DataReceiveMoveKeepsTheEstimatesInTheBackup()
-        Begin()
-        OpenDataReceive()
-        Scalar("ALNOZABR2627", "insert into EstSales (BillNo, RefNo, Total, De) values ('EST-7', 7, 1500, 'N')")
-        Answers.Enqueue("Yes")
-        Try
-            compcode = "SRR65"
-            Click(FrmDataReceive.CmdStart)
-        Finally
-            compcode = Setting("COMPCODE")
-        End Try
-        Assert.Contains("Finished", Seen)
+        ' the branch's estimates reach the head office and its backup
         Assert.Equal(1, Scalar(TRANDB, "select count(*) from EstSales where BillNo='EST-7'"))
         Assert.Equal(1, Scalar(BACKDB, "select count(*) from EstSales where BillNo='EST-7' and Total=1500"))
         Assert.Equal(0, Scalar("ALNOZABR2627", "select count(*) from EstSales"))
