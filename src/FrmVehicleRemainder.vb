@@ -138,6 +138,7 @@ Public Class FrmVehicleRemainder
                 Else
                     MsgBox("Kindly Select Maintain Type")
                     CboMaintain.Focus()
+                    CN.Dispose()
                     Exit Sub
                 End If
                 Dim DaAcc As New SqlClient.SqlDataAdapter(SqlCmd, CN)
@@ -147,6 +148,7 @@ Public Class FrmVehicleRemainder
                 Dim DsAcc As New DataSet
                 ' The table name carries Node_Id.
                 DaAcc.Fill(DsAcc, "SKACCOUNTSDue" & Node_Id)
+                CN.Dispose()
                 With Msf
                     .DataSource = Nothing
                     .DataSource = DsAcc.Tables("SKACCOUNTSDue" & Node_Id)
