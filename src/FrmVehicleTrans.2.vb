@@ -42,7 +42,6 @@ TRY_AGAIN:
         Dim SRefNo As String
         On Error GoTo SAVEERROR
         Srno = 0
-        On Error GoTo 0
         ' These defaults apply when BControl has no row or a column is null. Numbering then starts
         ' at 1 and YearControl is blank.
         SaveProductionNo = 1
@@ -84,10 +83,15 @@ TRY_AGAIN:
         Srno = 1
         TranCmd.Transaction = TranMaintrans
         TranCmd1.Transaction = TranMain
-        ' The incremented counters are written inside TranMain, so a rollback restores BControl
-        ' and the retry reuses the same numbers.
-        TranCmd1.CommandText = "Update Bcontrol set RefNo=" & SaveRefNo & ",ProductionNo=" & SaveProductionNo
-        TranCmd1.ExecuteNonQuery()
+        ' The counters are incremented and read back inside TranMain, so a save running at the
+        ' same time waits on the row and takes the next numbers. A rollback restores BControl.
+        TranCmd1.CommandText = "Update Bcontrol set RefNo=isnull(RefNo,0)+1,ProductionNo=isnull(ProductionNo,0)+1; Select RefNo,ProductionNo from Bcontrol"
+        Dim DroNewNo As SqlDataReader = TranCmd1.ExecuteReader
+        If DroNewNo.Read Then
+            SaveRefNo = DroNewNo("RefNo")
+            SaveProductionNo = DroNewNo("ProductionNo")
+        End If
+        DroNewNo.Close()
 
         ' The estimate is read on BackCon, outside both transactions. Ordering by IntLineSet, Rno
         ' keeps the entry order in ProductionTran.
@@ -192,7 +196,7 @@ TRY_AGAIN:
 
             StrColumn = StrColumn & "CashCounterCode,"
             StrInsert = StrInsert & "" & "@CashCounterCode,"
-            TranCmd1.Parameters.AddWithValue("@CashCounterCode", Trim(DroEstProduction("cashcountercode")))
+            TranCmd1.Parameters.AddWithValue("@CashCounterCode", Trim(DroEstProduction("cashcountercode") & ""))
 
             StrColumn = StrColumn & "Branch,"
             StrInsert = StrInsert & "" & Val(DroEstProduction("branch")) & ","
@@ -727,10 +731,10 @@ TRY_AGAIN:
             TranCmd.ExecuteNonQuery()
         Loop
         ' This runs through SKCREATE on BackCon, so it belongs to neither transaction. A False
-        ' result jumps to SAVEROLLBACK, which rolls back both transactions and retries the whole
-        ' save.
+        ' result raises an error that goes to SAVEERROR, where the user chooses between retrying
+        ' the whole save and abandoning it.
         sSql = "Update EstProductionTran set RefNo=" & SaveRefNo & " where RecIssno=" & Val(TxtBillNo.Text) & " and RDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and Node_Id='" & Trim(Node_Id) & "' "
-        If SKCREATE(sSql, BackCon) = False Then GoTo SAVEROLLBACK
+        If SKCREATE(sSql, BackCon) = False Then Throw New Exception("Estimate Not Updated.")
 ' Normal flow falls through to here after the estimate update. An empty Err.Description goes
 ' straight to commit. Otherwise the error text is shown and the user chooses between retrying and
 ' abandoning.
@@ -745,8 +749,12 @@ SAVEERROR:
         ' Any answer but "Yes" rolls back both transactions and leaves the form as it is. "Yes"
         ' falls into SAVEROLLBACK, which rolls back and starts again at TRY_AGAIN.
         If MsgReturn <> "Yes" Then
-            TranMain.Rollback()
-            TranMaintrans.Rollback()
+            If Srno = 1 Then
+                TranMain.Rollback()
+                TranMaintrans.Rollback()
+            End If
+            If MainConnect IsNot Nothing Then MainConnect.Close()
+            If TranConnect IsNot Nothing Then TranConnect.Close()
             Err.Description = ""
             Exit Sub
         End If
@@ -760,13 +768,18 @@ SAVEROLLBACK:
             TranMain.Rollback()
             TranMaintrans.Rollback()
         End If
+        If MainConnect IsNot Nothing Then MainConnect.Close()
+        If TranConnect IsNot Nothing Then TranConnect.Close()
         Err.Description = ""
-        GoTo TRY_AGAIN
+        Resume TRY_AGAIN
 SAVESUCESS:
+        On Error GoTo 0
         ' TranMain is committed before TranMaintrans. The print file is written only after both
         ' commits.
         TranMain.Commit()
         TranMaintrans.Commit()
+        MainConnect.Close()
+        TranConnect.Close()
 
         ' File number 1 is opened for output, so any earlier SupSalPrint.txt is replaced.
         FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
