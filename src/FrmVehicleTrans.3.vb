@@ -94,12 +94,19 @@ Partial Public Class FrmVehicleTrans
                 " and Driver_Code =" & Val(Mid(CboDriver.Text, InStr(CboDriver.Text, "`") + 1)) & _
                 " and VehicleCode<>" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & "", BackCon)
                 If rd.Read = True Then
-                    rd = SKDATA("Select SubProName from SubProduct where SubCode=" & Val(rd.Item("VehicleCode") & "") & " ", MainCon)
+                    Dim ClashVehCode As Double = Val(rd.Item("VehicleCode") & "")
+                    rd.Close()
+                    rd = SKDATA("Select SubProName from SubProduct where SubCode=" & ClashVehCode & " ", MainCon)
                     If rd.Read = True Then
-                        If MsgBox("This Driver Already Found this Vehicle " & Trim(rd.Item("SubProName") & ""), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "J.Doe") = MsgBoxResult.No Then Exit Sub
+                        Dim ClashVehName As String = Trim(rd.Item("SubProName") & "")
+                        rd.Close()
+                        If MsgBox("This Driver Already Found this Vehicle " & ClashVehName, MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "J.Doe") = MsgBoxResult.No Then Exit Sub
                     Else
+                        rd.Close()
                         If MsgBox("This Driver Already Found Another Vehicle ", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "J.Doe") = MsgBoxResult.No Then Exit Sub
                     End If
+                Else
+                    rd.Close()
                 End If
 
                 If TxtStartKM.Enabled = True Then
@@ -178,6 +185,7 @@ Partial Public Class FrmVehicleTrans
             Dim Rd As SqlDataReader
             Rd = SKDATA("Select * from PitRateMaster where category=(select top 1 Category from SubProduct where subcode=" & Val(Trim(Mid(Trim(CboMachine.Text), InStr(Trim(CboMachine.Text), "`") + 1))) & ") and  PitCode=" & Val(Mid(Trim(CboPit.Text), InStr(Trim(CboPit.Text), "`") + 1)) & " and isnull(Active,'')<>'N' ", MainCon)
             If Rd.Read = True Then
+                Rd.Close()
                 If Trim(CboManager.Text) = "" Then
                     Dim strManager As String
                     strManager = Trim(SKPARAMCONTROL("PRODUCTIONMANAGER", "ParamText"))
