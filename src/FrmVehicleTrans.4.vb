@@ -25,18 +25,25 @@ Partial Public Class FrmVehicleTrans
                                 " and Driver_Code =" & Val(Mid(CboDriver.Text, InStr(CboDriver.Text, "`") + 1)) & _
                                 " and VehicleCode<>" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & "", BackCon)
                     If DRfMem.Read Then
-                        DRfMem = conset.SKDATA("Select SubProName from SubProduct where SubCode=" & Val(DRfMem.Item("VehicleCode") & "") & " ", MainCon)
+                        Dim VehCode As Double = Val(DRfMem.Item("VehicleCode") & "")
+                        DRfMem.Close()
+                        DRfMem = conset.SKDATA("Select SubProName from SubProduct where SubCode=" & VehCode & " ", MainCon)
                         If DRfMem.Read Then
+                            Dim VehName As String = Trim(DRfMem.Item("SubProName") & "")
+                            DRfMem.Close()
                             ' DefaultButton2 makes No the default, so pressing Enter again does
                             ' not confirm the duplicate driver.
-                            If MsgBox("This Driver Already Found This Vehicle " & Trim(DRfMem.Item("SubProName") & ""), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Demo") = MsgBoxResult.No Then
+                            If MsgBox("This Driver Already Found This Vehicle " & VehName, MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Demo") = MsgBoxResult.No Then
                                 Exit Sub
                             End If
                         Else
+                            DRfMem.Close()
                             If MsgBox("This Driver Already Found Another Vehicle", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Demo") = MsgBoxResult.No Then
                                 Exit Sub
                             End If
                         End If
+                    Else
+                        DRfMem.Close()
                     End If
                 Else
                     DRfMem.Close()
@@ -176,6 +183,7 @@ Partial Public Class FrmVehicleTrans
         DaTag = New SqlDataAdapter("Select ROW_NUMBER() OVER (ORDER BY rno) AS Nos,(Select Top 1 SubproName from " & conset.MAINDB & ".Dbo.SubProduct where subcode=E.vehiclecode) Vehicle,(Select Top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where oper_code=E.Driver_code) Driver,* from EstProductionTran E where RecIssno=" & Val(TxtBillNo.Text) & " and RDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' and Node_Id='" & Trim(conset.Node_Id) & "' order by IntLineSet,Rno", dcon)
         DsTag = New DataSet
         DaTag.Fill(DsTag, "SKEstProductionTrans" & conset.Node_Id)
+        dcon.Dispose()
 
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
@@ -238,6 +246,7 @@ Partial Public Class FrmVehicleTrans
 #Region "CONTROL KEY DOWN"
     
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         If Trim(CboBranch.Text) <> "" Then
             Do
                 Dim LineSet As Integer = 0
@@ -283,6 +292,7 @@ Herr:
                 ' The numbering update is rolled back before a retry, so a retry reads the counter
                 ' again and updates it again.
                 If LineSet = 1 Then TRANS.Rollback()
+                If trantag IsNot Nothing Then trantag.Close()
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
                     TxtBillNo.Text = "" : Err.Description = "" : CboBranch.Focus()
                     Exit Sub
@@ -292,7 +302,9 @@ Herr:
                 End If
             Loop
             ' The counter update is only committed once the loop exits without an error.
+            Dim TranConn As SqlConnection = TRANS.Connection
             TRANS.Commit()
+            TranConn.Close()
             ' Line entry is enabled only after a sheet number has been assigned.
             GroupBox1.Enabled = True
             Call cls() : Call DataLoad() : CboMachine.Focus()
