@@ -26,6 +26,7 @@ Partial Public Class FrmVehicleTrans
         MyAdapter = New SqlDataAdapter("Select Null PitName,Meterials MeterialName,(Select Top 1 SubProName from " & conset.MAINDB & ".Dbo.subproduct where subcode=P.machineCode) Details,* from Production P where isnull(de,'')<>'Y' and Rdate='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "' order by PitName", CN)
         MyDataSet = New DataSet
         MyAdapter.Fill(MyDataSet, "SKProduction" & conset.Node_Id)
+        CN.Close()
 
         With Me.DataView
             .Visible = True
