@@ -7,7 +7,7 @@ Partial Public Class FrmVehicleTrans
         Dim AppPassword As String
         Dim AppUsername As String
         AppUsername = LCase(conset.SKPARAMCONTROL("EMAIL_ID", "PARAMTEXT"))
-        AppPassword = LCase(conset.SKPARAMCONTROL("EMAIL_PASSWORD", "PARAMTEXT"))
+        AppPassword = conset.SKPARAMCONTROL("EMAIL_PASSWORD", "PARAMTEXT")
         ' Without both stored credentials, nothing is built or sent.
         If Trim(AppUsername) <> "" And Trim(AppPassword) <> "" Then
             Dim STR As String
@@ -111,6 +111,8 @@ Partial Public Class FrmVehicleTrans
             ADPT = New SqlClient.SqlDataAdapter(STR, Con)
             DS = New DataSet
             ADPT.Fill(DS, "SKPRODUCTIONSMS" & conset.Node_Id)
+            Con.Close()
+            Con.Dispose()
             With Msf
                 .DataSource = Nothing
                 .DataSource = DS.Tables("SKPRODUCTIONSMS" & conset.Node_Id)
@@ -192,6 +194,7 @@ Partial Public Class FrmVehicleTrans
                 SmtpMail.Send(mail)
             Catch ex As Exception
                 MsgBox(ex.Message)
+                mail.Dispose()
                 Exit Sub
             End Try
             'INSERT EMAILID IN EMAILTABLE
