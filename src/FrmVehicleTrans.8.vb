@@ -51,21 +51,27 @@ Partial Public Class FrmVehicleTrans
                 RsTemp = SKDATA("Select * from EstProductionTran E where RecIssNo=" & Val(TxtBillNo.Text) & " and RDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and Node_Id='" & Trim(Node_Id) & "' and isnull(de,'')<>'Y'   and Shifts='" & Val(Mid(CboShift.Text, InStr(CboShift.Text, "`") + 1)) & "' and Oper_Code =" & Val(Mid(CboOperator.Text, InStr(CboOperator.Text, "`") + 1)) & " and MachineCode<>" & Val(Mid(CboMachine.Text, InStr(CboMachine.Text, "`") + 1)) & "", BackCon)
                 If RsTemp.Read Then
                     Dim iReply As MsgBoxResult
-                    ' The vehicle code is read from the previous reader while the call is built,
-                    ' before RsTemp is reassigned.
-                    RsTemp = SKDATA("Select SubProName from SubProduct where SubCode=" & Val(RsTemp.Item("VehicleCode") & "") & " ", MainCon)
+                    ' The vehicle code is read from the previous reader before it is closed and
+                    ' RsTemp is reassigned.
+                    Dim dVehicleCode As Double = Val(RsTemp.Item("VehicleCode") & "")
+                    RsTemp.Close()
+                    RsTemp = SKDATA("Select SubProName from SubProduct where SubCode=" & dVehicleCode & " ", MainCon)
                     If RsTemp.Read Then
                         iReply = MsgBox("This Operator Already Found This Vehicle " & Trim(RsTemp.Item("SubProName") & ""), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Production Desk")
+                        RsTemp.Close()
                         ' No is the default button, so Enter cancels the save. Only Yes continues.
                         If iReply = vbNo Then
                             Exit Sub
                         End If
                     Else
+                        RsTemp.Close()
                         iReply = MsgBox("This Operator Already Found Another Vehicle", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Production Desk")
                         If iReply = vbNo Then
                             Exit Sub
                         End If
                     End If
+                Else
+                    RsTemp.Close()
                 End If
             Else
                 RsTemp.Close()
