@@ -7,6 +7,7 @@ Partial Public Class FrmVehicleTrans
         Dim Tran As SqlConnection = New SqlConnection
         Tran.ConnectionString = conset.TranStr
         Tran.Open()
+        Try
 
         ' Sets the range to the whole month of DtpTranDate. Adding one month to day 1 and then
         ' stepping back one day gives the last day whatever the month's length, including 28 or 29
@@ -303,6 +304,9 @@ Partial Public Class FrmVehicleTrans
             .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
             .Refresh()
         End With
+        Finally
+            Tran.Close()
+        End Try
 
     End Sub
 #End Region
