@@ -154,6 +154,7 @@ Partial Public Class FrmVehicleTrans
                 MsgBox("Invalid Machine")
                 Exit Sub
             End If
+            DRR.Close()
 
             ' Rows are grouped by date, newest first, so the first row holds the highest end hours
             ' of the latest production date, not the highest of all time.
@@ -170,6 +171,7 @@ Partial Public Class FrmVehicleTrans
             Else
                 TxtStartHrs.Enabled = True
             End If
+            DRR.Close()
 
             ''Attendance Check
             Bkm = 0
@@ -241,6 +243,7 @@ Partial Public Class FrmVehicleTrans
         If CboBranch.Items.Count > 1 Then
             CboBranch.Text = CboBranch.Items.Item(0)
             CboBranch.Focus()
+            Exit Sub
         ElseIf CboBranch.Items.Count = 1 Then
             CboBranch.Text = CboBranch.Items.Item(0)
             ' This calls the KeyDown handler directly with E1, instead of waiting for a key press.
@@ -300,6 +303,7 @@ Partial Public Class FrmVehicleTrans
                 End If
             Else
 LDrivar11:
+                DR.Close()
                 ' This falls back to the vehicle's history, taking the highest end KM of its
                 ' latest date.
                 DR = SKDATA("select max(EndKM) KM,RDate from ProductionTran where isnull(de,'')<>'Y' and VehicleCode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & "  group by RDate order By RDate desc", TranCon)
@@ -316,6 +320,7 @@ LDrivar11:
 
 
             ''Attendance Check
+            DR.Close()
             Bkm = 0
             DR = SKDATA("select max(EndHrs) Hrs,ADate from StaffAttnd where isnull(de,'')<>'Y' and subcode =" & Val(Mid(CboVehicle.Text, InStr(CboVehicle.Text, "`") + 1)) & "  group by ADate order By ADate desc", MainCon)
             If DR.Read Then
