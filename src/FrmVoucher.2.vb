@@ -120,6 +120,7 @@ Partial Public Class FrmVoucher
             ' 1: a stored 41 gives voucher 42. Only the first row of Code is read.
             VoucherCode = Val(SKDR.Item("VoucherCode") & "") + 1
         End If
+        SKDR.Close()
         DtpTranDate.Focus()
     End Sub
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
