@@ -63,7 +63,7 @@ Partial Public Class FrmVoucher
             StrColumn = StrColumn & "de,"
             StrInsert = StrInsert & "'N',"
 
-            On Error GoTo 0
+            On Error GoTo ER1
             TSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             MainForm.StrSql = New SqlCommand("Select * from CODE", HeadMainCon)
             MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -100,6 +100,8 @@ Partial Public Class FrmVoucher
                 FinYear = IIf(MainForm.RSS.Item("YearControl") & "" = "", "", MainForm.RSS.Item("YearControl"))
             End If
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
+            MainForm.StrSqlT.CommandText = "Update " & TRANDB & ".Dbo.BControl set RefNo=" & rctr
+            MainForm.StrSqlT.ExecuteNonQuery()
 
             StrColumn = StrColumn & "RefNo,"
             ' One RefNo is shared by every voucher in the batch and by both Collection rows.
@@ -286,8 +288,8 @@ ER1:
             ' transactions are rolled back.
             If Trim$(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                TRANS.Rollback()
-                T.Rollback()
+                If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                If T IsNot Nothing AndAlso T.Connection IsNot Nothing Then T.Rollback()
             Else
                 MainForm.StrSql.CommandText = "Update Code set VoucherCode=" & Val(VoucherCode)
 
