@@ -96,7 +96,7 @@ Partial Public Class FrmVoucher
             Msf.SaveExcel(fName, "VOUCHERMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late bound by ProgID. The workbook is opened and the window shown only when
             ' the object was created.
-            Dim objExcel = CreateObject("Excel.Application", "")
+            Dim objExcel As Object = NewExcel()
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
             Else
@@ -119,6 +119,8 @@ Partial Public Class FrmVoucher
                     Da = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", Con)
                     Dc = New SqlClient.SqlCommandBuilder(Da)
                     Da.Fill(DtTemp)
+                    Con.Close()
+                    Con.Dispose()
                     ' Each branch with a non-zero code adds a blank of its BRn column. For
                     ' branches 1 and 3 SSQL becomes "BR1='',BR3='',". A null or blank code gives
                     ' Val 0 and is skipped.
@@ -143,7 +145,9 @@ Partial Public Class FrmVoucher
             End If
         ElseIf e.KeyCode = Keys.B Then
             StartPos = 1
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             ' Bulk print always sends one copy to the printer picked in the dialog, whatever copy
             ' count the dialog held.
