@@ -30,21 +30,27 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 10, 15, 10, 350)
                     e.Graphics.DrawLine(p, 800, 15, 800, 350)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Voucher No : " & Trim(.Item(I, "VoucherNo")), Font, Brushes.Black, 15, 25)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Phone : 555010", Font, Brushes.Black, 650, 25)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 24, FontStyle.Bold)
                     e.Graphics.DrawString("MAPLE GENERAL STORE", Font, Brushes.Black, 220, 55)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("THE GROCERY SHOP", Font, Brushes.Black, 310, 90)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 13, FontStyle.Bold)
                     e.Graphics.DrawString("12, Example Street, SAMPLETOWN - 600 001.", Font, Brushes.Black, 227, 115)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Monotype Corsiva", 24, FontStyle.Italic)
                     e.Graphics.DrawString("Festivel Gift Voucher", Font, Brushes.Black, 270, 140)
 
@@ -53,6 +59,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 250, 140, 250, 185)
                     e.Graphics.DrawLine(p, 550, 140, 550, 185)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     e.Graphics.DrawString("Issue the bearer the sum of  ", Font, Brushes.Black, 150, 203)
                     ' Lucida Console is monospaced, so leading spaces center the amount in a
@@ -66,6 +73,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 500, 195, 500, 230)
                     e.Graphics.DrawLine(p, 700, 195, 700, 230)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     ' The word form is built from the same rounded amount, so the figures and the
                     ' words agree.
@@ -100,12 +108,15 @@ Partial Public Class FrmVoucher
                         e.Graphics.DrawString(Trim(Mid(Trim(Astr), 58, 46)) & ") on Purchase of Goods.", Font, Brushes.Black, 50, 270)
                     End If
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Date : " & Trim(.Item(I, "CreateDated")), Font, Brushes.Black, 15, 315)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Valid Till : " & Trim(.Item(I, "ValidDate")), Font, Brushes.Black, 200, 315)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("For MAPLE GENERAL STORE", Font, Brushes.Black, 500, 315)
 
@@ -121,21 +132,27 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 10, 370, 10, 705)
                     e.Graphics.DrawLine(p, 800, 370, 800, 705)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Voucher No : " & Trim(.Item(I, "VoucherNo")), Font, Brushes.Black, 15, 380)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Phone : 555010", Font, Brushes.Black, 650, 380)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 24, FontStyle.Bold)
                     e.Graphics.DrawString("MAPLE GENERAL STORE", Font, Brushes.Black, 220, 410)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("THE GROCERY SHOP", Font, Brushes.Black, 310, 445)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 13, FontStyle.Bold)
                     e.Graphics.DrawString("12, Example Street, SAMPLETOWN - 600 001.", Font, Brushes.Black, 227, 470)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Monotype Corsiva", 24, FontStyle.Italic)
                     e.Graphics.DrawString("Festivel Gift Voucher", Font, Brushes.Black, 270, 495)
 
@@ -144,6 +161,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 250, 495, 250, 540)
                     e.Graphics.DrawLine(p, 550, 495, 550, 540)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     e.Graphics.DrawString("Issue the bearer the sum of  ", Font, Brushes.Black, 150, 555)
                     e.Graphics.DrawString(Space(CInt(Format((16 - Len("Rs." & Format(Val(.Item(I, "Amount") & ""), "0") & " /-")) / 2, "0"))) & "Rs." & Format(Val(.Item(I, "Amount") & ""), "0") & " /-", Font, Brushes.Black, 505, 558)
@@ -152,6 +170,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 500, 550, 500, 585)
                     e.Graphics.DrawLine(p, 700, 550, 700, 585)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     ' Same rounding, trimming and wrapping rules as the top slot.
                     Astr = conset.SKPer.NoToWord(Val(Format(Val(.Item(I, "Amount") & ""), "0")))
@@ -175,12 +194,15 @@ Partial Public Class FrmVoucher
                         e.Graphics.DrawString(Trim(Mid(Trim(Astr), 58, 46)) & ") on Purchase of Goods.", Font, Brushes.Black, 50, 625)
                     End If
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Date : " & Trim(.Item(I, "CreateDated")), Font, Brushes.Black, 15, 670)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Valid Till : " & Trim(.Item(I, "ValidDate")), Font, Brushes.Black, 200, 670)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("For MAPLE GENERAL STORE", Font, Brushes.Black, 500, 670)
 
@@ -196,21 +218,27 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 10, 725, 10, 1060)
                     e.Graphics.DrawLine(p, 800, 725, 800, 1060)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Voucher No : " & Trim(.Item(I, "VoucherNo")), Font, Brushes.Black, 15, 735)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Phone : 555010", Font, Brushes.Black, 650, 735)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 24, FontStyle.Bold)
                     e.Graphics.DrawString("MAPLE GENERAL STORE", Font, Brushes.Black, 220, 765)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("THE GROCERY SHOP", Font, Brushes.Black, 310, 800)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 13, FontStyle.Bold)
                     e.Graphics.DrawString("12, Example Street, SAMPLETOWN - 600 001.", Font, Brushes.Black, 227, 825)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Monotype Corsiva", 24, FontStyle.Italic)
                     e.Graphics.DrawString("Festivel Gift Voucher", Font, Brushes.Black, 270, 850)
 
@@ -219,6 +247,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 250, 850, 250, 895)
                     e.Graphics.DrawLine(p, 550, 850, 550, 895)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     e.Graphics.DrawString("Issue the bearer the sum of  ", Font, Brushes.Black, 150, 913)
                     e.Graphics.DrawString(Space(CInt(Format((16 - Len("Rs." & Format(Val(.Item(I, "Amount") & ""), "0") & " /-")) / 2, "0"))) & "Rs." & Format(Val(.Item(I, "Amount") & ""), "0") & " /-", Font, Brushes.Black, 505, 913)
@@ -227,6 +256,7 @@ Partial Public Class FrmVoucher
                     e.Graphics.DrawLine(p, 500, 905, 500, 940)
                     e.Graphics.DrawLine(p, 700, 905, 700, 940)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Lucida Console", 14, FontStyle.Italic)
                     ' Same rounding, trimming and wrapping rules as the top slot.
                     Astr = conset.SKPer.NoToWord(Val(Format(Val(.Item(I, "Amount") & ""), "0")))
@@ -251,12 +281,15 @@ Partial Public Class FrmVoucher
                         e.Graphics.DrawString(Trim(Mid(Trim(Astr), 58, 46)) & ") on Purchase of Goods.", Font, Brushes.Black, 50, 980)
                     End If
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Date : " & Trim(.Item(I, "CreateDated")), Font, Brushes.Black, 15, 1025)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("Valid Till : " & Trim(.Item(I, "ValidDate")), Font, Brushes.Black, 200, 1025)
 
+                    Font.Dispose()
                     Font = New System.Drawing.Font("Times New Roman", 14, FontStyle.Bold)
                     e.Graphics.DrawString("For MAPLE GENERAL STORE", Font, Brushes.Black, 500, 1025)
 
@@ -268,6 +301,8 @@ Partial Public Class FrmVoucher
                     ' bottom slot, this falls through and no blank sheet is printed.
                     If I < .Rows.Count - 1 Then
                         e.HasMorePages = True
+                        Font.Dispose()
+                        p.Dispose()
                         Return
                     End If
                 End If
@@ -276,6 +311,8 @@ Partial Public Class FrmVoucher
         ' Reached when the grid runs out before a sheet fills, or right after the final row fills
         ' the bottom slot.
         e.HasMorePages = False
+        Font.Dispose()
+        p.Dispose()
     End Sub
 
     Private Sub CmbPartyV_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbPartyV.SelectedIndexChanged
