@@ -6,6 +6,7 @@ Partial Public Class FrmVoucher
         Dim Conn As New SqlConnection
         Conn.ConnectionString = HeadTranStr
         Conn.Open()
+        Try
         Dim ADP As SqlDataAdapter
         Dim DS As DataSet
         Dim Da As String
@@ -72,6 +73,9 @@ Partial Public Class FrmVoucher
         mGrid.Cols(9).Visible = False
         mGrid.Focus()
         mGrid = Nothing
+        Finally
+            Conn.Dispose()
+        End Try
     End Sub
 
     Private Sub TxtVouNoFrom_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtVouNoFrom.Enter
