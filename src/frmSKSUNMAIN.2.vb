@@ -190,6 +190,7 @@ Partial Public Class frmSKSUNMAIN
         End If
         Exit Sub
 ERR1:
+        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.F3 Then MsgBox(Err.Description)
     End Sub
     Private Sub txtpassword_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpassword.Leave
         txtpassword.BackColor = Color.White
