@@ -78,7 +78,7 @@ Partial Public Class frmSKSUNMAIN
             Else
                 MsgBox("Login UpDate Failure") : End
             End If
-            If SKCREATE1("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Trim(UserName) & "'," & Val(UserCode) & ",'" & Format(ServerDate, "dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Trim(Node_Id) & "','I','LOGIN" & Trim(TimeCaption) & "')", MainCon) Then
+            If SKCREATE1("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & Format(ServerDate, "dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Trim(Node_Id) & "','I','LOGIN" & Trim(TimeCaption) & "')", MainCon) Then
                 If SKCREATE1("Update Operator set Lok='Y' where Oper_Code=" & Val(UserCode), MainCon) = False Then
                     MsgBox("Invalid Operator Creation") : End
                 End If
