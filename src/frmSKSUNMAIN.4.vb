@@ -65,7 +65,7 @@ Partial Public Class frmSKSUNMAIN
             End If
         End If
         If KeyAscii = 13 Then
-            If Not IsNothing(Trim(cbouser.Text)) Then
+            If Trim(cbouser.Text) <> "" Then
                 txtpassword.Text = Nothing
                 txtpassword.Focus()
             Else
@@ -238,6 +238,7 @@ Partial Public Class frmSKSUNMAIN
         Dim i As Double
         Dim rsBranch As SqlDataReader
         With LSTYEAR
+            If LSTYEAR.SelectedItems.Count = 0 Then Exit Sub
             FrDate = Trim(LSTYEAR.SelectedItems(0).SubItems(1).Text)
             ToDate = Trim(LSTYEAR.SelectedItems(0).SubItems(2).Text)
             FileOpen(1, SKCurDir & "\year.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Default, Len(1))
