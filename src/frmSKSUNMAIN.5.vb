@@ -64,7 +64,7 @@ Partial Public Class frmSKSUNMAIN
 8:              StrColumn = StrColumn & "upstaff,"
                 StrInsert = StrInsert & Val(lblusercode.Text) & ","
                 StrColumn = StrColumn & "updated,"
-                StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',"
                 StrColumn = StrColumn & "uptime,"
 
                 StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -103,7 +103,7 @@ Partial Public Class frmSKSUNMAIN
                     StrColumn = StrColumn & "upstaff,"
                     StrInsert = StrInsert & Val(lblusercode.Text) & ","
                     StrColumn = StrColumn & "updated,"
-                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',"
                     StrColumn = StrColumn & "uptime,"
 
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -127,8 +127,10 @@ Partial Public Class frmSKSUNMAIN
         Next MenuItems
 skip1:  If Trim(Err.Description) = "" Then GoTo skip2
         If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
-21:         trnSecurity.Rollback()
-            If rssecurity.IsClosed = False Then rssecurity.Close()
+21:         If sx = 1 Then trnSecurity.Rollback()
+            If rssecurity IsNot Nothing AndAlso rssecurity.IsClosed = False Then rssecurity.Close()
+            If cnSecurity IsNot Nothing Then cnSecurity.Close()
+            If cnSecurityT IsNot Nothing Then cnSecurityT.Close()
             Err.Description = ""
             Exit Sub
         End If
@@ -137,12 +139,16 @@ skip1:  If Trim(Err.Description) = "" Then GoTo skip2
             trnSecurity.Rollback()
             If rssecurity.IsClosed = False Then rssecurity.Close()
         End If
+        If cnSecurity IsNot Nothing Then cnSecurity.Close()
+        If cnSecurityT IsNot Nothing Then cnSecurityT.Close()
         Err.Description = ""
         GoTo 1
 skip2:  trnSecurity.Commit()
         If rssecurity.IsClosed = False Then
             rssecurity.Close()
         End If
+        cnSecurity.Close()
+        cnSecurityT.Close()
     End Sub
 
     Private Sub ScanSubItems(ByVal menuItem As MenuItem)
@@ -181,7 +187,7 @@ skip2:  trnSecurity.Commit()
                     StrColumn = StrColumn & "upstaff,"
                     StrInsert = StrInsert & Val(lblusercode.Text) & ","
                     StrColumn = StrColumn & "updated,"
-                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',"
                     StrColumn = StrColumn & "uptime,"
 
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -246,7 +252,7 @@ skip:   ErrDesc = Err.Description
                     StrColumn = StrColumn & "upstaff,"
                     StrInsert = StrInsert & Val(lblusercode.Text) & ","
                     StrColumn = StrColumn & "updated,"
-                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                    StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',"
                     StrColumn = StrColumn & "uptime,"
 
                     StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -258,7 +264,10 @@ skip:   ErrDesc = Err.Description
                     StrsqlN.ExecuteNonQuery()
                 End If
                 If rssecurity2.IsClosed = False Then rssecurity2.Close()
-                If subSubMenuItem.IsParent Then ScanSubMenuItems(subSubMenuItem)
+                If subSubMenuItem.IsParent Then
+                    ScanSubMenuItems(subSubMenuItem)
+                    If ScanMenu = False And Trim(ErrDesc) <> "" Then Exit Sub
+                End If
             End If
         Next
         n = n - 1
