@@ -59,6 +59,10 @@ Partial Public Class frmSKSUNMAIN
             DFrom = DFrom & "\AlnoZa.Exe"
             If File.Exists(DFrom) = False Then
                 MsgBox("No File Found " & DFrom & "\AlnoZa.Exe")
+                LblProcess.Visible = False
+                LblProcess.Text = ""
+                LblProcess.Refresh()
+                Exit Sub
             End If
 
             If File.Exists(Source) = True Then
@@ -199,7 +203,7 @@ Partial Public Class frmSKSUNMAIN
             LblProcess.Refresh()
             My.Computer.Network.DownloadFile(SPath, DFrom & "\" & FileName)
 
-            Shell(DFrom & "\WinRaR.exe x " & DFrom & "\" & FileName & " " & DFrom & "\", AppWinStyle.NormalFocus, True, -1)
+            Shell(Chr(34) & DFrom & "\WinRaR.exe" & Chr(34) & " x " & Chr(34) & DFrom & "\" & FileName & Chr(34) & " " & Chr(34) & DFrom & "\" & Chr(34), AppWinStyle.NormalFocus, True, -1)
             LblProcess.Text = ""
             LblProcess.Refresh()
             LblProcess.Text = "Processing AlnoZa Copy..."
@@ -215,6 +219,10 @@ Partial Public Class frmSKSUNMAIN
             DFrom = DFrom & "\AlnoZa.Exe"
             If File.Exists(DFrom) = False Then
                 MsgBox("No File Found " & DFrom & "\AlnoZa.Exe")
+                LblProcess.Visible = False
+                LblProcess.Text = ""
+                LblProcess.Refresh()
+                Exit Sub
             End If
 
             If File.Exists(Source) = True Then
@@ -234,7 +242,7 @@ Partial Public Class frmSKSUNMAIN
 
             FileName = "SKDATASETUP.rar"
             DFrom = BatPath
-            Shell(DFrom & "\WinRaR.exe x " & DFrom & "\SKDATASETUP.rar " & DFrom & "\", AppWinStyle.NormalFocus, True, -1)
+            Shell(Chr(34) & DFrom & "\WinRaR.exe" & Chr(34) & " x " & Chr(34) & DFrom & "\SKDATASETUP.rar" & Chr(34) & " " & Chr(34) & DFrom & "\" & Chr(34), AppWinStyle.NormalFocus, True, -1)
             LblProcess.Text = ""
             LblProcess.Refresh()
             LblProcess.Text = "Processing SKDataSetUP Copy..."
