@@ -374,7 +374,15 @@ Public Class CFormsTests
         Click(f.CmdAdd)
         Assert.Equal(CStr(before + 1), f.TxtBillNo.Text)
         Assert.Equal(before + 1, CDbl(Scalar(TRANDB, "select max(ProductionEstNo) from BControl")))
+        ' a key other than Enter in the branch box (moving through its list) takes no sheet number
+        Press(f.CboBranch, Keys.Down)
+        Assert.Equal(CStr(before + 1), f.TxtBillNo.Text)
+        Assert.Equal(before + 1, CDbl(Scalar(TRANDB, "select max(ProductionEstNo) from BControl")))
         TypeTrip(f, "FIRST") : TypeTrip(f, "SECOND")
+        ' the vehicle's hours are its HRS/KM box (TxtKM): more than 24 adds no line
+        f.TxtKM.Text = "30" : f.TxtRemarks.Text = "THIRD"
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Contains("Invalid Vehicle Hours", Dialogs.Seen)
         Dim sheet As String = " from EstProductionTran where RecIssNo=" & f.TxtBillNo.Text & " and isnull(de,'')<>'Y'"
         Assert.Equal(2, CInt(Scalar(BACKDB, "select count(*)" & sheet)))
         Assert.Equal(150.0, CDbl(Scalar(BACKDB, "select VehAmount" & sheet & " and Remarks='FIRST'")))
