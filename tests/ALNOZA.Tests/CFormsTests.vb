@@ -400,13 +400,55 @@ Public Class CFormsTests
         Click(f.CmdAdd)
         TypeTrip(f, "POSTED")
         Dim no As String = f.TxtBillNo.Text
+        Dim ref As Double = Val(Tran("select RefNo from BControl") & ""), prod As Double = Val(Tran("select ProductionNo from BControl") & "")
         Dialogs.Answers.Enqueue("Yes")
         Press(f.CboVehicle, Keys.Escape)
         Assert.Equal(1, CInt(Scalar(TRANDB, "select count(*) from ProductionTran where Remarks='POSTED' and isnull(de,'')<>'Y'")))
+        ' the sheet takes the next reference and production numbers, and the counters keep them
+        Assert.Equal(ref + 1, CDbl(Tran("select RefNo from BControl")))
+        Assert.Equal(prod + 1, CDbl(Tran("select ProductionNo from BControl")))
+        Assert.Equal(ref + 1, CDbl(Tran("select RefNo from ProductionTran where Remarks='POSTED'")))
+        Assert.Equal(prod + 1, CDbl(Tran("select RecIssNo from ProductionTran where Remarks='POSTED'")))
         ' the vehicle's total row: save() writes the vehicle into Production.MachineCode under CategoryCode TRANS
         Assert.Equal(150.0, CDbl(Scalar(TRANDB, "select sum(Amount) from Production where MachineCode=6331 and CategoryCode='TRANS' and isnull(de,'')<>'Y'")))
         Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from StaffAttnd where Oper_Code=631 and isnull(de,'')<>'Y'")))
         Assert.True(Val(Scalar(BACKDB, "select RefNo from EstProductionTran where RecIssNo=" & no & " and Remarks='POSTED'") & "") > 0)
+    End Sub
+
+    ' The back database refuses the estimate's RefNo (a rule stands in for its failure): the save asks each time whether
+    ' to go on, No leaves nothing posted and the counters as they were, Yes runs the whole save again.
+    <Fact>
+    Public Sub VehicleTransAsksAgainWhenTheSaveFails()
+        Dim f = VehicleTrans()
+        Click(f.CmdAdd)
+        TypeTrip(f, "RETRIED")
+        Dim no As String = f.TxtBillNo.Text
+        Dim ref As Double = Val(Tran("select RefNo from BControl") & "")
+        Scalar(BACKDB, "CREATE RULE NoEstRef AS @v <= 0")
+        Scalar(BACKDB, "sp_bindrule 'NoEstRef', 'EstProductionTran.RefNo'")
+        Dim fails As Integer = 0
+        Try
+            Answer("Yes", "No")
+            Press(f.CboVehicle, Keys.Escape)
+            Assert.Contains("Estimate Not Updated. Are You Continue ?", Dialogs.Seen)
+            Assert.Equal(0, CInt(Tran("select count(*) from ProductionTran where Remarks='RETRIED'")))
+            Assert.Equal(ref, CDbl(Tran("select RefNo from BControl")))
+            Assert.Equal(no, f.TxtBillNo.Text)
+            Answer("Yes")
+            Answering(Function(box)
+                          If Not (TypeOf box Is FrmMsgBox AndAlso MsgMessage.EndsWith("Are You Continue ?")) Then Return False
+                          fails += 1
+                          If fails = 2 Then Scalar(BACKDB, "sp_unbindrule 'EstProductionTran.RefNo'")
+                          CType(box, FrmMsgBox).CmdYes.PerformClick()
+                          Return True
+                      End Function, Sub() Press(f.CboVehicle, Keys.Escape))
+        Finally
+            Scalar(BACKDB, "sp_unbindrule 'EstProductionTran.RefNo'")
+        End Try
+        Assert.Equal(2, fails)
+        Assert.Equal(1, CInt(Tran("select count(*) from ProductionTran where Remarks='RETRIED' and isnull(de,'')<>'Y'")))
+        Assert.Equal(ref + 1, CDbl(Tran("select RefNo from BControl")))
+        Assert.Equal(ref + 1, CDbl(Scalar(BACKDB, "select RefNo from EstProductionTran where RecIssNo=" & no & " and Remarks='RETRIED'")))
     End Sub
 
     ''' <summary>The posted sheet's rows in the day's view (DataView), the new row left out.</summary>
