@@ -338,6 +338,13 @@ Public Class AFormsTests
         Assert.Equal(3, f.Msf.Rows.Count)
         Assert.Equal("RAVI BUILDERS", f.Msf(1, "CusName"))
         Assert.Equal("GIFT VOUCHER", f.Msf(1, "VoucherName"))
+        ' BControl.RefNo 10 (seed): the first issue takes 11 and the second, to the same party, the next
+        Dialogs.Answers.Enqueue("Yes")
+        Press(f.TxtRemarks, Keys.Enter)
+        Assert.Equal(11.0, CDbl(Scalar(TRANDB, "select RefNo from VoucherTrans where VoucherNo=101")))
+        Assert.Equal(12.0, CDbl(Scalar(TRANDB, "select RefNo from VoucherTrans where VoucherNo=104")))
+        Assert.Equal(2, CInt(Scalar(TRANDB, "select count(distinct RefNo) from Collection where BType='VPAY'")))
+        Assert.Equal(12.0, CDbl(Scalar(TRANDB, "select RefNo from BControl")))
     End Sub
 
     <Fact>
