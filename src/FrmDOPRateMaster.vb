@@ -315,7 +315,7 @@ trnerr:
         For Each P As Process In System.Diagnostics.Process.GetProcessesByName("EXCEL")
             ExcelIds.Add(P.Id)
         Next
-        xl = CreateObject("Excel.Application")
+        xl = NewExcel()
         If xl Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             GoTo ExitSub
