@@ -483,7 +483,7 @@ Public Class FrmDriversAccount
             Dim ObjExcel As Object
             Dim objWorkBook As Object
 
-            ObjExcel = CreateObject("Excel.Application")
+            ObjExcel = NewExcel()
 
             If ObjExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
