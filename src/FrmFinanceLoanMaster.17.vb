@@ -143,7 +143,7 @@ Partial Public Class FrmFinanceLoanMaster
 
             Dim oExcel As Object
 
-            oExcel = CreateObject("Excel.Application")
+            oExcel = NewExcel()
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
