@@ -566,7 +566,7 @@ ErrGo:
             If Trim(SaveFlp) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(SaveFlp, "GATEPASSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            xlApp = NewExcel()
             If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             xlApp.Workbooks.Open(SaveFlp) : xlApp.Visible = True
 
