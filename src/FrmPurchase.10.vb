@@ -28,7 +28,7 @@ Partial Public Class FrmPurchase
             Else
                 MsfReport.SaveExcel(FName, "CASHRECEIPTS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             End If
-            Dim xlA As Object = CreateObject("Excel.Application")
+            Dim xlA As Object = NewExcel()
             If xlA Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Else
