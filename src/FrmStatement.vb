@@ -693,7 +693,7 @@ Public Class FrmStatement
             MsfReport.SaveExcel(Spath, "SALESREPORT", 1)
 
             Dim xls As Object
-            xls = CreateObject("Excel.Application", "")
+            xls = NewExcel()
 
             If xls Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
