@@ -393,7 +393,7 @@ Public Class FrmStockReport
             ' The file is written before Excel is started, so it exists even when opening it in
             ' Excel fails.
             MsfReport.SaveExcel(flnm, "STOCKREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ExApp As Object = CreateObject("Excel.Application")
+            Dim ExApp As Object = NewExcel()
             If ExApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -427,7 +427,7 @@ Public Class FrmStockReport
                 Exit Sub
             End If
             MsfBoulders.SaveExcel(flnm, "STOCKREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim ExApp As Object = CreateObject("Excel.Application")
+            Dim ExApp As Object = NewExcel()
             If ExApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
