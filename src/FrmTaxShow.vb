@@ -337,7 +337,7 @@ Public Class FrmTaxShow
 
             Dim oExcel As Object
             'Start Excel.
-            oExcel = CreateObject("Excel.Application")
+            oExcel = NewExcel()
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
