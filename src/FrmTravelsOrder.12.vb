@@ -173,7 +173,7 @@ Partial Public Class FrmTravelsOrder
             Msf.SaveExcel(FILENAME, Trim(Split(Trim(CboSubProduct.Text), "`")(0)) & " Free Time Report " & Format(DtpOrderDate.Value, "dd/MMM/yyyy"), FileFlags.IncludeFixedCells)
             Dim oXL As Object
             ' Excel is late-bound through COM, so no Excel reference is needed to build the form.
-            oXL = CreateObject("Excel.Application")
+            oXL = NewExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
