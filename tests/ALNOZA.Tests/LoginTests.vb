@@ -152,4 +152,23 @@ Public Class LoginTests
         Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
         MainForm.MnuExit.PerformClick()
     End Sub
+
+    ''' <summary>An operator whose name has an apostrophe logs in (his login row is written) and out.</summary>
+    <Fact>
+    Public Sub OperatorNamedWithAnApostropheLogsInAndOut()
+        Start()
+        Scalar(MAINDB, "INSERT INTO Operator (Oper_Code, OperName, OperPass, Active, Retd, OperLevel, Lok) VALUES (9, 'D''SOUZA', NCHAR(235) + NCHAR(236) + NCHAR(237) + NCHAR(238), 'Y', 'N', 'Y', '')")
+        EndsInChild("ApostropheLoginAndExitInChild")
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from OperatorLog where Oper_Code=9 and OperName='D''SOUZA' and InOut='I'")))
+        Assert.Equal(1, CInt(Scalar(MAINDB, "select count(*) from OperatorLog where Oper_Code=9 and InOut='O'")))
+    End Sub
+
+    Public Shared Sub ApostropheLoginAndExitInChild(ByVal args() As String)
+        Port = CInt(args(0)) : Folder = args(1)
+        Start()
+        MainForm.DtpToDate.Value = ToDate
+        frmSKSUNMAIN.cbouser.Text = "D'SOUZA"
+        Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
+        MainForm.MnuExit.PerformClick()
+    End Sub
 End Class
