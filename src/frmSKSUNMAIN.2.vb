@@ -100,7 +100,7 @@ Partial Public Class frmSKSUNMAIN
     End Sub
     Public Sub cmdexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdexit.Click
         If Not Val(UserCode) = 0 Then
-            If SKCREATE("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & Format(ServerDate, "dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Replace(Trim(Node_Id), "'", "''") & "','O','LOGOUT" & Trim(TimeCaption) & "')", MainCon) Then
+            If SKCREATE("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Replace(Trim(Node_Id), "'", "''") & "','O','LOGOUT" & Trim(TimeCaption) & "')", MainCon) Then
                 If SKCREATE("Update Operator set Lok='' where Oper_Code=" & Val(conset.UserCode), MainCon) = False Then
                     MsgBox("LogOut Failure Kindly Retry")
                     Exit Sub
@@ -132,14 +132,14 @@ Partial Public Class frmSKSUNMAIN
         If e.KeyCode = Keys.Enter Then
             OP = 0
             If UCase(Trim(compcode)) = "LANVALIO60" Or UCase(Trim(compcode)) = "LANVALIO73" Then
-                If SKCREATE("Update EstSales set DelReason='AUTO SET',De='Y',Destaff=" & Val(Trim(lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Node_Id='" & Replace(Trim(Node_Id), "'", "''") & "'  and isnull(de,'')<>'Y' and isnull(Hold,'')<>'Y' and isnull(RefNo,0)=0 ", BackCon) = False Then
+                If SKCREATE("Update EstSales set DelReason='AUTO SET',De='Y',Destaff=" & Val(Trim(lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Node_Id='" & Replace(Trim(Node_Id), "'", "''") & "'  and isnull(de,'')<>'Y' and isnull(Hold,'')<>'Y' and isnull(RefNo,0)=0 ", BackCon) = False Then
                     MsgBox("Failed Data ReSet Kindly ReTry")
                     Exit Sub
                 End If
             End If
             If UCase(Trim(compcode)) = "LANVALIO69" Or UCase(Trim(compcode)) = "LANVALIO70" Or UCase(Trim(compcode)) = "LANVALIO11" Or UCase(Trim(compcode)) = "DDDDD" Then
                 OperatorLog()
-                Dim gfgr As SqlDataReader = SKDATA("Select * from OperatorLog where ServerDate>'" & Format(ServerDate, "dd/MMM/yyyy") & "' order by ServerDate desc", MainCon)
+                Dim gfgr As SqlDataReader = SKDATA("Select * from OperatorLog where ServerDate>'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' order by ServerDate desc", MainCon)
                 If gfgr.Read = True Then
                     If MsgBox("Server Date Error " & Format(gfgr.Item("ServerDate"), "dd/MMM/yyyy") & " - " & Format(ServerDate, "dd/MMM/yyyy") & " Are You Allow ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         If SKVisible("SK40", Val(lblusercode.Text)) = True Then
