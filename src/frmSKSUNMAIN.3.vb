@@ -78,7 +78,7 @@ Partial Public Class frmSKSUNMAIN
             Else
                 MsgBox("Login UpDate Failure") : End
             End If
-            If SKCREATE1("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & Format(ServerDate, "dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Trim(Node_Id) & "','I','LOGIN" & Trim(TimeCaption) & "')", MainCon) Then
+            If SKCREATE1("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values ('" & Replace(Trim(UserName), "'", "''") & "'," & Val(UserCode) & ",'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & Trim(Node_Id) & "','I','LOGIN" & Trim(TimeCaption) & "')", MainCon) Then
                 If SKCREATE1("Update Operator set Lok='Y' where Oper_Code=" & Val(UserCode), MainCon) = False Then
                     MsgBox("Invalid Operator Creation") : End
                 End If
@@ -100,7 +100,7 @@ Partial Public Class frmSKSUNMAIN
             While R < rs1.Rows.Count
                 RsSql = SKDATA("Select * from LANVALIOMessage where isnull(Node_Id,'')='" & Trim(rs1.Rows(R)!Node_Id & "") & "' and isnull(Message,'')='" & Trim(SKMESS) & "'", BackCon)
                 If RsSql.Read = False Then
-                    SKCREATE1("insert into LANVALIOMessage(Message,Node_ID,InsertDate,InsertTime) values('" & Trim(SKMESS) & "','" & Trim(rs1.Rows(R)!Node_Id & "") & "','" & Now.ToString("dd/MMM/yyyy") & "','" & Now.ToString("dd/MMM/yyyy") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "')", BackCon)
+                    SKCREATE1("insert into LANVALIOMessage(Message,Node_ID,InsertDate,InsertTime) values('" & Trim(SKMESS) & "','" & Trim(rs1.Rows(R)!Node_Id & "") & "','" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','" & Now.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "')", BackCon)
                 End If
                 R = R + 1
             End While
@@ -123,7 +123,7 @@ Partial Public Class frmSKSUNMAIN
                 SKCLEAR("SKOutStandSum" & Trim(Node_Id), BackCon)
                 SSS = "select sum(Case when RecIss='R' then Amount Else -Amount end) Amount,CusCode " & _
                     " into SKOutStandSum" & Trim(Node_Id) & " from " & TRANDB & ".Dbo.OutStanding D" & _
-                    " where isnull(de,'')<>'Y' " & TranWhere & " and Rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' group by cuscode"
+                    " where isnull(de,'')<>'Y' " & TranWhere & " and Rdate between '" & DtpFrDate.Value.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' and '" & DtpToDate.Value.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' group by cuscode"
                 If SKCREATE(SSS, BackCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
                 TranWhere = TranWhere & ProP
                 SSS = "select 0 Sno,max(Rdate) RDate,'Opening Balance ' Details," & _
