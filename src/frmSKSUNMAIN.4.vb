@@ -115,7 +115,7 @@ Partial Public Class frmSKSUNMAIN
         Dim rsLog As SqlDataReader
         If UCase(Trim(compcode)) = "LANVALIO11" Or UCase(Trim(compcode)) = "DDDDD" Then
             OperatorLog()
-            rsLog = SKDATA("Select * from OperatorLog where ServerDate>'" & Format(ServerDate, "dd/MMM/yyyy") & "' order by ServerDate desc", MainCon)
+            rsLog = SKDATA("Select * from OperatorLog where ServerDate>'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' order by ServerDate desc", MainCon)
             If rsLog.Read Then
                 If MsgBox("Server Date Error " & Format(rsLog("ServerDate"), "dd/MMM/yyyy") & " - " & Format(ServerDate, "dd/MMM/yyyy") & " Are You Allow ", MsgBoxStyle.YesNo) = vbYes Then
                     If Not SKVisible("SK40", Val(lblusercode.Text)) Then
