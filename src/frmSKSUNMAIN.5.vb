@@ -304,7 +304,9 @@ skip:   ErrDesc = Err.Description
                 b = b & Chr(Convert.ToInt32(a1))
             End If
         End If
+        Exit Sub
 AA:
+        If e.KeyCode = Keys.Enter Then MsgBox(Err.Description)
     End Sub
 
     Private Sub txtpassword1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpassword1.Leave
