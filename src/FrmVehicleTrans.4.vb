@@ -282,8 +282,9 @@ Partial Public Class FrmVehicleTrans
                 ' The transaction must be assigned to the reused command; otherwise the update
                 ' fails on a connection with a pending transaction.
                 trCmd.Transaction = TRANS
-                trCmd.CommandText = "Update Bcontrol set ProductionEstNo=" & TagId & ""
-                trCmd.ExecuteNonQuery()
+                trCmd.CommandText = "Update Bcontrol set ProductionEstNo=isnull(ProductionEstNo,0)+1; Select ProductionEstNo from Bcontrol"
+                Dim NewTagId As Object = trCmd.ExecuteScalar
+                If NewTagId IsNot Nothing Then TagId = NewTagId
                 ' The bill number is shown before the commit. It is cleared if the user gives up
                 ' after an error.
                 TxtBillNo.Text = TagId
@@ -297,8 +298,9 @@ Herr:
                     TxtBillNo.Text = "" : Err.Description = "" : CboBranch.Focus()
                     Exit Sub
                 Else
-                    ' Err.Description is cleared so the next pass can leave the loop at Herr.
-                    Err.Description = ""
+                    ' The error is cleared, and its handler ended, so the next pass can leave the loop at
+                    ' Herr and a second error comes back to Herr.
+                    On Error GoTo -1
                 End If
             Loop
             ' The counter update is only committed once the loop exits without an error.
