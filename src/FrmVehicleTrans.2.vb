@@ -42,22 +42,14 @@ TRY_AGAIN:
         Dim SRefNo As String
         On Error GoTo SAVEERROR
         Srno = 0
-        ' These defaults apply when BControl has no row or a column is null. Numbering then starts
+        ' These defaults apply when BControl has no row. Numbering then starts
         ' at 1 and YearControl is blank.
         SaveProductionNo = 1
         SaveRefNo = 1
         SRefNo = ""
-        ' BControl holds the last RefNo and ProductionNo used. This save takes the next of each,
-        ' e.g. stored RefNo 41 gives 42. The read runs on TranCon, before any transaction is
-        ' begun.
+        ' YearControl is read on TranCon, before any transaction is begun.
         Dim DroBCon As SqlDataReader = SKDATA("Select * from BControl", TranCon)
         If DroBCon.Read Then
-            If Not DroBCon("RefNo") Is System.DBNull.Value Then
-                SaveRefNo = DroBCon("RefNo") + 1
-            End If
-            If Not DroBCon("ProductionNo") Is System.DBNull.Value Then
-                SaveProductionNo = DroBCon("ProductionNo") + 1
-            End If
             ' A null or empty YearControl becomes "".
             SRefNo = IIf(DroBCon("YearControl") & "" = "", "", DroBCon("YearControl"))
         End If
@@ -83,8 +75,10 @@ TRY_AGAIN:
         Srno = 1
         TranCmd.Transaction = TranMaintrans
         TranCmd1.Transaction = TranMain
-        ' The counters are incremented and read back inside TranMain, so a save running at the
-        ' same time waits on the row and takes the next numbers. A rollback restores BControl.
+        ' BControl holds the last RefNo and ProductionNo used. This save takes the next of each,
+        ' e.g. stored RefNo 41 gives 42: the counters are incremented and read back inside
+        ' TranMain, so a save running at the same time waits on the row and takes the next
+        ' numbers. A rollback restores BControl.
         TranCmd1.CommandText = "Update Bcontrol set RefNo=isnull(RefNo,0)+1,ProductionNo=isnull(ProductionNo,0)+1; Select RefNo,ProductionNo from Bcontrol"
         Dim DroNewNo As SqlDataReader = TranCmd1.ExecuteReader
         If DroNewNo.Read Then

@@ -260,9 +260,6 @@ Partial Public Class FrmVehicleTrans
                 TagId = 1
                 DRfMem = conset.SKDATA("Select * from BControl", conset.TranCon)
                 If DRfMem.Read Then
-                    ' The next sheet number is the stored ProductionEstNo plus one, e.g. 41 gives
-                    ' 42; a null value starts numbering at 1.
-                    If DRfMem.Item("ProductionEstNo") IsNot System.DBNull.Value Then TagId = DRfMem.Item("ProductionEstNo") + 1
                     ' YearNo is written into YearControl on every line of this sheet.
                     YearNo = IIf(DRfMem.Item("YearControl") & "" = "", "", DRfMem.Item("YearControl"))
                 End If
@@ -282,6 +279,8 @@ Partial Public Class FrmVehicleTrans
                 ' The transaction must be assigned to the reused command; otherwise the update
                 ' fails on a connection with a pending transaction.
                 trCmd.Transaction = TRANS
+                ' The next sheet number is the stored ProductionEstNo plus one, e.g. 41 gives 42; a
+                ' null value starts numbering at 1. It is taken and read back under the transaction.
                 trCmd.CommandText = "Update Bcontrol set ProductionEstNo=isnull(ProductionEstNo,0)+1; Select ProductionEstNo from Bcontrol"
                 Dim NewTagId As Object = trCmd.ExecuteScalar
                 If NewTagId IsNot Nothing Then TagId = NewTagId
