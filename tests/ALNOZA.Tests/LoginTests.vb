@@ -145,10 +145,15 @@ Public Class LoginTests
     End Sub
 
     Public Shared Sub LoginAndExitInChild(ByVal args() As String)
+        LoginAndExitAs("ADMIN", args)
+    End Sub
+
+    ''' <summary>In the child process: logs the operator in with the password 1234 and exits through File > Exit.</summary>
+    Private Shared Sub LoginAndExitAs(ByVal user As String, ByVal args() As String)
         Port = CInt(args(0)) : Folder = args(1)
         Start()
         MainForm.DtpToDate.Value = ToDate
-        frmSKSUNMAIN.cbouser.Text = "ADMIN"
+        frmSKSUNMAIN.cbouser.Text = user
         Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
         MainForm.MnuExit.PerformClick()
     End Sub
@@ -164,11 +169,6 @@ Public Class LoginTests
     End Sub
 
     Public Shared Sub ApostropheLoginAndExitInChild(ByVal args() As String)
-        Port = CInt(args(0)) : Folder = args(1)
-        Start()
-        MainForm.DtpToDate.Value = ToDate
-        frmSKSUNMAIN.cbouser.Text = "D'SOUZA"
-        Press(frmSKSUNMAIN.txtpassword, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.Enter)
-        MainForm.MnuExit.PerformClick()
+        LoginAndExitAs("D'SOUZA", args)
     End Sub
 End Class
