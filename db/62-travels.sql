@@ -1,4 +1,4 @@
--- Group B (issue 8): FrmTravelsOrder, FrmTravelsSlip, FrmVehicleLogBook (+FrmLoadBook), FrmVehicleMilage, FrmVehicleRemainder.
+-- Travels and vehicle log: FrmTravelsOrder, FrmTravelsSlip, FrmVehicleLogBook (+FrmLoadBook), FrmVehicleMilage, FrmVehicleRemainder.
 -- The columns their SQL uses that db/20-schema.sql does not have yet (ALTER TABLE ADD), the tables it lacks, and the least
 -- seed data their jobs need (own codes: scheme 9, product 11, vehicles 41-43, bills LB1/LB2, order OR1-A1).
 USE ALNOZAMAIN

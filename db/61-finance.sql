@@ -1,7 +1,7 @@
--- Group A (issue 7): FrmFinanceLoanMaster, FrmVoucher, FrmLoanReport, FrmStatement, FrmDriversAccount, FrmTaxShow,
+-- Loans and vouchers: FrmFinanceLoanMaster, FrmVoucher, FrmLoanReport, FrmStatement, FrmDriversAccount, FrmTaxShow,
 -- FrmPartyDetails, FrmMareting, FrmPartyMarketting, FrmCrusherSales, RepPurchase.
 -- Tables and columns their SQL uses, and the least seed data their jobs need.
--- Tables of the start (10-start.sql): the columns these forms add
+-- Tables of the start (20-schema.sql): the columns these forms add
 USE ALNOZAMAIN
 GO
 -- the editor's stamp FrmFinanceLoanMaster's edit writes

@@ -1,4 +1,4 @@
--- Group F (issue 11): tables and columns that the sales reports and registers use, with the least seed their jobs need.
+-- Sales reports: tables and columns that the sales reports and registers use, with the least seed their jobs need.
 -- FrmDaySummary, FrmDayRep, FrmMonthlyReport, FrmMonthlyRegister, FrmSalesCompareReport, FrmSalesRegisterQ,
 -- FrmSalesOTPAdjt, FrmDeliverySalesFile, FrmCellActivationReport, RepStockReport.
 -- Cross-database names the code hard-codes: SRR82<yyyy of TRANDB> (FrmSalesRegisterQ delete), SRR80P<yyyy> and SRR82Main (FrmDeliverySalesFile).

@@ -1,4 +1,4 @@
--- Group E (issue 13): diesel, oil and equipment forms. Tables and columns their SQL uses, and the least seed data.
+-- Diesel, oil and equipment forms. Tables and columns their SQL uses, and the least seed data.
 USE ALNOZAMAIN
 GO
 INSERT INTO Customer (CusCode, CusName, Add1, City, Category, De) VALUES (101, 'DIESEL BUNK', 'MAIN ROAD', 'SALEM', 'VENDOR', 'N')

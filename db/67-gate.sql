@@ -1,7 +1,7 @@
--- Group G (issue 12): gate pass, gate, entry pass, data receive, rate masters, sales/rate/credit controls,
+-- Gate and rates: gate pass, gate, entry pass, data receive, rate masters, sales/rate/credit controls,
 -- OTP settings, authentication and date change. Only the tables and columns these forms use.
 -- Hard-coded databases of the code: FrmGate reads SRR80/SRR81 + Mid(TRANDB,6,4) = SRR80ATRA / SRR81ATRA,
--- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-F.sql).
+-- FrmEntryPass reads SRR82 + Right(TRANDB,4) = SRR822627 and SRR82Main (both created by db/66-sales.sql).
 -- A table an earlier file already makes is not made again: ALTER TABLE adds (one column a batch) the columns
 -- these forms use that the earlier definition lacks.
 USE ALNOZAMAIN

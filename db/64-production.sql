@@ -1,4 +1,4 @@
--- Group D (issue 10): FrmPurchase, FrmPurchaseProduction, FrmDailyProduction, FrmPurchaseRateMaster, FrmStockReport,
+-- Purchase and production: FrmPurchase, FrmPurchaseProduction, FrmDailyProduction, FrmPurchaseRateMaster, FrmStockReport,
 -- FrmMasterImport, FrmAcHeadMaster, RepBranchIssueReport. Tables and columns their SQL uses, and the least seed their jobs need.
 USE ALNOZAMAIN
 GO

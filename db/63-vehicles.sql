@@ -1,4 +1,4 @@
--- Group C (issue 9): tables and columns that FrmVehicleTrans, FrmVehicleRateMaster, FrmVehicleProfitLoss, FrmVehiclePL,
+-- Vehicles: tables and columns that FrmVehicleTrans, FrmVehicleRateMaster, FrmVehicleProfitLoss, FrmVehiclePL,
 -- FrmVehiclePaymentReport and FrmSubDivisionRateMaster use, with the least seed their jobs need.
 -- A table an earlier file may define too (marked shared) is created here if it is not there yet, and the columns
 -- these forms use are added one a batch (an ALTER that finds the column there already fails alone, harmlessly).
