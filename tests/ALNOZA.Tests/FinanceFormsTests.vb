@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-''' <summary>Group A (issue 7): loans, vouchers, statements and parties, opened from MainForm's menu, on the seed of db/61-A.sql.</summary>
-Public Class AFormsTests
+''' <summary>Loans, vouchers, statements and parties, opened from MainForm's menu, on the seed of db/61-finance.sql.</summary>
+Public Class FinanceFormsTests
     Private Shared ReadOnly Fr As New Date(2027, 1, 1), Tod As New Date(2027, 1, 31)
 
     ''' <summary>The session a login leaves, with MainForm on screen as the login shows it.</summary>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-''' <summary>Group D (issue 10): purchase, production, purchase rates, stock and master import, opened from MainForm's menu, on the seed of db/64-D.sql.</summary>
-Public Class DFormsTests
+''' <summary>Purchase, production, purchase rates, stock and master import, opened from MainForm's menu, on the seed of db/64-production.sql.</summary>
+Public Class ProductionFormsTests
     ''' <summary>The login, with MainForm on screen as the program leaves it (its MDI children load only then).</summary>
     Private Shared Sub LoginShown()
         Login()
@@ -141,7 +141,7 @@ Public Class DFormsTests
     <Fact>
     Public Sub PurchaseRefusesAnUnknownMaterialAndNoQty()
         Dim f = OpenPurchase()
-        f.CboSubProduct.Text = "PEBBLES" ' no seed sells it (group G's seed sells GRAVEL)
+        f.CboSubProduct.Text = "PEBBLES" ' no seed sells it (db/67-gate.sql's seed sells GRAVEL)
         Press(f.CboSubProduct, Keys.Enter)
         Assert.Contains("Meterial Name Invalid", Dialogs.Seen)
         f.CboSubProduct.Text = "BOULDER" : f.TxtPieces.Text = ""

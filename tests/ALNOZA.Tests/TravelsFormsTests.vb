@@ -1,10 +1,10 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Group B (issue 8): travels booking and slip, vehicle log book (and the load book it opens), vehicle mileage and
+''' Travels booking and slip, vehicle log book (and the load book it opens), vehicle mileage and
 ''' maintenance reminders, opened from MainForm's menu and driven by keys and clicks.
 ''' </summary>
-Public Class BFormsTests
+Public Class TravelsFormsTests
     Implements IDisposable
 
     Public Sub New()
@@ -444,7 +444,7 @@ Public Class BFormsTests
         PickCounter(App.FrmTravelsSlip.CboCashCounter)
         Dim f As FrmTravelsSlip = ViewSlips(App.FrmTravelsSlip)
         Press(f.DataProduct, Keys.Enter) ' the last row's order loaded; the cell moves down onto the new-row line
-        ViewSlips(f) ' listed again (issue 23): the row still reads OR1-A1 and is painted
+        ViewSlips(f) ' listed again: the row still reads OR1-A1 and is painted
     End Sub
 
     ' ---------- FrmVehicleLogBook and FrmLoadBook ----------

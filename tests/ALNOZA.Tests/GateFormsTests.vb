@@ -1,5 +1,5 @@
-''' <summary>Issue 12 (group G): gate pass, entry pass, data receive, rate masters and controls, OTP settings, date change.</summary>
-Public Class GFormsTests
+''' <summary>Gate pass, entry pass, data receive, rate masters and controls, OTP settings, date change.</summary>
+Public Class GateFormsTests
     ''' <summary>The login, the year dates it leaves on MainForm, and MainForm shown (its MDI children load only then).</summary>
     Private Sub Begin(Optional ByVal user As String = "1")
         Login()

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-''' <summary>Group F (issue 11): the sales reports and registers, opened from MainForm's menu, on the seed of db/66-F.sql.</summary>
-Public Class FFormsTests
+''' <summary>The sales reports and registers, opened from MainForm's menu, on the seed of db/66-sales.sql.</summary>
+Public Class SalesFormsTests
     Private Shared ReadOnly Fr As New Date(2026, 4, 20), Tod As New Date(2026, 4, 21)
 
     Private Shared Sub DaySummary()
@@ -22,7 +22,7 @@ Public Class FFormsTests
         Assert.Equal("1000.00", g.Item(RowOf(g, 1, "PAYMENT"), 2))
         Assert.Equal("500.00", g.Item(RowOf(g, 1, "Closing Balance"), 3))
         ' Outstanding comes from Collection/DPurchase/OpeningBal: RAVI TRADERS 5000 issued less 3000 received, SIVA 700 opening
-        ' + 4000 issued, and group A's RAVI BUILDERS 1000 opening (its receipt and purchase of Jan 2027 fall after the to date,
+        ' + 4000 issued, and db/61-finance.sql's RAVI BUILDERS 1000 opening (its receipt and purchase of Jan 2027 fall after the to date,
         ' RDate being datetime): 2000 + 4700 + 1000
         Assert.Equal("7700.00", g.Item(RowOf(g, 1, "Outstanding"), 3))
         Assert.Equal("6000.00", g.Item(RowOf(g, 1, "TODAY Outstanding"), 3))

@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports ALNOZA.My.MyProject
 
-''' <summary>Group C (issue 9): vehicle rates, sub-division rates and the vehicle reports, opened from MainForm's menu, on the seed of db/63-C.sql.</summary>
-Public Class CFormsTests
+''' <summary>Vehicle rates, sub-division rates and the vehicle reports, opened from MainForm's menu, on the seed of db/63-vehicles.sql.</summary>
+Public Class VehicleFormsTests
 
     ''' <summary>Ticks the list item whose code (after the backtick) is code.</summary>
     Private Shared Sub Tick(ByVal lv As ListView, ByVal code As String)
@@ -531,7 +531,7 @@ Public Class CFormsTests
         Dim err As String, code As Integer
         Try
             Assert.Equal("READY 587", server.StandardOutput.ReadLine())
-            info = New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(CFormsTests).Assembly.Location & """ " & GetType(CFormsTests).FullName & " MailReportInChild " & Port & " """ & Folder & """")
+            info = New ProcessStartInfo("mono", """" & Path.Combine(bin, "ChildRunner.exe") & """ """ & GetType(VehicleFormsTests).Assembly.Location & """ " & GetType(VehicleFormsTests).FullName & " MailReportInChild " & Port & " """ & Folder & """")
             info.UseShellExecute = False : info.RedirectStandardError = True
             Dim child As Process = Process.Start(info)
             err = child.StandardError.ReadToEnd()

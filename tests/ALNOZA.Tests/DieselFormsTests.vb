@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports ALNOZA.My.MyProject
 
 ''' <summary>
-''' Group E (issue 13): the diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
+''' The diesel, oil and equipment forms, opened from MainForm's menu and driven by keys and clicks.
 ''' </summary>
-Public Class EFormsTests
+Public Class DieselFormsTests
     Implements IDisposable
 
     Public Sub New()
