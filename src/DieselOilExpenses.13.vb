@@ -1,4 +1,4 @@
-' Own code (issue 13): the members DieselOilExpenses uses that none of its parts declare:
+' Own code: the members DieselOilExpenses uses that none of its parts declare:
 ' the designer's components and Dispose, the fields its handlers share, and DOPRate, which its rate boxes call.
 Imports System.Data.SqlClient
 Partial Public Class DieselOilExpenses

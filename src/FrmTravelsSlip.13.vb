@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The view's and the entry fields' Enter/KeyDown/Leave handlers, as FrmTravelsOrder has them (issue 8: events nothing joined).
+' The view's and the entry fields' Enter/KeyDown/Leave handlers, as FrmTravelsOrder has them.
 Partial Public Class FrmTravelsSlip
     ' A field shows it has the focus (BackColorSk 1) and gives it back (0), as the order form's fields do
     Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboAcNonAcE.Enter, CboDriverE.Enter, CboOrderNoE.Enter, CboType.Enter, TxtPictPath.Enter, TxtVehCode.Enter
