@@ -236,8 +236,8 @@ Partial Public Class DieselOilExpenses
         DataAll.DataSource = Nothing
         DataAll.Refresh()
 
-        Dim asasad As New ToolTip()
-        asasad.SetToolTip(CboCashCounter, "Cash Counter Name")
+        Dim CashCounterTip As New ToolTip()
+        CashCounterTip.SetToolTip(CboCashCounter, "Cash Counter Name")
 
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         ' The counter list is rebuilt only when none is selected, so a counter picked through F1

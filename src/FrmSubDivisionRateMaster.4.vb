@@ -28,9 +28,9 @@ Partial Public Class FrmSubDivisionRateMaster
                 ' save succeeds or not.
                 CmdSave.Enabled = False
 L0:
-                ' debbb stays 0 until the transaction has begun, and it resets to 0 on every retry
+                ' TransBegun stays 0 until the transaction has begun, and it resets to 0 on every retry
                 ' through L0. The retry path uses it to decide whether a rollback is possible.
-                Dim debbb As Integer = 0
+                Dim TransBegun As Integer = 0
                 rss = SKDATA("select * from bcontrol", TranCon)
                 If rss.IsClosed = False Then rss.Close()
                 StrSql = New SqlClient.SqlCommand("select * from sysobjects", TranCon)
@@ -44,7 +44,7 @@ L0:
                 StrSqlT.Connection.Open()
                 StrSqlT.ExecuteNonQuery()
                 TRANS = TranCon.BeginTransaction
-                debbb = 1
+                TransBegun = 1
                 StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
                 If StrSql.Connection.State Then StrSql.Connection.Close()
                 StrSql.Connection.Open()
@@ -126,7 +126,7 @@ L1:
                     ' Yes rolls back and starts the whole save again from L0 with freshly opened
                     ' connections.
                     If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        If debbb = 1 Then
+                        If TransBegun = 1 Then
                             TRANS.Rollback()
                         End If
                         ' The error text is cleared because L1 treats any leftover text as a new
@@ -134,7 +134,7 @@ L1:
                         Err.Description = ""
                         Resume L0
                     Else
-                        If debbb = 1 Then TRANS.Rollback()
+                        If TransBegun = 1 Then TRANS.Rollback()
                         Err.Description = ""
                         Exit Sub
                     End If

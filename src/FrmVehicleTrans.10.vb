@@ -115,10 +115,10 @@ NextCol:
         End Try
 
         Dim proc() As Diagnostics.Process
-        Dim i_Renamed As Diagnostics.Process
+        Dim ExcelProcess As Diagnostics.Process
         proc = Diagnostics.Process.GetProcessesByName("EXCEL")
-        For Each i_Renamed In proc
-            i_Renamed.Kill()
+        For Each ExcelProcess In proc
+            ExcelProcess.Kill()
         Next
     End Function
 

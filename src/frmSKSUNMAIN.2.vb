@@ -139,9 +139,9 @@ Partial Public Class frmSKSUNMAIN
             End If
             If UCase(Trim(compcode)) = "LANVALIO69" Or UCase(Trim(compcode)) = "LANVALIO70" Or UCase(Trim(compcode)) = "LANVALIO11" Or UCase(Trim(compcode)) = "DDDDD" Then
                 OperatorLog()
-                Dim gfgr As SqlDataReader = SKDATA("Select * from OperatorLog where ServerDate>'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' order by ServerDate desc", MainCon)
-                If gfgr.Read = True Then
-                    If MsgBox("Server Date Error " & Format(gfgr.Item("ServerDate"), "dd/MMM/yyyy") & " - " & Format(ServerDate, "dd/MMM/yyyy") & " Are You Allow ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                Dim LaterLog As SqlDataReader = SKDATA("Select * from OperatorLog where ServerDate>'" & ServerDate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' order by ServerDate desc", MainCon)
+                If LaterLog.Read = True Then
+                    If MsgBox("Server Date Error " & Format(LaterLog.Item("ServerDate"), "dd/MMM/yyyy") & " - " & Format(ServerDate, "dd/MMM/yyyy") & " Are You Allow ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         If SKVisible("SK40", Val(lblusercode.Text)) = True Then
                         Else
                             MsgBox("You Are Not Authorised")
