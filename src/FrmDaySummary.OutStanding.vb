@@ -3,7 +3,7 @@ Partial Public Class FrmDaySummary
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' OUTSTANDING AS ON THE TO DATE (own code: the part that FrmDaySummary.5 calls and the first commit lacks).
+    ''' OUTSTANDING AS ON THE TO DATE (own code: the part that FrmDaySummary.DrillDown.vb calls and the first commit lacks).
     ''' Written from its caller (the "Outstanding" row of MsfReport, whose figure is the TOTAL closing) and its
     ''' sibling OutStandingToDay: the same SKOutRep work table, then every customer with any opening, sales,
     ''' receipt or closing, the TOTAL (+) / TOTAL (-) closing rows and the TOTAL row, into MsfPayments.

@@ -88,7 +88,7 @@ Partial Public Class FrmTravelsSlip
         FrameView.Visible = False
     End Sub
 
-    ' Empty, as FrmTravelsOrder's handlers of these names are (FrmTravelsOrder.10): the events are joined and do nothing.
+    ' Empty, as FrmTravelsOrder's handlers of these names are (FrmTravelsOrder.ViewFilters.vb): the events are joined and do nothing.
     Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpToDate.ValueChanged
     End Sub
 

@@ -1,5 +1,5 @@
 ' Stand-in for the ADODB COM library (Microsoft ActiveX Data Objects), which is not to be had here.
-' Written from what FrmDataReceive, FrmMasterImport, FrmFinanceLoanMaster.18 and conset.SKADODBConnection call:
+' Written from what FrmDataReceive, FrmMasterImport, FrmFinanceLoanMaster.SaveFinance.vb and conset.SKADODBConnection call:
 ' Connection (Open, Execute, BeginTrans/CommitTrans/RollbackTrans, Close, State, DefaultDatabase, CommandTimeout,
 ' ConnectionString) and Recordset (Open, EOF, BOF, Fields(..).Value, MoveNext, MoveFirst, RecordCount, Close, State).
 ' It hands the work on to System.Data.SqlClient, so it reaches the same SQL Server as the rest of the program.

@@ -1,6 +1,6 @@
 ' Stand-in for the maker's SKINDIAN COM component (interface _SKINDIANFORMAT, class SKINDIANFORMAT): its licence and
-' its Indian number format. Written from what the code calls: SKPerMision / RetComP (frmSKSUNMAIN.2, conset.RetCompany)
-' and NoToWord (FrmPurchase.8, FrmVoucher.6).
+' its Indian number format. Written from what the code calls: SKPerMision / RetComP (frmSKSUNMAIN.FormLoad.vb, conset.RetCompany)
+' and NoToWord (FrmPurchase.ReceiptReport.vb, FrmVoucher.VoucherPrint.vb).
 ' The licence stays in force: SKPerMision grants nothing and RetComP is always "" (never "DEMO"), so every licence
 ' query refuses. NoToWord does its real work: an amount in words the Indian way (thousand, lakh, crore, paise).
 Namespace Global.SKINDIAN
@@ -57,7 +57,7 @@ Namespace Global.SKINDIAN
 
         ''' <summary>The amount in words, e.g. 123456.5 gives "Rupees One Lakh Twenty Three Thousand Four Hundred Fifty Six
         ''' and Fifty Paise Only ". The sign is ignored and the amount is rounded to paise. The words end with one space, which
-        ''' FrmVoucher.6 cuts off (it drops the last character) and FrmPurchase.8 trims.</summary>
+        ''' FrmVoucher.VoucherPrint.vb cuts off (it drops the last character) and FrmPurchase.ReceiptReport.vb trims.</summary>
         Public Function NoToWord(ByVal Amount As Double) As String Implements _SKINDIANFORMAT.NoToWord
             Dim paiseTotal As Long = CLng(Math.Round(Math.Abs(Amount) * 100, MidpointRounding.AwayFromZero))
             Dim rupees As Long = paiseTotal \ 100

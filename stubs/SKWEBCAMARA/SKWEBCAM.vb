@@ -1,5 +1,5 @@
 ' Stand-in for the maker's SKWEBCAMARA COM component (class SKWEBCAM), which saved a webcam frame to a file.
-' Written from what FrmDeliverySalesFile and FrmFinanceLoanMaster.3 call: SKWeb(hCap, msg, wParam, path).
+' Written from what FrmDeliverySalesFile and FrmFinanceLoanMaster.FormLoad.vb call: SKWeb(hCap, msg, wParam, path).
 ' A webcam is a device not to be had here: the "snapshot" is a blank placeholder JPEG written at the path asked for.
 Imports System.Drawing
 Imports System.Drawing.Imaging

@@ -1,5 +1,5 @@
 ' Stand-in for Microsoft.VisualBasic.Compatibility.VB6 (assembly Microsoft.VisualBasic.Compatibility), which Mono lacks.
-' Only what the forms call: PixelsToTwipsX / PixelsToTwipsY (FrmDeliverySalesFile as VB6.*, FrmFinanceLoanMaster.3 as
+' Only what the forms call: PixelsToTwipsX / PixelsToTwipsY (FrmDeliverySalesFile as VB6.*, FrmFinanceLoanMaster.FormLoad.vb as
 ' VB6.Support.*). A twip is 1/1440 inch, so one pixel is 1440 / (screen dots per inch) twips.
 Imports System.Drawing
 

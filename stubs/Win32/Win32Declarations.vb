@@ -1,6 +1,6 @@
 ' Stand-in for the Windows video-capture calls the forms make undeclared (avicap32 capCreateCaptureWindowA, user32
 ' SendMessage and DestroyWindow, and the vfw.h / winuser.h constants). Compiled into the program (namespace ALNOZA, module
-' Win32Declarations, as FrmTravelsOrder.7's Imports names it), so FrmDeliverySalesFile and FrmFinanceLoanMaster.3 reach
+' Win32Declarations, as FrmTravelsOrder.ReceiptPrint.vb's Imports names it), so FrmDeliverySalesFile and FrmFinanceLoanMaster.FormLoad.vb reach
 ' it unqualified. A webcam is a device not to be had here: a capture window is only a handle number, and the messages
 ' sent to it are answered as a driver that is there would answer (1 = done), without a picture; the snapshot itself is
 ' SKWEBCAMARA's (stubs/SKWEBCAMARA).
