@@ -38,7 +38,7 @@ Public Class FrmSecurity
             Dim cmd As New SqlCommand("update SecurityMast set Visible=@visible,Access=@access,UpStaff=@staff where Oper_Code=@oper and ControlCode=@code", MainCon)
             cmd.Parameters.AddWithValue("@visible", UCase(Trim(row("Visible") & "")))
             cmd.Parameters.AddWithValue("@access", UCase(Trim(row("Access") & "")))
-            cmd.Parameters.AddWithValue("@staff", Val(UserCode))
+            cmd.Parameters.AddWithValue("@staff", UserCode)
             cmd.Parameters.AddWithValue("@oper", Val(Mid(CboOperator.Text, InStr(CboOperator.Text, "`") + 1)))
             cmd.Parameters.AddWithValue("@code", row("ControlCode"))
             cmd.ExecuteNonQuery()

@@ -312,8 +312,8 @@ Public Module conset
         End While
         r.Close()
         MenuVisible(MainForm.SKMainMenu.MenuItems, codes)
-        MainForm.lblUserCode.Text = Val(oper) : MainForm.lblUserName.Text = UserName
-        upstaff = Val(oper)
+        MainForm.lblUserCode.Text = oper : MainForm.lblUserName.Text = UserName
+        upstaff = oper
     End Sub
 
     Private Sub MenuVisible(ByVal items As Menu.MenuItemCollection, ByVal codes As Dictionary(Of String, Boolean))
