@@ -14,7 +14,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Xml
 
-Namespace Global.ExcelStandIn
+Namespace Global.Excel
 
     <ProgId("Excel.Application")>
     Public Class Application
