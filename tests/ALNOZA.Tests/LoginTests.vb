@@ -119,8 +119,7 @@ Public Class LoginTests
         Assert.Contains("Year Selection Success", Seen)
         Assert.True(DbAttach)
         Assert.Equal("ALNOZATRAN2627", TRANDB)
-        Dim lines() As String = File.ReadAllLines(Path.Combine(SKCurDir, "year.txt"))
-        Assert.Equal({"From Date  :01/Apr/2026", "To Date    :31/Mar/2027", "Setup file :ALNOZA.ini"}, lines)
+        Assert.Equal({"From Date  :01/Apr/2026", "To Date    :31/Mar/2027", "Setup file :ALNOZA.ini"}, File.ReadAllLines(Path.Combine(SKCurDir, "year.txt")))
     End Sub
 
     ''' <summary>The Shared Sub method of this class in a process of its own (tests/ChildRunner), on this test's server and
