@@ -718,7 +718,6 @@ Namespace Global.C1.Win.C1FlexGrid
                     _textEditor.BorderStyle = System.Windows.Forms.BorderStyle.None
                     AddHandler _textEditor.TextChanged, AddressOf EditorTextChanged
                 End If
-                Dim st As CellStyle = Nothing
                 _textEditor.Font = CellFont(_row, _col)
                 _textEditor.BackColor = CellBackColor(_row, _col, False)
                 _textEditor.Text = If(first, GetDisplayText(_row, _col))
