@@ -465,8 +465,7 @@ Namespace Global.C1.Win.C1FlexGrid
                 If sz > 4 Then ControlPaint.DrawCheckBox(g, rc.X + (rc.Width - sz) \ 2, rc.Y + (rc.Height - sz) \ 2, sz, sz,
                                                    If(IsChecked(Item(r, c)), ButtonState.Checked Or ButtonState.Flat, ButtonState.Flat))
             ElseIf text <> "" Then
-                Dim v As Object = Item(r, c)
-                Using sf As StringFormat = MakeFormat(CellAlign(r, c), IsNumber(v), CellWrap(r, c))
+                Using sf As StringFormat = MakeFormat(CellAlign(r, c), IsNumber(Item(r, c)), CellWrap(r, c))
                     Using b As New SolidBrush(CellForeColor(r, c, sel))
                         Dim tr As New RectangleF(rc.X + 2, rc.Y + 1, Math.Max(0, rc.Width - 5), Math.Max(0, rc.Height - 2))
                         g.DrawString(text, CellFont(r, c), b, tr, sf)

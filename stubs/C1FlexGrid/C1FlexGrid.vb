@@ -315,9 +315,8 @@ Namespace Global.C1.Win.C1FlexGrid
                 End If
                 _loading = True
                 Try
-                Dim fixedCols As Integer = _cols.Fixed
                 ' Fresh data columns, so widths and visibility set for an earlier table do not linger.
-                SetColCount(fixedCols)
+                SetColCount(_cols.Fixed)
                 For Each r As Row In RowList
                     r.Values.Clear() : r.CellStyles.Clear()
                 Next
