@@ -133,7 +133,7 @@ Namespace Global.C1.Win.C1FlexGrid
             Dim c As Integer = KeptIndex(_col, ColList.Count, _cols.Fixed)
             If _rowSel >= RowList.Count OrElse _rowSel < 0 Then _rowSel = r
             If _colSel >= ColList.Count OrElse _colSel < 0 Then _colSel = c
-            If r <> _row OrElse c <> _col Then SetCursor(r, c, True)
+            If r <> _row OrElse c <> _col Then SetCursor(r, c)
         End Sub
 
         Private Shared Function KeptIndex(ByVal i As Integer, ByVal count As Integer, ByVal fixedCount As Integer) As Integer
@@ -411,7 +411,7 @@ Namespace Global.C1.Win.C1FlexGrid
             Set(ByVal value As Integer)
                 If value < -1 OrElse value >= RowList.Count Then Throw New ArgumentOutOfRangeException("Row", "Row " & value & " is out of range.")
                 _rowSel = value
-                SetCursor(value, _col, False)
+                SetCursor(value, _col)
                 Invalidate()
             End Set
         End Property
@@ -423,7 +423,7 @@ Namespace Global.C1.Win.C1FlexGrid
             Set(ByVal value As Integer)
                 If value < -1 OrElse value >= ColList.Count Then Throw New ArgumentOutOfRangeException("Col", "Column " & value & " is out of range.")
                 _colSel = value
-                SetCursor(_row, value, False)
+                SetCursor(_row, value)
                 Invalidate()
             End Set
         End Property
@@ -447,7 +447,7 @@ Namespace Global.C1.Win.C1FlexGrid
         End Property
 
         ' Moves the cursor; a move raises RowColChange and EnterCell.
-        Private Sub SetCursor(ByVal r As Integer, ByVal c As Integer, ByVal quiet As Boolean)
+        Private Sub SetCursor(ByVal r As Integer, ByVal c As Integer)
             If r = _row AndAlso c = _col Then Return
             EndEdit(True)
             _row = r : _col = c
@@ -481,7 +481,7 @@ Namespace Global.C1.Win.C1FlexGrid
                 Invalidate()
             Else
                 _rowSel = r : _colSel = c
-                SetCursor(r, c, False)
+                SetCursor(r, c)
                 Invalidate()
             End If
         End Sub
