@@ -170,7 +170,7 @@ Public Module SqlFunctions
     End Function
 
     ' the body of tsql('name', args...)
-    Public Function Call1(name As String, a As Object()) As Object
+    Public Function Evaluate(name As String, a As Object()) As Object
         Select Case name
             Case "add"
                 Dim x = a(0), y = a(1)
@@ -378,7 +378,7 @@ Public Class TsqlFunction
         Try
             Dim rest(Math.Max(0, args.Length - 2)) As Object
             If args.Length > 1 Then Array.Copy(args, 1, rest, 0, args.Length - 1)
-            Return SqlFunctions.Call1(CStr(args(0)), rest)
+            Return SqlFunctions.Evaluate(CStr(args(0)), rest)
         Catch ex As Exception
             Return DBNull.Value
         End Try
