@@ -698,7 +698,7 @@ Public Class Engine
             Case "ALTER" : ExecAlter(t, s, e, results)
             Case "TRUNCATE"
                 Dim nm = NameAt(t, s + 2)
-                Dim n = NonQuery("DELETE FROM " & RwT(t, s + 2, e))
+                NonQuery("DELETE FROM " & RwT(t, s + 2, e))
                 Try : Run("DELETE FROM " & nm.Item1 & ".sqlite_sequence WHERE name = '" & nm.Item2.Replace("'", "''") & "'") : Catch : End Try
                 results.Add(New ExecResult With {.Kind = ResultKind.NoCount})
             Case "EXEC", "EXECUTE" : ExecProc(t, s + 1, e, results)

@@ -458,7 +458,6 @@ Public Class Rewriter
             j = i + 1
             Return Plain(t(i))
         End If
-        Dim hasPlus = ops.Contains("+")
         Dim allNum = terms.All(Function(x) x(1) - x(0) = 1 AndAlso t(x(0)).Kind = TK.Num)
         Dim acc = Term(t, terms(0)(0), terms(0)(1))
         For k = 1 To terms.Count - 1
