@@ -775,8 +775,7 @@ Public Class Engine
                     If t(c(0)).IsKw("CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK", "INDEX") Then Continue For
                     defs.Add(ColumnDef(t, c(0), c(1), hasIdentity, True))
                 Next
-                Dim sql = "CREATE " & If(nm.Item1 = "temp", "TEMP ", "") & "TABLE " & If(nm.Item1 = "temp", Rewriter.Q(nm.Item2), QName(nm)) & " (" & String.Join(", ", defs) & ")"
-                Run(sql)
+                Run("CREATE " & If(nm.Item1 = "temp", "TEMP ", "") & "TABLE " & If(nm.Item1 = "temp", Rewriter.Q(nm.Item2), QName(nm)) & " (" & String.Join(", ", defs) & ")")
                 Bump()
                 DateTriggers(nm)
             Case "VIEW"

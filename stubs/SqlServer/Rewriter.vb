@@ -395,8 +395,7 @@ Public Class Rewriter
             Dim startChain = IsUnitStart(t, i, e) OrElse (k.Kind = TK.Op AndAlso (k.Text = "-" OrElse k.Text = "+") AndAlso Not prevUnit AndAlso IsUnitStart(t, i + 1, e))
             If startChain Then
                 Dim j As Integer
-                Dim txt = Chain(t, i, e, j)
-                sb.Append(txt).Append(" ")
+                sb.Append(Chain(t, i, e, j)).Append(" ")
                 If names IsNot Nothing AndAlso names.ContainsKey(j - 1) Then sb.Append("AS ").Append(Q(names(j - 1))).Append(" ")
                 i = j
                 prevUnit = True
@@ -541,8 +540,7 @@ Public Class Rewriter
             Return Name(parts, t, i) & " (" & Expr(t, i + 1, rp) & ")"
         End If
         If i < e AndAlso t(i).Kind = TK.LP Then
-            Dim fname = parts(parts.Count - 1).Text
-            Return FuncCall(fname, t, i, MatchParen(t, i))
+            Return FuncCall(parts(parts.Count - 1).Text, t, i, MatchParen(t, i))
         End If
         ' a float before LIKE is the text SQL Server makes of it (style 0, six digits: 501 is '501', not SQLite's '501.0')
         Dim nm = Name(parts, t, e)

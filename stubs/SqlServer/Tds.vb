@@ -144,9 +144,8 @@ Public Class TdsSession
     End Function
 
     Private Sub HandleLogin(data As Byte())
-        Dim ver = U32(data, 4)
         ' the client's TDS version (0x74000004 for 7.4), sent back big-endian in LOGINACK
-        tdsVersion = ver
+        tdsVersion = U32(data, 4)
         Dim ps = CInt(U32(data, 8))
         If ps >= 512 AndAlso ps <= 32767 Then packetSize = ps
         Dim dbOff = U16(data, 68), dbLen = U16(data, 70)
