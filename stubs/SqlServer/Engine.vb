@@ -432,7 +432,7 @@ Public Class Engine
         Dim m = ex.Message
         Dim lines = m.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         If lines.Length > 0 AndAlso TypeOf ex Is SqliteException Then m = lines(lines.Length - 1).Trim()
-        Dim g = Function(p As String) m.Substring(m.IndexOf(p) + p.Length).Trim()
+        Dim textAfter = Function(p As String) m.Substring(m.IndexOf(p) + p.Length).Trim()
         Dim strip = Function(n As String)
                         Dim i = n.LastIndexOf("."c)
                         Return If(i >= 0, n.Substring(i + 1), n)
@@ -441,20 +441,20 @@ Public Class Engine
             Dim p = m.Substring(m.IndexOf("T-SQL|") + 6).Split({"|"c}, 2)
             Return New SqlError(CInt(p(0)), p(1))
         End If
-        If m.Contains("no such table:") Then Return New SqlError(208, "Invalid object name '" & strip(g("no such table:")) & "'.")
-        If m.Contains("no such view:") Then Return New SqlError(3701, "Cannot drop the view '" & strip(g("no such view:")) & "', because it does not exist or you do not have permission.")
-        If m.Contains("no such column:") Then Return New SqlError(207, "Invalid column name '" & strip(g("no such column:")) & "'.")
-        If m.Contains("has no column named") Then Return New SqlError(207, "Invalid column name '" & g("has no column named") & "'.")
-        If m.Contains("duplicate column name:") Then Return New SqlError(2705, "Column names in each table must be unique. Column name '" & g("duplicate column name:") & "' is specified more than once.")
+        If m.Contains("no such table:") Then Return New SqlError(208, "Invalid object name '" & strip(textAfter("no such table:")) & "'.")
+        If m.Contains("no such view:") Then Return New SqlError(3701, "Cannot drop the view '" & strip(textAfter("no such view:")) & "', because it does not exist or you do not have permission.")
+        If m.Contains("no such column:") Then Return New SqlError(207, "Invalid column name '" & strip(textAfter("no such column:")) & "'.")
+        If m.Contains("has no column named") Then Return New SqlError(207, "Invalid column name '" & textAfter("has no column named") & "'.")
+        If m.Contains("duplicate column name:") Then Return New SqlError(2705, "Column names in each table must be unique. Column name '" & textAfter("duplicate column name:") & "' is specified more than once.")
         Dim rxExists = System.Text.RegularExpressions.Regex.Match(m, "(table|view|index|trigger) ""?([^"" ]+)""? already exists")
         If rxExists.Success Then Return New SqlError(2714, "There is already an object named '" & strip(rxExists.Groups(2).Value) & "' in the database.")
         If m.Contains("UNIQUE constraint failed:") Then
-            Dim tc = g("UNIQUE constraint failed:")
+            Dim tc = textAfter("UNIQUE constraint failed:")
             Dim tb = tc.Split("."c)(0)
             Return New SqlError(2627, "Violation of PRIMARY KEY constraint 'PK_" & tb & "'. Cannot insert duplicate key in object 'dbo." & tb & "'.")
         End If
         If m.Contains("NOT NULL constraint failed:") Then
-            Dim tc = g("NOT NULL constraint failed:").Split("."c)
+            Dim tc = textAfter("NOT NULL constraint failed:").Split("."c)
             Return New SqlError(515, "Cannot insert the value NULL into column '" & tc(tc.Length - 1) & "', table 'dbo." & tc(0) & "'; column does not allow nulls. INSERT fails.")
         End If
         Dim rxSyn = System.Text.RegularExpressions.Regex.Match(m, "near ""(.*)"": syntax error")

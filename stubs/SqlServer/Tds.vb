@@ -292,8 +292,8 @@ Public Class TdsSession
         Try
             While off < data.Length
                 If data(off) = &H80 OrElse data(off) = &HFF OrElse data(off) = &HFE Then Exit While
-                Dim pn = data(off) : off += 1
-                Dim pname = Encoding.Unicode.GetString(data, off, pn * 2) : off += pn * 2
+                Dim nameLen = data(off) : off += 1
+                Dim pname = Encoding.Unicode.GetString(data, off, nameLen * 2) : off += nameLen * 2
                 off += 1 ' status
                 Dim v = ReadTypedValue(data, off)
                 pars.Add(New KeyValuePair(Of String, Object)(pname, v))
