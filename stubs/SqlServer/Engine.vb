@@ -236,7 +236,7 @@ Public Class Engine
         Return l
     End Function
 
-    ' declared columns of a table: name -> type (in the first schema that has it), Nothing when none
+    ' declared columns {name, type} of a table in the given schema, an empty list when it has none
     Private Function TableInfo(schema As String, table As String) As List(Of String())
         Dim l As New List(Of String())
         Using c As New SqliteCommand("PRAGMA " & schema & ".table_info(" & Rewriter.Q(table) & ")", conn)
@@ -551,10 +551,6 @@ Public Class Engine
     Private Class BatchAbort
         Inherits Exception
     End Class
-
-    Private Function Sub_(t As List(Of Tok), s As Integer, e As Integer) As List(Of Tok)
-        Return t.GetRange(s, e - s)
-    End Function
 
     ' the date columns and the numeric columns' scales of the tables a statement names
     Private Sub PrepareDates(t As List(Of Tok), s As Integer, e As Integer)

@@ -23,11 +23,6 @@ Public Class Tok
     Public Sub New(k As TK, t As String)
         Kind = k : Text = t
     End Sub
-    Public ReadOnly Property U As String
-        Get
-            Return If(Kind = TK.Ident, Text.ToUpperInvariant(), "")
-        End Get
-    End Property
     Public Function IsKw(ParamArray w As String()) As Boolean
         If Kind <> TK.Ident Then Return False
         Dim u = Text.ToUpperInvariant()
