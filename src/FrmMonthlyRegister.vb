@@ -205,7 +205,7 @@ Public Class FrmMonthlyRegister
         ' Sno codes used below: 0 opening, 1 sales, 2 and 3 cash rows with RecIss 'I' (grouped as
         ' receipts), 5 and 6 cash rows with RecIss 'R' (grouped as payments). Dates are sent as
         ' dd/MMM/yyyy text literals, and BETWEEN includes both ends.
-        SearchStr = "select Rdate,SUM(pieces) Qty,'SALES' EntryPoint,1 Sno,'SALES ( Qty ' + cast(SUM(pieces) as varchar(20)) + ' )' Flag,SUM(Total) Amount,'R' RecIss from Sales D where ISNULL(de,'')<>'Y' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' "
+        SearchStr = "select Rdate,SUM(pieces) Qty,'SALES' EntryPoint,1 Sno,'SALES ( Qty ' + cast(SUM(pieces) as varchar(20)) + ' )' Flag,SUM(Total) Amount,'R' RecIss from Sales D where ISNULL(de,'')<>'Y' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' " & TSTR
         SearchStr = SearchStr & " Group by RDate"
         SearchStr = SearchStr & " union all"
 
@@ -214,22 +214,22 @@ Public Class FrmMonthlyRegister
         SearchStr = SearchStr & " select Top 1 '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' RDate,Null Qty,'Opening Balance' EntryPoint,0 Sno,'Opening Balance' Flag," & Val(Op1) & " Amount,'" & IIf(Val(Op1) > 0, "I", "R") & "' RecIss from BControl D "
         SearchStr = SearchStr & " union all"
 
-        SearchStr = SearchStr & " select  Rdate,Null Qty,EntryPoint,2 Sno,EntryPoint Flag,SUM(Amount) Amount,RecIss from DPurchase D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='I' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' "
+        SearchStr = SearchStr & " select  Rdate,Null Qty,EntryPoint,2 Sno,EntryPoint Flag,SUM(Amount) Amount,RecIss from DPurchase D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='I' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' " & TSTR
         SearchStr = SearchStr & " group by RecIss,Rdate,EntryPoint"
         SearchStr = SearchStr & " union all"
 
         ' The TOP 1 subquery gives one FlagDetail even when Flag repeats, or NULL when there is no
         ' match. Rows marked CashCounterReport 'N' are left out.
-        SearchStr = SearchStr & " select  Rdate,Null Qty,'RECEIPT' EntryPoint,3 Sno,(select top 1 FlagDetail from " & MAINDB & ".Dbo.Flag where Flag=D.Flag) Flag,SUM(Amount) Amount,RecIss from Collection D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='I' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(CashCounterReport,'')<>'N' "
+        SearchStr = SearchStr & " select  Rdate,Null Qty,'RECEIPT' EntryPoint,3 Sno,(select top 1 FlagDetail from " & MAINDB & ".Dbo.Flag where Flag=D.Flag) Flag,SUM(Amount) Amount,RecIss from Collection D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='I' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(CashCounterReport,'')<>'N' " & TSTR
         SearchStr = SearchStr & " group by RecIss,Rdate,Flag"
         SearchStr = SearchStr & " union all"
         '<<<<<<<<<<<<<<<<<<<<<< Second Part Show Starts >>>>>>>>>>>>>>>>>>>>>>>>>>>>>
 
-        SearchStr = SearchStr & " select  Rdate,Null Qty,EntryPoint,5 Sno,EntryPoint Flag,SUM(Amount) Amount,RecIss from DPurchase D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='R' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' "
+        SearchStr = SearchStr & " select  Rdate,Null Qty,EntryPoint,5 Sno,EntryPoint Flag,SUM(Amount) Amount,RecIss from DPurchase D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='R' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' " & TSTR
         SearchStr = SearchStr & " group by RecIss,Rdate,EntryPoint"
         SearchStr = SearchStr & " union all"
 
-        SearchStr = SearchStr & " select  Rdate,Null Qty,'PAYMENTS' EntryPoint,6 Sno,(select top 1 FlagDetail from " & MAINDB & ".Dbo.Flag where Flag=D.Flag) Flag,SUM(Amount) Amount,RecIss from Collection D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='R' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(CashCounterReport,'')<>'N' "
+        SearchStr = SearchStr & " select  Rdate,Null Qty,'PAYMENTS' EntryPoint,6 Sno,(select top 1 FlagDetail from " & MAINDB & ".Dbo.Flag where Flag=D.Flag) Flag,SUM(Amount) Amount,RecIss from Collection D where ISNULL(de,'')<>'Y' and ISNULL(Flag,'') in('C') and RecIss='R' and RDate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(CashCounterReport,'')<>'N' " & TSTR
         SearchStr = SearchStr & " group by RecIss,Rdate,Flag"
 
         SKCLEAR("SKDayRep1" & Node_Id, TranCon)

@@ -172,6 +172,22 @@ Public Class SalesFormsTests
         Assert.Equal("11400.00", g.Item(tot, 3))
     End Sub
 
+    <Fact>
+    Public Sub MonthlyRegisterFollowsTheChosenProjects()
+        Login()
+        Main("update Project set Active='Y' where ProjectCode=2") ' a second active project to choose
+        MainForm.MnuMonthlyRegister_Click(MainForm.MnuMonthlyRegister, EventArgs.Empty)
+        FrmMonthlyRegister.DtpFrDate.Value = Fr : FrmMonthlyRegister.DtpToDate.Value = Tod
+        ' only VEHICLES ticked (not ALL): the sales and cash of project CRUSHER drop out
+        For Each item As ListViewItem In FrmMonthlyRegister.CboProject.Items
+            item.Checked = item.Text.StartsWith("VEHICLES")
+        Next
+        Click(FrmMonthlyRegister.CmdOk)
+        Dim g = FrmMonthlyRegister.MsfReport
+        Assert.Equal(-1, RowOf(g, 0, "21/04/2026"))
+        Assert.Equal(0.0, Val(g.Item(RowOf(g, 0, "TOTAL"), 3) & ""))
+    End Sub
+
     Private Shared Sub MonthlyReport()
         Login()
         MainForm.MnuMonthlyReport_Click(MainForm.MnuMonthlyReport, EventArgs.Empty)
