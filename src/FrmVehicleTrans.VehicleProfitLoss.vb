@@ -154,10 +154,10 @@ Partial Public Class FrmVehicleTrans
         ST = ST & "Expenses,Null Balance,SubCode,(case when isnull(sum(InCome),0)-isnull(sum(Expenses),0) >=0 then 0 else 999 end) Rno "
         ' Catg orders vehicles as LOADS 1, TRANS 2, everything else 3. The grand total uses 4 and
         ' SubCode 9999999999 so that it sorts after every vehicle.
-        ST = ST & ",isnull((select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'') SubProName,(case when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='LOADS' then 1 when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='TRANS' then 2 else 3 end) Catg  from SKVehProLoss" & Trim(conset.Node_Id) & " D where sno=1 group by sno,VehicleNo,AcName,SubCode "
+        ST = ST & ",isnull((select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'') SubProName,(case when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='LOADS' then 1 when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='TRANS' then 2 else 3 end) Catg  from SKVehProLoss" & Trim(conset.Node_Id) & " D where sno=3 group by sno,VehicleNo,AcName,SubCode "
 
         ST = ST & " union all "
-        ' Detail lines keep income and expenses gross, side by side, unlike the netted Sno 1 and
+        ' Detail lines keep income and expenses gross, side by side, unlike the netted Sno 1
         ' CLOSING figures. All HALT rows of one vehicle collapse into a single HALT line.
         ST = ST & " select 2 Sno,Null TranDate,Null Rdate,AcName + ' ' +  isnull(cast((case when isnull(sum(isnull(Hrs,0)),0)=0 then Null else isnull(sum(isnull(Hrs,0)),0) end) as varchar(20)),'') AcName,cast(isnull(sum(InCome),0) as Varchar(30)) InCome,cast(isnull(sum(Expenses),0) as Varchar(30)) Expenses,Null Balance,SubCode,(case when isnull(sum(InCome),0)-isnull(sum(Expenses),0) >=0 then 0 else 999 end) Rno "
         ST = ST & ",isnull((select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'') SubProName,(case when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='LOADS' then 1 when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='TRANS' then 2 else 3 end) Catg from SKVehProLoss" & Trim(conset.Node_Id) & " D where sno=2 group by SubCode,AcName "
@@ -178,8 +178,8 @@ Partial Public Class FrmVehicleTrans
         ' text into AcName. Sno 0 makes it sort ahead of that vehicle's detail lines.
         ST = ST & " select 0 Sno,VehicleNo TranDate,Null Rdate,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " To " & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' AcName,cast(isnull(sum(InCome),0) as Varchar(30)) InCome,cast(isnull(sum(Expenses),0) as Varchar(30)) Expenses,cast(isnull(sum(InCome),0)-isnull(sum(Expenses),0) as Varchar(30)) Balance,SubCode,1002 Rno "
         ST = ST & ",isnull((select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'') SubProName,(case when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='LOADS' then 1 when isnull((select Top 1 Category from " & conset.MAINDB & ".Dbo.SubProduct where subcode=D.Subcode),'')='TRANS' then 2 else 3 end) Catg from SKVehProLoss" & Trim(conset.Node_Id) & " D where sno=2 group by SubCode,VehicleNo "
-        ' Sorting by SubProName and SubCode before Sno keeps each vehicle's header, details and
-        ' summary together, in the order 0, 2, 3.
+        ' Sorting by SubProName and SubCode before Sno keeps each vehicle's header, closing, details
+        ' and summary together, in the order 0, 1, 2, 3.
         ST = ST & " order by catg,SubProName,SubCode,Sno,RDate,Rno,AcName "
 
         Dim DaSS As SqlDataAdapter

@@ -561,6 +561,17 @@ Public Class VehicleFormsTests
         Console.Error.WriteLine("boxes: " & String.Join(" | ", Dialogs.Seen))
     End Sub
 
+    ''' <summary>The mailed profit and loss (VehPL, run on its own): each vehicle's netted CLOSING line.</summary>
+    <Fact>
+    Public Sub VehicleTransProfitLossShowsTheClosing()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 10)
+        GetType(FrmVehicleTrans).GetMethod("VehPL", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        Dim r As Integer = RowOf(f.Msf1, 3, "CLOSING")
+        Assert.NotEqual(-1, r)
+        Assert.Equal(1450.0, Val(f.Msf1.Item(r, 5) & "")) ' the tipper's May expenses, 250 and 1200
+    End Sub
+
     ''' <summary>The text of a message's base64 attachment.</summary>
     Private Shared Function Attached(ByVal message As String, ByVal name As String) As String
         Dim m As Match = Regex.Match(message, "filename=""?" & Regex.Escape(name) & """?\r\n\r\n(?<b>[A-Za-z0-9+/=\r\n]+?)\r\n\r\n")
