@@ -161,6 +161,29 @@ Public Class DieselFormsTests
         Assert.Equal(0, CInt(Tran("select count(*) from Collection where isnull(de,'')<>'Y' and EntryPoint='DieselOilExpenses' and RecIssNo=" & no)))
     End Sub
 
+    ' VehicleExpenses refuses the delete (a rule stands in for its failure) after Collection took it: nothing stays deleted.
+    <Fact>
+    Public Sub ExpensesDeleteThatFailsLeavesTheExpenseWhole()
+        Dim f As DieselOilExpenses = OpenExpenses()
+        EnterExpense(f, "778")
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 778)
+        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
+        Dim no As Integer = row.Cells("RecIssNo").Value
+        Tran("CREATE RULE NoExpenseDelete AS @v = ''")
+        Tran("sp_bindrule 'NoExpenseDelete', 'VehicleExpenses.DelReason'")
+        Try
+            Answer("Yes", "entered twice by mistake")
+            Press(f.DataGrid, Keys.Delete)
+        Finally
+            Tran("sp_unbindrule 'VehicleExpenses.DelReason'")
+        End Try
+        Assert.Contains("Failure", Seen)
+        Assert.Equal(0, CInt(Tran("select count(*) from Collection where isnull(de,'')='Y' and EntryPoint='DieselOilExpenses' and RecIssNo=" & no)))
+        Assert.Equal(2, CInt(Tran("select count(*) from Collection where EntryPoint='DieselOilExpenses' and RecIssNo=" & no)))
+    End Sub
+
     <Fact>
     Public Sub ExpensesPrintTheVoucherToThePrinterFile()
         Dim f As DieselOilExpenses = OpenExpenses()
