@@ -181,13 +181,13 @@ Public Class FrmEquipmentReportS
             ' time-only uptime is compared against 1900-01-01 because SQL Server stores a
             ' time-only string in a datetime with that date. Open is the lowest CurrFixHrs and
             ' close is the highest NextFixHrs. A shift with no entries gives 0.
-            SqlQry = "Select RDate,max(ProducedTon) ProducedTon,max(AVG) Avg,max(DieselRate) DieselRate,isnull((Select min(CurrFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode and RDate=D.RDate ),0) DayOpenHrs,isnull((Select max(NextFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode and RDate=D.RDate ),0) DayCloseHrs,isnull((Select min(CurrFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime not between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode  and RDate=D.RDate),0) NightOpenHrs,isnull((Select max(NextFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime not between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode  and RDate=D.RDate),0) NightCloseHrs from SKEquipRep" & Trim(Node_Id) & " D group by RDate,D.SubCode order by Rdate"
+            SqlQry = "Select RDate,D.SubCode,max(case when D.RecIss='I' then D.Rno end) Rno,max(ProducedTon) ProducedTon,max(AVG) Avg,max(DieselRate) DieselRate,isnull((Select min(CurrFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode and RDate=D.RDate ),0) DayOpenHrs,isnull((Select max(NextFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode and RDate=D.RDate ),0) DayCloseHrs,isnull((Select min(CurrFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime not between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode  and RDate=D.RDate),0) NightOpenHrs,isnull((Select max(NextFixHrs) from SKEquipRep" & Trim(Node_Id) & " where uptime not between '1900-01-01 00:00:00.000' and '1900-01-01 12:00:00.000' and SubCode=D.SubCode  and RDate=D.RDate),0) NightCloseHrs from SKEquipRep" & Trim(Node_Id) & " D group by RDate,D.SubCode order by Rdate"
             Dim RsRe As SqlDataReader
             RsRe = SKDATA(SqlQry, BackCon)
 
             .Clear()
             .Rows.Count = 1
-            .Cols.Count = 17
+            .Cols.Count = 19
             .Row = .Rows.Count - 1
             .Item(.Row, 0) = "Sno"
             .Cols(0).Width = 50
@@ -223,6 +223,12 @@ Public Class FrmEquipmentReportS
             .Cols(15).Visible = False
             .Item(.Row, 16) = "Total Ton Produced"
             .Cols(16).Visible = False
+            ' Hidden columns 17 and 18 hold the row's SubCode and the Rno of its day's last issue:
+            ' the record that the E, O, L and Delete keys change.
+            .Item(.Row, 17) = "SubCode"
+            .Cols(17).Visible = False
+            .Item(.Row, 18) = "Rno"
+            .Cols(18).Visible = False
             .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
             .Item(.Row, 0) = ""
@@ -337,6 +343,8 @@ Public Class FrmEquipmentReportS
                 ' When no tons are recorded for the day the divisor is 0. Double division then
                 ' gives Infinity, or NaN when the cost is also 0, and no exception is raised.
                 .Item(.Row, 14) = Format(Val(.Item(.Row, 12) & "") / Val(.Item(.Row, 13) & ""), "0")
+                .Item(.Row, 17) = Val(RsRe("SubCode") & "")
+                .Item(.Row, 18) = Val(RsRe("Rno") & "")
 
 
             End While
@@ -428,13 +436,13 @@ Public Class FrmEquipmentReportS
                 Exit Sub
             End If
             With MsfReport
-                ' All row edits match the record using the selected grid row's column 9 as SubCode
-                ' and column 10 as RNo. Both must be positive or nothing is sent.
-                If Val(.Item(.Row, 9) & "") <= 0 Then
+                ' All row edits match the record using the selected grid row's hidden column 17 as
+                ' SubCode and column 18 as RNo. Both must be positive or nothing is sent.
+                If Val(.Item(.Row, 17) & "") <= 0 Then
                     MsgBox("Invalid Equipment")
                     Exit Sub
                 End If
-                If Val(.Item(.Row, 10) & "") <= 0 Then
+                If Val(.Item(.Row, 18) & "") <= 0 Then
                     MsgBox("Invalid Row")
                     Exit Sub
                 End If
@@ -451,7 +459,7 @@ Public Class FrmEquipmentReportS
                 Strasql = Strasql & "AdjtDate='" & Now.ToString("dd/MMM/yyyy") & "',"
                 Strasql = Strasql & "Adjttime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 Strasql = Strasql & "Adjtstaff='" & Val(MainForm.lblUserCode.Text) & "',NextFixHrs=" & Val(ClosingHrs)
-                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 9) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and isnull(Adjt,'')<>'Y' and RNo=" & Val(.Item(.Row, 10) & "")
+                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 17) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and isnull(Adjt,'')<>'Y' and RNo=" & Val(.Item(.Row, 18) & "")
 
                 If Not SKCREATE(Strasql, TranCon) Then
                     MsgBox("Create Error Kindly ReTry")
@@ -467,11 +475,11 @@ Public Class FrmEquipmentReportS
                 Exit Sub
             End If
             With MsfReport
-                If Val(.Item(.Row, 9) & "") <= 0 Then
+                If Val(.Item(.Row, 17) & "") <= 0 Then
                     MsgBox("Invalid Equipment")
                     Exit Sub
                 End If
-                If Val(.Item(.Row, 10) & "") <= 0 Then
+                If Val(.Item(.Row, 18) & "") <= 0 Then
                     MsgBox("Invalid Row")
                     Exit Sub
                 End If
@@ -483,7 +491,7 @@ Public Class FrmEquipmentReportS
                 ' Both CurrFixHrs and RunningHrs get the opening value, as the insert in CmdSave
                 ' does.
                 Strasql = Strasql & "Edistaff='" & Val(MainForm.lblUserCode.Text) & "',CurrFixHrs=" & Val(OpenHrs) & ",RunningHrs=" & Val(OpenHrs)
-                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 9) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 10) & "")
+                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 17) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 18) & "")
 
                 If Not SKCREATE(Strasql, TranCon) Then
                     MsgBox("Create Error Kindly ReTry")
@@ -501,11 +509,11 @@ Public Class FrmEquipmentReportS
             TokenLtrs = Val(InputBox("Enter the Input LTRS"))
 
             With MsfReport
-                If Val(.Item(.Row, 9) & "") <= 0 Then
+                If Val(.Item(.Row, 17) & "") <= 0 Then
                     MsgBox("Invalid Equipment")
                     Exit Sub
                 End If
-                If Val(.Item(.Row, 10) & "") <= 0 Then
+                If Val(.Item(.Row, 18) & "") <= 0 Then
                     MsgBox("Invalid Row")
                     Exit Sub
                 End If
@@ -516,7 +524,7 @@ Public Class FrmEquipmentReportS
                 Strasql = "Update VehicleExpenses Set "
                 Strasql = Strasql & "Transfered='',"
                 Strasql = Strasql & "Edistaff='" & Val(MainForm.lblUserCode.Text) & "',Pieces=" & Val(TokenLtrs)
-                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 9) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 10) & "")
+                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 17) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 18) & "")
 
                 If Not SKCREATE(Strasql, TranCon) Then
                     MsgBox("Create Error Kindly ReTry")
@@ -531,11 +539,11 @@ Public Class FrmEquipmentReportS
             End If
             With MsfReport
 
-                If Val(.Item(.Row, 9) & "") <= 0 Then
+                If Val(.Item(.Row, 17) & "") <= 0 Then
                     MsgBox("Invalid Equipment")
                     Exit Sub
                 End If
-                If Val(.Item(.Row, 10) & "") <= 0 Then
+                If Val(.Item(.Row, 18) & "") <= 0 Then
                     MsgBox("Invalid Row")
                     Exit Sub
                 End If
@@ -550,7 +558,7 @@ Public Class FrmEquipmentReportS
                 Strasql = Strasql & "DeDated='" & Now.ToString("dd/MMM/yyyy") & "',"
                 Strasql = Strasql & "DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 Strasql = Strasql & "Destaff='" & Val(MainForm.lblUserCode.Text) & "'"
-                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 9) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 10) & "")
+                Strasql = Strasql & " where SubCode=" & Val(.Item(.Row, 17) & "") & " and RecIss='I' and MeterialCode=" & Val(MatCode) & " and isnull(de,'')<>'Y' and RNo=" & Val(.Item(.Row, 18) & "")
 
 
                 If Not SKCREATE(Strasql, TranCon) Then

@@ -653,6 +653,22 @@ Public Class DieselFormsTests
     End Sub
 
     <Fact>
+    Public Sub EquipmentShiftReportCorrectsTheRowsOwnReading()
+        ShiftReport(Sub(f)
+                        Dim g = f.MsfReport
+                        Dim rno As Integer = Tran("select max(Rno) from VehicleExpenses where SubCode=31 and CurrFixHrs=2000")
+                        g.Row = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
+                        Answer("2010")
+                        Press(g, Keys.E)
+                        g.Row = Enumerable.Range(2, g.Rows.Count - 2).First(Function(i) g.Item(i, 1) & "" = Today())
+                        Answer("1990")
+                        Press(g, Keys.O)
+                        Assert.Equal({2010D, 1990D}, {CDec(Tran("select NextFixHrs from VehicleExpenses where Rno=" & rno)), CDec(Tran("select CurrFixHrs from VehicleExpenses where Rno=" & rno))})
+                        Assert.Equal(1, CInt(Tran("select count(*) from VehicleExpenses where NextFixHrs=2010 or CurrFixHrs=1990")))
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EquipmentShiftReportPrints()
         ShiftReport(Sub(f)
                         Dim text As String = Printout(Sub() Press(f.MsfReport, Keys.Control Or Keys.P), "EQUIPTMENTS REPORT EXCAVATOR PC31 FROM " & Today())
