@@ -75,10 +75,9 @@ Partial Public Class FrmVehicleRateMaster
             With DataProduct
                 Dim i As Integer = .CurrentRow.Index
                 Dim Ent As String
-                ' This is a soft delete that sets De to 'Y'. It matches on vehicle, scheme and KM
-                ' only, so every rate row sharing those three values is flagged. The rate code is
-                ' not part of the match.
-                Ent = "Update VehicleRateMaster set De='Y',DeStaff=" & Val(upstaff) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Procode=" & Val(Trim(.Item("VehicleCode", i).Value & "")) & " and Schemecode=" & Val(Trim(.Item("SchemeCode", i).Value & "")) & " and KM=" & Val(Trim(.Item("KM", i).Value & ""))
+                ' This is a soft delete that sets De to 'Y'. It matches the current row with the
+                ' selected rate code, as the save's edit does, so only that rate is flagged.
+                Ent = "Update VehicleRateMaster set De='Y',DeStaff=" & Val(upstaff) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(de,'')<>'Y' and RateCode=" & Val(Trim(.Item("RateCode", i).Value & ""))
                 If SKCREATE(Ent, MainCon) = True Then
                     MsgBox("Delete Success")
                     ' Reloading the grid goes back through CmdView_Click, so the scheme and
@@ -97,8 +96,7 @@ Partial Public Class FrmVehicleRateMaster
                 ' CmdAdd_Click runs before the record is read, so the loaded values are written
                 ' after anything it sets.
                 CmdAdd_Click(CmdAdd, SKClick)
-                ' Unlike the delete, this lookup also matches RateCode and skips rows already
-                ' flagged deleted.
+                ' This lookup also matches RateCode and skips rows already flagged deleted.
                 EnStr = "Select (Select Top 1 SchemeName from vehiclescheme where schemecode=v.schemecode) SchemeName,(Select Top 1 ProName from Product where Procode=V.Procode) ProName,* from VehicleRateMaster V where isnull(De,'')<>'Y' and Procode=" & Val(Trim(.Item("VehicleCode", i).Value & "")) & " and Schemecode=" & Val(Trim(.Item("SchemeCode", i).Value & "")) & " and KM=" & Val(Trim(.Item("KM", i).Value & "")) & " and RateCode=" & Val(Trim(.Item("RateCode", i).Value & ""))
                 dr = SKDATA(EnStr, MainCon)
                 If dr.Read = True Then

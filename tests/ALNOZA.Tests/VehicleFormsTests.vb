@@ -79,6 +79,21 @@ Public Class VehicleFormsTests
     End Sub
 
     <Fact>
+    Public Sub VehicleRateMasterDeletesOnlyTheSelectedRate()
+        Dim f = RateMaster()
+        TypePackageRate(f, "700")
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
+        Press(f.TxtExcessAmtHrsAc, Keys.Enter)
+        ' the same vehicle, scheme and KM rated in another project
+        Scalar(MAINDB, "insert into VehicleRateMaster (RateCode, ProCode, SchemeCode, KM, ProjectCode, De) values (900, 631, 1, 700, 5, 'N')")
+        f.DataProduct.CurrentCell = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(x) Val(x.Cells("KM").Value & "") = 700).Cells(0)
+        Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
+        Press(f.DataProduct, Keys.Delete)
+        Assert.Equal(0, CInt(Scalar(MAINDB, "select count(*) from VehicleRateMaster where ProjectCode=9 and KM=700 and isnull(de,'')<>'Y'")))
+        Assert.Equal("N", Scalar(MAINDB, "select De from VehicleRateMaster where RateCode=900"))
+    End Sub
+
+    <Fact>
     Public Sub VehicleRateMasterFillsATourPackageFromItsPlaces()
         Dim f = RateMaster()
         Click(f.CmdAdd)
