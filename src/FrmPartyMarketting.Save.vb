@@ -370,7 +370,7 @@ ReEditTran:
                 On Error GoTo Gaga
                 If Aa.Read Then
                     StrColumn = "AcGroup='ASSETS',"
-                    StrColumn = StrColumn & "AcSubGroup='CURRENT ASSETS',"
+                    StrColumn = StrColumn & "AcSubGroup='SUNDRY DEBTORS',"
                     StrColumn = StrColumn & "Edidated='" & Now().ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "Edistaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                     StrColumn = StrColumn & "editime='" & Now().Hour & ":" & Now().Minute & ":" & Now().Second & "',"
@@ -405,7 +405,7 @@ ReEditTran:
                     StrInsert = "'ASSETS',"
 
                     StrColumn = StrColumn & "AcSubGroup,"
-                    StrInsert = StrInsert & "'CURRENT ASSETS',"
+                    StrInsert = StrInsert & "'SUNDRY DEBTORS',"
 
                     StrColumn = StrColumn & "updated,"
                     StrInsert = StrInsert & "'" & Now().ToString("dd/MMM/yyyy") & "',"

@@ -98,6 +98,26 @@ Public Class FinanceFormsTests
     End Sub
 
     <Fact>
+    Public Sub PartyMasterEditKeepsTheDebtorHeadsSubGroup()
+        SignIn()
+        MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
+        Dim f = FrmPartyMarketting
+        For Each party As String In {"RAVI BUILDERS", "KUMAR AGENT"} ' a party with its debtor head, and one without a head
+            Click(f.CmdView)
+            f.ChkAllParty.Checked = True
+            f.TxtName.Text = party
+            f.cusflx.Items(0).Selected = True
+            Press(f.cusflx, Keys.Enter)
+            Assert.Equal(party, f.TxtName.Text)
+            Pick(f.cboAgent, "505") : Pick(f.CboAreaMaster, "R1") : f.TxtRouteNo.Text = "R1"
+            Dialogs.Answers.Enqueue("Yes")
+            Click(f.CmdSave)
+        Next
+        Assert.Equal("SUNDRY DEBTORS", Scalar(TRANDB, "select AcSubGroup from AcHeadMaster where CusCode=501"))
+        Assert.Equal("SUNDRY DEBTORS", Scalar(TRANDB, "select AcSubGroup from AcHeadMaster where CusCode=505"))
+    End Sub
+
+    <Fact>
     Public Sub PartyMasterImportsTheOtherCompanysParties()
         SignIn()
         MainForm.MnuPartyMaster_Click(MainForm.MnuPartyMaster, EventArgs.Empty)
