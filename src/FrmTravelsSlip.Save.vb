@@ -317,7 +317,7 @@ Partial Public Class FrmTravelsSlip
                 End If
                 ' The customer name is the text before the backtick, cut to 30 characters.
                 StrSms = StrSms & " Mr/Mrs." & Replace(Trim(Mid(Trim(Mid(CmbParty.Text, 1, InStr(Trim(CmbParty.Text), "`") - 1)), 1, 30)), "'", "''") & " " & Replace(CustomerMobile, "'", "''") & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
-                StrSms = StrSms & " " & Replace(Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text), "`") - 1)), "'", "''") & "'"
+                StrSms = StrSms & " " & Replace(Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text) & "`", "`") - 1)), "'", "''") & "'"
                 StrColumn = StrColumn & ",INSERTDATE"
                 StrSms = StrSms & ",'" & Now.ToString("dd/MMM/yyyy") & "'"
                 StrColumn = StrColumn & ",INSERTTIME"
@@ -341,7 +341,7 @@ Partial Public Class FrmTravelsSlip
             End If
             If Len(Trim(CustomerMobile)) >= 10 And Len(Trim(CustomerMobile)) <= 12 Then
                 StrColumn = "Message"
-                StrSms = "'Have a Nice Journey, " & Replace(Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text), "`") - 1)), "'", "''") & "-" & Replace(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)), "'", "''") & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
+                StrSms = "'Have a Nice Journey, " & Replace(Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text) & "`", "`") - 1)), "'", "''") & "-" & Replace(Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text) & "`", "`") - 1)), "'", "''") & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
                 ' The driver name is also cut to 30 characters. If no mobile was found for the
                 ' driver, the number here is empty.
                 StrSms = StrSms & " Driver: " & Replace(Trim(Mid(Trim(Mid(CboDriver.Text, 1, InStr(Trim(CboDriver.Text), "`") - 1)), 1, 30)), "'", "''") & "-" & Replace(VDriverMobile, "'", "''") & " By SKYLINE TOURS, Contact : 5550100, 5550101234'"

@@ -439,6 +439,20 @@ Public Class TravelsFormsTests
     End Sub
 
     <Fact>
+    Public Sub SlipWithoutVehicleNameIsSavedWithItsMessages()
+        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
+        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
+        PickCounter(f.CboCashCounter)
+        TypeSlip(f)
+        f.CboProduct.Text = "" : f.CboSubProduct.Text = "" ' no vehicle named; the driver and the party have 10-digit mobiles
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Assert.Equal(1, CInt(Tran("select count(*) from TravelsOrder where OrderNo<>'OR1-A1' and ProCode=0 and isnull(De,'')<>'Y'")))
+        Assert.Equal(1, CInt(Main("select count(*) from SMSTable where Mobile='9123456780'")))
+        Assert.Equal(1, CInt(Main("select count(*) from SMSTable where Mobile='9876543210'")))
+    End Sub
+
+    <Fact>
     Public Sub SlipViewKeepsItsRowAfterEnter()
         App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
         PickCounter(App.FrmTravelsSlip.CboCashCounter)
