@@ -331,10 +331,10 @@ Partial Public Class FrmTravelsOrder
             ' with SEND 'N' and is rolled back together with the booking.
             If Len(Trim(Mobile)) >= 10 And Len(Trim(Mobile)) <= 12 Then
                 ' The display name is the part before the backtick, with the customer name cut to
-                ' 30 characters. If CmbParty or CboProduct has no backtick, Mid gets a length of
-                ' -1, which raises an error and sends the save to eRR1.
+                ' 30 characters. If CmbParty has no backtick, Mid gets a length of -1, which raises
+                ' an error and sends the save to eRR1; a CboProduct without one is taken whole.
                 StrColumn = "Message" : StrEy = "Book No : OR" & Val(BOOKNO) & "-" & YCOD & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " Mr/Mrs." & Trim(Mid(Trim(Mid(CmbParty.Text, 1, InStr(Trim(CmbParty.Text), "`") - 1)), 1, 30)) & " " & CustomerMobile & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
-                StrEy = StrEy & " " & Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text), "`") - 1))
+                StrEy = StrEy & " " & Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text) & "`", "`") - 1))
                 T1Executor.Parameters.AddWithValue("@DriverSms", StrEy) : StrEy = "@DriverSms"
                 StrColumn = StrColumn & "," & "INSERTDATE" : StrEy = StrEy & "," & "'" & Now.ToString("dd/MMM/yyyy") & "'"
                 StrColumn = StrColumn & "," & "INSERTTIME" : StrEy = StrEy & "," & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "'"
@@ -349,7 +349,7 @@ Partial Public Class FrmTravelsOrder
                 T1Executor.ExecuteNonQuery()
             End If
             If Len(Trim(CustomerMobile)) >= 10 And Len(Trim(CustomerMobile)) <= 12 Then
-                StrColumn = "Message" : StrEy = "Thank U for your Booking, No: OR" & Val(BOOKNO) & "-" & YCOD & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " " & Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text), "`") - 1)) & "-" & Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text), "`") - 1)) & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
+                StrColumn = "Message" : StrEy = "Thank U for your Booking, No: OR" & Val(BOOKNO) & "-" & YCOD & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " " & Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text) & "`", "`") - 1)) & "-" & Trim(Mid(CboSubProduct.Text, 1, InStr(Trim(CboSubProduct.Text) & "`", "`") - 1)) & " " & Format(DtpStartDate.Value, "dd/MMM/yyyy hh:mm tt") & " - " & Format(DtpEndDate.Value, "dd/MMM/yyyy hh:mm tt")
                 StrEy = StrEy & " Driver: " & Trim(Mid(Trim(Mid(CboDriver.Text, 1, InStr(Trim(CboDriver.Text), "`") - 1)), 1, 30)) & "-" & Mobile & " By BRIROVEL TRAVELS, Contact : 2000000, 9000000000"
                 T1Executor.Parameters.AddWithValue("@CustomerSms", StrEy) : StrEy = "@CustomerSms"
                 StrColumn = StrColumn & "," & "INSERTDATE" : StrEy = StrEy & "," & "'" & Now.ToString("dd/MMM/yyyy") & "'"

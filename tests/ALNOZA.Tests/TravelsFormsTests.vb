@@ -85,6 +85,18 @@ Public Class TravelsFormsTests
     End Sub
 
     <Fact>
+    Public Sub OrderWithoutVehicleNameIsSavedWithItsSms()
+        Dim f As FrmTravelsOrder = OpenOrder()
+        TypeBooking(f, New Date(2027, 1, 6, 6, 0, 0))
+        f.CboProduct.Text = "" : f.CboSubProduct.Text = "" ' no vehicle named; the driver and the party have 10-digit mobiles
+        Answer("Yes", "No")
+        Press(f.TxtBalance, Keys.Enter)
+        Dim no As String = Tran("select max(OrderNo) from TravelsOrder where ProCode=0 and StartDate='06/Jan/2027'") & ""
+        Assert.NotEqual("", no)
+        Assert.Equal(2, CInt(Main("select count(*) from SMSTable where Send='N' and Message like '%" & no & "%'")))
+    End Sub
+
+    <Fact>
     Public Sub OrderReceiptPrints40Columns()
         Dim f As FrmTravelsOrder = OpenOrder()
         TypeBooking(f, New Date(2027, 1, 8, 6, 0, 0))
