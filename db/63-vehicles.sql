@@ -39,6 +39,8 @@ INSERT INTO VehicleMaster (SubCode, VehiclePictPath, BillRatePerHrs, Active, de)
 UPDATE VehicleMaster SET BillRatePerHrs=500 WHERE SubCode=6331
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_ID', 'alnoza.reports@mail.example', 0)
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('EMAIL_PASSWORD', 'app-password', 0)
+-- the password the delete of a posted production sheet asks for (FrmVehicleTrans's day view)
+INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('DELETEPASSWORD', '***123', 0)
 -- the vehicles' photo folder (set by the user; empty until then) and the tipper's photo file
 INSERT INTO ParamControl (ParamCode, ParamText, ParamLong) VALUES ('VEHICLEPICTPATH', '', 0)
 UPDATE VehicleMaster SET VehiclePictPath='TN63T1001.jpg' WHERE SubCode=6331

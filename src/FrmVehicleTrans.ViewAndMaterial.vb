@@ -330,7 +330,9 @@ Partial Public Class FrmVehicleTrans
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If Trim(UCase(MsgReturn)) <> "***123" Then
+                ' The password is the setting DELETEPASSWORD (ParamControl.ParamText); an empty or missing one deletes nothing.
+                Dim DelPassword As String = Trim(UCase(SKPARAMCONTROL("DELETEPASSWORD", "ParamText")))
+                If DelPassword = "" Or Trim(UCase(MsgReturn)) <> DelPassword Then
                     Exit Sub
                 End If
                 If SKCREATE("Update ProductionTran set Transfered='',de='Y',DESTAFF=" & Val(UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where branch=" & Val(.Item("Branch", .CurrentRow.Index).Value) & " and RecIssNo=" & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " and RefNo=" & Val(.Item("RefNo", .CurrentRow.Index).Value) & " and YearControl ='" & Replace(Trim(.Item("YearControl", .CurrentRow.Index).Value), "'", "''") & "' and Rdate='" & Replace(Trim(.Item("RDate", .CurrentRow.Index).Value), "'", "''") & "'", TranCon) = True Then

@@ -508,6 +508,22 @@ Public Class VehicleFormsTests
         Assert.Empty(Posted(f, 6302))
     End Sub
 
+    ' The password is the setting DELETEPASSWORD: once it is changed, the old one deletes nothing and the new one deletes.
+    <Fact>
+    Public Sub VehicleTransDeletePasswordIsTheSetting()
+        Dim f = VehicleTrans()
+        f.DtpTranDate.Value = New Date(2026, 5, 11)
+        Click(f.CmdView)
+        f.DataView.CurrentCell = Posted(f, 6302).Single.Cells("Details")
+        Main("update ParamControl set ParamText='NEW456' where ParamCode='DELETEPASSWORD'")
+        Dialogs.Answers.Enqueue("***123")
+        Press(f.DataView, Keys.Delete)
+        Assert.Equal("N", Tran("select de from Production where RecIssNo=6302"))
+        Dialogs.Answers.Enqueue("new456")
+        Press(f.DataView, Keys.Delete)
+        Assert.Equal("Y", Tran("select de from Production where RecIssNo=6302"))
+    End Sub
+
     <Fact>
     Public Sub VehicleTransAddsAMachineHoursLine()
         Dim f = VehicleTrans()
