@@ -22,6 +22,11 @@ Partial Public Class FrmVehicleTrans
             MsgBox("InValid File")
             Exit Function
         End If
+        ' The spreadsheet processes already running are noted, so that only the one this export starts is ended.
+        Dim ExcelIds As New List(Of Integer)
+        For Each P As Diagnostics.Process In Diagnostics.Process.GetProcessesByName("EXCEL")
+            ExcelIds.Add(P.Id)
+        Next
         objApp = CreateObject("Excel.Application")
 
         If objApp Is Nothing Then
@@ -118,7 +123,7 @@ NextCol:
         Dim ExcelProcess As Diagnostics.Process
         proc = Diagnostics.Process.GetProcessesByName("EXCEL")
         For Each ExcelProcess In proc
-            ExcelProcess.Kill()
+            If Not ExcelIds.Contains(ExcelProcess.Id) Then ExcelProcess.Kill()
         Next
     End Function
 

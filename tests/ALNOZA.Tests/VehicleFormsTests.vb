@@ -524,6 +524,23 @@ Public Class VehicleFormsTests
         Assert.Equal("Y", Tran("select de from Production where RecIssNo=6302"))
     End Sub
 
+    ' A spreadsheet program the user has open (a process named EXCEL) still runs after the grid's Excel export.
+    <Fact>
+    Public Sub VehicleTransExcelExportLeavesOtherSpreadsheetsOpen()
+        Dim f = VehicleTrans()
+        Dim exe As String = Path.Combine(Folder, "EXCEL")
+        File.Copy("/bin/sleep", exe, True)
+        Using other As Process = Process.Start(exe, "60")
+            Try
+                Dim export As MethodInfo = GetType(FrmVehicleTrans).GetMethod("MsfToExcelColor", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Assert.True(export.Invoke(f, New Object() {f.Msf, Path.Combine(Folder, "Sheet.xls")}))
+                Assert.False(other.WaitForExit(500))
+            Finally
+                If Not other.HasExited Then other.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VehicleTransAddsAMachineHoursLine()
         Dim f = VehicleTrans()
