@@ -34,6 +34,16 @@ Public Class DieselFormsTests
         Return f
     End Function
 
+    ''' <summary>An expense entered, listed by CmdView and chosen in the grid: its RecIssNo.</summary>
+    Private Function ViewedExpense(ByVal f As DieselOilExpenses, ByVal amount As String) As Integer
+        EnterExpense(f, amount)
+        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
+        Click(f.CmdView)
+        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = Val(amount))
+        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
+        Return row.Cells("RecIssNo").Value
+    End Function
+
     ''' <summary>One diesel line typed in and saved: Enter in the remarks, "No" to another entry, "Yes" to add.</summary>
     Private Sub EnterExpense(ByVal f As DieselOilExpenses, ByVal amount As String)
         f.CboSubProduct.Text = "TN30AB1234`32"
@@ -145,12 +155,7 @@ Public Class DieselFormsTests
     <Fact>
     Public Sub ExpensesDeleteNeedsAReasonThenSoftDeletes()
         Dim f As DieselOilExpenses = OpenExpenses()
-        EnterExpense(f, "777")
-        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
-        Click(f.CmdView)
-        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 777)
-        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
-        Dim no As Integer = row.Cells("RecIssNo").Value
+        Dim no As Integer = ViewedExpense(f, "777")
         Answer("Yes", "short")
         Press(f.DataGrid, Keys.Delete)
         Assert.Contains("Reason Minimum 10 Letters", Seen)
@@ -165,12 +170,7 @@ Public Class DieselFormsTests
     <Fact>
     Public Sub ExpensesDeleteThatFailsLeavesTheExpenseWhole()
         Dim f As DieselOilExpenses = OpenExpenses()
-        EnterExpense(f, "778")
-        f.DtpFrDate.Value = Now.Date : f.DtpToDate.Value = Now.Date
-        Click(f.CmdView)
-        Dim row As DataGridViewRow = f.DataGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) Val(r.Cells("Amount").Value & "") = 778)
-        f.DataGrid.CurrentCell = row.Cells("RecIssNo")
-        Dim no As Integer = row.Cells("RecIssNo").Value
+        Dim no As Integer = ViewedExpense(f, "778")
         Tran("CREATE RULE NoExpenseDelete AS @v = ''")
         Tran("sp_bindrule 'NoExpenseDelete', 'VehicleExpenses.DelReason'")
         Try
