@@ -29,6 +29,13 @@ Public Class VehicleFormsTests
         f.TxtExcessAmtHrsNonAc.Text = "150" : f.TxtExcessAmtHrsAc.Text = "200"
     End Sub
 
+    ''' <summary>A package rate typed in and saved: Enter in the last box, with the answers that the save asks for.</summary>
+    Private Shared Sub SavePackageRate(ByVal f As FrmVehicleRateMaster, ByVal km As String)
+        TypePackageRate(f, km)
+        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
+        Press(f.TxtExcessAmtHrsAc, Keys.Enter)
+    End Sub
+
     ' FrmVehicleRateMaster
     <Fact>
     Public Sub VehicleRateMasterAddsARateAndListsIt()
@@ -50,9 +57,7 @@ Public Class VehicleFormsTests
     <Fact>
     Public Sub VehicleRateMasterEditsARateFromTheList()
         Dim f = RateMaster()
-        TypePackageRate(f, "400")
-        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
-        Press(f.TxtExcessAmtHrsAc, Keys.Enter)
+        SavePackageRate(f, "400")
         Dim code As Double = Scalar(MAINDB, "select RateCode from VehicleRateMaster where ProCode=631 and KM=400 and isnull(de,'')<>'Y'")
         f.DataProduct.CurrentCell = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(x) Val(x.Cells("KM").Value & "") = 400).Cells(0)
         Press(f.DataProduct, Keys.Enter)
@@ -67,9 +72,7 @@ Public Class VehicleFormsTests
     <Fact>
     Public Sub VehicleRateMasterDeletesARate()
         Dim f = RateMaster()
-        TypePackageRate(f, "600")
-        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
-        Press(f.TxtExcessAmtHrsAc, Keys.Enter)
+        SavePackageRate(f, "600")
         f.DataProduct.CurrentCell = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(x) Val(x.Cells("KM").Value & "") = 600).Cells(0)
         Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
         Press(f.DataProduct, Keys.Delete)
@@ -81,9 +84,7 @@ Public Class VehicleFormsTests
     <Fact>
     Public Sub VehicleRateMasterDeletesOnlyTheSelectedRate()
         Dim f = RateMaster()
-        TypePackageRate(f, "700")
-        Dialogs.Answers.Enqueue("Yes") : Dialogs.Answers.Enqueue("OK") : Dialogs.Answers.Enqueue("No") : Dialogs.Answers.Enqueue("Yes")
-        Press(f.TxtExcessAmtHrsAc, Keys.Enter)
+        SavePackageRate(f, "700")
         ' the same vehicle, scheme and KM rated in another project
         Scalar(MAINDB, "insert into VehicleRateMaster (RateCode, ProCode, SchemeCode, KM, ProjectCode, De) values (900, 631, 1, 700, 5, 'N')")
         f.DataProduct.CurrentCell = f.DataProduct.Rows.Cast(Of DataGridViewRow).First(Function(x) Val(x.Cells("KM").Value & "") = 700).Cells(0)
