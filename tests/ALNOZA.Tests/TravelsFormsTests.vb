@@ -282,10 +282,14 @@ Public Class TravelsFormsTests
 
     ' ---------- FrmTravelsSlip ----------
 
-    Private Function OpenSlipWithOrder() As FrmTravelsSlip
+    Private Function OpenSlip() As FrmTravelsSlip
         App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+        PickCounter(App.FrmTravelsSlip.CboCashCounter)
+        Return App.FrmTravelsSlip
+    End Function
+
+    Private Function OpenSlipWithOrder() As FrmTravelsSlip
+        Dim f As FrmTravelsSlip = OpenSlip()
         Press(f.CboOrderNo, Keys.F1)
         f.CboOrderNo.Text = "OR1-A1"
         Press(f.CboOrderNo, Keys.Enter)
@@ -303,9 +307,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipRateRowFillsStartAndEndPlaces()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+        Dim f As FrmTravelsSlip = OpenSlip()
         PickNamed(f.CboProduct, "INNOVA")
         PickNamed(f.CboScheme, "LOCAL")
         f.CboAcNonAc.Text = "YES"
@@ -316,9 +318,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipRefusesUnknownOrder()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+        Dim f As FrmTravelsSlip = OpenSlip()
         f.CboOrderNo.Text = "OR99-A1"
         Press(f.CboOrderNo, Keys.Enter)
         Assert.Contains("Invalid Order No", Dialogs.Seen)
@@ -374,9 +374,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipViewRowLoadsItsOrder()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        PickCounter(App.FrmTravelsSlip.CboCashCounter)
-        Dim f As FrmTravelsSlip = ViewSlips(App.FrmTravelsSlip)
+        Dim f As FrmTravelsSlip = ViewSlips(OpenSlip())
         Press(f.DataProduct, Keys.Enter)
         Assert.False(f.FrameView.Visible)
         Assert.Equal("OR1-A1", f.CboOrderNo.Text)
@@ -437,9 +435,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipWithoutOrderTakesItsRateAndIsSaved()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+        Dim f As FrmTravelsSlip = OpenSlip()
         TypeSlip(f)
         Answer("Yes", "No")
         Press(f.TxtBalance, Keys.Enter)
@@ -452,9 +448,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipWithoutVehicleNameIsSavedWithItsMessages()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        Dim f As FrmTravelsSlip = App.FrmTravelsSlip
-        PickCounter(f.CboCashCounter)
+        Dim f As FrmTravelsSlip = OpenSlip()
         TypeSlip(f)
         f.CboProduct.Text = "" : f.CboSubProduct.Text = "" ' no vehicle named; the driver and the party have 10-digit mobiles
         Answer("Yes", "No")
@@ -466,9 +460,7 @@ Public Class TravelsFormsTests
 
     <Fact>
     Public Sub SlipViewKeepsItsRowAfterEnter()
-        App.MainForm.MnuTravelsSlip_Click(App.MainForm.MnuTravelsSlip, EventArgs.Empty)
-        PickCounter(App.FrmTravelsSlip.CboCashCounter)
-        Dim f As FrmTravelsSlip = ViewSlips(App.FrmTravelsSlip)
+        Dim f As FrmTravelsSlip = ViewSlips(OpenSlip())
         Press(f.DataProduct, Keys.Enter) ' the last row's order loaded; the cell moves down onto the new-row line
         ViewSlips(f) ' listed again: the row still reads OR1-A1 and is painted
     End Sub
